@@ -1,0 +1,2 @@
+Partial Class DetalleImpuestos
+End Class

@@ -1,0 +1,2 @@
+Partial Class dsRfcClientes
+End Class

@@ -1,0 +1,4 @@
+Partial Public Class frmRfc_FacturasDetalle
+    Inherits System.Windows.Forms.Form
+
+End Class

@@ -1,0 +1,4 @@
+Partial Class frmRfc_FacturasReimprime
+    Inherits System.Windows.Forms.Form
+
+End Class

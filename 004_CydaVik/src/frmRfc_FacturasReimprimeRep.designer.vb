@@ -1,0 +1,63 @@
+Partial Class frmRfc_FacturasReimprimeRep
+    Inherits System.Windows.Forms.Form
+
+    Friend WithEvents PicLogo As System.Windows.Forms.PictureBox
+    Friend WithEvents ConsultarFacturas As System.Windows.Forms.ToolBarButton
+    Friend WithEvents ToolBarButton1 As System.Windows.Forms.ToolBarButton
+    Friend WithEvents cmnuFactura As System.Windows.Forms.ContextMenu
+    Friend WithEvents cmnuConsultarFactura As System.Windows.Forms.MenuItem
+    Friend WithEvents grdCdx As System.Windows.Forms.DataGrid
+    Friend WithEvents DataGridTableStyle1 As System.Windows.Forms.DataGridTableStyle
+    Friend WithEvents Factura As DataGridTextBoxColumnNoActiveCell
+    Friend WithEvents Cliente As DataGridTextBoxColumnNoActiveCell
+    Friend WithEvents UUID As DataGridTextBoxColumnNoActiveCell
+    Friend WithEvents Unitario As DataGridTextBoxColumnNoActiveCell
+    Friend WithEvents Total As DataGridTextBoxColumnNoActiveCell
+    Friend WithEvents lblReg As System.Windows.Forms.Label
+    Friend WithEvents ToolBarButton2 As System.Windows.Forms.ToolBarButton
+    Friend WithEvents Pdf As System.Windows.Forms.ToolBarButton
+    Friend WithEvents ToolBarButton3 As System.Windows.Forms.ToolBarButton
+    Friend WithEvents ImpInfMes As System.Windows.Forms.ToolBarButton
+    Friend WithEvents ToolBarButton4 As System.Windows.Forms.ToolBarButton
+    Friend WithEvents Txt As System.Windows.Forms.ToolBarButton
+    Friend WithEvents picPdf As System.Windows.Forms.PictureBox
+    Friend WithEvents PicFacEle As System.Windows.Forms.PictureBox
+    Friend WithEvents grdInf As System.Windows.Forms.DataGrid
+    Friend WithEvents lblMes As System.Windows.Forms.Label
+    Friend WithEvents cmbMes As System.Windows.Forms.ComboBox
+    Friend WithEvents PBar1 As System.Windows.Forms.ProgressBar
+    Friend WithEvents txtCli As System.Windows.Forms.TextBox
+    Friend WithEvents Label22 As System.Windows.Forms.Label
+    Friend WithEvents chkSum As System.Windows.Forms.CheckBox
+    Friend WithEvents lblSum As System.Windows.Forms.Label
+    Friend WithEvents lblFeSer As System.Windows.Forms.Label
+    Friend WithEvents Unidad As DataGridTextBoxColumnNoActiveCell
+    Friend WithEvents GroupBox5 As System.Windows.Forms.GroupBox
+    Friend WithEvents lblTotalTit As System.Windows.Forms.Label
+    Friend WithEvents LblIvaTit As System.Windows.Forms.Label
+    Friend WithEvents SubTotal As System.Windows.Forms.Label
+    Friend WithEvents lblTotal As System.Windows.Forms.Label
+    Friend WithEvents lblIva As System.Windows.Forms.Label
+    Friend WithEvents lblSubtotal As System.Windows.Forms.Label
+    Friend WithEvents fraPropFol As System.Windows.Forms.GroupBox
+    Friend WithEvents Label31 As System.Windows.Forms.Label
+    Friend WithEvents Label32 As System.Windows.Forms.Label
+    Friend WithEvents fraIsrIva As System.Windows.Forms.GroupBox
+    Friend WithEvents lblRetIva As System.Windows.Forms.Label
+    Friend WithEvents lblRetIvaTit As System.Windows.Forms.Label
+    Friend WithEvents lblRetIsr As System.Windows.Forms.Label
+    Friend WithEvents lblRetIsrTit As System.Windows.Forms.Label
+    Friend WithEvents lblMon As System.Windows.Forms.Label
+    Friend WithEvents cmbRegFis As System.Windows.Forms.ComboBox
+    Friend WithEvents cmbForPag As System.Windows.Forms.ComboBox
+    Friend WithEvents cmbMetPag As System.Windows.Forms.ComboBox
+    Friend WithEvents cmbUsoCfdi As System.Windows.Forms.ComboBox
+    Friend WithEvents cmbTipRel As System.Windows.Forms.ComboBox
+    Friend WithEvents dtpFecha As System.Windows.Forms.DateTimePicker
+    Friend WithEvents lblIeps As System.Windows.Forms.Label
+    Friend WithEvents Label6 As System.Windows.Forms.Label
+    Friend WithEvents Serie As System.Windows.Forms.DataGridTextBoxColumn
+    Friend WithEvents Rfc As System.Windows.Forms.DataGridTextBoxColumn
+    Friend WithEvents lblImporteTexto As System.Windows.Forms.Label
+
+End Class

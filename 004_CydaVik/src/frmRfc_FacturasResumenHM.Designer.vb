@@ -1,0 +1,720 @@
+<Global.Microsoft.VisualBasic.CompilerServices.DesignerGenerated()> _
+Partial Class frmRfc_FacturasResumenHM
+    Inherits System.Windows.Forms.Form
+
+    'Form reemplaza a Dispose para limpiar la lista de componentes.
+    <System.Diagnostics.DebuggerNonUserCode()> _
+    Protected Overrides Sub Dispose(ByVal disposing As Boolean)
+        If disposing AndAlso components IsNot Nothing Then
+            components.Dispose()
+        End If
+        MyBase.Dispose(disposing)
+    End Sub
+
+    'Requerido por el Diseñador de Windows Forms
+    Private components As System.ComponentModel.IContainer
+
+    Friend WithEvents GroupBox4 As System.Windows.Forms.GroupBox
+    Friend WithEvents Label4 As System.Windows.Forms.Label
+    Friend WithEvents Label1 As System.Windows.Forms.Label
+    Friend WithEvents txtRfc As System.Windows.Forms.TextBox
+    Friend WithEvents txtCiudad As System.Windows.Forms.TextBox
+    Friend WithEvents cmnuRfc As System.Windows.Forms.ContextMenu
+    Friend WithEvents cmnuClientes As System.Windows.Forms.MenuItem
+    Friend WithEvents cmnuCiudad As System.Windows.Forms.ContextMenu
+    Friend WithEvents cmnuCiudades As System.Windows.Forms.MenuItem
+    Friend WithEvents GroupBox7 As System.Windows.Forms.GroupBox
+    Friend WithEvents txtImpFin As ControlTextBoxDecimal.clase_TextBoxDecimal
+    Friend WithEvents txtImpIni As ControlTextBoxDecimal.clase_TextBoxDecimal
+    Friend WithEvents Label9 As System.Windows.Forms.Label
+    Friend WithEvents GroupBox6 As System.Windows.Forms.GroupBox
+    Friend WithEvents Label5 As System.Windows.Forms.Label
+    Friend WithEvents lblFacturas As System.Windows.Forms.Label
+    Friend WithEvents GroupBox5 As System.Windows.Forms.GroupBox
+    Friend WithEvents Label11 As System.Windows.Forms.Label
+    Friend WithEvents dtpFechaIni As System.Windows.Forms.DateTimePicker
+    Friend WithEvents dtpFechaFin As System.Windows.Forms.DateTimePicker
+    Friend WithEvents GroupBox1 As System.Windows.Forms.GroupBox
+    Friend WithEvents DataGridTableStyle1 As System.Windows.Forms.DataGridTableStyle
+    Friend WithEvents grdCdx As System.Windows.Forms.DataGrid
+    Friend WithEvents ToolTip1 As System.Windows.Forms.ToolTip
+    Friend WithEvents imlToolBar As System.Windows.Forms.ImageList
+    Friend WithEvents GroupBox2 As System.Windows.Forms.GroupBox
+    Friend WithEvents lblSubtotal As System.Windows.Forms.Label
+    Friend WithEvents Label3 As System.Windows.Forms.Label
+    Friend WithEvents Label8 As System.Windows.Forms.Label
+    Friend WithEvents Label7 As System.Windows.Forms.Label
+    Friend WithEvents Label6 As System.Windows.Forms.Label
+    Friend WithEvents lblTotal As System.Windows.Forms.Label
+    Friend WithEvents lblIva As System.Windows.Forms.Label
+    Friend WithEvents Label2 As System.Windows.Forms.Label
+    Friend WithEvents lblRegistros As System.Windows.Forms.Label
+    Friend WithEvents lblIsrRet As System.Windows.Forms.Label
+    Friend WithEvents Label10 As System.Windows.Forms.Label
+    Friend WithEvents lblIvaRet As System.Windows.Forms.Label
+    Friend WithEvents Rfc As CydaVik.DataGridTextBoxColumnNoActiveCell
+    Friend WithEvents Nombre As CydaVik.DataGridTextBoxColumnNoActiveCell
+    Friend WithEvents Ciudad As CydaVik.DataGridTextBoxColumnNoActiveCell
+    Friend WithEvents SubTotal As CydaVik.DataGridTextBoxColumnNoActiveCell
+    Friend WithEvents Iva As CydaVik.DataGridTextBoxColumnNoActiveCell
+    Friend WithEvents Total As CydaVik.DataGridTextBoxColumnNoActiveCell
+    Friend WithEvents IsrRet As CydaVik.DataGridTextBoxColumnNoActiveCell
+    Friend WithEvents Facturas As CydaVik.DataGridTextBoxColumnNoActiveCell
+    Friend WithEvents IvaRet As CydaVik.DataGridTextBoxColumnNoActiveCell
+    Friend WithEvents Label12 As System.Windows.Forms.Label
+    Friend WithEvents ToolStrip1 As System.Windows.Forms.ToolStrip
+    Friend WithEvents ToolStripSeparator2 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents NuevoToolStripButton As System.Windows.Forms.ToolStripButton
+    Friend WithEvents ImprimirToolStripButton As System.Windows.Forms.ToolStripButton
+    Friend WithEvents ToolStripSeparator1 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents ClientesToolStripButton As System.Windows.Forms.ToolStripButton
+    Friend WithEvents CiudadesToolStripButton1 As System.Windows.Forms.ToolStripButton
+    Friend WithEvents ToolStripSeparator3 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents PicLogo As System.Windows.Forms.PictureBox
+    Friend WithEvents Label13 As System.Windows.Forms.Label
+    'NOTA: el Diseñador de Windows Forms requiere el siguiente procedimiento
+    'Se puede modificar usando el Diseñador de Windows Forms.  
+    'No lo modifique con el editor de código.
+    <System.Diagnostics.DebuggerStepThrough()> _
+    Private Sub InitializeComponent()
+        Me.components = New System.ComponentModel.Container()
+        Dim resources As System.ComponentModel.ComponentResourceManager = New System.ComponentModel.ComponentResourceManager(GetType(frmRfc_FacturasResumenHM))
+        Me.GroupBox4 = New System.Windows.Forms.GroupBox()
+        Me.Label4 = New System.Windows.Forms.Label()
+        Me.Label1 = New System.Windows.Forms.Label()
+        Me.txtRfc = New System.Windows.Forms.TextBox()
+        Me.cmnuRfc = New System.Windows.Forms.ContextMenu()
+        Me.cmnuClientes = New System.Windows.Forms.MenuItem()
+        Me.txtCiudad = New System.Windows.Forms.TextBox()
+        Me.cmnuCiudad = New System.Windows.Forms.ContextMenu()
+        Me.cmnuCiudades = New System.Windows.Forms.MenuItem()
+        Me.GroupBox7 = New System.Windows.Forms.GroupBox()
+        Me.Label12 = New System.Windows.Forms.Label()
+        Me.txtImpFin = New ControlTextBoxDecimal.clase_TextBoxDecimal()
+        Me.txtImpIni = New ControlTextBoxDecimal.clase_TextBoxDecimal()
+        Me.Label9 = New System.Windows.Forms.Label()
+        Me.GroupBox6 = New System.Windows.Forms.GroupBox()
+        Me.Label5 = New System.Windows.Forms.Label()
+        Me.lblFacturas = New System.Windows.Forms.Label()
+        Me.GroupBox5 = New System.Windows.Forms.GroupBox()
+        Me.Label13 = New System.Windows.Forms.Label()
+        Me.Label11 = New System.Windows.Forms.Label()
+        Me.dtpFechaIni = New System.Windows.Forms.DateTimePicker()
+        Me.dtpFechaFin = New System.Windows.Forms.DateTimePicker()
+        Me.GroupBox1 = New System.Windows.Forms.GroupBox()
+        Me.grdCdx = New System.Windows.Forms.DataGrid()
+        Me.DataGridTableStyle1 = New System.Windows.Forms.DataGridTableStyle()
+        Me.Rfc = New CydaVik.DataGridTextBoxColumnNoActiveCell()
+        Me.Nombre = New CydaVik.DataGridTextBoxColumnNoActiveCell()
+        Me.Ciudad = New CydaVik.DataGridTextBoxColumnNoActiveCell()
+        Me.SubTotal = New CydaVik.DataGridTextBoxColumnNoActiveCell()
+        Me.Iva = New CydaVik.DataGridTextBoxColumnNoActiveCell()
+        Me.IsrRet = New CydaVik.DataGridTextBoxColumnNoActiveCell()
+        Me.IvaRet = New CydaVik.DataGridTextBoxColumnNoActiveCell()
+        Me.Total = New CydaVik.DataGridTextBoxColumnNoActiveCell()
+        Me.Facturas = New CydaVik.DataGridTextBoxColumnNoActiveCell()
+        Me.ToolTip1 = New System.Windows.Forms.ToolTip(Me.components)
+        Me.lblSubtotal = New System.Windows.Forms.Label()
+        Me.lblIsrRet = New System.Windows.Forms.Label()
+        Me.lblTotal = New System.Windows.Forms.Label()
+        Me.lblIva = New System.Windows.Forms.Label()
+        Me.lblRegistros = New System.Windows.Forms.Label()
+        Me.lblIvaRet = New System.Windows.Forms.Label()
+        Me.imlToolBar = New System.Windows.Forms.ImageList(Me.components)
+        Me.GroupBox2 = New System.Windows.Forms.GroupBox()
+        Me.Label3 = New System.Windows.Forms.Label()
+        Me.Label8 = New System.Windows.Forms.Label()
+        Me.Label7 = New System.Windows.Forms.Label()
+        Me.Label6 = New System.Windows.Forms.Label()
+        Me.Label2 = New System.Windows.Forms.Label()
+        Me.Label10 = New System.Windows.Forms.Label()
+        Me.ToolStrip1 = New System.Windows.Forms.ToolStrip()
+        Me.ToolStripSeparator2 = New System.Windows.Forms.ToolStripSeparator()
+        Me.NuevoToolStripButton = New System.Windows.Forms.ToolStripButton()
+        Me.ImprimirToolStripButton = New System.Windows.Forms.ToolStripButton()
+        Me.ToolStripSeparator1 = New System.Windows.Forms.ToolStripSeparator()
+        Me.ClientesToolStripButton = New System.Windows.Forms.ToolStripButton()
+        Me.CiudadesToolStripButton1 = New System.Windows.Forms.ToolStripButton()
+        Me.ToolStripSeparator3 = New System.Windows.Forms.ToolStripSeparator()
+        Me.PicLogo = New System.Windows.Forms.PictureBox()
+        Me.GroupBox4.SuspendLayout()
+        Me.GroupBox7.SuspendLayout()
+        Me.GroupBox6.SuspendLayout()
+        Me.GroupBox5.SuspendLayout()
+        Me.GroupBox1.SuspendLayout()
+        CType(Me.grdCdx, System.ComponentModel.ISupportInitialize).BeginInit()
+        Me.GroupBox2.SuspendLayout()
+        Me.ToolStrip1.SuspendLayout()
+        CType(Me.PicLogo, System.ComponentModel.ISupportInitialize).BeginInit()
+        Me.SuspendLayout()
+        '
+        'GroupBox4
+        '
+        Me.GroupBox4.Controls.Add(Me.Label4)
+        Me.GroupBox4.Controls.Add(Me.Label1)
+        Me.GroupBox4.Controls.Add(Me.txtRfc)
+        Me.GroupBox4.Controls.Add(Me.txtCiudad)
+        Me.GroupBox4.Location = New System.Drawing.Point(8, 384)
+        Me.GroupBox4.Name = "GroupBox4"
+        Me.GroupBox4.Size = New System.Drawing.Size(176, 64)
+        Me.GroupBox4.TabIndex = 78
+        Me.GroupBox4.TabStop = False
+        Me.GroupBox4.Text = "Selección por"
+        '
+        'Label4
+        '
+        Me.Label4.Location = New System.Drawing.Point(120, 16)
+        Me.Label4.Name = "Label4"
+        Me.Label4.Size = New System.Drawing.Size(48, 16)
+        Me.Label4.TabIndex = 71
+        Me.Label4.Text = "Ciudad"
+        '
+        'Label1
+        '
+        Me.Label1.Location = New System.Drawing.Point(8, 16)
+        Me.Label1.Name = "Label1"
+        Me.Label1.Size = New System.Drawing.Size(112, 16)
+        Me.Label1.TabIndex = 70
+        Me.Label1.Text = "Rfc - Cliente"
+        '
+        'txtRfc
+        '
+        Me.txtRfc.ContextMenu = Me.cmnuRfc
+        Me.txtRfc.Location = New System.Drawing.Point(8, 32)
+        Me.txtRfc.Name = "txtRfc"
+        Me.txtRfc.Size = New System.Drawing.Size(112, 20)
+        Me.txtRfc.TabIndex = 0
+        Me.ToolTip1.SetToolTip(Me.txtRfc, "Clic derecho para consultar clientes")
+        '
+        'cmnuRfc
+        '
+        Me.cmnuRfc.MenuItems.AddRange(New System.Windows.Forms.MenuItem() {Me.cmnuClientes})
+        '
+        'cmnuClientes
+        '
+        Me.cmnuClientes.Index = 0
+        Me.cmnuClientes.Text = "Consultar clientes"
+        '
+        'txtCiudad
+        '
+        Me.txtCiudad.ContextMenu = Me.cmnuCiudad
+        Me.txtCiudad.Location = New System.Drawing.Point(120, 32)
+        Me.txtCiudad.Name = "txtCiudad"
+        Me.txtCiudad.Size = New System.Drawing.Size(48, 20)
+        Me.txtCiudad.TabIndex = 1
+        Me.ToolTip1.SetToolTip(Me.txtCiudad, "Clic derecho para consultar ciudades")
+        '
+        'cmnuCiudad
+        '
+        Me.cmnuCiudad.MenuItems.AddRange(New System.Windows.Forms.MenuItem() {Me.cmnuCiudades})
+        '
+        'cmnuCiudades
+        '
+        Me.cmnuCiudades.Index = 0
+        Me.cmnuCiudades.Text = "Consultar ciudades"
+        '
+        'GroupBox7
+        '
+        Me.GroupBox7.Controls.Add(Me.Label12)
+        Me.GroupBox7.Controls.Add(Me.txtImpFin)
+        Me.GroupBox7.Controls.Add(Me.txtImpIni)
+        Me.GroupBox7.Controls.Add(Me.Label9)
+        Me.GroupBox7.Location = New System.Drawing.Point(184, 384)
+        Me.GroupBox7.Name = "GroupBox7"
+        Me.GroupBox7.Size = New System.Drawing.Size(176, 64)
+        Me.GroupBox7.TabIndex = 85
+        Me.GroupBox7.TabStop = False
+        Me.GroupBox7.Text = "Selección por importe"
+        '
+        'Label12
+        '
+        Me.Label12.Location = New System.Drawing.Point(88, 16)
+        Me.Label12.Name = "Label12"
+        Me.Label12.Size = New System.Drawing.Size(80, 16)
+        Me.Label12.TabIndex = 89
+        Me.Label12.Text = "a importe"
+        '
+        'txtImpFin
+        '
+        Me.txtImpFin.Location = New System.Drawing.Point(88, 34)
+        Me.txtImpFin.MaxLength = 12
+        Me.txtImpFin.Name = "txtImpFin"
+        Me.txtImpFin.Size = New System.Drawing.Size(80, 20)
+        Me.txtImpFin.TabIndex = 88
+        Me.txtImpFin.TextAlign = System.Windows.Forms.HorizontalAlignment.Right
+        Me.ToolTip1.SetToolTip(Me.txtImpFin, "Importe final subtotal")
+        '
+        'txtImpIni
+        '
+        Me.txtImpIni.Location = New System.Drawing.Point(8, 34)
+        Me.txtImpIni.MaxLength = 12
+        Me.txtImpIni.Name = "txtImpIni"
+        Me.txtImpIni.Size = New System.Drawing.Size(80, 20)
+        Me.txtImpIni.TabIndex = 87
+        Me.txtImpIni.TextAlign = System.Windows.Forms.HorizontalAlignment.Right
+        Me.ToolTip1.SetToolTip(Me.txtImpIni, "Importe inicial subtotal")
+        '
+        'Label9
+        '
+        Me.Label9.Location = New System.Drawing.Point(8, 16)
+        Me.Label9.Name = "Label9"
+        Me.Label9.Size = New System.Drawing.Size(80, 16)
+        Me.Label9.TabIndex = 16
+        Me.Label9.Text = "de importe"
+        '
+        'GroupBox6
+        '
+        Me.GroupBox6.Controls.Add(Me.Label5)
+        Me.GroupBox6.Controls.Add(Me.lblFacturas)
+        Me.GroupBox6.Location = New System.Drawing.Point(760, 440)
+        Me.GroupBox6.Name = "GroupBox6"
+        Me.GroupBox6.Size = New System.Drawing.Size(128, 40)
+        Me.GroupBox6.TabIndex = 84
+        Me.GroupBox6.TabStop = False
+        '
+        'Label5
+        '
+        Me.Label5.Location = New System.Drawing.Point(8, 16)
+        Me.Label5.Name = "Label5"
+        Me.Label5.Size = New System.Drawing.Size(48, 16)
+        Me.Label5.TabIndex = 11
+        Me.Label5.Text = "Facturas"
+        Me.Label5.TextAlign = System.Drawing.ContentAlignment.MiddleLeft
+        '
+        'lblFacturas
+        '
+        Me.lblFacturas.Location = New System.Drawing.Point(56, 16)
+        Me.lblFacturas.Name = "lblFacturas"
+        Me.lblFacturas.Size = New System.Drawing.Size(64, 16)
+        Me.lblFacturas.TabIndex = 12
+        Me.lblFacturas.TextAlign = System.Drawing.ContentAlignment.MiddleRight
+        Me.ToolTip1.SetToolTip(Me.lblFacturas, "Número de facturas")
+        '
+        'GroupBox5
+        '
+        Me.GroupBox5.Controls.Add(Me.Label13)
+        Me.GroupBox5.Controls.Add(Me.Label11)
+        Me.GroupBox5.Controls.Add(Me.dtpFechaIni)
+        Me.GroupBox5.Controls.Add(Me.dtpFechaFin)
+        Me.GroupBox5.Location = New System.Drawing.Point(376, 440)
+        Me.GroupBox5.Name = "GroupBox5"
+        Me.GroupBox5.Size = New System.Drawing.Size(192, 64)
+        Me.GroupBox5.TabIndex = 83
+        Me.GroupBox5.TabStop = False
+        Me.GroupBox5.Text = "Selección por fecha"
+        '
+        'Label13
+        '
+        Me.Label13.Location = New System.Drawing.Point(96, 16)
+        Me.Label13.Name = "Label13"
+        Me.Label13.Size = New System.Drawing.Size(88, 16)
+        Me.Label13.TabIndex = 14
+        Me.Label13.Text = "a fecha"
+        '
+        'Label11
+        '
+        Me.Label11.Location = New System.Drawing.Point(8, 16)
+        Me.Label11.Name = "Label11"
+        Me.Label11.Size = New System.Drawing.Size(88, 16)
+        Me.Label11.TabIndex = 13
+        Me.Label11.Text = "de fecha"
+        '
+        'dtpFechaIni
+        '
+        Me.dtpFechaIni.Format = System.Windows.Forms.DateTimePickerFormat.[Short]
+        Me.dtpFechaIni.Location = New System.Drawing.Point(8, 32)
+        Me.dtpFechaIni.Name = "dtpFechaIni"
+        Me.dtpFechaIni.Size = New System.Drawing.Size(88, 20)
+        Me.dtpFechaIni.TabIndex = 4
+        Me.ToolTip1.SetToolTip(Me.dtpFechaIni, "Fecha inicial")
+        Me.dtpFechaIni.Value = New Date(2000, 1, 1, 10, 39, 0, 0)
+        '
+        'dtpFechaFin
+        '
+        Me.dtpFechaFin.Format = System.Windows.Forms.DateTimePickerFormat.[Short]
+        Me.dtpFechaFin.Location = New System.Drawing.Point(96, 32)
+        Me.dtpFechaFin.Name = "dtpFechaFin"
+        Me.dtpFechaFin.Size = New System.Drawing.Size(88, 20)
+        Me.dtpFechaFin.TabIndex = 5
+        Me.ToolTip1.SetToolTip(Me.dtpFechaFin, "Fecha final")
+        Me.dtpFechaFin.Value = New Date(2099, 12, 31, 17, 8, 0, 0)
+        '
+        'GroupBox1
+        '
+        Me.GroupBox1.Controls.Add(Me.grdCdx)
+        Me.GroupBox1.Location = New System.Drawing.Point(8, 47)
+        Me.GroupBox1.Name = "GroupBox1"
+        Me.GroupBox1.Size = New System.Drawing.Size(880, 326)
+        Me.GroupBox1.TabIndex = 80
+        Me.GroupBox1.TabStop = False
+        '
+        'grdCdx
+        '
+        Me.grdCdx.BackgroundColor = System.Drawing.SystemColors.Window
+        Me.grdCdx.CaptionForeColor = System.Drawing.Color.White
+        Me.grdCdx.CaptionVisible = False
+        Me.grdCdx.DataMember = ""
+        Me.grdCdx.HeaderForeColor = System.Drawing.SystemColors.ControlText
+        Me.grdCdx.Location = New System.Drawing.Point(8, 16)
+        Me.grdCdx.Name = "grdCdx"
+        Me.grdCdx.ReadOnly = True
+        Me.grdCdx.Size = New System.Drawing.Size(864, 303)
+        Me.grdCdx.TabIndex = 0
+        Me.grdCdx.TableStyles.AddRange(New System.Windows.Forms.DataGridTableStyle() {Me.DataGridTableStyle1})
+        Me.ToolTip1.SetToolTip(Me.grdCdx, "Clic en columna para ordenar")
+        '
+        'DataGridTableStyle1
+        '
+        Me.DataGridTableStyle1.AlternatingBackColor = System.Drawing.SystemColors.InactiveBorder
+        Me.DataGridTableStyle1.DataGrid = Me.grdCdx
+        Me.DataGridTableStyle1.GridColumnStyles.AddRange(New System.Windows.Forms.DataGridColumnStyle() {Me.Rfc, Me.Nombre, Me.Ciudad, Me.SubTotal, Me.Iva, Me.IsrRet, Me.IvaRet, Me.Total, Me.Facturas})
+        Me.DataGridTableStyle1.HeaderBackColor = System.Drawing.Color.DodgerBlue
+        Me.DataGridTableStyle1.HeaderForeColor = System.Drawing.SystemColors.Window
+        Me.DataGridTableStyle1.MappingName = "tblGrid"
+        Me.DataGridTableStyle1.ReadOnly = True
+        Me.DataGridTableStyle1.RowHeadersVisible = False
+        '
+        'Rfc
+        '
+        Me.Rfc.Format = ""
+        Me.Rfc.FormatInfo = Nothing
+        Me.Rfc.HeaderText = "Rfc"
+        Me.Rfc.MappingName = "aRfc"
+        Me.Rfc.NullText = ""
+        Me.Rfc.ReadOnly = True
+        Me.Rfc.Width = 115
+        '
+        'Nombre
+        '
+        Me.Nombre.Format = ""
+        Me.Nombre.FormatInfo = Nothing
+        Me.Nombre.HeaderText = "Nombre del cliente"
+        Me.Nombre.MappingName = "aNombre"
+        Me.Nombre.NullText = ""
+        Me.Nombre.ReadOnly = True
+        Me.Nombre.Width = 200
+        '
+        'Ciudad
+        '
+        Me.Ciudad.Format = ""
+        Me.Ciudad.FormatInfo = Nothing
+        Me.Ciudad.HeaderText = "Ciudad"
+        Me.Ciudad.MappingName = "aCiudad"
+        Me.Ciudad.NullText = ""
+        Me.Ciudad.ReadOnly = True
+        Me.Ciudad.Width = 103
+        '
+        'SubTotal
+        '
+        Me.SubTotal.Alignment = System.Windows.Forms.HorizontalAlignment.Right
+        Me.SubTotal.Format = "#,##0.00"
+        Me.SubTotal.FormatInfo = Nothing
+        Me.SubTotal.HeaderText = "Subtotal ."
+        Me.SubTotal.MappingName = "aSubtotal"
+        Me.SubTotal.NullText = ""
+        Me.SubTotal.ReadOnly = True
+        Me.SubTotal.Width = 85
+        '
+        'Iva
+        '
+        Me.Iva.Alignment = System.Windows.Forms.HorizontalAlignment.Right
+        Me.Iva.Format = "#,##0.00"
+        Me.Iva.FormatInfo = Nothing
+        Me.Iva.HeaderText = "Iva ."
+        Me.Iva.MappingName = "aIva"
+        Me.Iva.NullText = ""
+        Me.Iva.ReadOnly = True
+        Me.Iva.Width = 85
+        '
+        'IsrRet
+        '
+        Me.IsrRet.Alignment = System.Windows.Forms.HorizontalAlignment.Right
+        Me.IsrRet.Format = "#,##0.00"
+        Me.IsrRet.FormatInfo = Nothing
+        Me.IsrRet.HeaderText = "Isr Retenido ."
+        Me.IsrRet.MappingName = "aRetIsr"
+        Me.IsrRet.NullText = ""
+        Me.IsrRet.ReadOnly = True
+        Me.IsrRet.Width = 85
+        '
+        'IvaRet
+        '
+        Me.IvaRet.Alignment = System.Windows.Forms.HorizontalAlignment.Right
+        Me.IvaRet.Format = "#,##0.00"
+        Me.IvaRet.FormatInfo = Nothing
+        Me.IvaRet.HeaderText = "Iva Retenido ."
+        Me.IvaRet.MappingName = "aRetIva"
+        Me.IvaRet.NullText = ""
+        Me.IvaRet.Width = 85
+        '
+        'Total
+        '
+        Me.Total.Alignment = System.Windows.Forms.HorizontalAlignment.Right
+        Me.Total.Format = "#,##0.00"
+        Me.Total.FormatInfo = Nothing
+        Me.Total.HeaderText = "Total ."
+        Me.Total.MappingName = "aTotal"
+        Me.Total.NullText = ""
+        Me.Total.ReadOnly = True
+        Me.Total.Width = 85
+        '
+        'Facturas
+        '
+        Me.Facturas.Alignment = System.Windows.Forms.HorizontalAlignment.Right
+        Me.Facturas.Format = "###0"
+        Me.Facturas.FormatInfo = Nothing
+        Me.Facturas.HeaderText = "Facturas ."
+        Me.Facturas.MappingName = "aFacs"
+        Me.Facturas.NullText = ""
+        Me.Facturas.ReadOnly = True
+        Me.Facturas.Width = 55
+        '
+        'lblSubtotal
+        '
+        Me.lblSubtotal.Location = New System.Drawing.Point(64, 24)
+        Me.lblSubtotal.Name = "lblSubtotal"
+        Me.lblSubtotal.Size = New System.Drawing.Size(88, 16)
+        Me.lblSubtotal.TabIndex = 10
+        Me.lblSubtotal.TextAlign = System.Drawing.ContentAlignment.MiddleRight
+        Me.ToolTip1.SetToolTip(Me.lblSubtotal, "Subtotal")
+        '
+        'lblIsrRet
+        '
+        Me.lblIsrRet.Location = New System.Drawing.Point(240, 24)
+        Me.lblIsrRet.Name = "lblIsrRet"
+        Me.lblIsrRet.Size = New System.Drawing.Size(88, 16)
+        Me.lblIsrRet.TabIndex = 8
+        Me.lblIsrRet.TextAlign = System.Drawing.ContentAlignment.MiddleRight
+        Me.ToolTip1.SetToolTip(Me.lblIsrRet, "Propina")
+        '
+        'lblTotal
+        '
+        Me.lblTotal.Location = New System.Drawing.Point(416, 24)
+        Me.lblTotal.Name = "lblTotal"
+        Me.lblTotal.Size = New System.Drawing.Size(88, 16)
+        Me.lblTotal.TabIndex = 4
+        Me.lblTotal.TextAlign = System.Drawing.ContentAlignment.MiddleRight
+        Me.ToolTip1.SetToolTip(Me.lblTotal, "Total")
+        '
+        'lblIva
+        '
+        Me.lblIva.Location = New System.Drawing.Point(152, 24)
+        Me.lblIva.Name = "lblIva"
+        Me.lblIva.Size = New System.Drawing.Size(88, 16)
+        Me.lblIva.TabIndex = 3
+        Me.lblIva.TextAlign = System.Drawing.ContentAlignment.MiddleRight
+        Me.ToolTip1.SetToolTip(Me.lblIva, "Iva")
+        '
+        'lblRegistros
+        '
+        Me.lblRegistros.Location = New System.Drawing.Point(8, 24)
+        Me.lblRegistros.Name = "lblRegistros"
+        Me.lblRegistros.Size = New System.Drawing.Size(56, 16)
+        Me.lblRegistros.TabIndex = 0
+        Me.lblRegistros.TextAlign = System.Drawing.ContentAlignment.MiddleRight
+        Me.ToolTip1.SetToolTip(Me.lblRegistros, "Número de clientes")
+        '
+        'lblIvaRet
+        '
+        Me.lblIvaRet.Location = New System.Drawing.Point(328, 24)
+        Me.lblIvaRet.Name = "lblIvaRet"
+        Me.lblIvaRet.Size = New System.Drawing.Size(88, 16)
+        Me.lblIvaRet.TabIndex = 12
+        Me.lblIvaRet.TextAlign = System.Drawing.ContentAlignment.MiddleRight
+        Me.ToolTip1.SetToolTip(Me.lblIvaRet, "Propina")
+        '
+        'imlToolBar
+        '
+        Me.imlToolBar.ImageStream = CType(resources.GetObject("imlToolBar.ImageStream"), System.Windows.Forms.ImageListStreamer)
+        Me.imlToolBar.TransparentColor = System.Drawing.Color.Transparent
+        Me.imlToolBar.Images.SetKeyName(0, "")
+        Me.imlToolBar.Images.SetKeyName(1, "")
+        Me.imlToolBar.Images.SetKeyName(2, "")
+        Me.imlToolBar.Images.SetKeyName(3, "")
+        Me.imlToolBar.Images.SetKeyName(4, "")
+        Me.imlToolBar.Images.SetKeyName(5, "")
+        Me.imlToolBar.Images.SetKeyName(6, "")
+        '
+        'GroupBox2
+        '
+        Me.GroupBox2.Controls.Add(Me.lblSubtotal)
+        Me.GroupBox2.Controls.Add(Me.Label3)
+        Me.GroupBox2.Controls.Add(Me.lblIsrRet)
+        Me.GroupBox2.Controls.Add(Me.Label8)
+        Me.GroupBox2.Controls.Add(Me.Label7)
+        Me.GroupBox2.Controls.Add(Me.Label6)
+        Me.GroupBox2.Controls.Add(Me.lblTotal)
+        Me.GroupBox2.Controls.Add(Me.lblIva)
+        Me.GroupBox2.Controls.Add(Me.Label2)
+        Me.GroupBox2.Controls.Add(Me.lblRegistros)
+        Me.GroupBox2.Controls.Add(Me.Label10)
+        Me.GroupBox2.Controls.Add(Me.lblIvaRet)
+        Me.GroupBox2.Location = New System.Drawing.Point(376, 384)
+        Me.GroupBox2.Name = "GroupBox2"
+        Me.GroupBox2.Size = New System.Drawing.Size(512, 48)
+        Me.GroupBox2.TabIndex = 79
+        Me.GroupBox2.TabStop = False
+        '
+        'Label3
+        '
+        Me.Label3.Location = New System.Drawing.Point(240, 8)
+        Me.Label3.Name = "Label3"
+        Me.Label3.Size = New System.Drawing.Size(88, 16)
+        Me.Label3.TabIndex = 9
+        Me.Label3.Text = "Isr Ret"
+        Me.Label3.TextAlign = System.Drawing.ContentAlignment.TopRight
+        '
+        'Label8
+        '
+        Me.Label8.Location = New System.Drawing.Point(416, 8)
+        Me.Label8.Name = "Label8"
+        Me.Label8.Size = New System.Drawing.Size(88, 16)
+        Me.Label8.TabIndex = 7
+        Me.Label8.Text = "Total"
+        Me.Label8.TextAlign = System.Drawing.ContentAlignment.TopRight
+        '
+        'Label7
+        '
+        Me.Label7.Location = New System.Drawing.Point(152, 8)
+        Me.Label7.Name = "Label7"
+        Me.Label7.Size = New System.Drawing.Size(88, 16)
+        Me.Label7.TabIndex = 6
+        Me.Label7.Text = "Iva"
+        Me.Label7.TextAlign = System.Drawing.ContentAlignment.TopRight
+        '
+        'Label6
+        '
+        Me.Label6.Location = New System.Drawing.Point(64, 8)
+        Me.Label6.Name = "Label6"
+        Me.Label6.Size = New System.Drawing.Size(88, 16)
+        Me.Label6.TabIndex = 5
+        Me.Label6.Text = "Subtotal"
+        Me.Label6.TextAlign = System.Drawing.ContentAlignment.TopRight
+        '
+        'Label2
+        '
+        Me.Label2.Location = New System.Drawing.Point(8, 8)
+        Me.Label2.Name = "Label2"
+        Me.Label2.Size = New System.Drawing.Size(56, 16)
+        Me.Label2.TabIndex = 1
+        Me.Label2.Text = "Clientes"
+        Me.Label2.TextAlign = System.Drawing.ContentAlignment.TopRight
+        '
+        'Label10
+        '
+        Me.Label10.Location = New System.Drawing.Point(328, 8)
+        Me.Label10.Name = "Label10"
+        Me.Label10.Size = New System.Drawing.Size(88, 16)
+        Me.Label10.TabIndex = 11
+        Me.Label10.Text = "Iva Ret"
+        Me.Label10.TextAlign = System.Drawing.ContentAlignment.TopRight
+        '
+        'ToolStrip1
+        '
+        Me.ToolStrip1.ImageScalingSize = New System.Drawing.Size(22, 22)
+        Me.ToolStrip1.Items.AddRange(New System.Windows.Forms.ToolStripItem() {Me.ToolStripSeparator2, Me.NuevoToolStripButton, Me.ImprimirToolStripButton, Me.ToolStripSeparator1, Me.ClientesToolStripButton, Me.CiudadesToolStripButton1, Me.ToolStripSeparator3})
+        Me.ToolStrip1.Location = New System.Drawing.Point(0, 0)
+        Me.ToolStrip1.Name = "ToolStrip1"
+        Me.ToolStrip1.Size = New System.Drawing.Size(896, 44)
+        Me.ToolStrip1.TabIndex = 246
+        Me.ToolStrip1.Text = "ToolStrip1"
+        '
+        'ToolStripSeparator2
+        '
+        Me.ToolStripSeparator2.Name = "ToolStripSeparator2"
+        Me.ToolStripSeparator2.Size = New System.Drawing.Size(6, 44)
+        '
+        'NuevoToolStripButton
+        '
+        Me.NuevoToolStripButton.Image = CType(resources.GetObject("NuevoToolStripButton.Image"), System.Drawing.Image)
+        Me.NuevoToolStripButton.ImageTransparentColor = System.Drawing.Color.Magenta
+        Me.NuevoToolStripButton.Name = "NuevoToolStripButton"
+        Me.NuevoToolStripButton.Size = New System.Drawing.Size(46, 41)
+        Me.NuevoToolStripButton.Text = "&Nuevo"
+        Me.NuevoToolStripButton.TextImageRelation = System.Windows.Forms.TextImageRelation.ImageAboveText
+        '
+        'ImprimirToolStripButton
+        '
+        Me.ImprimirToolStripButton.Image = CType(resources.GetObject("ImprimirToolStripButton.Image"), System.Drawing.Image)
+        Me.ImprimirToolStripButton.ImageTransparentColor = System.Drawing.Color.Magenta
+        Me.ImprimirToolStripButton.Name = "ImprimirToolStripButton"
+        Me.ImprimirToolStripButton.Size = New System.Drawing.Size(57, 41)
+        Me.ImprimirToolStripButton.Text = "&Imprimir"
+        Me.ImprimirToolStripButton.TextImageRelation = System.Windows.Forms.TextImageRelation.ImageAboveText
+        '
+        'ToolStripSeparator1
+        '
+        Me.ToolStripSeparator1.Name = "ToolStripSeparator1"
+        Me.ToolStripSeparator1.Size = New System.Drawing.Size(6, 44)
+        '
+        'ClientesToolStripButton
+        '
+        Me.ClientesToolStripButton.Image = CType(resources.GetObject("ClientesToolStripButton.Image"), System.Drawing.Image)
+        Me.ClientesToolStripButton.ImageTransparentColor = System.Drawing.Color.Magenta
+        Me.ClientesToolStripButton.Name = "ClientesToolStripButton"
+        Me.ClientesToolStripButton.Size = New System.Drawing.Size(53, 41)
+        Me.ClientesToolStripButton.Text = "&Clientes"
+        Me.ClientesToolStripButton.TextImageRelation = System.Windows.Forms.TextImageRelation.ImageAboveText
+        Me.ClientesToolStripButton.ToolTipText = "Consultar clientes"
+        '
+        'CiudadesToolStripButton1
+        '
+        Me.CiudadesToolStripButton1.Image = CType(resources.GetObject("CiudadesToolStripButton1.Image"), System.Drawing.Image)
+        Me.CiudadesToolStripButton1.ImageTransparentColor = System.Drawing.Color.Magenta
+        Me.CiudadesToolStripButton1.Name = "CiudadesToolStripButton1"
+        Me.CiudadesToolStripButton1.Size = New System.Drawing.Size(60, 41)
+        Me.CiudadesToolStripButton1.Text = "&Ciudades"
+        Me.CiudadesToolStripButton1.TextImageRelation = System.Windows.Forms.TextImageRelation.ImageAboveText
+        Me.CiudadesToolStripButton1.ToolTipText = "Consultar ciudades"
+        '
+        'ToolStripSeparator3
+        '
+        Me.ToolStripSeparator3.Name = "ToolStripSeparator3"
+        Me.ToolStripSeparator3.Size = New System.Drawing.Size(6, 44)
+        '
+        'PicLogo
+        '
+        Me.PicLogo.Image = CType(resources.GetObject("PicLogo.Image"), System.Drawing.Image)
+        Me.PicLogo.Location = New System.Drawing.Point(16, 474)
+        Me.PicLogo.Name = "PicLogo"
+        Me.PicLogo.Size = New System.Drawing.Size(52, 22)
+        Me.PicLogo.SizeMode = System.Windows.Forms.PictureBoxSizeMode.StretchImage
+        Me.PicLogo.TabIndex = 249
+        Me.PicLogo.TabStop = False
+        '
+        'frmRfc_FacturasResumenHM
+        '
+        Me.AutoScaleBaseSize = New System.Drawing.Size(5, 13)
+        Me.ClientSize = New System.Drawing.Size(896, 508)
+        Me.Controls.Add(Me.PicLogo)
+        Me.Controls.Add(Me.ToolStrip1)
+        Me.Controls.Add(Me.GroupBox1)
+        Me.Controls.Add(Me.GroupBox2)
+        Me.Controls.Add(Me.GroupBox4)
+        Me.Controls.Add(Me.GroupBox7)
+        Me.Controls.Add(Me.GroupBox6)
+        Me.Controls.Add(Me.GroupBox5)
+        Me.FormBorderStyle = System.Windows.Forms.FormBorderStyle.Fixed3D
+        Me.MaximizeBox = False
+        Me.MinimizeBox = False
+        Me.Name = "frmRfc_FacturasResumenHM"
+        Me.StartPosition = System.Windows.Forms.FormStartPosition.CenterScreen
+        Me.Text = "Sistema de Facturación - Facturas Resumen Honorarios"
+        Me.GroupBox4.ResumeLayout(False)
+        Me.GroupBox4.PerformLayout()
+        Me.GroupBox7.ResumeLayout(False)
+        Me.GroupBox7.PerformLayout()
+        Me.GroupBox6.ResumeLayout(False)
+        Me.GroupBox5.ResumeLayout(False)
+        Me.GroupBox1.ResumeLayout(False)
+        CType(Me.grdCdx, System.ComponentModel.ISupportInitialize).EndInit()
+        Me.GroupBox2.ResumeLayout(False)
+        Me.ToolStrip1.ResumeLayout(False)
+        Me.ToolStrip1.PerformLayout()
+        CType(Me.PicLogo, System.ComponentModel.ISupportInitialize).EndInit()
+        Me.ResumeLayout(False)
+        Me.PerformLayout()
+
+    End Sub
+
+End Class

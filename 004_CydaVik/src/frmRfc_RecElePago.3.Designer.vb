@@ -1,0 +1,4 @@
+Partial Class frmRfc_RecElePago
+    Inherits System.Windows.Forms.Form
+
+End Class
