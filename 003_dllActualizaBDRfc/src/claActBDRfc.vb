@@ -104,4 +104,102 @@ Partial Public Class claActBDRfc
 
     End Function
 
+    ''' <summary>
+    ''' Lee el vector de RfcVersion y lo valida. Solo con el vector vigente se ponen al dia las
+    ''' tablas y los catalogos; al terminar, bolError queda con el resultado de la validacion.
+    ''' </summary>
+    Private Sub Verifica_Version()
+        'Leer la tabla de version; sin tabla o sin registro la base no puede operar
+        Leer_TablaVersion()
+        If bolError Then
+            Exit Sub
+        End If
+        'Validar el vector de version
+        Validar_Version()
+        If bolError Then
+            Exit Sub
+        End If
+
+        'Parametros sin regimen fiscal, forma y metodo de pago en texto (strClave = "0001")
+        If Contar_Registros("RfcParametros", "RfcParametros_ClaveParametros = @Clave AND RfcParametros_RegFisTxt IS NULL") > 0 Then
+            Grabar_Parametros2()
+        End If
+        'Facturas sin tipo de factura
+        If Contar_Registros("RfcFacturas", "RfcFacturas_TipFac IS NULL") > 0 Then
+            Actualizar_Facturas()
+        End If
+
+        'Catalogos del SAT: se crean y se cargan mientras esten vacios
+        Try
+            If Contar_Registros("RfcCatSat") = 0 Then
+                Crear_CatalogoProductosSat()
+            End If
+        Catch ex As Exception
+        End Try
+        Try
+            If Contar_Registros("RfcUniSat") = 0 Then
+                Crear_CatalogoUnidadesSat()
+            End If
+        Catch ex As Exception
+        End Try
+        Try
+            If Contar_Registros("RfcSatBan") = 0 Then
+                Alta_CatBanSat()
+            End If
+            Actualizar_BcoSat()
+        Catch ex As Exception
+        End Try
+        Try
+            If Contar_Registros("RfcPaiSat") = 0 Then
+                Alta_PaisesSat()
+            End If
+        Catch ex As Exception
+        End Try
+        Try
+            If Contar_Registros("WebMpa") = 0 Then
+                Crear_Mpa()
+            End If
+        Catch ex As Exception
+        End Try
+
+        'Ciudad, estado y pais de los clientes segun su clave de ciudad
+        Try
+            Actualizar_Clientes()
+        Catch ex As Exception
+        End Try
+
+        'Los errores de la puesta al dia no cambian el resultado de la validacion
+        bolError = False
+    End Sub
+
+    ''' <summary>
+    ''' Cuenta los registros de strTabla que cumplen strCondicion (@Clave toma strClave). Una tabla
+    ''' que no existe, o cualquier error, cuenta 0.
+    ''' </summary>
+    Private Function Contar_Registros(ByVal strTabla As String, Optional ByVal strCondicion As String = "") As Integer
+        Dim cnnCuenta As New SqlConnection
+        Dim cmdCuenta As SqlCommand = Nothing
+        Try
+            cnnCuenta.ConnectionString = modstrcnnBDRfc
+            cnnCuenta.Open()
+            strDatos = "SELECT COUNT(*) FROM " & strTabla
+            If strCondicion <> "" Then
+                strDatos = strDatos & " WHERE " & strCondicion
+            End If
+            cmdCuenta = New SqlCommand(strDatos, cnnCuenta)
+            If strCondicion.Contains("@Clave") Then
+                cmdCuenta.Parameters.AddWithValue("@Clave", strClave)
+            End If
+            Contar_Registros = CInt(cmdCuenta.ExecuteScalar)
+        Catch ex As Exception
+            Contar_Registros = 0
+        Finally
+            If Not cmdCuenta Is Nothing Then
+                cmdCuenta.Dispose()
+            End If
+            cnnCuenta.Close()
+            cnnCuenta.Dispose()
+        End Try
+    End Function
+
 End Class
