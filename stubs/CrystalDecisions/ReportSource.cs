@@ -1,0 +1,27 @@
+// Stand-in for SAP Crystal Reports' CrystalDecisions.ReportSource (the cached-report contract the
+// generated Cached<Report> classes implement), part of the plain CrystalDecisions stand-in
+// assembly (see Engine.cs). Nothing caches here; the interface only lets those classes compile.
+using System;
+using CrystalDecisions.CrystalReports.Engine;
+using CrystalDecisions.Shared;
+
+namespace CrystalDecisions.ReportSource
+{
+    public interface ICachedReport
+    {
+        bool IsCacheable { get; set; }
+
+        bool ShareDBLogonInfo { get; set; }
+
+        TimeSpan CacheTimeOut { get; set; }
+
+        ReportDocument CreateReport();
+
+        string GetCustomizedCacheKey(RequestContext request);
+    }
+
+    public static class CachedReportConstants
+    {
+        public static readonly TimeSpan DEFAULT_TIMEOUT = TimeSpan.FromMinutes(30);
+    }
+}
