@@ -150,14 +150,12 @@ Partial Public Class frmRfc_FacturaStandard
   Dim strClave As String
   Dim strDescripcion As String
   Dim decUnitario As Decimal
-  Dim cmdFolio As SqlCommand
   Dim strFolio As String
   ''' <summary>
   ''' Integer tops out at 2,147,483,647. With VB's default overflow checking, adding 1 past that
   ''' throws OverflowException rather than wrapping to a negative number.
   ''' </summary>
   Dim intFolio As Integer
-  Dim cmdRef As SqlCommand
   Dim strRef As String
   Dim intRef As Integer
   ''' <summary>
@@ -209,8 +207,6 @@ Partial Public Class frmRfc_FacturaStandard
   Dim decUnit As Decimal
   Dim intImpFac As Integer
   Dim intImpRep As Integer
-  Dim decRetIsr As Decimal
-  Dim decRetIva As Decimal
   Dim decConsumoAnual As Decimal
   Dim strMes As String
   Dim strAno As String
@@ -237,8 +233,6 @@ Partial Public Class frmRfc_FacturaStandard
   Dim intK1 As Integer
   Dim intK2 As Integer
   Dim bolSsl As Boolean
-  Dim strProp As String
-  Dim strNum As String
   Dim strLinea As String
   Dim strTxt As String
   Dim strSpa As String
@@ -298,7 +292,6 @@ Partial Public Class frmRfc_FacturaStandard
   Dim decSubTot As Decimal
   Dim dr1 As DataRow
   Dim dr2 As DataRow
-  Dim strOrder1 As String
   Dim datFecha As Date
   Dim smTotal As String
   Dim sdecTotF As String
@@ -646,8 +639,6 @@ Partial Public Class frmRfc_FacturaStandard
   ''' table show through the entry.
   ''' </summary>
   Private idxTkt As Dictionary(Of String, DataRow)
-  Private dtTkt As Data.DataTable
   Private objStreamReader As StreamReader
-  Private bolRel04 As Boolean
 
 End Class

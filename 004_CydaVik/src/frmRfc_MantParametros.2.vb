@@ -111,7 +111,6 @@ Partial Public Class frmRfc_MantParametros
     ''' default, and ReportProgress throws InvalidOperationException until WorkerReportsProgress
     ''' is set to True.
     ''' </summary>
-    Dim bwFgCaj As New BackgroundWorker
 
     ''' <summary>
     ''' InitializeComponent must run before any control field is used, because the WithEvents

@@ -7,7 +7,7 @@ Partial Public Class frmRfc_MantParametros
 #Region "Declaraciones"
 
     'BACKGROUND WORKER
-    Private WithEvents bwFgCaj As BackgroundWorker
+    Private WithEvents bwFgCaj As New BackgroundWorker
 
 #End Region
 
