@@ -3,7 +3,6 @@ Imports System.String
 Imports System.Management
 Imports System.IO
 Imports System.Data.SqlClient
-Imports System.Decimal
 Imports Microsoft.Win32
 Imports System.Math
 Imports System.DateTime

@@ -7,7 +7,6 @@ Imports System.Convert
 Imports System.Drawing.Color
 Imports ControlTextBoxString.clase_TextBoxString
 Imports System.Windows.Forms.DataGrid
-Imports System.Windows.Forms.DateTimePicker
 Imports CrystalDecisions
 Imports CrystalDecisions.CrystalReports
 Imports CrystalDecisions.CrystalReports.Engine

@@ -196,7 +196,7 @@ Partial Public Class frmKio_Web
         Next
 
         ' Ordenamos por Offset en orden ascendente 
-        listaZonas.Sort(Function(a, b) a.Offset.CompareTo(b.Offset))
+        listaZonas.Sort(Function(a, b) a.Desplazamiento.CompareTo(b.Desplazamiento))
 
         ' Clearing the list first keeps repeated calls from adding the same zones twice.
         cmbTimeZone.Items.Clear()

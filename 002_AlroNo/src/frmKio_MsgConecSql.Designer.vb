@@ -1,0 +1,44 @@
+<Global.Microsoft.VisualBasic.CompilerServices.DesignerGenerated()> _
+Partial Class frmKio_MsgConecSql
+    Inherits System.Windows.Forms.Form
+
+    <System.Diagnostics.DebuggerNonUserCode()> _
+    Protected Overrides Sub Dispose(ByVal disposing As Boolean)
+        If disposing AndAlso components IsNot Nothing Then
+            components.Dispose()
+        End If
+        MyBase.Dispose(disposing)
+    End Sub
+    Friend WithEvents lblStatus As System.Windows.Forms.Label
+
+    Private components As System.ComponentModel.IContainer
+
+    <System.Diagnostics.DebuggerStepThrough()> _
+    Private Sub InitializeComponent()
+        Me.lblStatus = New System.Windows.Forms.Label
+        Me.SuspendLayout()
+        '
+        'lblStatus
+        '
+        Me.lblStatus.Location = New System.Drawing.Point(8, 24)
+        Me.lblStatus.Name = "lblStatus"
+        Me.lblStatus.Size = New System.Drawing.Size(224, 16)
+        Me.lblStatus.TabIndex = 0
+        Me.lblStatus.Text = "Conectando a servidor SQL"
+        Me.lblStatus.TextAlign = System.Drawing.ContentAlignment.MiddleCenter
+        '
+        'frmKio_MsgConecSql
+        '
+        Me.BackColor = System.Drawing.SystemColors.Window
+        Me.ClientSize = New System.Drawing.Size(240, 70)
+        Me.ControlBox = False
+        Me.Controls.Add(Me.lblStatus)
+        Me.FormBorderStyle = System.Windows.Forms.FormBorderStyle.Fixed3D
+        Me.Name = "frmKio_MsgConecSql"
+        Me.StartPosition = System.Windows.Forms.FormStartPosition.CenterScreen
+        Me.Text = "Status"
+        Me.ResumeLayout(False)
+
+    End Sub
+
+End Class
