@@ -1,0 +1,145 @@
+Imports System.Data.SqlClient
+Imports System.IO
+Imports Xunit
+
+''' <summary>
+''' Starts the SQL Server stand-in once (stubs/sqlserver/start) for the tests of 003.
+''' </summary>
+Public Class ServidorSql
+    Public ReadOnly Raiz As String
+
+    Public Sub New()
+        Dim d As New DirectoryInfo(AppDomain.CurrentDomain.BaseDirectory)
+        Do Until File.Exists(Path.Combine(d.FullName, "Suite.slnx"))
+            d = d.Parent
+        Loop
+        Raiz = d.FullName
+        Dim p = Process.Start(New ProcessStartInfo("sh", "stubs/sqlserver/start") With {
+            .WorkingDirectory = Raiz, .UseShellExecute = False})
+        p.WaitForExit()
+        If p.ExitCode <> 0 Then Throw New InvalidOperationException("stubs/sqlserver/start failed: " & p.ExitCode)
+    End Sub
+
+    Public Shared Function Cadena(bd As String) As String
+        Return "Data Source=127.0.0.1,1433;User ID=sa;Password=x;Initial Catalog=" & bd & ";POOLING=FALSE"
+    End Function
+End Class
+
+''' <summary>
+''' 003's public calls (claActBDRfc.AutVerRfc, RevisaBdRfcParametros) against a BDRfc database of
+''' the stand-in.
+''' </summary>
+Public Class claActBDRfcTests
+    Implements IClassFixture(Of ServidorSql)
+
+    ''' <summary>The version vector of the current database: 59 flags set.</summary>
+    Private Shared ReadOnly VectorVigente As String = New String("1"c, 59) & New String("0"c, 40)
+
+    Private ReadOnly servidor As ServidorSql
+
+    Public Sub New(servidor As ServidorSql)
+        Me.servidor = servidor
+    End Sub
+
+    Private Shared Sub Ejecutar(bd As String, sql As String, ParamArray parametros() As Object)
+        Using cnn As New SqlConnection(ServidorSql.Cadena(bd))
+            cnn.Open()
+            Using cmd As New SqlCommand(sql, cnn)
+                For i = 0 To parametros.Length - 1
+                    cmd.Parameters.AddWithValue("@p" & i, parametros(i))
+                Next
+                cmd.ExecuteNonQuery()
+            End Using
+        End Using
+    End Sub
+
+    Private Shared Function Tabla(bd As String, sql As String) As DataTable
+        Dim dt As New DataTable
+        Using dap As New SqlDataAdapter(sql, ServidorSql.Cadena(bd))
+            dap.Fill(dt)
+        End Using
+        Return dt
+    End Function
+
+    ''' <summary>
+    ''' A new BDRfc database: from db/BDRfc.sql when the schema is there, else the tables these
+    ''' tests read; then the given version vector and one parameter row and one invoice.
+    ''' </summary>
+    Private Function CrearBd(bd As String, vector As String) As String
+        Ejecutar("master", "IF DB_ID('" & bd & "') IS NOT NULL DROP DATABASE " & bd)
+        Ejecutar("master", "CREATE DATABASE " & bd)
+        Dim esquema = Path.Combine(servidor.Raiz, "db", "BDRfc.sql")
+        If File.Exists(esquema) Then
+            Dim p = Process.Start(New ProcessStartInfo("sh", "stubs/sqlserver/sqlcmd -d " & bd & " -i db/BDRfc.sql") With {
+                .WorkingDirectory = servidor.Raiz, .UseShellExecute = False})
+            p.WaitForExit()
+            Assert.Equal(0, p.ExitCode)
+            Ejecutar(bd, "DELETE FROM RfcParametros")
+        Else
+            Ejecutar(bd, "CREATE TABLE RfcVersion (RfcVersion_Vector char(99) NOT NULL)")
+            Ejecutar(bd, "CREATE TABLE RfcParametros (RfcParametros_ClaveParametros char(4) NOT NULL PRIMARY KEY, " &
+                     "RfcParametros_RegFisTxt char(60) NULL, RfcParametros_ForPagTxt char(60) NULL, RfcParametros_MetPagTxt char(60) NULL)")
+            Ejecutar(bd, "CREATE TABLE RfcFacturas (RfcFacturas_Factura char(10) NOT NULL PRIMARY KEY, RfcFacturas_TipFac char(1) NULL)")
+            Ejecutar(bd, "CREATE TABLE WebMpa (WebMpa_Cve char(2) NOT NULL PRIMARY KEY, WebMpa_Des char(60) NULL)")
+        End If
+        Ejecutar(bd, "DELETE FROM RfcVersion")
+        Ejecutar(bd, "INSERT INTO RfcVersion (RfcVersion_Vector) VALUES (@p0)", vector)
+        Ejecutar(bd, "INSERT INTO RfcParametros (RfcParametros_ClaveParametros) VALUES ('0001')")
+        Ejecutar(bd, "INSERT INTO RfcFacturas (RfcFacturas_Factura) VALUES ('A1')")
+        Return ServidorSql.Cadena(bd)
+    End Function
+
+    <Fact>
+    Public Sub AutVerRfc_VectorVigente_False_YPoneAlDiaTablasYCatalogos()
+        Dim cnn = CrearBd("BDRfc_T03_Vigente", VectorVigente)
+        Dim act As New dllActualizaBDRfc.claActBDRfc
+        Assert.Equal("False", act.AutVerRfc(cnn))
+        Dim prm = Tabla("BDRfc_T03_Vigente", "SELECT RfcParametros_RegFisTxt, RfcParametros_ForPagTxt, RfcParametros_MetPagTxt FROM RfcParametros")
+        Assert.Equal({"GENERAL DE LEY PERSONAS MORALES", "PAGO EN UNA SOLA EXHIBICION", "EFECTIVO"},
+                     prm.Rows(0).ItemArray.Select(Function(v) CStr(v).Trim).ToArray)
+        Assert.Equal("0", CStr(Tabla("BDRfc_T03_Vigente", "SELECT RfcFacturas_TipFac FROM RfcFacturas").Rows(0)(0)).Trim)
+        Assert.Equal({"01", "02", "03", "04", "05", "06", "08", "28", "29", "99"},
+                     Tabla("BDRfc_T03_Vigente", "SELECT * FROM WebMpa ORDER BY 1").Rows.Cast(Of DataRow).Select(Function(r) CStr(r(0)).Trim).ToArray)
+    End Sub
+
+    <Fact>
+    Public Sub AutVerRfc_VectorNoVigenteOSinVersion_True_SinTocarLaBase()
+        For Each caso In {New String("1"c, 58) & New String("0"c, 41), New String("1"c, 60) & New String("0"c, 39), ""}
+            Dim cnn = CrearBd("BDRfc_T03_NoVigente", If(caso = "", VectorVigente, caso))
+            If caso = "" Then Ejecutar("BDRfc_T03_NoVigente", "DELETE FROM RfcVersion")
+            Dim act As New dllActualizaBDRfc.claActBDRfc
+            Assert.Equal("True", act.AutVerRfc(cnn))
+            Assert.True(IsDBNull(Tabla("BDRfc_T03_NoVigente", "SELECT RfcFacturas_TipFac FROM RfcFacturas").Rows(0)(0)), "vector '" & caso & "'")
+            Assert.Equal(0, Tabla("BDRfc_T03_NoVigente", "SELECT * FROM WebMpa").Rows.Count)
+        Next
+    End Sub
+
+    <Fact>
+    Public Sub RevisaBdRfcParametros_AgregaZonHorEm_ConElIndiceDeLaZonaLocal()
+        Dim cnn = CrearBd("BDRfc_T03_Zona", VectorVigente)
+        ' The local zone of the machine the program runs on: Mexico City.
+        Dim tzAnterior = Environment.GetEnvironmentVariable("TZ")
+        Environment.SetEnvironmentVariable("TZ", "America/Mexico_City")
+        TimeZoneInfo.ClearCachedData()
+        Try
+            Dim zonas = TimeZoneInfo.GetSystemTimeZones().
+                Select(Function(z) New With {.Desp = String.Format("{0:+#;-#}:{1:00}", z.BaseUtcOffset.Hours, z.BaseUtcOffset.Minutes), z.Id}).ToList
+            zonas.Sort(Function(a, b) String.Compare(a.Desp, b.Desp))
+            Dim esperado = zonas.FindIndex(Function(z) z.Id = TimeZoneInfo.Local.Id)
+            Assert.NotEqual(-1, esperado)
+
+            Dim act As New dllActualizaBDRfc.claActBDRfc
+            act.AutVerRfc(cnn)
+            Assert.True(act.RevisaBdRfcParametros())
+            Assert.Equal(esperado, CInt(Tabla("BDRfc_T03_Zona", "SELECT RfcParametros_ZonHorEm FROM RfcParametros").Rows(0)(0)))
+
+            ' Once the column is there, later runs leave the stored value.
+            Ejecutar("BDRfc_T03_Zona", "UPDATE RfcParametros SET RfcParametros_ZonHorEm = 99")
+            Assert.True(act.RevisaBdRfcParametros())
+            Assert.Equal(99, CInt(Tabla("BDRfc_T03_Zona", "SELECT RfcParametros_ZonHorEm FROM RfcParametros").Rows(0)(0)))
+        Finally
+            Environment.SetEnvironmentVariable("TZ", tzAnterior)
+            TimeZoneInfo.ClearCachedData()
+        End Try
+    End Sub
+End Class
