@@ -8,7 +8,7 @@ Imports System.Text
 Imports System.Security.Cryptography
 Imports System.Xml
 Imports System.Web.UI.WebControls
-Imports interop
+Imports SF_ConectorWS_TypeLib
 
 
 Partial Public Class frmKio_5Imprimir

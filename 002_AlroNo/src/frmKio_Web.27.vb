@@ -4,7 +4,7 @@ Imports System.Math
 Imports ZXing
 Imports ZXing.QrCode
 Imports System.Drawing.Imaging
-Imports Interop.SF_ConectorWS_TypeLib
+Imports SF_ConectorWS_TypeLib
 
 Partial Public Class frmKio_Web
     Inherits Form

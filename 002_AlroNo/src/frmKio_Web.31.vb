@@ -304,4 +304,17 @@ Partial Public Class frmKio_Web
         End If
     End Sub
 
+    ''' <summary>
+    ''' Consulta de clientes desde el logo CFD, como en frmKio_Kiosco y frmKio_5Imprimir: abre
+    ''' frmKio_ConCli y carga el cliente elegido.
+    ''' </summary>
+    Private Sub PicCfd_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles PicCfd.Click
+        Cursor.Current = Cursors.WaitCursor
+        Dim frmNew As New frmKio_ConCli()
+        frmNew.ShowDialog()
+        Cursor.Current = Cursors.Default
+        Proceso_consultarClientes()
+        If modClaveCli <> "" Then Leer_Cli()
+    End Sub
+
 End Class

@@ -19,7 +19,7 @@ Imports System.Security.Cryptography.X509Certificates
 
 Imports System.Text
 Imports System.Linq
-Imports Interop.SF_ConectorWS_TypeLib
+Imports SF_ConectorWS_TypeLib
 Imports zxing
 
 Partial Public Class frmKio_Web
