@@ -13,7 +13,6 @@ Imports CrystalDecisions.Shared
 Imports iTextSharp
 Imports iTextSharp.text
 Imports iTextSharp.text.pdf
-Imports System.Text.Encoding
 Imports CrDb = CrystalDecisions.CrystalReports.Engine
 Imports CrRep = CrystalDecisions.ReportSource
 Imports ZXing
