@@ -7,7 +7,7 @@ Partial Public Class FrmRfc_MenuPrincipal
     Private claValFormatoFecha As claseValidarFormatoFecha
     Private claLeerSSkey As claseLeerSSkey
     Private claLeerLicmacAdr As claseLeerLicMacAdr
-    Private claVersionAut As claseVersionAut
+    Private claVersionAut As claVersionAut
     Private InstalaLicencia As claseInstalaLicencia
     Private ActualizaBDRfc As dllActualizaBDRfc.claActBDRfc
     Private ActualizaSsDat As dllActualizaSsDat.claActSsDat
@@ -41,7 +41,7 @@ Partial Public Class FrmRfc_MenuPrincipal
         claValFormatoFecha = New claseValidarFormatoFecha()
         claLeerSSkey = New claseLeerSSkey()
         claLeerLicmacAdr = New claseLeerLicMacAdr()
-        claVersionAut = New claseVersionAut()
+        claVersionAut = New claVersionAut()
         InstalaLicencia = New claseInstalaLicencia()
         claLic = New claseLicenciamiento()
         claLicMacAdr = New claseMacAdr()
