@@ -27,6 +27,7 @@ Partial Public Class frmKio_Kiosco
         ActualizaSskey = New dllActualizaSsKey.claActSsKey()
         InstServSierra = New dllInstServSierra.claInstServSierra()
         InstalaLicencia = New claseInstalaLicencia()
+        frmAltaClientes = New frmKio_AltaClientes()
         frmKiosco2 = New frmKio_1Rfc()
         frmKiosco3 = New frmKio_Web()
         cnnBDRFC = New SqlConnection()
@@ -137,6 +138,7 @@ Partial Public Class frmKio_Kiosco
         claManUsu = New claseManualUsuario()
         claLeerLicmacAdr = New claseLeerLicMacAdr()
         claRegSeg = New claseRegistraSeguridad()
+        opfExplorador = New System.Windows.Forms.OpenFileDialog()
         intFolFac = 0
 
         InitializeComponent()
