@@ -78,7 +78,7 @@ Partial Public Class frmRfc_CancelarFactura
 
     End Function
 
-    Private Sub ConsultarFacturasSatToolStripButton1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub ConsultarFacturasSatToolStripButton1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ConsultarFacturasSatToolStripButton1.Click
         Cursor.Current = Cursors.WaitCursor
         mRecEle = 0
         Dim frmModalPdsAlta As New frmRfc_FacturasDetalle
@@ -91,7 +91,7 @@ Partial Public Class frmRfc_CancelarFactura
 
     End Sub
 
-    Private Sub ImprimirToolStripButton_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub ImprimirToolStripButton_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ImprimirToolStripButton.Click
         modRep = 3
         'Reporte de Factura cancelada
         Cursor.Current = Cursors.WaitCursor
@@ -129,11 +129,11 @@ Partial Public Class frmRfc_CancelarFactura
         modTipoSistema = modTipoSistemaAnt
     End Sub
 
-    Private Sub NuevoToolStripButton_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub NuevoToolStripButton_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles NuevoToolStripButton.Click
         Proceso_cancelar()
     End Sub
 
-    Private Sub CancelarFacToolStripButton_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub CancelarFacToolStripButton_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles CancelarFacToolStripButton.Click
         ' Clear the related-document fields first so values from an earlier cancellation never
         ' reach InsertNewCancel.
         datFacRel = Nothing
@@ -346,7 +346,7 @@ Partial Public Class frmRfc_CancelarFactura
         txtFactura.Focus()
     End Sub
 
-    Private Sub InstructivoToolStripButton2_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub InstructivoToolStripButton2_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles InstructivoToolStripButton2.Click
         'Abre el instructivo para cancelar CFDI
         strPdf = strPF + strDirSie + strDirFac + "\InstructivoCancelarCfdi.pdf"
         Try
@@ -361,7 +361,7 @@ Partial Public Class frmRfc_CancelarFactura
         End Try
     End Sub
 
-    Private Sub ConsultarPdfStripButton3_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub ConsultarPdfStripButton3_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ConsultarPdfStripButton3.Click
         opfExplorador.Reset()
         opfExplorador.InitialDirectory = mPathPdf
         opfExplorador.Filter = "key files (*.pdf)|*.pdf"
@@ -385,7 +385,7 @@ Partial Public Class frmRfc_CancelarFactura
         End If
     End Sub
 
-    Private Sub CancelarSatToolStripButton1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub CancelarSatToolStripButton1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles CancelarSatToolStripButton1.Click
         'REDIRECCIONAR SITIO SAT PARA VERIFICAR STATUS DE LAS FACTURAS (EN PROCESO DE CANCELAR)
         Cursor.Current = Cursors.WaitCursor
         Dim sitioSat As String = "https://portalcfdi.facturaelectronica.sat.gob.mx/"
@@ -393,7 +393,7 @@ Partial Public Class frmRfc_CancelarFactura
         Cursor.Current = Cursors.Default
     End Sub
 
-    Private Sub VerificarCnxToolStripButton1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub VerificarCnxToolStripButton1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles VerificarCnxToolStripButton1.Click
         'Verificar las conexiones con otras empresas
         Cursor.Current = Cursors.WaitCursor
         strPdf = strPF + strDirUti + "\SieCxi.exe"
@@ -409,7 +409,7 @@ Partial Public Class frmRfc_CancelarFactura
         Cursor.Current = Cursors.Default
     End Sub
 
-    Private Sub AgregarCanceladoToolStripButton1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub AgregarCanceladoToolStripButton1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles AgregarCanceladoToolStripButton1.Click
         'agrega una marca de agua para documentos cancelados.
         modStrFactura = txtFactura.Text
         If modStrFactura = "" Then

@@ -1,4 +1,3 @@
-<Global.Microsoft.VisualBasic.CompilerServices.DesignerGenerated()> _
 Partial Class frmRfc_CancelarFactura
     Inherits System.Windows.Forms.Form
 

@@ -365,7 +365,7 @@ Partial Public Class frmRfc_CancelarFactura
     End Sub
 
 
-    Private Sub txtFacCxc_KeyDown(sender As Object, e As System.Windows.Forms.KeyEventArgs)
+    Private Sub txtFacCxc_KeyDown(sender As Object, e As System.Windows.Forms.KeyEventArgs) Handles txtFacCxc.KeyDown
         If e.KeyCode = Keys.Enter Or e.KeyCode = Keys.Down Then
             Try
                 ' Empty or non-numeric text becomes 0, which clears the related UUID instead of
@@ -417,7 +417,7 @@ Partial Public Class frmRfc_CancelarFactura
     ''' <summary>
     ''' Enter, Tab and Escape are swallowed, and only digits and control keys reach the box.
     ''' </summary>
-    Private Sub txtFacCxc_KeyPress(sender As Object, e As System.Windows.Forms.KeyPressEventArgs)
+    Private Sub txtFacCxc_KeyPress(sender As Object, e As System.Windows.Forms.KeyPressEventArgs) Handles txtFacCxc.KeyPress
         If e.KeyChar = Chr(13) Or e.KeyChar = Chr(9) Or e.KeyChar = Chr(27) Then
             e.Handled = True
         Else
@@ -500,7 +500,7 @@ Partial Public Class frmRfc_CancelarFactura
         End Try
     End Sub
 
-    Private Sub cmbTipRel_SelectedIndexChanged(sender As Object, e As System.EventArgs)
+    Private Sub cmbTipRel_SelectedIndexChanged(sender As Object, e As System.EventArgs) Handles cmbTipRel.SelectedIndexChanged
         ' Only the first motive allows a related invoice; the others clear and lock the box.
         Select Case cmbTipRel.SelectedIndex
             Case 0
