@@ -68,7 +68,7 @@ namespace SF_ConectorWS_TypeLib
                 if (string.IsNullOrEmpty(c))
                 {
                     char s = Path.DirectorySeparatorChar;
-                    c = Environment.CurrentDirectory.Substring(0, 2) + s + "SierraDocs" + s + "PacStandIn";
+                    c = (Environment.CurrentDirectory + " ").Substring(0, 2).Trim() + s + "SierraDocs" + s + "PacStandIn";
                 }
                 return c;
             }

@@ -28,7 +28,7 @@ namespace SmtpSink
             if (string.IsNullOrEmpty(carpeta))
             {
                 char s = Path.DirectorySeparatorChar;
-                carpeta = Environment.CurrentDirectory.Substring(0, 2) + s + "SierraDocs" + s + "SmtpSink";
+                carpeta = (Environment.CurrentDirectory + " ").Substring(0, 2).Trim() + s + "SierraDocs" + s + "SmtpSink";
             }
             Directory.CreateDirectory(carpeta);
             var oyente = new TcpListener(IPAddress.Loopback, int.Parse(puerto, CultureInfo.InvariantCulture));
