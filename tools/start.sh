@@ -11,5 +11,9 @@ case "$1" in
 esac
 sh "$root/tools/install.sh"
 dotnet build "$root/$dir/$1.vbproj"
-if [ -n "$standins" ] && [ -f "$root/stubs/sqlserver/start" ]; then sh "$root/stubs/sqlserver/start"; fi
+if [ -n "$standins" ]; then
+    for s in sqlserver pacws smtp; do
+        if [ -f "$root/stubs/$s/start" ]; then sh "$root/stubs/$s/start"; fi
+    done
+fi
 MONO_IOMAP=all exec xvfb-run -a mono "$root/$dir/bin/Debug/net48/$1.exe"
