@@ -429,7 +429,7 @@ Partial Public Class frmRfc_RecElePago
     End Function
 
 #Region "ToolStripMenuItem1"
-    Private Sub ConsultarBancosSatToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub ConsultarBancosSatToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ConsultarBancosSatToolStripMenuItem.Click
         System.Windows.Forms.Cursor.Current = Cursors.WaitCursor
 
         ' Set before the dialog opens. When it closes, the emitter fields are filled from
@@ -449,7 +449,7 @@ Partial Public Class frmRfc_RecElePago
 #End Region
 
 #Region "ToolStripMenuItem2"
-    Private Sub AltaRfcBancoSatToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub AltaRfcBancoSatToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles AltaRfcBancoSatToolStripMenuItem.Click
         System.Windows.Forms.Cursor.Current = Cursors.WaitCursor
 
         Dim frmRBcoAlt As New frmRfc_AltaBcoSat
@@ -461,7 +461,7 @@ Partial Public Class frmRfc_RecElePago
 #End Region
 
 #Region "ToolStripMenuItem3"
-    Private Sub ToolStripMenuItem2_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub ToolStripMenuItem2_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ToolStripMenuItem2.Click
         System.Windows.Forms.Cursor.Current = Cursors.WaitCursor
 
         ' Set before the dialog opens. When it closes, the receiver fields are filled from
@@ -483,7 +483,7 @@ Partial Public Class frmRfc_RecElePago
 
 #Region "ToolStripMenuItem4"
 
-    Private Sub AltaRfcBancoSatToolStripMenuItem1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub AltaRfcBancoSatToolStripMenuItem1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles AltaRfcBancoSatToolStripMenuItem1.Click
         System.Windows.Forms.Cursor.Current = Cursors.WaitCursor
 
         Dim frmRBcoAlt As New frmRfc_AltaBcoSat

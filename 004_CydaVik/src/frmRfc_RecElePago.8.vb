@@ -186,7 +186,7 @@ Partial Public Class frmRfc_RecElePago
 
     End Function
 
-    Private Sub CalcularTipoDeCambioToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub CalcularTipoDeCambioToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles CalcularTipoDeCambioToolStripMenuItem.Click
 
         Cursor.Current = Cursors.WaitCursor
 
@@ -202,7 +202,7 @@ Partial Public Class frmRfc_RecElePago
 
     End Sub
 
-    Private Sub CalcularSaldoEnDólaresToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub CalcularSaldoEnDólaresToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles CalcularSaldoEnDólaresToolStripMenuItem.Click
 
         Revisar_Tca()
 
@@ -396,7 +396,7 @@ Partial Public Class frmRfc_RecElePago
 
     End Sub
 
-    Private Sub PicLogo_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub PicLogo_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles PicLogo.Click
 
         Cursor.Current = Cursors.WaitCursor
 

@@ -85,7 +85,7 @@ Partial Public Class frmRfc_RecElePago
             cnnBDCxc.Dispose()
         End Try
     End Sub
-    Private Sub ChkRepCxc_CheckedChanged(sender As System.Object, e As System.EventArgs)
+    Private Sub ChkRepCxc_CheckedChanged(sender As System.Object, e As System.EventArgs) Handles ChkRepCxc.CheckedChanged
         If ChkRepCxc.Checked Then
             ' The Mid statement overwrites character 75 of mVecRfc in place. The same flag is read
             ' when printing to decide whether receivables are posted.
@@ -98,7 +98,7 @@ Partial Public Class frmRfc_RecElePago
         SelectedKeys.Clear()
         FilasSeleccionadas.Clear()
     End Sub
-    Private Sub NuevoToolStripButton_Click(sender As Object, e As EventArgs)
+    Private Sub NuevoToolStripButton_Click(sender As Object, e As EventArgs) Handles NuevoToolStripButton.Click
         Inicializar_campos()
         txtCli.Enabled = True
         txtCli.Focus()
@@ -108,7 +108,7 @@ Partial Public Class frmRfc_RecElePago
     ''' receivables, then reset. Nothing is saved unless stamping succeeds, and a failed stamp
     ''' leaves the form as it is.
     ''' </summary>
-    Private Sub ImprimirToolStripButton_Click(sender As Object, e As EventArgs)
+    Private Sub ImprimirToolStripButton_Click(sender As Object, e As EventArgs) Handles ImprimirToolStripButton.Click
         Dim bolPas As Boolean = True
         Dim strRepDisFis As String
         Dim oRep As frmRfc_ImpReportes
@@ -383,7 +383,7 @@ Partial Public Class frmRfc_RecElePago
         End If
 
     End Sub
-    Private Sub ImprimirPdfToolStripButton1_Click(sender As Object, e As EventArgs)
+    Private Sub ImprimirPdfToolStripButton1_Click(sender As Object, e As EventArgs) Handles ImprimirPdfToolStripButton1.Click
         opfExplorador.Reset()
         opfExplorador.InitialDirectory = mPathPdfRe
         opfExplorador.Filter = "key files (*.pdf)|*.pdf"
@@ -411,7 +411,7 @@ Partial Public Class frmRfc_RecElePago
             End If
         End If
     End Sub
-    Private Sub ConsultarToolStripButton_Click(sender As Object, e As EventArgs)
+    Private Sub ConsultarToolStripButton_Click(sender As Object, e As EventArgs) Handles ConsultarToolStripButton.Click
         Cursor.Current = Cursors.WaitCursor
 
         ' These flags put the query form into receipt mode only while it is open, and are cleared
@@ -425,7 +425,7 @@ Partial Public Class frmRfc_RecElePago
         mBFolFis = False
 
     End Sub
-    Private Sub ParametrosToolStripButton_Click(sender As Object, e As EventArgs)
+    Private Sub ParametrosToolStripButton_Click(sender As Object, e As EventArgs) Handles ParametrosToolStripButton.Click
         Dim oPrm As New FrmRfc_MantParametrosCxC
         oPrm.ShowDialog()
         oPrm.Dispose()
