@@ -12,7 +12,6 @@ Imports ControlTextBoxEntero
 Imports ControlTextBoxDecimal
 Imports ControlTextBoxStringNup
 
-Imports Interop.SF_ConectorWS_TypeLib
 
 Imports System.Data
 Imports System.Data.Common

@@ -2,7 +2,6 @@ Imports ControlTextBoxDecimal.TextBoxDecimal
 Imports ControlTextBoxEntero.TextBoxEntero
 Imports ControlTextBoxString.TextBoxString
 Imports ControlTextBoxStringNup.TextBoxString
-Imports Interop
 
 Partial Public Class frmRfc_FacturaStandard
     Inherits System.Windows.Forms.Form

@@ -1,6 +1,5 @@
 Imports System.Data
 Imports System.Data.SqlClient
-Imports Interop.SF_ConectorWS_TypeLib
 Imports ZipForge
 Imports System.Text
 Imports System.ServiceModel

@@ -7,8 +7,6 @@ Imports iTextSharp.text.html.simpleparser
 Imports System.Xml
 Imports System.Security.Cryptography
 Imports System.Runtime.InteropServices
-Imports Interop
-Imports Interop.SF_ConectorWS_TypeLib
 Imports SF_ConectorWS_TypeLib
 Imports System.ServiceModel
 Imports System.Data
