@@ -1,0 +1,138 @@
+<Global.Microsoft.VisualBasic.CompilerServices.DesignerGenerated()> _
+Partial Class frmSeg_ConsultarSeguridad
+    Inherits System.Windows.Forms.Form
+
+    'Form reemplaza a Dispose para limpiar la lista de componentes.
+    <System.Diagnostics.DebuggerNonUserCode()> _
+    Protected Overrides Sub Dispose(ByVal disposing As Boolean)
+        If disposing AndAlso components IsNot Nothing Then
+            components.Dispose()
+        End If
+        MyBase.Dispose(disposing)
+    End Sub
+
+    Private components As System.ComponentModel.IContainer
+
+    Friend WithEvents Label1 As System.Windows.Forms.Label
+    Friend WithEvents Label2 As System.Windows.Forms.Label
+    Friend WithEvents dtpFechaIni As System.Windows.Forms.DateTimePicker
+    Friend WithEvents dtpFechaFin As System.Windows.Forms.DateTimePicker
+    Friend WithEvents grdSeguridad As System.Windows.Forms.DataGridView
+    Friend WithEvents ErrorProv As System.Windows.Forms.ErrorProvider
+    Friend WithEvents ToolStrip1 As System.Windows.Forms.ToolStrip
+    Friend WithEvents ConsultarToolStripButton As System.Windows.Forms.ToolStripButton
+    Friend WithEvents ImprimirToolStripButton As System.Windows.Forms.ToolStripButton
+
+    <System.Diagnostics.DebuggerStepThrough()> _
+    Private Sub InitializeComponent()
+        Me.components = New System.ComponentModel.Container
+        Me.Label1 = New System.Windows.Forms.Label
+        Me.Label2 = New System.Windows.Forms.Label
+        Me.dtpFechaIni = New System.Windows.Forms.DateTimePicker
+        Me.dtpFechaFin = New System.Windows.Forms.DateTimePicker
+        Me.grdSeguridad = New System.Windows.Forms.DataGridView
+        Me.ErrorProv = New System.Windows.Forms.ErrorProvider(Me.components)
+        Me.ToolStrip1 = New System.Windows.Forms.ToolStrip
+        Me.ConsultarToolStripButton = New System.Windows.Forms.ToolStripButton
+        Me.ImprimirToolStripButton = New System.Windows.Forms.ToolStripButton
+        CType(Me.grdSeguridad, System.ComponentModel.ISupportInitialize).BeginInit()
+        CType(Me.ErrorProv, System.ComponentModel.ISupportInitialize).BeginInit()
+        Me.ToolStrip1.SuspendLayout()
+        Me.SuspendLayout()
+        '
+        'Label1
+        '
+        Me.Label1.Location = New System.Drawing.Point(12, 34)
+        Me.Label1.Name = "Label1"
+        Me.Label1.Size = New System.Drawing.Size(50, 20)
+        Me.Label1.TabIndex = 10
+        Me.Label1.Text = "Del"
+        Me.Label1.TextAlign = System.Drawing.ContentAlignment.MiddleLeft
+        '
+        'dtpFechaIni
+        '
+        Me.dtpFechaIni.Format = System.Windows.Forms.DateTimePickerFormat.Short
+        Me.dtpFechaIni.Location = New System.Drawing.Point(64, 34)
+        Me.dtpFechaIni.Name = "dtpFechaIni"
+        Me.dtpFechaIni.Size = New System.Drawing.Size(100, 20)
+        Me.dtpFechaIni.TabIndex = 0
+        '
+        'Label2
+        '
+        Me.Label2.Location = New System.Drawing.Point(176, 34)
+        Me.Label2.Name = "Label2"
+        Me.Label2.Size = New System.Drawing.Size(30, 20)
+        Me.Label2.TabIndex = 11
+        Me.Label2.Text = "al"
+        Me.Label2.TextAlign = System.Drawing.ContentAlignment.MiddleLeft
+        '
+        'dtpFechaFin
+        '
+        Me.dtpFechaFin.Format = System.Windows.Forms.DateTimePickerFormat.Short
+        Me.dtpFechaFin.Location = New System.Drawing.Point(208, 34)
+        Me.dtpFechaFin.Name = "dtpFechaFin"
+        Me.dtpFechaFin.Size = New System.Drawing.Size(100, 20)
+        Me.dtpFechaFin.TabIndex = 1
+        '
+        'grdSeguridad
+        '
+        Me.grdSeguridad.AllowUserToAddRows = False
+        Me.grdSeguridad.AllowUserToDeleteRows = False
+        Me.grdSeguridad.Anchor = CType((((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Bottom) _
+            Or System.Windows.Forms.AnchorStyles.Left) _
+            Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
+        Me.grdSeguridad.AutoSizeColumnsMode = System.Windows.Forms.DataGridViewAutoSizeColumnsMode.DisplayedCells
+        Me.grdSeguridad.Location = New System.Drawing.Point(12, 64)
+        Me.grdSeguridad.Name = "grdSeguridad"
+        Me.grdSeguridad.ReadOnly = True
+        Me.grdSeguridad.RowHeadersVisible = False
+        Me.grdSeguridad.SelectionMode = System.Windows.Forms.DataGridViewSelectionMode.FullRowSelect
+        Me.grdSeguridad.Size = New System.Drawing.Size(636, 360)
+        Me.grdSeguridad.TabIndex = 2
+        '
+        'ErrorProv
+        '
+        Me.ErrorProv.ContainerControl = Me
+        '
+        'ToolStrip1
+        '
+        Me.ToolStrip1.Items.AddRange(New System.Windows.Forms.ToolStripItem() {Me.ConsultarToolStripButton, Me.ImprimirToolStripButton})
+        Me.ToolStrip1.Location = New System.Drawing.Point(0, 0)
+        Me.ToolStrip1.Name = "ToolStrip1"
+        Me.ToolStrip1.Size = New System.Drawing.Size(660, 25)
+        Me.ToolStrip1.TabIndex = 3
+        Me.ToolStrip1.Text = "ToolStrip1"
+        '
+        'ConsultarToolStripButton
+        '
+        Me.ConsultarToolStripButton.Name = "ConsultarToolStripButton"
+        Me.ConsultarToolStripButton.Text = "&Consultar"
+        '
+        'ImprimirToolStripButton
+        '
+        Me.ImprimirToolStripButton.Name = "ImprimirToolStripButton"
+        Me.ImprimirToolStripButton.Text = "&Imprimir"
+        '
+        'frmSeg_ConsultarSeguridad
+        '
+        Me.AutoScaleBaseSize = New System.Drawing.Size(5, 13)
+        Me.ClientSize = New System.Drawing.Size(660, 436)
+        Me.Controls.Add(Me.ToolStrip1)
+        Me.Controls.Add(Me.Label1)
+        Me.Controls.Add(Me.dtpFechaIni)
+        Me.Controls.Add(Me.Label2)
+        Me.Controls.Add(Me.dtpFechaFin)
+        Me.Controls.Add(Me.grdSeguridad)
+        Me.MinimizeBox = False
+        Me.Name = "frmSeg_ConsultarSeguridad"
+        Me.StartPosition = System.Windows.Forms.FormStartPosition.CenterScreen
+        Me.Text = "Sistema de Facturación - Consultar seguridad"
+        CType(Me.grdSeguridad, System.ComponentModel.ISupportInitialize).EndInit()
+        CType(Me.ErrorProv, System.ComponentModel.ISupportInitialize).EndInit()
+        Me.ToolStrip1.ResumeLayout(False)
+        Me.ToolStrip1.PerformLayout()
+        Me.ResumeLayout(False)
+        Me.PerformLayout()
+
+    End Sub
+End Class
