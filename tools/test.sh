@@ -4,4 +4,5 @@ set -e
 cd "$(dirname "$0")/.."
 sh tools/install.sh
 dotnet build Suite.slnx
+sh stubs/sqlserver/start
 MONO_IOMAP=all xvfb-run -a dotnet test Suite.slnx --no-build

@@ -319,10 +319,12 @@ public class Session : IDisposable
     static string Message(PostgresException e) => e.SqlState switch
     {
         "23505" => "Violation of PRIMARY KEY constraint. Cannot insert duplicate key. " + e.MessageText,
-        "42P01" => "Invalid object name. " + e.MessageText,
-        "42703" => "Invalid column name. " + e.MessageText,
+        "42P01" => "Invalid object name '" + Quoted(e.MessageText) + "'.",
+        "42703" => "Invalid column name '" + Quoted(e.MessageText) + "'.",
         _ => e.MessageText
     };
+
+    static string Quoted(string m) { int a = m.IndexOf('"'), b = m.LastIndexOf('"'); var n = a >= 0 && b > a ? m.Substring(a + 1, b - a - 1) : m; lock (NameCache) return NameCache.TryGetValue(n, out var o) ? o : n; }
 
     static object ReadValue(NpgsqlDataReader rd, int i)
     {
@@ -717,6 +719,16 @@ public class Session : IDisposable
                     return 0;
                 }
             case "sp_attach_db": case "sp_detach_db": return AttachDetach(l, args.Select(a => Convert.ToString(a.v.Value)).ToList());
+            case "sp_columns_managed":
+                {
+                    var sql = "SELECT TABLE_CATALOG, TABLE_SCHEMA, TABLE_NAME, COLUMN_NAME, ORDINAL_POSITION, COLUMN_DEFAULT, IS_NULLABLE, DATA_TYPE, CHARACTER_MAXIMUM_LENGTH, CHARACTER_OCTET_LENGTH, NUMERIC_PRECISION, NUMERIC_PRECISION_RADIX, NUMERIC_SCALE, DATETIME_PRECISION, CHARACTER_SET_CATALOG, CHARACTER_SET_SCHEMA, CHARACTER_SET_NAME, COLLATION_CATALOG, IS_SPARSE, IS_COLUMN_SET, IS_FILESTREAM FROM tsql.is_columns WHERE true";
+                    string[] cols = { "TABLE_CATALOG", "TABLE_SCHEMA", "TABLE_NAME", "COLUMN_NAME" };
+                    var saved = vars; vars = new();
+                    for (int k = 0; k < 4 && k < args.Count; k++)
+                        if (args[k].v.Value is string sv && sv != "") { vars["@p" + k] = new Var("nvarchar", sv); sql += " AND " + cols[k] + " = @p" + k; }
+                    try { Sql(Lexer.Lex(sql + " ORDER BY 1, 2, 3, 5")); } finally { vars = saved; }
+                    return 0;
+                }
             case "sp_password": case "sp_configure": case "sp_dboption": case "sp_updatestats": return 0;
             case "sp_tablecollations_100": case "sp_tablecollations_90": case "sp_tablecollations": TableCollations(Convert.ToString(args[0].v.Value)); return 0;
             case "sp_rename":
@@ -774,7 +786,7 @@ public class Session : IDisposable
 
     void TableCollations(string table)
     {
-        var tt = Lexer.Lex(table); var tr = new Translator(tt); string pg = tr.Rw(0, tt.Count).Trim();
+        var tt = Lexer.Lex(table.TrimStart('.')); var tr = new Translator(tt); string pg = tr.Rw(0, tt.Count).Trim();
         var rs = new ResultSet();
         rs.Cols.Add(new Col { Name = "colid", ClrType = typeof(short) });
         rs.Cols.Add(new Col { Name = "name", ClrType = typeof(string) });

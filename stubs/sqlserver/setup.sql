@@ -184,27 +184,28 @@ CREATE OR REPLACE VIEW tsql.sysprocesses AS
          'sa'::text AS loginame, coalesce(client_hostname, '')::text AS hostname, coalesce(state, '')::text AS cmd
     FROM pg_stat_activity WHERE application_name LIKE 'tsql|%' AND pid <> pg_backend_pid();
 CREATE OR REPLACE VIEW tsql.is_tables AS
-  SELECT tsql.db_name() COLLATE tsql.ci AS "TABLE_CATALOG", 'dbo'::text COLLATE tsql.ci AS "TABLE_SCHEMA", tsql.nm(c.relname) AS "TABLE_NAME",
-         (CASE c.relkind WHEN 'v' THEN 'VIEW' ELSE 'BASE TABLE' END)::text COLLATE tsql.ci AS "TABLE_TYPE"
+  SELECT tsql.db_name() COLLATE tsql.ci AS table_catalog, 'dbo'::text COLLATE tsql.ci AS table_schema, tsql.nm(c.relname) AS table_name,
+         (CASE c.relkind WHEN 'v' THEN 'VIEW' ELSE 'BASE TABLE' END)::text COLLATE tsql.ci AS table_type
     FROM pg_class c WHERE c.relnamespace = (SELECT oid FROM pg_namespace WHERE nspname = current_schema()) AND c.relkind IN ('r','v','p');
 CREATE OR REPLACE VIEW tsql.is_columns AS
-  SELECT tsql.db_name() COLLATE tsql.ci AS "TABLE_CATALOG", 'dbo'::text COLLATE tsql.ci AS "TABLE_SCHEMA", tsql.nm(c.relname) AS "TABLE_NAME",
-         tsql.nm(a.attname) AS "COLUMN_NAME", a.attnum::integer AS "ORDINAL_POSITION", pg_get_expr(d.adbin, d.adrelid)::text AS "COLUMN_DEFAULT",
-         (CASE WHEN a.attnotnull THEN 'NO' ELSE 'YES' END)::text COLLATE tsql.ci AS "IS_NULLABLE", tsql.typname(a.atttypid) COLLATE tsql.ci AS "DATA_TYPE",
-         (CASE WHEN a.atttypid IN (1042, 25, 1043) THEN CASE WHEN a.atttypmod > 0 THEN a.atttypmod - 4 ELSE -1 END END)::integer AS "CHARACTER_MAXIMUM_LENGTH",
-         (CASE WHEN a.atttypid IN (1042, 25, 1043) THEN CASE WHEN a.atttypmod > 0 THEN a.atttypmod - 4 ELSE -1 END END)::integer AS "CHARACTER_OCTET_LENGTH",
-         (CASE a.atttypid WHEN 23 THEN 10 WHEN 21 THEN 5 WHEN 20 THEN 19 WHEN 701 THEN 53 WHEN 700 THEN 24 WHEN 1700 THEN ((a.atttypmod - 4) >> 16) END)::smallint AS "NUMERIC_PRECISION",
-         (CASE WHEN a.atttypid IN (23, 21, 20, 1700) THEN 10 WHEN a.atttypid IN (701, 700) THEN 2 END)::smallint AS "NUMERIC_PRECISION_RADIX",
-         (CASE WHEN a.atttypid IN (23, 21, 20) THEN 0 WHEN a.atttypid = 1700 THEN ((a.atttypmod - 4) & 65535) END)::integer AS "NUMERIC_SCALE",
-         (CASE WHEN a.atttypid IN (1114, 1082) THEN 3 END)::smallint AS "DATETIME_PRECISION",
-         NULL::text AS "CHARACTER_SET_CATALOG", NULL::text AS "CHARACTER_SET_SCHEMA",
-         (CASE WHEN a.atttypid IN (1042, 25, 1043) THEN 'iso_1' END)::text AS "CHARACTER_SET_NAME", NULL::text AS "COLLATION_CATALOG",
-         (CASE WHEN a.atttypid IN (1042, 25, 1043) THEN 'Modern_Spanish_CI_AS' END)::text AS "COLLATION_NAME",
-         NULL::text AS "DOMAIN_CATALOG", NULL::text AS "DOMAIN_SCHEMA", NULL::text AS "DOMAIN_NAME",
-         false AS "IS_SPARSE", false AS "IS_COLUMN_SET", false AS "IS_FILESTREAM"
+  SELECT tsql.db_name() COLLATE tsql.ci AS table_catalog, 'dbo'::text COLLATE tsql.ci AS table_schema, tsql.nm(c.relname) AS table_name,
+         tsql.nm(a.attname) AS column_name, a.attnum::integer AS ordinal_position, pg_get_expr(d.adbin, d.adrelid)::text AS column_default,
+         (CASE WHEN a.attnotnull THEN 'NO' ELSE 'YES' END)::text COLLATE tsql.ci AS is_nullable, tsql.typname(a.atttypid) COLLATE tsql.ci AS data_type,
+         (CASE WHEN a.atttypid IN (1042, 25, 1043) THEN CASE WHEN a.atttypmod > 0 THEN a.atttypmod - 4 ELSE -1 END END)::integer AS character_maximum_length,
+         (CASE WHEN a.atttypid IN (1042, 25, 1043) THEN CASE WHEN a.atttypmod > 0 THEN a.atttypmod - 4 ELSE -1 END END)::integer AS character_octet_length,
+         (CASE a.atttypid WHEN 23 THEN 10 WHEN 21 THEN 5 WHEN 20 THEN 19 WHEN 701 THEN 53 WHEN 700 THEN 24 WHEN 1700 THEN ((a.atttypmod - 4) >> 16) END)::smallint AS numeric_precision,
+         (CASE WHEN a.atttypid IN (23, 21, 20, 1700) THEN 10 WHEN a.atttypid IN (701, 700) THEN 2 END)::smallint AS numeric_precision_radix,
+         (CASE WHEN a.atttypid IN (23, 21, 20) THEN 0 WHEN a.atttypid = 1700 THEN ((a.atttypmod - 4) & 65535) END)::integer AS numeric_scale,
+         (CASE WHEN a.atttypid IN (1114, 1082) THEN 3 END)::smallint AS datetime_precision,
+         NULL::text AS character_set_catalog, NULL::text AS character_set_schema,
+         (CASE WHEN a.atttypid IN (1042, 25, 1043) THEN 'iso_1' END)::text AS character_set_name, NULL::text AS collation_catalog,
+         (CASE WHEN a.atttypid IN (1042, 25, 1043) THEN 'Modern_Spanish_CI_AS' END)::text AS collation_name,
+         NULL::text AS domain_catalog, NULL::text AS domain_schema, NULL::text AS domain_name,
+         false AS is_sparse, false AS is_column_set, false AS is_filestream
     FROM pg_attribute a JOIN pg_class c ON c.oid = a.attrelid LEFT JOIN pg_attrdef d ON d.adrelid = a.attrelid AND d.adnum = a.attnum
    WHERE a.attnum > 0 AND NOT a.attisdropped AND c.relkind IN ('r','v','p') AND c.relnamespace = (SELECT oid FROM pg_namespace WHERE nspname = current_schema());
-CREATE OR REPLACE VIEW tsql.is_views AS SELECT "TABLE_CATALOG", "TABLE_SCHEMA", "TABLE_NAME" FROM tsql.is_tables WHERE "TABLE_TYPE" = 'VIEW';
+CREATE OR REPLACE VIEW tsql.is_views AS SELECT table_catalog, table_schema, table_name FROM tsql.is_tables WHERE table_type = 'VIEW';
 CREATE OR REPLACE VIEW tsql.is_routines AS
-  SELECT tsql.db_name() COLLATE tsql.ci AS "ROUTINE_CATALOG", 'dbo'::text COLLATE tsql.ci AS "ROUTINE_SCHEMA", p.name COLLATE tsql.ci AS "ROUTINE_NAME",
-         'PROCEDURE'::text COLLATE tsql.ci AS "ROUTINE_TYPE", p.body AS "ROUTINE_DEFINITION" FROM tsql.procs p WHERE p.schema_name = current_schema();
+  SELECT tsql.db_name() COLLATE tsql.ci AS routine_catalog, 'dbo'::text COLLATE tsql.ci AS routine_schema, p.name COLLATE tsql.ci AS routine_name,
+         'PROCEDURE'::text COLLATE tsql.ci AS routine_type, p.body AS routine_definition FROM tsql.procs p WHERE p.schema_name = current_schema();
+INSERT INTO tsql.names (lname, name) VALUES ('character_maximum_length', 'CHARACTER_MAXIMUM_LENGTH'), ('character_octet_length', 'CHARACTER_OCTET_LENGTH'), ('character_set_catalog', 'CHARACTER_SET_CATALOG'), ('character_set_name', 'CHARACTER_SET_NAME'), ('character_set_schema', 'CHARACTER_SET_SCHEMA'), ('collation_catalog', 'COLLATION_CATALOG'), ('collation_name', 'COLLATION_NAME'), ('column_default', 'COLUMN_DEFAULT'), ('column_name', 'COLUMN_NAME'), ('data_type', 'DATA_TYPE'), ('datetime_precision', 'DATETIME_PRECISION'), ('domain_catalog', 'DOMAIN_CATALOG'), ('domain_name', 'DOMAIN_NAME'), ('domain_schema', 'DOMAIN_SCHEMA'), ('is_column_set', 'IS_COLUMN_SET'), ('is_filestream', 'IS_FILESTREAM'), ('is_nullable', 'IS_NULLABLE'), ('is_sparse', 'IS_SPARSE'), ('numeric_precision', 'NUMERIC_PRECISION'), ('numeric_precision_radix', 'NUMERIC_PRECISION_RADIX'), ('numeric_scale', 'NUMERIC_SCALE'), ('ordinal_position', 'ORDINAL_POSITION'), ('routine_catalog', 'ROUTINE_CATALOG'), ('routine_definition', 'ROUTINE_DEFINITION'), ('routine_name', 'ROUTINE_NAME'), ('routine_schema', 'ROUTINE_SCHEMA'), ('routine_type', 'ROUTINE_TYPE'), ('table_catalog', 'TABLE_CATALOG'), ('table_name', 'TABLE_NAME'), ('table_schema', 'TABLE_SCHEMA'), ('table_type', 'TABLE_TYPE') ON CONFLICT DO NOTHING;
