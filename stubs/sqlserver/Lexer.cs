@@ -148,6 +148,10 @@ public class Parser
     public List<Stmt> ParseAll()
     {
         var r = new List<Stmt>();
+        while (Peek()?.K == TK.Semi) p++;
+        // a batch may start with a procedure name and no EXEC
+        if ((Peek()?.K == TK.Word && !Starts.Contains(Peek().T) || Peek()?.K == TK.Quoted) && Peek(1)?.K != TK.LParen)
+            t.Insert(p, new Tok(TK.Word, "EXEC"));
         while (true)
         {
             while (Peek()?.K == TK.Semi) p++;
@@ -364,6 +368,7 @@ public class Parser
                             if (pu == "ON" && (u == "DELETE" || u == "UPDATE")) cont = true;
                             break;
                         case "SET":
+                            if (kind == "ALTER" && Peek(1)?.K == TK.LParen) { cont = true; break; }
                             cont = ((pu is "DELETE" or "UPDATE") && (kind is "CREATE" or "ALTER")) || eff == "MERGE" || (eff == "UPDATE" && sets == 0);
                             if (cont) sets++;
                             break;
@@ -377,6 +382,8 @@ public class Parser
                             cont = kind == "INSERT" && !mainSeen; if (cont) mainSeen = true;
                             break;
                         case "FETCH": cont = pu is "ROWS" or "ROW"; break;
+                        case "ALTER": cont = Peek(1)?.Is("COLUMN") == true; break;
+                        case "DROP": cont = kind == "ALTER" && (Peek(1)?.Is("COLUMN") == true || Peek(1)?.Is("CONSTRAINT") == true); break;
                         case "CLOSE": case "OPEN": cont = false; break;
                     }
                     if (!cont) break;

@@ -230,7 +230,7 @@ public class Session : IDisposable
 
     List<string> InsertColumns(string table)
     {
-        using var c = new NpgsqlCommand("SELECT attname::text FROM pg_attribute WHERE attrelid = $1::regclass AND attnum > 0 AND NOT attisdropped AND attidentity = '' ORDER BY attnum", Pg);
+        using var c = new NpgsqlCommand("SELECT attname::text FROM pg_attribute WHERE attrelid = to_regclass($1) AND attnum > 0 AND NOT attisdropped AND attidentity = '' ORDER BY attnum", Pg);
         c.Parameters.Add(new NpgsqlParameter { Value = table, NpgsqlDbType = NpgsqlDbType.Text });
         var r = new List<string>();
         try { using var rd = c.ExecuteReader(); while (rd.Read()) r.Add(rd.GetString(0)); }
@@ -324,7 +324,12 @@ public class Session : IDisposable
         _ => e.MessageText
     };
 
-    static string Quoted(string m) { int a = m.IndexOf('"'), b = m.LastIndexOf('"'); var n = a >= 0 && b > a ? m.Substring(a + 1, b - a - 1) : m; lock (NameCache) return NameCache.TryGetValue(n, out var o) ? o : n; }
+    static string Quoted(string m)
+    {
+        var g = System.Text.RegularExpressions.Regex.Match(m, @"(?:relation|column) ""?([^"" ]+)""?");
+        var n = g.Success ? g.Groups[1].Value : m; n = n.Substring(n.LastIndexOf('.') + 1);
+        lock (NameCache) return NameCache.TryGetValue(n, out var o) ? o : n;
+    }
 
     static object ReadValue(NpgsqlDataReader rd, int i)
     {
@@ -424,6 +429,16 @@ public class Session : IDisposable
         foreach (var pg in pgs)
         {
             if (Program.Verbose) Console.Error.WriteLine("PG: " + pg);
+            List<(string name, string def)> views = null;
+            if (pg.StartsWith("ALTER TABLE ") && pg.Contains(" ALTER COLUMN ") && pg.Contains(" TYPE "))
+                views = DropDependentViews(pg.Substring(12, pg.IndexOf(" ALTER COLUMN ") - 12));
+            if (views != null)
+            {
+                // SQL Server lets a column change type under a view; PostgreSQL wants the views made again
+                try { Pgo(pg, tr, c => c.ExecuteNonQuery()); }
+                finally { foreach (var (name, def) in views) Run("CREATE VIEW " + name + " AS " + def); }
+                continue;
+            }
             Pgo(pg, tr, c =>
             {
                 using var rd = c.ExecuteReader();
@@ -456,6 +471,23 @@ public class Session : IDisposable
         if (u == "WITH") u = toks.FirstOrDefault(x => x.Is("SELECT") || x.Is("INSERT") || x.Is("UPDATE") || x.Is("DELETE"))?.U ?? u;
         byte cc = CurCmd(u);
         if (cc != 0 || last != null) sink?.Done(count, hasCount && !NoCount, last != null ? (byte)0xC1 : cc);
+    }
+
+    List<(string, string)> DropDependentViews(string table)
+    {
+        var r = new List<(string, string)>();
+        using (var c = new NpgsqlCommand(@"WITH RECURSIVE deps(oid) AS (
+              SELECT DISTINCT rw.ev_class FROM pg_depend d JOIN pg_rewrite rw ON rw.oid = d.objid WHERE d.refobjid = to_regclass($1) AND rw.ev_class <> d.refobjid
+              UNION SELECT DISTINCT rw.ev_class FROM pg_depend d JOIN pg_rewrite rw ON rw.oid = d.objid JOIN deps ON d.refobjid = deps.oid WHERE rw.ev_class <> d.refobjid)
+            SELECT oid::regclass::text, pg_get_viewdef(oid) FROM deps ORDER BY oid", Pg))
+        {
+            c.Parameters.Add(new NpgsqlParameter { Value = table.Trim(), NpgsqlDbType = NpgsqlDbType.Text });
+            using var rd = c.ExecuteReader();
+            while (rd.Read()) r.Add((rd.GetString(0), rd.GetString(1)));
+        }
+        if (r.Count == 0) return null;
+        foreach (var (name, _) in Enumerable.Reverse(r)) Run("DROP VIEW IF EXISTS " + name + " CASCADE");
+        return r;
     }
 
     void Database2(string verb, List<Tok> toks)
@@ -504,7 +536,7 @@ public class Session : IDisposable
 
     void ResyncIdentity(string table)
     {
-        using var c = new NpgsqlCommand("SELECT attname::text FROM pg_attribute WHERE attrelid = $1::regclass AND attidentity <> ''", Pg);
+        using var c = new NpgsqlCommand("SELECT attname::text FROM pg_attribute WHERE attrelid = to_regclass($1) AND attidentity <> ''", Pg);
         c.Parameters.Add(new NpgsqlParameter { Value = table, NpgsqlDbType = NpgsqlDbType.Text });
         var col = c.ExecuteScalar() as string;
         if (col == null) return;
@@ -792,7 +824,7 @@ public class Session : IDisposable
         rs.Cols.Add(new Col { Name = "name", ClrType = typeof(string) });
         rs.Cols.Add(new Col { Name = "tds_collation", ClrType = typeof(byte[]) });
         rs.Cols.Add(new Col { Name = "collation_name", ClrType = typeof(string) });
-        using (var c = new NpgsqlCommand("SELECT attnum, attname::text, atttypid IN (25, 1042, 1043) FROM pg_attribute WHERE attrelid = $1::regclass AND attnum > 0 AND NOT attisdropped ORDER BY attnum", Pg))
+        using (var c = new NpgsqlCommand("SELECT attnum, attname::text, atttypid IN (25, 1042, 1043) FROM pg_attribute WHERE attrelid = to_regclass($1) AND attnum > 0 AND NOT attisdropped ORDER BY attnum", Pg))
         {
             c.Parameters.Add(new NpgsqlParameter { Value = pg, NpgsqlDbType = NpgsqlDbType.Text });
             using var rd = c.ExecuteReader();

@@ -21,7 +21,47 @@ public class Translator
     static readonly HashSet<string> PgReserved = new(StringComparer.OrdinalIgnoreCase)
     { "user", "offset", "limit", "window", "analyse", "analyze", "array", "asymmetric", "both", "do", "leading", "localtime", "placing", "returning", "symmetric", "trailing", "variadic", "verbose", "freeze", "ilike", "isnull", "notnull", "similar", "overlaps", "concurrently", "current_role", "session_user", "lateral", "only", "fetch", "collation" };
 
-    public Translator(List<Tok> toks) { t = toks; }
+    public Translator(List<Tok> toks) { t = AliasEquals(toks); }
+
+    /// <summary>SELECT alias = expr (T-SQL) -> SELECT expr AS alias.</summary>
+    static List<Tok> AliasEquals(List<Tok> toks)
+    {
+        if (!toks.Any(x => x.IsOp("="))) return toks;
+        var r = new List<Tok>(toks);
+        for (int s = 0; s < r.Count; s++)
+        {
+            if (!r[s].Is("SELECT")) continue;
+            int i = s + 1;
+            if (i < r.Count && (r[i].Is("DISTINCT") || r[i].Is("ALL"))) i++;
+            if (i < r.Count && r[i].Is("TOP")) { i++; if (i < r.Count && r[i].K == TK.LParen) { int d0 = 0; do { if (r[i].K == TK.LParen) d0++; else if (r[i].K == TK.RParen) d0--; i++; } while (d0 > 0 && i < r.Count); } else i++; }
+            int itemStart = i, d = 0;
+            for (int j = i; j <= r.Count; j++)
+            {
+                bool end = j == r.Count;
+                if (!end)
+                {
+                    var k = r[j];
+                    if (k.K == TK.LParen) { d++; continue; }
+                    if (k.K == TK.RParen) { if (d == 0) end = true; else { d--; continue; } }
+                    else if (d == 0 && k.K == TK.Word && (k.Is("FROM") || k.Is("INTO") || k.Is("WHERE") || k.Is("UNION") || k.Is("ORDER") || k.Is("GROUP") || k.Is("HAVING") || k.Is("EXCEPT") || k.Is("INTERSECT") || k.Is("OPTION") || k.Is("FOR"))) end = true;
+                    else if (d == 0 && k.K == TK.Semi) end = true;
+                }
+                if (end || (d == 0 && r[j].K == TK.Comma))
+                {
+                    if (j - itemStart >= 3 && (r[itemStart].K == TK.Word || r[itemStart].K == TK.Quoted || (r[itemStart].K == TK.Str)) && r[itemStart + 1].IsOp("="))
+                    {
+                        var alias = r[itemStart]; if (alias.K == TK.Str) alias = new Tok(TK.Quoted, alias.T);
+                        r.RemoveRange(itemStart, 2);
+                        r.Insert(j - 2, new Tok(TK.Word, "AS"));
+                        r.Insert(j - 1, alias);
+                    }
+                    if (end) break;
+                    itemStart = j + 1;
+                }
+            }
+        }
+        return r;
+    }
 
     // ------------------------------------------------------------ names
     public static string Q(string name)
@@ -185,11 +225,15 @@ public class Translator
                         }
                         if (u == "LIKE")
                         {
-                            // SQL Server's default collation is case-insensitive; LIKE can't use a nondeterministic collation here
-                            o.Append(" ILIKE"); i++;
-                            int e = Primary(i, b);
-                            o.Append(Rw(i, e)).Append(" COLLATE \"C\"");
-                            i = e; break;
+                            // case-insensitive, with [a-z] classes: a regular expression made from the T-SQL pattern
+                            bool not = o.ToString().TrimEnd().EndsWith(" NOT", StringComparison.OrdinalIgnoreCase);
+                            if (not) o.Length = o.ToString().TrimEnd().Length - 4;
+                            i++;
+                            int e = Operand(i, b);
+                            o.Append(not ? " !~* " : " ~* ").Append("tsql.likere(").Append(Rw(i, e)).Append(") COLLATE \"C\"");
+                            i = e;
+                            if (i + 1 < b && t[i].Is("ESCAPE")) i += 2;
+                            break;
                         }
                         if (u == "COLLATE") { i += 2; break; }
                         if (u == "N" && false) { }
@@ -262,6 +306,14 @@ public class Translator
         return Math.Min(j + 1, b);
     }
 
+    /// <summary>End of an operand made of primaries joined by arithmetic operators (right side of LIKE).</summary>
+    int Operand(int i, int b)
+    {
+        int j = Primary(i, b);
+        while (j < b && t[j].K == TK.Op && t[j].T is "+" or "-" or "*" or "/" or "%" or "||") j = Primary(j + 1, b);
+        return j;
+    }
+
     List<(int a, int b)> Args(int lp)
     {
         int e = Match(lp); var r = new List<(int, int)>(); int s = lp + 1, d = 0;
@@ -286,7 +338,12 @@ public class Translator
         string r = null;
         switch (name)
         {
-            case "ISNULL": r = "coalesce(" + all() + ")"; break;
+            case "ISNULL":
+                // ISNULL(x, '') gives a string whatever x is
+                if (args.Count == 2 && args[1].b == args[1].a + 1 && t[args[1].a].K == TK.Str && t[args[1].a].T == "") r = "coalesce(CAST(" + A(0) + " AS text), '')";
+                else r = "coalesce(" + all() + ")";
+                break;
+            case "QUOTENAME": r = "tsql.quotename(" + all() + ")"; break;
             case "LEN": r = "tsql.len(" + all() + ")"; break;
             case "DATALENGTH": r = "octet_length(" + all() + ")"; break;
             case "GETDATE": case "SYSDATETIME": case "CURRENT_TIMESTAMP": r = "localtimestamp"; break;
@@ -748,7 +805,13 @@ public class Translator
             }
             if (k.Is("WITH") && i + 1 < b && t[i + 1].K == TK.LParen) { i = Match(i + 1) + 1; continue; }
             if (k.Is("ON") && i + 1 < b && (t[i + 1].Is("PRIMARY") || t[i + 1].K == TK.Quoted)) { i += 2; continue; }
-            if (k.Is("PRIMARY") && i + 1 < b && t[i + 1].Is("KEY")) { o.Append(" PRIMARY KEY"); i += 2; continue; }
+            if ((k.Is("PRIMARY") || k.Is("UNIQUE")) && (k.Is("UNIQUE") ? i + 1 : i + 2) is int at && at < b)
+            {
+                // a table constraint written without a comma: col type PRIMARY KEY CLUSTERED (col)
+                int a2 = at; while (a2 < b && (t[a2].Is("CLUSTERED") || t[a2].Is("NONCLUSTERED"))) a2++;
+                if (a2 < b && t[a2].K == TK.LParen) { o.Append(", ").Append(Constraint(i, b)); break; }
+                if (k.Is("PRIMARY")) { o.Append(" PRIMARY KEY"); i += 2; continue; }
+            }
             if (k.Is("ASC") || k.Is("DESC")) { i++; continue; }
             if (k.Is("REFERENCES"))
             {
@@ -798,7 +861,7 @@ public class Translator
         var parts = ReadChain(ref i, out bool q); string name = MapChain(parts, q);
         var r = new List<string>();
         if (t[i].Is("WITH") && (t[i + 1].Is("CHECK") || t[i + 1].Is("NOCHECK"))) i += 2;
-        if (t[i].Is("NOCHECK") || t[i].Is("CHECK")) return r;
+        if (i >= t.Count || t[i].Is("NOCHECK") || t[i].Is("CHECK") || t[i].Is("SET")) return r;
         if (t[i].Is("ADD"))
         {
             i++;

@@ -105,6 +105,27 @@ CREATE OR REPLACE FUNCTION tsql.convert_dt(x text, style integer) RETURNS timest
 $$SELECT CASE style % 100 WHEN 3 THEN to_timestamp(x, 'DD/MM/YYYY HH24:MI:SS')::timestamp WHEN 1 THEN to_timestamp(x, 'MM/DD/YYYY HH24:MI:SS')::timestamp
   WHEN 12 THEN to_timestamp(x, 'YYYYMMDD')::timestamp ELSE x::timestamp END$$;
 
+CREATE OR REPLACE FUNCTION tsql.quotename(s text) RETURNS text LANGUAGE sql IMMUTABLE AS $$SELECT '[' || replace(s, ']', ']]') || ']'$$;
+-- T-SQL LIKE pattern -> regular expression (%, _, [abc], [^a-z])
+CREATE OR REPLACE FUNCTION tsql.likere(p text) RETURNS text LANGUAGE plpgsql IMMUTABLE STRICT AS $$
+DECLARE s text COLLATE "C" := p; r text := '^'; i int := 1; c text COLLATE "C"; inclass boolean := false;
+BEGIN
+  WHILE i <= length(s) LOOP
+    c := substr(s, i, 1);
+    IF inclass THEN
+      IF c = ']' THEN r := r || ']'; inclass := false;
+      ELSIF c = '\' THEN r := r || '\\';
+      ELSE r := r || c; END IF;
+    ELSIF c = '%' THEN r := r || '.*';
+    ELSIF c = '_' THEN r := r || '.';
+    ELSIF c = '[' AND strpos(substr(s, i + 1), ']') > 0 THEN r := r || '['; inclass := true;
+    ELSIF c ~ '[.^$*+?(){}|\\\[\]]' THEN r := r || '\' || c;
+    ELSE r := r || c; END IF;
+    i := i + 1;
+  END LOOP;
+  RETURN r || ' *$';
+END $$;
+
 -- catalog (views made anew at each start)
 DO $$ DECLARE v record; BEGIN
   FOR v IN SELECT viewname FROM pg_views WHERE schemaname = 'tsql' LOOP EXECUTE format('DROP VIEW IF EXISTS tsql.%I CASCADE', v.viewname); END LOOP;
