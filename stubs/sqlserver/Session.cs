@@ -308,7 +308,9 @@ public class Session : IDisposable
         {
             if (sp) { try { Run("ROLLBACK TO SAVEPOINT tsql_sp"); Run("RELEASE SAVEPOINT tsql_sp"); } catch { } }
             if (Program.Verbose) Console.Error.WriteLine("PG error: " + e.MessageText + "\n  in: " + sql);
-            throw new TsqlException(Message(e), Number(e));
+            var m = Message(e);
+            foreach (var kv in tr.Names) m = m.Replace("'" + kv.Key + "'", "'" + kv.Value + "'");
+            throw new TsqlException(m, Number(e));
         }
     }
 
@@ -523,12 +525,7 @@ public class Session : IDisposable
                 {
                     var tr = NewTranslator(toks.GetRange(2, toks.Count - 3));
                     string table = tr.Rw(0, toks.Count - 3).Trim();
-                    try
-                    {
-                        Pgo("SELECT setval(pg_get_serial_sequence(" + Lit(table) + ", a.attname), coalesce((SELECT max(" + "x" + ") FROM (SELECT 1) z), 1)) FROM pg_attribute a WHERE false", tr, c => c.ExecuteNonQuery());
-                        ResyncIdentity(table);
-                    }
-                    catch (TsqlException) { }
+                    ResyncIdentity(table);
                 }
                 break;
         }
@@ -540,7 +537,9 @@ public class Session : IDisposable
         c.Parameters.Add(new NpgsqlParameter { Value = table, NpgsqlDbType = NpgsqlDbType.Text });
         var col = c.ExecuteScalar() as string;
         if (col == null) return;
+        if (TranCount > 0) Run("SAVEPOINT tsql_sp"); // keep a failure here from spoiling the transaction
         Run($"SELECT setval(pg_get_serial_sequence({Lit(table)}, {Lit(col)}), coalesce((SELECT max({Translator.Q(col)}) FROM {table}), 0) + 1, false)");
+        if (TranCount > 0) Run("RELEASE SAVEPOINT tsql_sp");
     }
 
     void Simple(SimpleStmt s)
