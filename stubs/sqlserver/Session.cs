@@ -495,7 +495,14 @@ public class Session : IDisposable
     void Database2(string verb, List<Tok> toks)
     {
         string name = toks[2].T;
-        if (verb == "CREATE") CreateDatabase(name);
+        if (verb == "CREATE")
+        {
+            CreateDatabase(name);
+            // CREATE DATABASE x ON (NAME = ..., FILENAME = 'path'): the data file that sp_detach_db writes
+            int f = toks.FindIndex(x => x.Is("FILENAME"));
+            if (f > 0 && f + 2 < toks.Count && toks[f + 2].K == TK.Str)
+                Run("UPDATE tsql.databases SET filename = " + Lit(toks[f + 2].T) + " WHERE lname = " + Lit(SchemaName(name)));
+        }
         else if (verb == "DROP")
         {
             int i = 2; if (toks[i].Is("IF") && toks[i + 1].Is("EXISTS")) { i += 2; name = toks[i].T; if (!DatabaseExists(name)) return; }
@@ -872,11 +879,15 @@ public class Session : IDisposable
         }
     }
 
+    /// <summary>A Windows path as Mono's MONO_IOMAP=all sees it: '/' separators, no drive letter, any case.</summary>
     public static string HostPath(string file)
     {
         var p = file.Replace('\\', '/');
-        if (p.Length > 1 && p[1] == ':') p = "/" + char.ToLowerInvariant(p[0]) + p.Substring(2);
-        if (File.Exists(p) || Directory.Exists(Path.GetDirectoryName(p) ?? "/")) return p;
+        if (p.Length > 1 && p[1] == ':') p = p.Substring(2);
+        if (File.Exists(p)) return p;
+        var dir = Path.GetDirectoryName(p); var name = Path.GetFileName(p);
+        if (dir != null && Directory.Exists(dir))
+            foreach (var f in Directory.GetFiles(dir)) if (string.Equals(Path.GetFileName(f), name, StringComparison.OrdinalIgnoreCase)) return f;
         return p;
     }
 
@@ -892,6 +903,7 @@ public class Session : IDisposable
             Run($"INSERT INTO {Translator.Q(to)}.{Translator.Q(t)} SELECT * FROM {Translator.Q(from)}.{Translator.Q(t)}");
         }
         var views = new List<(string, string)>();
+        Run("SET search_path TO " + Translator.Q(from) + ", tsql"); // view texts without the schema name
         using (var c = new NpgsqlCommand("SELECT c.relname::text, pg_get_viewdef(c.oid) FROM pg_class c WHERE relnamespace = $1::regnamespace AND relkind = 'v' ORDER BY oid", Pg))
         { c.Parameters.Add(new NpgsqlParameter { Value = from, NpgsqlDbType = NpgsqlDbType.Text }); using var rd = c.ExecuteReader(); while (rd.Read()) views.Add((rd.GetString(0), rd.GetString(1))); }
         Run("SET search_path TO " + Translator.Q(to) + ", tsql");

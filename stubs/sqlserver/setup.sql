@@ -155,7 +155,7 @@ CREATE OR REPLACE FUNCTION tsql.db_name(i integer DEFAULT NULL) RETURNS text LAN
 $$SELECT coalesce((SELECT d.name FROM tsql.databases d WHERE d.lname = n.nspname), n.nspname::text) FROM pg_namespace n WHERE n.oid = coalesce(i, (SELECT oid FROM pg_namespace WHERE nspname = current_schema()))::oid$$;
 
 CREATE OR REPLACE VIEW tsql.sys_objects AS
-  SELECT tsql.nm(c.relname) AS name, c.oid::integer AS object_id, NULL::integer AS principal_id, 1 AS schema_id, 0 AS parent_object_id,
+  SELECT tsql.nm(c.relname) COLLATE tsql.ci AS name, c.oid::integer AS object_id, NULL::integer AS principal_id, 1 AS schema_id, 0 AS parent_object_id,
          (CASE c.relkind WHEN 'v' THEN 'V ' ELSE 'U ' END)::character(2) COLLATE tsql.ci AS type,
          (CASE c.relkind WHEN 'v' THEN 'VIEW' ELSE 'USER_TABLE' END)::text COLLATE tsql.ci AS type_desc,
          localtimestamp AS create_date, localtimestamp AS modify_date, false AS is_ms_shipped
@@ -177,7 +177,7 @@ CREATE OR REPLACE FUNCTION tsql.typid(t oid) RETURNS integer LANGUAGE sql IMMUTA
 $$SELECT CASE t WHEN 23 THEN 56 WHEN 21 THEN 52 WHEN 20 THEN 127 WHEN 16 THEN 104 WHEN 1700 THEN 106 WHEN 701 THEN 62 WHEN 700 THEN 59
   WHEN 1114 THEN 61 WHEN 1082 THEN 40 WHEN 1083 THEN 41 WHEN 17 THEN 165 WHEN 2950 THEN 36 ELSE 167 END$$;
 CREATE OR REPLACE VIEW tsql.sys_columns AS
-  SELECT a.attrelid::integer AS object_id, tsql.nm(a.attname) AS name, a.attnum::integer AS column_id,
+  SELECT a.attrelid::integer AS object_id, tsql.nm(a.attname) COLLATE tsql.ci AS name, a.attnum::integer AS column_id,
          tsql.typid(a.atttypid) AS system_type_id, tsql.typid(a.atttypid) AS user_type_id,
          (CASE WHEN a.atttypid = 1042 AND a.atttypmod > 0 THEN a.atttypmod - 4 WHEN a.attlen > 0 THEN a.attlen ELSE -1 END)::smallint AS max_length,
          (CASE WHEN a.atttypid = 1700 AND a.atttypmod > 0 THEN ((a.atttypmod - 4) >> 16) ELSE 0 END)::smallint AS precision,
@@ -205,12 +205,12 @@ CREATE OR REPLACE VIEW tsql.sysprocesses AS
          'sa'::text AS loginame, coalesce(client_hostname, '')::text AS hostname, coalesce(state, '')::text AS cmd
     FROM pg_stat_activity WHERE application_name LIKE 'tsql|%' AND pid <> pg_backend_pid();
 CREATE OR REPLACE VIEW tsql.is_tables AS
-  SELECT tsql.db_name() COLLATE tsql.ci AS table_catalog, 'dbo'::text COLLATE tsql.ci AS table_schema, tsql.nm(c.relname) AS table_name,
+  SELECT tsql.db_name() COLLATE tsql.ci AS table_catalog, 'dbo'::text COLLATE tsql.ci AS table_schema, tsql.nm(c.relname) COLLATE tsql.ci AS table_name,
          (CASE c.relkind WHEN 'v' THEN 'VIEW' ELSE 'BASE TABLE' END)::text COLLATE tsql.ci AS table_type
     FROM pg_class c WHERE c.relnamespace = (SELECT oid FROM pg_namespace WHERE nspname = current_schema()) AND c.relkind IN ('r','v','p');
 CREATE OR REPLACE VIEW tsql.is_columns AS
-  SELECT tsql.db_name() COLLATE tsql.ci AS table_catalog, 'dbo'::text COLLATE tsql.ci AS table_schema, tsql.nm(c.relname) AS table_name,
-         tsql.nm(a.attname) AS column_name, a.attnum::integer AS ordinal_position, pg_get_expr(d.adbin, d.adrelid)::text AS column_default,
+  SELECT tsql.db_name() COLLATE tsql.ci AS table_catalog, 'dbo'::text COLLATE tsql.ci AS table_schema, tsql.nm(c.relname) COLLATE tsql.ci AS table_name,
+         tsql.nm(a.attname) COLLATE tsql.ci AS column_name, a.attnum::integer AS ordinal_position, pg_get_expr(d.adbin, d.adrelid)::text AS column_default,
          (CASE WHEN a.attnotnull THEN 'NO' ELSE 'YES' END)::text COLLATE tsql.ci AS is_nullable, tsql.typname(a.atttypid) COLLATE tsql.ci AS data_type,
          (CASE WHEN a.atttypid IN (1042, 25, 1043) THEN CASE WHEN a.atttypmod > 0 THEN a.atttypmod - 4 ELSE -1 END END)::integer AS character_maximum_length,
          (CASE WHEN a.atttypid IN (1042, 25, 1043) THEN CASE WHEN a.atttypmod > 0 THEN a.atttypmod - 4 ELSE -1 END END)::integer AS character_octet_length,
