@@ -426,6 +426,7 @@ public class Session : IDisposable
         }
 
         var tr = NewTranslator(toks);
+        tr.TopLevel = assign == null;
         var pgs = tr.Translate();
         long count = 0; bool hasCount = false; ResultSet last = null; var results = new List<ResultSet>();
         foreach (var pg in pgs)

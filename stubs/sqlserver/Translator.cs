@@ -12,6 +12,7 @@ public class Translator
     public Dictionary<string, string> Names = new();   // lower -> spelling seen in this statement
     public List<string> Vars = new();                   // variables referenced, in $n order
     public List<string> NewNames = new();               // names from DDL, to keep
+    public bool TopLevel;                               // a statement whose result goes to the client
     List<Tok> t;
 
     static readonly HashSet<string> Hints = new(StringComparer.OrdinalIgnoreCase)
@@ -449,8 +450,47 @@ public class Translator
         return o + " " + main;
     }
 
+    static readonly HashSet<string> NotAliasEnd = new(StringComparer.OrdinalIgnoreCase) { "END", "NULL", "DESC", "ASC" };
+
+    /// <summary>Columns SQL Server leaves unnamed (expressions without an alias) are named "?column?",
+    /// which goes out as an empty name.</summary>
+    void Unnamed()
+    {
+        int i = 1;
+        if (i < t.Count && (t[i].Is("DISTINCT") || t[i].Is("ALL"))) i++;
+        if (i < t.Count && t[i].Is("TOP")) { i++; i = t[i].K == TK.LParen ? Match(i) + 1 : i + 1; if (i < t.Count && t[i].Is("PERCENT")) i++; }
+        int s = i, d = 0;
+        for (int j = i; j <= t.Count; j++)
+        {
+            bool end = j == t.Count;
+            if (!end)
+            {
+                var k = t[j];
+                if (k.K == TK.LParen) { d++; continue; }
+                if (k.K == TK.RParen) { d--; continue; }
+                if (d == 0 && k.K == TK.Word && (k.Is("FROM") || k.Is("INTO") || k.Is("WHERE") || k.Is("UNION") || k.Is("ORDER") || k.Is("GROUP") || k.Is("HAVING") || k.Is("EXCEPT") || k.Is("INTERSECT") || k.Is("OPTION") || k.Is("FOR"))) end = true;
+            }
+            if (!end && !(d == 0 && t[j].K == TK.Comma)) continue;
+            int n = j - s;
+            if (n > 0)
+            {
+                var last = t[j - 1];
+                bool alias = n >= 2 && (t[j - 2].Is("AS") || ((last.K == TK.Word && !NotAliasEnd.Contains(last.T) || last.K == TK.Quoted) && t[j - 2].K is TK.RParen or TK.Str or TK.Num or TK.Word or TK.Quoted && !t[j - 2].Is("CASE")));
+                bool column = Enumerable.Range(s, n).All(x => (x - s) % 2 == 0 ? (t[x].K is TK.Word or TK.Quoted || t[x].IsOp("*")) : t[x].K == TK.Dot);
+                if (!alias && !column)
+                {
+                    t.Insert(j, new Tok(TK.Word, "AS")); t.Insert(j + 1, new Tok(TK.Quoted, "?column?"));
+                    j += 2;
+                }
+            }
+            if (end) break;
+            s = j + 1;
+        }
+    }
+
     string Select()
     {
+        if (TopLevel) Unnamed();
         // SELECT ... INTO #t FROM ...  ->  INTO TEMP
         int d = 0;
         for (int j = 0; j < t.Count; j++)
