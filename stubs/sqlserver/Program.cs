@@ -57,7 +57,7 @@ public static class Program
         s.Open();
         var sql = File.ReadAllText(Path.Combine(AppContext.BaseDirectory, "setup.sql"));
         using (var cmd = new NpgsqlCommand(sql, s)) cmd.ExecuteNonQuery();
-        using (var cmd = new NpgsqlCommand("ALTER DATABASE sqlserver SET datestyle TO 'ISO, YMD'", s)) cmd.ExecuteNonQuery();
+        using (var cmd = new NpgsqlCommand("ALTER DATABASE sqlserver SET datestyle TO 'ISO, MDY'", s)) cmd.ExecuteNonQuery();
     }
 
     class TextSink : ISink

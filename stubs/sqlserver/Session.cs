@@ -29,6 +29,7 @@ public class Session : IDisposable
 {
     public static string ConnString;
     static readonly Dictionary<string, string> NameCache = new();
+    static DateTime namesLoaded;
 
     public NpgsqlConnection Pg;
     public string Database = "master";
@@ -371,10 +372,14 @@ public class Session : IDisposable
         if (pg == "?column?") return "";
         string n;
         lock (NameCache) if (NameCache.TryGetValue(pg, out n)) return n;
-        using var c = new NpgsqlCommand("SELECT name FROM tsql.names WHERE lname = $1", Pg);
-        c.Parameters.Add(new NpgsqlParameter { Value = pg, NpgsqlDbType = NpgsqlDbType.Text });
-        n = c.ExecuteScalar() as string;
-        if (n != null) { lock (NameCache) NameCache[pg] = n; return n; }
+        if ((DateTime.UtcNow - namesLoaded).TotalSeconds > 2)
+        {
+            // names kept by other sessions (or by sqlcmd): read them all again, at most every 2 s
+            using var c = new NpgsqlCommand("SELECT lname, name FROM tsql.names", Pg);
+            using var rd = c.ExecuteReader();
+            lock (NameCache) { while (rd.Read()) NameCache[rd.GetString(0)] = rd.GetString(1); namesLoaded = DateTime.UtcNow; }
+            lock (NameCache) if (NameCache.TryGetValue(pg, out n)) return n;
+        }
         if (tr != null && tr.Names.TryGetValue(pg, out n)) return n;
         return pg;
     }

@@ -33,6 +33,18 @@ BEGIN
     BEGIN EXECUTE format('CREATE OPERATOR tsql.%s (LEFTARG = integer, RIGHTARG = boolean, FUNCTION = tsql.ib_%s)', op, fn); EXCEPTION WHEN duplicate_function OR duplicate_object THEN NULL; END;
   END LOOP;
 END $$;
+-- arithmetic between text holding numbers and numbers (SQL Server converts the text)
+DO $$
+DECLARE op text; fn text;
+BEGIN
+  FOREACH op IN ARRAY ARRAY['+', '-', '*', '/'] LOOP
+    fn := CASE op WHEN '+' THEN 'add' WHEN '-' THEN 'sub' WHEN '*' THEN 'mul' ELSE 'div' END;
+    EXECUTE format('CREATE OR REPLACE FUNCTION tsql.tn_%s(a text, b numeric) RETURNS numeric LANGUAGE sql IMMUTABLE AS %L', fn, 'SELECT tsql.tnum(a) ' || op || ' b');
+    EXECUTE format('CREATE OR REPLACE FUNCTION tsql.nt_%s(a numeric, b text) RETURNS numeric LANGUAGE sql IMMUTABLE AS %L', fn, 'SELECT a ' || op || ' tsql.tnum(b)');
+    BEGIN EXECUTE format('CREATE OPERATOR tsql.%s (LEFTARG = text, RIGHTARG = numeric, FUNCTION = tsql.tn_%s)', op, fn); EXCEPTION WHEN duplicate_function OR duplicate_object THEN NULL; END;
+    BEGIN EXECUTE format('CREATE OPERATOR tsql.%s (LEFTARG = numeric, RIGHTARG = text, FUNCTION = tsql.nt_%s)', op, fn); EXCEPTION WHEN duplicate_function OR duplicate_object THEN NULL; END;
+  END LOOP;
+END $$;
 -- 1/0 stored into bit columns
 UPDATE pg_cast SET castcontext = 'a' WHERE castsource = 'integer'::regtype AND casttarget = 'boolean'::regtype;
 
