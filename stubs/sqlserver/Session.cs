@@ -97,7 +97,12 @@ public class Session : IDisposable
         catch (ReturnSignal r) { return r.Status; }
     }
 
-    void RunList(List<Stmt> list) { foreach (var st in list) Exec(st); }
+    void RunList(List<Stmt> list) { foreach (var st in list) { if (cancelled) throw new TsqlException("Operation cancelled by user.", 3617); Exec(st); } }
+
+    // attention: the client gave up on the request
+    volatile bool cancelled; volatile NpgsqlCommand running;
+    public void Cancel() { cancelled = true; try { running?.Cancel(); } catch (Exception e) { if (Program.Verbose) Console.Error.WriteLine("cancel: " + e.Message); } }
+    public void Cancelled(bool v) => cancelled = v;
 
     // ------------------------------------------------------------------ interpreter
     void Exec(Stmt st)
@@ -297,7 +302,7 @@ public class Session : IDisposable
         if (sp) Run("SAVEPOINT tsql_sp");
         try
         {
-            try { using var c = Command(sql, tr, false); act(c); }
+            try { using var c = Command(sql, tr, false); running = c; if (cancelled) throw new TsqlException("Operation cancelled by user.", 3617); act(c); }
             catch (PostgresException e) when (e.SqlState is "42P18" or "42725" or "42804" && tr.Vars.Count > 0)
             {
                 if (sp) Run("ROLLBACK TO SAVEPOINT tsql_sp");
@@ -305,6 +310,7 @@ public class Session : IDisposable
             }
             if (sp) Run("RELEASE SAVEPOINT tsql_sp");
         }
+        catch (TsqlException) { if (sp) { try { Run("ROLLBACK TO SAVEPOINT tsql_sp"); Run("RELEASE SAVEPOINT tsql_sp"); } catch { } } throw; }
         catch (PostgresException e)
         {
             if (sp) { try { Run("ROLLBACK TO SAVEPOINT tsql_sp"); Run("RELEASE SAVEPOINT tsql_sp"); } catch { } }
@@ -313,6 +319,7 @@ public class Session : IDisposable
             foreach (var kv in tr.Names) m = m.Replace("'" + kv.Key + "'", "'" + kv.Value + "'");
             throw new TsqlException(m, Number(e));
         }
+        finally { running = null; }
     }
 
     static int Number(PostgresException e) => e.SqlState switch

@@ -88,11 +88,24 @@ class TdsConnection : ISink
     }
 
     // ---------------------------------------------------------------- main loop
+    readonly System.Collections.Concurrent.BlockingCollection<(byte, byte[])> inbox = new();
+
     public void Run()
     {
+        // a reader thread, so that an attention can cancel the statement running
+        new Thread(() =>
+        {
+            while (true)
+            {
+                var m = ReadMessage();
+                if (m.data == null) { inbox.Add((0, null)); break; }
+                if (m.type == 6) session?.Cancel();
+                inbox.Add(m);
+            }
+        }) { IsBackground = true }.Start();
         while (true)
         {
-            var (type, data) = ReadMessage();
+            var (type, data) = inbox.Take();
             if (data == null) break;
             try
             {
@@ -103,7 +116,7 @@ class TdsConnection : ISink
                     case 1: Batch(data); break;
                     case 3: Rpc(data); break;
                     case 14: TranManager(data); break;
-                    case 6: DoneToken(0xFD, 0x0020, 0, 0); Send(); break;
+                    case 6: session?.Cancelled(false); DoneToken(0xFD, 0x0020, 0, 0); Send(); break;
                     case 7: Bulk(data); break;
                     default: Error(new TsqlException("Unsupported TDS message " + type)); DoneToken(0xFD, 0x0002, 0, 0); Send(); break;
                 }
