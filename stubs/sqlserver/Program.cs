@@ -14,6 +14,8 @@ public static class Program
 
     public static int Main(string[] args)
     {
+        // one client's fault must not stop the server
+        AppDomain.CurrentDomain.UnhandledException += (_, e) => Console.Error.WriteLine("unhandled: " + e.ExceptionObject);
         string mode = args.Length > 0 ? args[0] : "serve";
         string pg = null, db = "master", input = null, query = null; int port = 1433;
         for (int i = 1; i < args.Length; i++)

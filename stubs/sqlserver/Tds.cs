@@ -95,13 +95,18 @@ class TdsConnection : ISink
         // a reader thread, so that an attention can cancel the statement running
         new Thread(() =>
         {
-            while (true)
+            try
             {
-                var m = ReadMessage();
-                if (m.data == null) { inbox.Add((0, null)); break; }
-                if (m.type == 6) session?.Cancel();
-                inbox.Add(m);
+                while (true)
+                {
+                    var m = ReadMessage();
+                    if (m.data == null) break;
+                    if (m.type == 6) session?.Cancel();
+                    inbox.Add(m);
+                }
             }
+            catch (Exception) { }
+            try { inbox.Add((0, null)); } catch (InvalidOperationException) { }
         }) { IsBackground = true }.Start();
         while (true)
         {
