@@ -48,7 +48,8 @@ public class Session : IDisposable
     {
         Pg = new NpgsqlConnection(ConnString);
         Pg.Open();
-        Use(database ?? "master", false);
+        try { Use(database ?? "master", false); }
+        catch { Pg.Dispose(); throw; }
     }
     public void Dispose() { try { Pg.Dispose(); } catch { } }
 
