@@ -315,7 +315,7 @@ public class Session : IDisposable
         catch (PostgresException e)
         {
             if (sp) { try { Run("ROLLBACK TO SAVEPOINT tsql_sp"); Run("RELEASE SAVEPOINT tsql_sp"); } catch { } }
-            if (Program.Verbose) Console.Error.WriteLine("PG error: " + e.MessageText + "\n  in: " + sql);
+            Console.Error.WriteLine("PG error: " + e.MessageText + "\n  in: " + sql);
             var m = Message(e);
             foreach (var kv in tr.Names) m = m.Replace("'" + kv.Key + "'", "'" + kv.Value + "'");
             throw new TsqlException(m, Number(e));

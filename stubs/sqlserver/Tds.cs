@@ -226,7 +226,7 @@ class TdsConnection : ISink
         catch (BreakSignal) { }
         catch (Exception e) when (e is InvalidCastException || e is FormatException || e is ArgumentException || e is InvalidOperationException || e is KeyNotFoundException || e is IndexOutOfRangeException || e is ArgumentOutOfRangeException || e is OverflowException || e is NullReferenceException)
         {
-            if (Program.Verbose) Console.Error.WriteLine(e);
+            Console.Error.WriteLine(e);
             Error(new TsqlException("Incorrect syntax or unsupported statement: " + e.Message, 102)); error = true;
         }
         if (rpc) DoneToken(0xFE, (ushort)(error ? 0x0002 : 0), 0, 0);
