@@ -361,7 +361,7 @@ public class Session : IDisposable
             var c = new Col { Name = rd.GetName(i), ClrType = rd.GetFieldType(i), PgType = rd.GetDataTypeName(i) };
             if (c.ClrType == typeof(DateOnly)) c.ClrType = typeof(DateTime);
             if (c.ClrType == typeof(TimeSpan)) c.ClrType = typeof(string);
-            var m = System.Text.RegularExpressions.Regex.Match(c.PgType, @"numeric\((\d+),(\d+)\)");
+            var m = System.Text.RegularExpressions.Regex.Match(c.PgType, @"numeric\((\d+),\s*(\d+)\)");
             if (m.Success) { c.Precision = int.Parse(m.Groups[1].Value); c.Scale = int.Parse(m.Groups[2].Value); }
             else if (c.PgType.StartsWith("money")) { c.Precision = 19; c.Scale = 4; }
             rs.Cols.Add(c);
@@ -719,6 +719,7 @@ public class Session : IDisposable
                 args.Add((nm, new Var(type, val)));
             }
         string db = parts.Count >= 3 && parts[0] != "" ? parts[0] : null;
+        if (db != null && (db.Equals("tempdb", StringComparison.OrdinalIgnoreCase) || db.Equals("master", StringComparison.OrdinalIgnoreCase) && parts[^1].StartsWith("sp_", StringComparison.OrdinalIgnoreCase))) db = null;
         string saveDb = Database;
         if (db != null && !db.Equals(Database, StringComparison.OrdinalIgnoreCase)) Use(db, false);
         try

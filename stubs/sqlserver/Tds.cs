@@ -126,7 +126,13 @@ class TdsConnection : ISink
                     default: Error(new TsqlException("Unsupported TDS message " + type)); DoneToken(0xFD, 0x0002, 0, 0); Send(); break;
                 }
             }
-            catch (IOException) { break; }
+            catch (IOException e) { if (Program.Verbose) Console.Error.WriteLine(e); break; }
+            catch (Exception e) when (e is not OutOfMemoryException)
+            {
+                // a request the stand-in could not read: answer with an error, keep the connection
+                Console.Error.WriteLine(e);
+                try { Error(new TsqlException(e.Message)); DoneToken(0xFD, 0x0002, 0, 0); Send(); } catch (IOException) { break; }
+            }
         }
         session?.Dispose();
     }
@@ -426,7 +432,7 @@ class TdsConnection : ISink
         }
     }
 
-    static int DecLen(int prec) => prec <= 9 ? 5 : prec <= 19 ? 9 : prec <= 28 ? 13 : 17;
+    static int DecLen(int prec) => 17; // SQL Server declares 17 for every precision; SqlBulkCopy writes 16 bytes after the sign
 
     static string Str(object v) => v switch
     {
