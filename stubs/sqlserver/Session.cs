@@ -304,7 +304,7 @@ public class Session : IDisposable
         try
         {
             try { using var c = Command(sql, tr, false); running = c; if (cancelled) throw new TsqlException("Operation cancelled by user.", 3617); act(c); }
-            catch (PostgresException e) when (e.SqlState is "42P18" or "42725" or "42804" && tr.Vars.Count > 0)
+            catch (PostgresException e) when (e.SqlState is "42P18" or "42725" or "42804" or "42P08" && tr.Vars.Count > 0)
             {
                 if (sp) Run("ROLLBACK TO SAVEPOINT tsql_sp");
                 using var c = Command(sql, tr, true); act(c);
@@ -591,6 +591,10 @@ public class Session : IDisposable
             case "COMMIT": CommitTran(); break;
             case "ROLLBACK": RollbackTran(); break;
             case "SAVE": break;
+            case "WAITFOR":
+                if (toks.Count > 2 && toks[1].Is("DELAY") && TimeSpan.TryParse(Convert.ToString(Eval(toks.GetRange(2, toks.Count - 2))), CultureInfo.InvariantCulture, out var delay))
+                    for (var until = DateTime.UtcNow + delay; DateTime.UtcNow < until && !cancelled;) Thread.Sleep(50);
+                break;
             case "OPEN":
                 {
                     var name = toks[1].T; var c = cursors[name];

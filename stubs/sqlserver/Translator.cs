@@ -370,6 +370,15 @@ public class Translator
             case "DATEDIFF": r = "tsql.datediff('" + t[args[0].a].T.ToLowerInvariant() + "'," + A(1) + "," + A(2) + ")"; break;
             case "EOMONTH": r = "tsql.eomonth(" + all() + ")"; break;
             case "COUNT_BIG": r = "count(" + all() + ")"; break;
+            case "COUNT":
+                {
+                    // SQL Server's COUNT is an int (PostgreSQL's a bigint, which GetInt32 refuses)
+                    string inner = "count(" + (args.Count == 0 ? "" : Rw(lp + 1, e)) + ")";
+                    if (e + 2 < t.Count && t[e + 1].Is("OVER") && t[e + 2].K == TK.LParen)
+                    { int e2 = Match(e + 2); inner += " OVER (" + Rw(e + 3, e2) + ")"; e = e2; }
+                    r = "CAST(" + inner + " AS integer)";
+                    break;
+                }
             case "SUSER_SNAME": case "SUSER_NAME": case "USER_NAME": case "CURRENT_USER": r = "'sa'"; break;
             case "HOST_NAME": r = "'localhost'"; break;
             case "APP_NAME": r = "''"; break;
