@@ -9,7 +9,7 @@ Imports AlroNo
 ''' </summary>
 Public Class ServidorSql
     Public ReadOnly Raiz As String
-    Public Const Bd As String = "BDRfc_000001_2026"
+    Public Const Bd As String = "BDRfc_000002_2026"
 
     Public Sub New()
         Dim d As New DirectoryInfo(AppDomain.CurrentDomain.BaseDirectory)
@@ -80,7 +80,7 @@ Public Class KioWebTests
         Module1.modAccesoAutorizado = True
         Module1.modSvrSql = "127.0.0.1,1433"
         Module1.modPswSql = "x"
-        Module1.modClaveLicencia = "000001"
+        Module1.modClaveLicencia = "000002"
         Module1.modAno = "2026"
         Module1.modSistema = "41"
         Module1.modstrBDRFC = ServidorSql.Bd
