@@ -64,7 +64,7 @@ public class Session : IDisposable
     {
         if (!DatabaseExists(db)) throw new TsqlException($"Database '{db}' does not exist. Make sure that the name is entered correctly.", 911);
         string old = Database;
-        Run("SET search_path TO " + Translator.Q(SchemaName(db)) + ", tsql");
+        Run("SET search_path TO " + Translator.Q(SchemaName(db)) + ", tsql, pg_catalog");
         Run("SET application_name TO " + Lit("tsql|" + SchemaName(db)));
         Database = db;
         if (notify) sink?.Database(old, db);
@@ -922,12 +922,12 @@ public class Session : IDisposable
             Run($"INSERT INTO {Translator.Q(to)}.{Translator.Q(t)} SELECT * FROM {Translator.Q(from)}.{Translator.Q(t)}");
         }
         var views = new List<(string, string)>();
-        Run("SET search_path TO " + Translator.Q(from) + ", tsql"); // view texts without the schema name
+        Run("SET search_path TO " + Translator.Q(from) + ", tsql, pg_catalog"); // view texts without the schema name
         using (var c = new NpgsqlCommand("SELECT c.relname::text, pg_get_viewdef(c.oid) FROM pg_class c WHERE relnamespace = $1::regnamespace AND relkind = 'v' ORDER BY oid", Pg))
         { c.Parameters.Add(new NpgsqlParameter { Value = from, NpgsqlDbType = NpgsqlDbType.Text }); using var rd = c.ExecuteReader(); while (rd.Read()) views.Add((rd.GetString(0), rd.GetString(1))); }
-        Run("SET search_path TO " + Translator.Q(to) + ", tsql");
+        Run("SET search_path TO " + Translator.Q(to) + ", tsql, pg_catalog");
         try { foreach (var (v, def) in views) Run($"CREATE VIEW {Translator.Q(v)} AS {def}"); }
-        finally { Run("SET search_path TO " + Translator.Q(SchemaName(Database)) + ", tsql"); }
+        finally { Run("SET search_path TO " + Translator.Q(SchemaName(Database)) + ", tsql, pg_catalog"); }
         Run("INSERT INTO tsql.procs (schema_name, lname, name, body) SELECT " + Lit(to) + ", lname, name, body FROM tsql.procs WHERE schema_name = " + Lit(from));
     }
 

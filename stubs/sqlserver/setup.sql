@@ -55,11 +55,11 @@ CREATE OR REPLACE FUNCTION tsql.charindex(f text, s text) RETURNS integer LANGUA
 CREATE OR REPLACE FUNCTION tsql.charindex(f text, s text, st integer) RETURNS integer LANGUAGE sql IMMUTABLE STRICT AS
 $$SELECT CASE WHEN strpos(lower(substr(s, greatest(st,1))) COLLATE "C", lower(f) COLLATE "C") = 0 THEN 0 ELSE strpos(lower(substr(s, greatest(st,1))) COLLATE "C", lower(f) COLLATE "C") + greatest(st,1) - 1 END$$;
 CREATE OR REPLACE FUNCTION tsql.replace(s text, f text, r text) RETURNS text LANGUAGE sql IMMUTABLE STRICT AS
-$$SELECT CASE WHEN f = '' THEN s ELSE regexp_replace(s COLLATE "C", regexp_replace(f COLLATE "C", '([^A-Za-z0-9 ])', '\\\1', 'g'), replace(r COLLATE "C", '\', '\\'), 'gi') END$$;
+$$SELECT CASE WHEN f = '' THEN s ELSE regexp_replace(s COLLATE "C", regexp_replace(f COLLATE "C", '([^A-Za-z0-9 ])', '\\\1', 'g'), pg_catalog.replace(r COLLATE "C", '\', '\\'), 'gi') END$$;
 CREATE OR REPLACE FUNCTION tsql.str(x double precision, l integer DEFAULT 10, d integer DEFAULT 0) RETURNS text LANGUAGE sql IMMUTABLE AS
-$$SELECT lpad(round(x::numeric, d)::text, l)$$;
-CREATE OR REPLACE FUNCTION tsql.round(x numeric, n integer) RETURNS numeric LANGUAGE sql IMMUTABLE AS $$SELECT round(x, n)$$;
-CREATE OR REPLACE FUNCTION tsql.round(x double precision, n integer) RETURNS double precision LANGUAGE sql IMMUTABLE AS $$SELECT round(x::numeric, n)::double precision$$;
+$$SELECT lpad(pg_catalog.round(x::numeric, d)::text, l)$$;
+CREATE OR REPLACE FUNCTION tsql.round(x numeric, n integer) RETURNS numeric LANGUAGE sql IMMUTABLE AS $$SELECT pg_catalog.round(x, n)$$;
+CREATE OR REPLACE FUNCTION tsql.round(x double precision, n integer) RETURNS double precision LANGUAGE sql IMMUTABLE AS $$SELECT pg_catalog.round(x::numeric, n)::double precision$$;
 CREATE OR REPLACE FUNCTION tsql.isnumeric(x text) RETURNS integer LANGUAGE sql IMMUTABLE AS $$SELECT CASE WHEN x ~ '^\s*[-+]?(\d+\.?\d*|\.\d+)\s*$' THEN 1 ELSE 0 END$$;
 CREATE OR REPLACE FUNCTION tsql.isdate(x text) RETURNS integer LANGUAGE plpgsql IMMUTABLE AS
 $$BEGIN PERFORM x::timestamp; RETURN 1; EXCEPTION WHEN others THEN RETURN 0; END$$;
@@ -117,7 +117,7 @@ CREATE OR REPLACE FUNCTION tsql.convert_dt(x text, style integer) RETURNS timest
 $$SELECT CASE style % 100 WHEN 3 THEN to_timestamp(x, 'DD/MM/YYYY HH24:MI:SS')::timestamp WHEN 1 THEN to_timestamp(x, 'MM/DD/YYYY HH24:MI:SS')::timestamp
   WHEN 12 THEN to_timestamp(x, 'YYYYMMDD')::timestamp ELSE x::timestamp END$$;
 
-CREATE OR REPLACE FUNCTION tsql.quotename(s text) RETURNS text LANGUAGE sql IMMUTABLE AS $$SELECT '[' || replace(s, ']', ']]') || ']'$$;
+CREATE OR REPLACE FUNCTION tsql.quotename(s text) RETURNS text LANGUAGE sql IMMUTABLE AS $$SELECT '[' || pg_catalog.replace(s, ']', ']]') || ']'$$;
 -- T-SQL LIKE pattern -> regular expression (%, _, [abc], [^a-z])
 CREATE OR REPLACE FUNCTION tsql.likere(p text) RETURNS text LANGUAGE plpgsql IMMUTABLE STRICT AS $$
 DECLARE s text COLLATE "C" := p; r text := '^'; i int := 1; c text COLLATE "C"; inclass boolean := false;
@@ -242,3 +242,8 @@ CREATE OR REPLACE VIEW tsql.is_routines AS
   SELECT tsql.db_name() COLLATE tsql.ci AS routine_catalog, 'dbo'::text COLLATE tsql.ci AS routine_schema, p.name COLLATE tsql.ci AS routine_name,
          'PROCEDURE'::text COLLATE tsql.ci AS routine_type, p.body AS routine_definition FROM tsql.procs p WHERE p.schema_name = current_schema();
 INSERT INTO tsql.names (lname, name) VALUES ('character_maximum_length', 'CHARACTER_MAXIMUM_LENGTH'), ('character_octet_length', 'CHARACTER_OCTET_LENGTH'), ('character_set_catalog', 'CHARACTER_SET_CATALOG'), ('character_set_name', 'CHARACTER_SET_NAME'), ('character_set_schema', 'CHARACTER_SET_SCHEMA'), ('collation_catalog', 'COLLATION_CATALOG'), ('collation_name', 'COLLATION_NAME'), ('column_default', 'COLUMN_DEFAULT'), ('column_name', 'COLUMN_NAME'), ('data_type', 'DATA_TYPE'), ('datetime_precision', 'DATETIME_PRECISION'), ('domain_catalog', 'DOMAIN_CATALOG'), ('domain_name', 'DOMAIN_NAME'), ('domain_schema', 'DOMAIN_SCHEMA'), ('is_column_set', 'IS_COLUMN_SET'), ('is_filestream', 'IS_FILESTREAM'), ('is_nullable', 'IS_NULLABLE'), ('is_sparse', 'IS_SPARSE'), ('numeric_precision', 'NUMERIC_PRECISION'), ('numeric_precision_radix', 'NUMERIC_PRECISION_RADIX'), ('numeric_scale', 'NUMERIC_SCALE'), ('ordinal_position', 'ORDINAL_POSITION'), ('routine_catalog', 'ROUTINE_CATALOG'), ('routine_definition', 'ROUTINE_DEFINITION'), ('routine_name', 'ROUTINE_NAME'), ('routine_schema', 'ROUTINE_SCHEMA'), ('routine_type', 'ROUTINE_TYPE'), ('table_catalog', 'TABLE_CATALOG'), ('table_name', 'TABLE_NAME'), ('table_schema', 'TABLE_SCHEMA'), ('table_type', 'TABLE_TYPE') ON CONFLICT DO NOTHING;
+-- SUM of int/smallint is an int in SQL Server (GetInt32 reads it); search_path puts tsql before pg_catalog
+CREATE OR REPLACE FUNCTION tsql.sum_int(a integer, b integer) RETURNS integer LANGUAGE sql IMMUTABLE AS $$SELECT CASE WHEN b IS NULL THEN a ELSE coalesce(a, 0) + b END$$;
+CREATE OR REPLACE FUNCTION tsql.sum_int(a integer, b smallint) RETURNS integer LANGUAGE sql IMMUTABLE AS $$SELECT CASE WHEN b IS NULL THEN a ELSE coalesce(a, 0) + b END$$;
+DO $$ BEGIN CREATE AGGREGATE tsql.sum(integer) (SFUNC = tsql.sum_int, STYPE = integer); EXCEPTION WHEN duplicate_function THEN NULL; END $$;
+DO $$ BEGIN CREATE AGGREGATE tsql.sum(smallint) (SFUNC = tsql.sum_int, STYPE = integer); EXCEPTION WHEN duplicate_function THEN NULL; END $$;
