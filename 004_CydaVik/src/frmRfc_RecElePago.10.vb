@@ -295,8 +295,10 @@ Partial Public Class frmRfc_RecElePago
 
         strFac = "INSERT INTO RfcDocPag (RfcDocPag_Fol, RfcDocPag_FeSer, RfcDocPag_Fec, RfcDocPag_Cli, RfcDocPag_Imp, " &
                  "RfcDocPag_Des, RfcDocPag_Mon, RfcDocPag_Tca, RfcDocPag_FecCert, RfcDocPag_CertSat, RfcDocPag_CadOriCerSat, " &
-                 "RfcDocPag_SelloSat, RfcDocPag_Qrc, RfcDocPag_Uuid, RfcDocPag_ForPag) VALUES " &
-                 "(@Fol, @FeSer, @Fec, @Cli, @Imp, @Des, @Mon, @Tca, @FecCert, @CertSat, @CadOri, @SelloSat, @Qrc, @Uuid, @ForPag)"
+                 "RfcDocPag_SelloSat, RfcDocPag_Qrc, RfcDocPag_Uuid, RfcDocPag_ForPag, RfcDocPag_CliNom, RfcDocPag_CliRfc, RfcDocPag_NumOpe, " &
+                 "RfcDocPag_FecPag, RfcDocPag_Sta, RfcDocPag_SelloCfd, RfcDocPag_MetPag, RfcDocPag_CliEma) VALUES " &
+                 "(@Fol, @FeSer, @Fec, @Cli, @Imp, @Des, @Mon, @Tca, @FecCert, @CertSat, @CadOri, @SelloSat, @Qrc, @Uuid, @ForPag, " &
+                 "@CliNom, @CliRfc, @NumOpe, @FecPag, @Sta, @SelloCfd, @MetPag, @CliEma)"
         Try
             cnnBDRFC.ConnectionString = modstrcnnBDRFC
             cnnBDRFC.Open()
@@ -316,6 +318,14 @@ Partial Public Class frmRfc_RecElePago
                 cmd.Parameters.AddWithValue("@Qrc", If(mQrcode, ""))
                 cmd.Parameters.AddWithValue("@Uuid", If(mUuid, ""))
                 cmd.Parameters.AddWithValue("@ForPag", If(cmbForPag.SelectedItem, "").ToString)
+                cmd.Parameters.AddWithValue("@CliNom", lblCli.Text.Trim)
+                cmd.Parameters.AddWithValue("@CliRfc", If(mCliRfc, ""))
+                cmd.Parameters.AddWithValue("@NumOpe", txtNumOpe.Text.Trim)
+                cmd.Parameters.AddWithValue("@FecPag", dtpFecPag.Value)
+                cmd.Parameters.AddWithValue("@Sta", "1")
+                cmd.Parameters.AddWithValue("@SelloCfd", If(mFeSelDig, ""))
+                cmd.Parameters.AddWithValue("@MetPag", "PPD pago en parcialidades o diferido")
+                cmd.Parameters.AddWithValue("@CliEma", If(strEmail1, "").Trim)
                 cmd.ExecuteNonQuery()
             End Using
         Catch ex As Exception
