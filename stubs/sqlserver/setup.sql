@@ -247,3 +247,8 @@ CREATE OR REPLACE FUNCTION tsql.sum_int(a integer, b integer) RETURNS integer LA
 CREATE OR REPLACE FUNCTION tsql.sum_int(a integer, b smallint) RETURNS integer LANGUAGE sql IMMUTABLE AS $$SELECT CASE WHEN b IS NULL THEN a ELSE coalesce(a, 0) + b END$$;
 DO $$ BEGIN CREATE AGGREGATE tsql.sum(integer) (SFUNC = tsql.sum_int, STYPE = integer); EXCEPTION WHEN duplicate_function THEN NULL; END $$;
 DO $$ BEGIN CREATE AGGREGATE tsql.sum(smallint) (SFUNC = tsql.sum_int, STYPE = integer); EXCEPTION WHEN duplicate_function THEN NULL; END $$;
+-- datetime +/- a number of days
+CREATE OR REPLACE FUNCTION tsql.ts_add(a timestamp, b numeric) RETURNS timestamp LANGUAGE sql IMMUTABLE AS $$SELECT a + b * interval '1 day'$$;
+CREATE OR REPLACE FUNCTION tsql.ts_sub(a timestamp, b numeric) RETURNS timestamp LANGUAGE sql IMMUTABLE AS $$SELECT a - b * interval '1 day'$$;
+DO $$ BEGIN CREATE OPERATOR tsql.+ (LEFTARG = timestamp, RIGHTARG = numeric, FUNCTION = tsql.ts_add); EXCEPTION WHEN duplicate_function OR duplicate_object THEN NULL; END $$;
+DO $$ BEGIN CREATE OPERATOR tsql.- (LEFTARG = timestamp, RIGHTARG = numeric, FUNCTION = tsql.ts_sub); EXCEPTION WHEN duplicate_function OR duplicate_object THEN NULL; END $$;
