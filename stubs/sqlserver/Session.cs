@@ -659,8 +659,7 @@ public class Session : IDisposable
         if (p.Toks[i].Is("OR")) i += 2;
         string what = p.Toks[i].U; i++;
         if (what is "FUNCTION" or "TRIGGER") throw new TsqlException("CREATE " + what + " is not supported by the stand-in.");
-        var tr = new Translator(p.Toks);
-        var parts = new List<string>(); parts.Add(p.Toks[i].T); i++;
+        var parts = new List<string> { p.Toks[i].T }; i++;
         while (i < p.Toks.Count && p.Toks[i].K == TK.Dot) { parts.Add(p.Toks[i + 1].T); i += 2; }
         string name = parts[^1];
         string schema = SchemaName(Database);
@@ -811,10 +810,10 @@ public class Session : IDisposable
             string pn = toks[i].T.ToLowerInvariant(); i++;
             if (toks[i].Is("AS")) i++;
             var pr = new Parser(toks.GetRange(i, toks.Count - i));
-            int before = toks.Count - i; string ty = pr.ReadType();
-            // advance i by what ReadType consumed
+            string ty = pr.ReadType();
+            // advance i past the type: name [(...)]
             int consumed = 1; if (toks[i + 1].K == TK.LParen) { int j = i + 1; while (toks[j].K != TK.RParen) j++; consumed = j - i + 1; }
-            i += consumed; _ = before;
+            i += consumed;
             List<Tok> def = null;
             if (toks[i].IsOp("=")) { i++; def = new() { toks[i] }; if (toks[i].IsOp("-")) { def.Add(toks[i + 1]); i++; } i++; }
             while (toks[i].Is("OUTPUT") || toks[i].Is("OUT") || toks[i].Is("READONLY")) i++;

@@ -282,10 +282,8 @@ class TdsConnection : ISink
                 case 9: break;                                   // TM_SAVE_XACT
                 default: throw new TsqlException("Unsupported transaction request " + type);
             }
-            var saved = sinkSession(); _ = saved;
         });
     }
-    object sinkSession() => null;
 
     // ---------------------------------------------------------------- RPC
     void Rpc(byte[] d)

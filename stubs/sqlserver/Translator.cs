@@ -237,7 +237,6 @@ public class Translator
                             break;
                         }
                         if (u == "COLLATE") { i += 2; break; }
-                        if (u == "N" && false) { }
                         if (i + 1 < b && t[i + 1].K == TK.LParen && !(i + 2 < b && t[i + 1].K == TK.Dot))
                         {
                             var f = Func(ref i, b);
@@ -327,7 +326,7 @@ public class Translator
         return r;
     }
 
-    string TypeText(int a, int b) => string.Join("", Enumerable.Range(a, b - a).Select(j => t[j].T)).Replace("(", "(").Trim();
+    string TypeText(int a, int b) => string.Join("", Enumerable.Range(a, b - a).Select(j => t[j].T)).Trim();
 
     /// <summary>A function call at i (name followed by '('); null when not one the stand-in rewrites.</summary>
     string Func(ref int i, int b)
@@ -682,19 +681,12 @@ public class Translator
 
     string Merge()
     {
+        // MERGE as PostgreSQL 15 has it: no BY TARGET, no hints, unqualified SET targets
         var o = new StringBuilder();
         int i = 0;
-        // rewrite: drop BY TARGET, drop hints, unqualify SET targets
-        var outp = new List<string>();
-        int d = 0; int s = 0;
-        for (int j = 0; j < t.Count; j++)
-        {
-            if (t[j].K == TK.LParen) d++; else if (t[j].K == TK.RParen) d--;
-        }
-        // piecewise: segments split at THEN UPDATE SET ... (until WHEN)
         while (i < t.Count)
         {
-            int set = -1; d = 0;
+            int set = -1, d = 0;
             for (int j = i; j < t.Count; j++)
             {
                 if (t[j].K == TK.LParen) d++; else if (t[j].K == TK.RParen) d--;
@@ -707,7 +699,6 @@ public class Translator
             o.Append(SetList(set + 1, we));
             i = we;
         }
-        _ = s; _ = outp;
         return o.ToString();
     }
 
