@@ -91,9 +91,15 @@ public class Session : IDisposable
         finally { vars = saved; }
     }
 
+    // prepared statements (SqlCommand.Prepare) and the int output parameters of the last RPC
+    readonly Dictionary<int, (string sql, string decl)> prepared = new();
+    int lastHandle;
+    public List<(int ordinal, string name, int value)> Output = new();
+
     public int ExecuteProc(string name, List<(string name, Var v)> args, ISink s)
     {
         sink = s;
+        Output.Clear();
         try { return CallProc(name, args); }
         catch (ReturnSignal r) { return r.Status; }
     }
@@ -745,6 +751,27 @@ public class Session : IDisposable
         string l = name.ToLowerInvariant();
         switch (l)
         {
+            case "sp_prepexec":
+            case "sp_prepare":
+                {
+                    // SqlCommand.Prepare: keep the statement under a handle, run it now (prepexec)
+                    int handle = ++lastHandle;
+                    prepared[handle] = (Convert.ToString(args[2].v.Value), Convert.ToString(args[1].v.Value));
+                    Output.Add((0, args[0].name ?? "@handle", handle));
+                    if (l == "sp_prepare") return 0;
+                    var rest = new List<(string name, Var v)> { (null, new Var("nvarchar", prepared[handle].sql)), (null, new Var("nvarchar", prepared[handle].decl)) };
+                    rest.AddRange(args.Skip(3));
+                    return CallProc("sp_executesql", rest);
+                }
+            case "sp_execute":
+                {
+                    var h = Convert.ToInt32(args[0].v.Value);
+                    if (!prepared.TryGetValue(h, out var ps)) throw new TsqlException($"Could not find prepared statement with handle {h}.", 8179);
+                    var rest = new List<(string name, Var v)> { (null, new Var("nvarchar", ps.sql)), (null, new Var("nvarchar", ps.decl)) };
+                    rest.AddRange(args.Skip(1));
+                    return CallProc("sp_executesql", rest);
+                }
+            case "sp_unprepare": prepared.Remove(Convert.ToInt32(args[0].v.Value)); return 0;
             case "sp_executesql":
                 {
                     var sql = Convert.ToString(args[0].v.Value);

@@ -322,6 +322,14 @@ class TdsConnection : ISink
                 Error(new TsqlException(e.Message)); error = true;
             }
             w.Write((byte)0x79); w.Write(status);
+            foreach (var (ordinal, name, value) in session.Output)
+            {
+                // RETURNVALUE: an int output parameter (the handle of sp_prepexec)
+                w.Write((byte)0xAC); w.Write((ushort)ordinal); BVarChar(name); w.Write((byte)1);
+                w.Write(0u); w.Write((ushort)0x0009); w.Write((byte)0x26); w.Write((byte)4);
+                w.Write((byte)4); w.Write(value);
+            }
+            session.Output.Clear();
             DoneToken(0xFE, (ushort)((error ? 0x0002 : 0) | (last ? 0 : 0x0001)), 0, 0);
             if (!last) r.Pos++;
         }
