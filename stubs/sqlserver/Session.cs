@@ -48,10 +48,22 @@ public class Session : IDisposable
     {
         Pg = new NpgsqlConnection(ConnString);
         Pg.Open();
-        try { Use(database ?? "master", false); }
+        loginDatabase = database ?? "master";
+        try { Use(loginDatabase, false); }
         catch { Pg.Dispose(); throw; }
     }
     public void Dispose() { try { Pg.Dispose(); } catch { } }
+
+    readonly string loginDatabase;
+
+    /// <summary>sp_reset_connection: what a pooled connection's new user must not inherit.</summary>
+    public void Reset()
+    {
+        if (TranCount > 0) { TranCount = 0; try { Run("ROLLBACK"); } catch (PostgresException) { } }
+        Run("DISCARD TEMP");
+        NoCount = false; FmtOnly = false; cursors.Clear(); prepared.Clear(); BulkTable = null;
+        if (!Database.Equals(loginDatabase, StringComparison.OrdinalIgnoreCase) && DatabaseExists(loginDatabase)) Use(loginDatabase, false);
+    }
 
     public bool DatabaseExists(string db)
     {

@@ -40,18 +40,22 @@ class TdsConnection : ISink
     uint tdsVersion = 0x74000004;
     long tranId;
     bool inProc;
+    string loginDb;
 
     public TdsConnection(TcpClient c) { ns = c.GetStream(); w = new BinaryWriter(outBuf, Encoding.Unicode); }
 
     // ---------------------------------------------------------------- packets
     (byte type, byte[] data) ReadMessage()
     {
-        var ms = new MemoryStream(); byte type = 0;
+        var ms = new MemoryStream(); byte type = 0; bool first = true;
         var h = new byte[8];
         while (true)
         {
             if (!ReadFull(h, 8)) return (0, null);
             type = h[0];
+            // RESETCONNECTION (0x08/0x10): a pooled connection handed to a new user
+            if (first && (h[1] & 0x18) != 0) type |= 0x80;
+            first = false;
             int len = (h[2] << 8) | h[3];
             var body = new byte[len - 8];
             if (!ReadFull(body, body.Length)) return (0, null);
@@ -114,6 +118,7 @@ class TdsConnection : ISink
             if (data == null) break;
             try
             {
+                if ((type & 0x80) != 0) { session?.Reset(); type &= 0x7F; }
                 switch (type)
                 {
                     case 18: PreLogin(); break;
@@ -163,7 +168,7 @@ class TdsConnection : ISink
         int ps = BitConverter.ToInt32(d, 8);
         int dbOff = BitConverter.ToUInt16(d, 68), dbLen = BitConverter.ToUInt16(d, 70);
         string db = dbLen > 0 ? UStr(d, dbOff, dbLen) : "master";
-        try { session = new Session(db); }
+        try { session = new Session(db); loginDb = db; }
         catch (TsqlException e)
         {
             Error(new TsqlException($"Cannot open database \"{db}\" requested by the login. The login failed.", 4060));
