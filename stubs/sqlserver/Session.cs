@@ -919,6 +919,9 @@ public class Session : IDisposable
                 var path = HostPath(file);
                 Directory.CreateDirectory(Path.GetDirectoryName(path));
                 File.WriteAllText(path, hidden + "\n");
+                // and its log file beside it, <name>_Log.ldf, which the code copies with it
+                var log = System.Text.RegularExpressions.Regex.Replace(path, "_Data\\.mdf$", "_Log.ldf", System.Text.RegularExpressions.RegexOptions.IgnoreCase);
+                if (log != path) File.WriteAllText(log, hidden + "\n");
             }
             return 0;
         }
