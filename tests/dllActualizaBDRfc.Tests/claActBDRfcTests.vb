@@ -62,30 +62,21 @@ Public Class claActBDRfcTests
     End Function
 
     ''' <summary>
-    ''' A new BDRfc database: from db/BDRfc.sql when the schema is there, else the tables these
-    ''' tests read; then the given version vector and one parameter row and one invoice.
+    ''' A new BDRfc database made from db/BDRfc.sql, with the given version vector, one bare
+    ''' parameter row (key 0001) and one invoice.
     ''' </summary>
     Private Function CrearBd(bd As String, vector As String) As String
         Ejecutar("master", "IF DB_ID('" & bd & "') IS NOT NULL DROP DATABASE " & bd)
         Ejecutar("master", "CREATE DATABASE " & bd)
-        Dim esquema = Path.Combine(servidor.Raiz, "db", "BDRfc.sql")
-        If File.Exists(esquema) Then
-            Dim p = Process.Start(New ProcessStartInfo("sh", "stubs/sqlserver/sqlcmd -d " & bd & " -i db/BDRfc.sql") With {
-                .WorkingDirectory = servidor.Raiz, .UseShellExecute = False})
-            p.WaitForExit()
-            Assert.Equal(0, p.ExitCode)
-            Ejecutar(bd, "DELETE FROM RfcParametros")
-        Else
-            Ejecutar(bd, "CREATE TABLE RfcVersion (RfcVersion_Vector char(99) NOT NULL)")
-            Ejecutar(bd, "CREATE TABLE RfcParametros (RfcParametros_ClaveParametros char(4) NOT NULL PRIMARY KEY, " &
-                     "RfcParametros_RegFisTxt char(60) NULL, RfcParametros_ForPagTxt char(60) NULL, RfcParametros_MetPagTxt char(60) NULL)")
-            Ejecutar(bd, "CREATE TABLE RfcFacturas (RfcFacturas_Factura char(10) NOT NULL PRIMARY KEY, RfcFacturas_TipFac char(1) NULL)")
-            Ejecutar(bd, "CREATE TABLE WebMpa (WebMpa_Cve char(2) NOT NULL PRIMARY KEY, WebMpa_Des char(60) NULL)")
-        End If
+        Dim p = Process.Start(New ProcessStartInfo("sh", "stubs/sqlserver/sqlcmd -d " & bd & " -i db/BDRfc.sql") With {
+            .WorkingDirectory = servidor.Raiz, .UseShellExecute = False})
+        p.WaitForExit()
+        Assert.Equal(0, p.ExitCode)
+        Ejecutar(bd, "DELETE FROM RfcParametros")
         Ejecutar(bd, "DELETE FROM RfcVersion")
         Ejecutar(bd, "INSERT INTO RfcVersion (RfcVersion_Vector) VALUES (@p0)", vector)
         Ejecutar(bd, "INSERT INTO RfcParametros (RfcParametros_ClaveParametros) VALUES ('0001')")
-        Ejecutar(bd, "INSERT INTO RfcFacturas (RfcFacturas_Factura) VALUES ('A1')")
+        Ejecutar(bd, "INSERT INTO RfcFacturas (RfcFacturas_Factura) VALUES (1)")
         Return ServidorSql.Cadena(bd)
     End Function
 
