@@ -3,8 +3,8 @@ Imports System.Environment
 ''' <summary>
 ''' Ventana de reportes del kiosco. Llena el reporte que pide modRep con las filas de modDataView y
 ''' los valores del módulo: 1 y 15 catálogo de clientes, 3 factura, 14 factura electrónica (CFDI).
-''' La factura se imprime cuando mstrImpNot es "1" y se guarda en PDF en mPathPdf para el correo;
-''' si modExhibeFactura es "1" se muestra en pantalla, si no la ventana se cierra sola.
+''' La factura se guarda en PDF en mPathPdf para el correo; si modExhibeFactura es "1" se muestra en
+''' pantalla, si no se imprime y la ventana se cierra sola.
 ''' </summary>
 Partial Public Class frmKio_ImpReportes
     Inherits System.Windows.Forms.Form
@@ -102,16 +102,16 @@ Partial Public Class frmKio_ImpReportes
                         cyrReporte.SetParameterValue("CtaPag", mCtaPag)
                         cyrReporte.SetParameterValue("Descuento", mdecDsc)
                     End If
-                    ' El botón Imprimir del kiosco pide la impresión; el envío por correo sólo
-                    ' necesita el PDF.
-                    If mstrImpNot = "1" Then
-                        cyrReporte.PrintToPrinter(1, False, 0, 0)
-                    End If
                     Exportar_Pdf()
                     If modExhibeFactura = "1" Then
                         Me.CrystalReportViewer1.ReportSource = cyrReporte
                         Me.CrystalReportViewer1.Zoom(1)
                     Else
+                        ' Sin exhibir, la factura se imprime y la ventana se cierra; el envío sólo
+                        ' por correo de frmKio_5Imprimir (mstrImpNot "0") no imprime.
+                        If mstrImpNot <> "0" Then
+                            cyrReporte.PrintToPrinter(1, False, 0, 0)
+                        End If
                         Me.Close()
                     End If
                 Catch ex As Exception

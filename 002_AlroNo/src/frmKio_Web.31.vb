@@ -28,7 +28,6 @@ Partial Public Class frmKio_Web
 
             If okValida Then
                 If Valida40() Then
-                    intStatus = 0
                     TimbraCFDI40()
                     Dim intTim As Integer = 1
                     Do While bolTimbrar = False And intTim < 5
