@@ -4,6 +4,8 @@ Imports System.Reflection
 Imports Xunit
 Imports CydaVik
 
+<Assembly: CollectionBehavior(DisableTestParallelization:=True)>
+
 ''' <summary>
 ''' Starts the SQL Server stand-in (stubs/sqlserver/start) and makes, from db/*.sql, the databases
 ''' the main menu connects to for licence 000001 and year 2026, as a DBA would on SQL Server.
@@ -34,7 +36,22 @@ Public Class BasesCydaVik
             Ejecutar("master", "CREATE DATABASE " & Bases(i, 0))
             Correr("stubs/sqlserver/sqlcmd -d " & Bases(i, 0) & " -i " & Bases(i, 1))
         Next
+        ' The month being billed is the current one; each catalogue holds one row (Mono's DataGrid
+        ' fails when an empty grid takes the focus).
+        Ejecutar(Rfc, "UPDATE RfcParametros SET RfcParametros_PeriodoMes = @p0", Today.Month.ToString("00"))
+        Ejecutar(Rfc, "INSERT INTO RfcCiudades VALUES ('001', 'MONTERREY', 'NUEVO LEON', 'MEXICO')")
+        Ejecutar(Rfc, "INSERT INTO RfcConceptos (RfcConceptos_ClaveConcepto, RfcConceptos_Descripcion, RfcConceptos_Unitario, RfcConceptos_Unidad, RfcConceptos_CveSat, RfcConceptos_UniSat) VALUES ('1', 'SERVICIO', 100, 'PZA', '01010101', 'H87')")
+        Ejecutar(Rfc, "INSERT INTO RfcIvas VALUES ('1', 16)")
+        Ejecutar(Rfc, "INSERT INTO RfcEnv VALUES (@p0, 'M', '00001', 'CLIENTE', 'cliente@example.com', 'Factura', 'Enviada')", Today)
+        Ejecutar(Rfc, "INSERT INTO RfcFeFol VALUES (1, 1000, 1000, 'A', '1', '2026', @p0)", Today)
+        Ejecutar(Rfc, "INSERT INTO RfcClientes (RfcClientes_Cli, RfcClientes_ClaveRfc, RfcClientes_Nombre, RfcClientes_ClaveCiudad, RfcClientes_Email) VALUES ('00001', 'XAXX010101000', 'CLIENTE', '001', 'cliente@example.com')")
+        Ejecutar(Rfc, "INSERT INTO RfcFacturas (RfcFacturas_Factura, RfcFacturas_Rfc, RfcFacturas_Fecha, RfcFacturas_Subtotal, RfcFacturas_Iva, RfcFacturas_Propina, RfcFacturas_RetIva, RfcFacturas_RetIsr, RfcFacturas_StatusFac, RfcFacturas_Tip, RfcFacturas_Cli, RfcFacturas_FeSer, RfcFacturas_IepNet, RfcFacturas_Uuid, RfcFacturas_TipSis, RfcFacturas_FeAdu, RfcFacturas_Mon, RfcFacturas_Tca) VALUES (900, 'XAXX010101000', @p0, 100, 16, 0, 0, 0, '1', 'F', '00001', 'A', 0, 'UUID-900', '0', 'PPD', '0', 1)", Today)
+        Ejecutar(Rfc, "INSERT INTO RfcCardex (RfcCardex_Factura, RfcCardex_Rfc, RfcCardex_Fecha, RfcCardex_StatusFac, RfcCardex_ClaveConcepto, RfcCardex_DescripcionConcepto, RfcCardex_Cantidad, RfcCardex_Unitario) VALUES (900, 'XAXX010101000', @p0, '1', '1', 'SERVICIO', 1, 100)", Today)
+        ' A payment of 50 already made on invoice 900 (UUID-900).
+        Ejecutar(Rfc, "INSERT INTO RfcCdxPag VALUES (1, '900', 'A', 116, '1', 50, '00001', 'UUID-900', 'MXN', 1, 'PPD', 0)")
     End Sub
+
+    Public Shared ReadOnly Rfc As String = "BDRfc_" & Licencia & "_" & Ano
 
     Private Sub Correr(comando As String)
         Dim p = Process.Start(New ProcessStartInfo("sh", comando) With {.WorkingDirectory = Raiz, .UseShellExecute = False})
@@ -72,12 +89,28 @@ Public Class MenuPrincipalTests
     Private Const Trabajo As String = "/V"
     Private ReadOnly carpetaAnterior As String = Directory.GetCurrentDirectory()
 
+    ''' <summary>Message boxes the forms raise, closed by the timer of each test.</summary>
+    Private ReadOnly avisos As New List(Of String)
+    Private ReadOnly cerrador As New Timer With {.Interval = 200}
+    Private formaDePrueba As Form
+
     Public Sub New(bases As BasesCydaVik)
         Directory.CreateDirectory(Trabajo & "/SierraDocs")
         Directory.SetCurrentDirectory(Trabajo)
+        AddHandler cerrador.Tick,
+            Sub()
+                For Each abierta As Form In Application.OpenForms.Cast(Of Form)().ToList()
+                    If abierta IsNot formaDePrueba AndAlso abierta.Modal Then
+                        Dim texto = abierta.GetType().GetField("msgbox_text", BindingFlags.Instance Or BindingFlags.NonPublic)
+                        avisos.Add(If(texto Is Nothing, abierta.Text, CStr(texto.GetValue(abierta))))
+                        abierta.Close()
+                    End If
+                Next
+            End Sub
     End Sub
 
     Public Sub Dispose() Implements IDisposable.Dispose
+        cerrador.Dispose()
         Directory.SetCurrentDirectory(carpetaAnterior)
         Try
             Directory.Delete(Trabajo, True)
@@ -159,18 +192,6 @@ Public Class MenuPrincipalTests
     ''' </summary>
     <Fact>
     Public Sub CadaOpcionDelMenuAbreSuForma()
-        ' The month being billed is the current one; each catalogue holds one row (Mono's DataGrid
-        ' fails when an empty grid takes the focus).
-        Dim bd = "BDRfc_" & BasesCydaVik.Licencia & "_" & BasesCydaVik.Ano
-        BasesCydaVik.Ejecutar(bd, "UPDATE RfcParametros SET RfcParametros_PeriodoMes = @p0", Today.Month.ToString("00"))
-        BasesCydaVik.Ejecutar(bd, "INSERT INTO RfcCiudades VALUES ('001', 'MONTERREY', 'NUEVO LEON', 'MEXICO')")
-        BasesCydaVik.Ejecutar(bd, "INSERT INTO RfcConceptos (RfcConceptos_ClaveConcepto, RfcConceptos_Descripcion, RfcConceptos_Unitario, RfcConceptos_Unidad, RfcConceptos_CveSat, RfcConceptos_UniSat) VALUES ('1', 'SERVICIO', 100, 'PZA', '01010101', 'H87')")
-        BasesCydaVik.Ejecutar(bd, "INSERT INTO RfcIvas VALUES ('1', 16)")
-        BasesCydaVik.Ejecutar(bd, "INSERT INTO RfcEnv VALUES (@p0, 'M', '00001', 'CLIENTE', 'cliente@example.com', 'Factura', 'Enviada')", Today)
-        BasesCydaVik.Ejecutar(bd, "INSERT INTO RfcFeFol VALUES (1, 1000, 1000, 'A', '1', '2026', @p0)", Today)
-        BasesCydaVik.Ejecutar(bd, "INSERT INTO RfcClientes (RfcClientes_Cli, RfcClientes_ClaveRfc, RfcClientes_Nombre, RfcClientes_ClaveCiudad, RfcClientes_Email) VALUES ('00001', 'XAXX010101000', 'CLIENTE', '001', 'cliente@example.com')")
-        BasesCydaVik.Ejecutar(bd, "INSERT INTO RfcFacturas (RfcFacturas_Factura, RfcFacturas_Rfc, RfcFacturas_Fecha, RfcFacturas_Subtotal, RfcFacturas_Iva, RfcFacturas_Propina, RfcFacturas_RetIva, RfcFacturas_RetIsr, RfcFacturas_StatusFac, RfcFacturas_Tip, RfcFacturas_Cli, RfcFacturas_FeSer, RfcFacturas_IepNet) VALUES (900, 'XAXX010101000', @p0, 100, 16, 0, 0, 0, '1', 'F', '00001', 'A', 0)", Today)
-        BasesCydaVik.Ejecutar(bd, "INSERT INTO RfcCardex (RfcCardex_Factura, RfcCardex_Rfc, RfcCardex_Fecha, RfcCardex_StatusFac, RfcCardex_ClaveConcepto, RfcCardex_DescripcionConcepto, RfcCardex_Cantidad, RfcCardex_Unitario) VALUES (900, 'XAXX010101000', @p0, '1', '1', 'SERVICIO', 1, 100)", Today)
         DetrasDeLaLicencia()
         Dim errores As New List(Of String)
         Dim avisos As New List(Of String)
@@ -244,5 +265,112 @@ Public Class MenuPrincipalTests
             Assert.True(errores.Count = 0 AndAlso sinForma.Count = 0, informe)
         End Using
     End Sub
+
+    ''' <summary>
+    ''' Shows a job form; from then on every message box is closed by the timer and its text kept
+    ''' in avisos.
+    ''' </summary>
+    Private Sub Abrir(f As Form)
+        formaDePrueba = f
+        cerrador.Start()
+        f.Show()
+        Application.DoEvents()
+    End Sub
+
+    ''' <summary>
+    ''' A payment receipt for an invoice that already had a payment of 50 proposes the rest of the
+    ''' invoice (116 - 50) as the previous balance and the second installment.
+    ''' </summary>
+    <Fact>
+    Public Sub ReciboDePago_ProponeSaldoYParcialidadSiguiente()
+        DetrasDeLaLicencia()
+        Using f As New frmRfc_RecElePago
+            Abrir(f)
+            f.txtCli.Text = "00001"
+            Privado(f, "txtCli_KeyDown", f.txtCli, New KeyEventArgs(Keys.Enter))
+            f.txtFac.Text = "900"
+            Privado(f, "txtFac_KeyDown", f.txtFac, New KeyEventArgs(Keys.Enter))
+            Assert.Equal(66D, CDec(f.txtSalAnt.Text))
+            Assert.Equal("2", f.txtPar.Text)
+            ' A payment above the balance is refused; the whole balance is taken.
+            f.txtPago.Text = "70"
+            Privado(f, "txtPago_KeyDown", f.txtPago, New KeyEventArgs(Keys.Enter))
+            Assert.Equal("", f.lblReg.Text)
+            f.txtPago.Text = "66"
+            Privado(f, "txtPago_KeyDown", f.txtPago, New KeyEventArgs(Keys.Enter))
+            Assert.Equal("1", f.lblReg.Text)
+            Assert.Equal(66D, CDec(f.lblTotPag.Text))
+        End Using
+    End Sub
+
+    ''' <summary>
+    ''' An invoice of another client is not taken for the receipt.
+    ''' </summary>
+    <Fact>
+    Public Sub ReciboDePago_FacturaDeOtroClienteNoSeToma()
+        DetrasDeLaLicencia()
+        Using f As New frmRfc_RecElePago
+            Abrir(f)
+            f.txtCli.Text = "00002"
+            f.txtFac.Text = "900"
+            Privado(f, "txtFac_KeyDown", f.txtFac, New KeyEventArgs(Keys.Enter))
+            Assert.Equal("La factura es de otro cliente", f.ErrorProv.GetError(f.txtFac))
+            Assert.False(f.txtPago.Enabled)
+        End Using
+    End Sub
+
+    ''' <summary>
+    ''' Resending documents goes out through the SMTP server of the parameters (the sink here) with
+    ''' the chosen PDF attached.
+    ''' </summary>
+    <Fact>
+    Public Sub ReenvioDeDocumentos_SaleConElPdfPorElServidorSmtp()
+        Dim buzon = "/tmp/cydavik-smtp"
+        If Directory.Exists(buzon) Then Directory.Delete(buzon, True)
+        Directory.CreateDirectory(buzon)
+        Dim inicio As New ProcessStartInfo("sh", "stubs/smtp/start") With {.UseShellExecute = False, .WorkingDirectory = Raiz()}
+        inicio.EnvironmentVariables("SMTP_SINK_PORT") = "2537"
+        inicio.EnvironmentVariables("SMTP_SINK_DIR") = buzon
+        Process.Start(inicio).WaitForExit()
+        DetrasDeLaLicencia()
+        Module1.mSvrSmtp = "127.0.0.1"
+        Module1.mPtoSmtp = "2537"
+        Module1.mSegSmtp = "0"
+        Module1.mDeEmi = "facturas@example.com"
+        Module1.mPswEmi = "x"
+        Dim pdf = Trabajo & "/A00000900.pdf"
+        File.WriteAllText(pdf, "%PDF-1.4 prueba")
+        Using f As New frmRfc_ManEmail2
+            Abrir(f)
+            f.txtPara.Text = "cliente@example.com"
+            f.lblPdf.Text = pdf
+            Privado(f, "btnEnviar_Click", f, EventArgs.Empty)
+        End Using
+        Dim correos = Directory.GetFiles(buzon, "*.eml")
+        Assert.Single(correos)
+        Dim texto = File.ReadAllText(correos(0))
+        Assert.Contains("cliente@example.com", texto)
+        Assert.Contains("A00000900.pdf", texto)
+    End Sub
+
+    ''' <summary>
+    ''' The SAT status service answers through the app.config endpoint (stubs/pacws here): a CFDI it
+    ''' does not know is "N - 602".
+    ''' </summary>
+    <Fact>
+    Public Sub ConsultaSat_CfdiDesconocido()
+        Process.Start(New ProcessStartInfo("sh", "stubs/pacws/start") With {.UseShellExecute = False, .WorkingDirectory = Raiz()}).WaitForExit()
+        Dim cliente As New ValidarXml.ConsultaCFDIServiceClient()
+        Dim acuse = cliente.Consulta("?re=AAA010101AAA&rr=XAXX010101000&tt=116.00&id=00000000-0000-0000-0000-000000000000")
+        Assert.StartsWith("N", acuse.CodigoEstatus)
+    End Sub
+
+    Private Shared Function Raiz() As String
+        Dim d As New DirectoryInfo(AppDomain.CurrentDomain.BaseDirectory)
+        Do Until File.Exists(Path.Combine(d.FullName, "Suite.slnx"))
+            d = d.Parent
+        Loop
+        Return d.FullName
+    End Function
 
 End Class
