@@ -365,6 +365,31 @@ Public Class MenuPrincipalTests
         Assert.StartsWith("N", acuse.CodigoEstatus)
     End Sub
 
+    ''' <summary>
+    ''' Cancelling an invoice: the invoice is looked up with its client and stamp, and one that has
+    ''' payment receipts applied is refused before the PAC is asked; it stays active.
+    ''' </summary>
+    <Fact>
+    Public Sub CancelarFactura_ConRecibosDePagoSeRechaza()
+        DetrasDeLaLicencia()
+        Using f As New frmRfc_CancelarFactura
+            Abrir(f)
+            f.txtFactura.Text = "900"
+            Privado(f, "txtFactura_KeyDown", f.txtFactura, New KeyEventArgs(Keys.Enter))
+            Assert.Equal("UUID-900", f.lblUuid.Text)
+            Assert.Equal("CLIENTE", f.lblNombre.Text)
+            Assert.True(f.CancelarFacToolStripButton.Enabled)
+            Privado(f, "CancelarFacToolStripButton_Click", f, EventArgs.Empty)
+        End Using
+        Assert.Contains(avisos, Function(a) a.Contains("tiene recibos electrónicos de pago aplicados"))
+        Using cnn As New SqlConnection(BasesCydaVik.Cadena(BasesCydaVik.Rfc))
+            cnn.Open()
+            Using cmd As New SqlCommand("SELECT RfcFacturas_StatusFac FROM RfcFacturas WHERE RfcFacturas_Factura = 900", cnn)
+                Assert.Equal("1", CStr(cmd.ExecuteScalar()).Trim)
+            End Using
+        End Using
+    End Sub
+
     Private Shared Function Raiz() As String
         Dim d As New DirectoryInfo(AppDomain.CurrentDomain.BaseDirectory)
         Do Until File.Exists(Path.Combine(d.FullName, "Suite.slnx"))
