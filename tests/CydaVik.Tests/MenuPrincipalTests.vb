@@ -390,6 +390,36 @@ Public Class MenuPrincipalTests
         End Using
     End Sub
 
+    ''' <summary>
+    ''' "Agregar cancelado": the cancelled copy of an invoice PDF carries the watermark image on
+    ''' its page (iTextSharp, with SkiaSharp's native library for the image).
+    ''' </summary>
+    <Fact>
+    Public Sub MarcaDeAguaCancelado_SeEstampaEnElPdf()
+        Dim pdf = Trabajo & "/A00000900 01-01-2026 CLIENTE.pdf"
+        Dim png = Trabajo & "/Cancelado.png"
+        Dim salida = Trabajo & "/A00000900C 01-01-2026 CLIENTE.pdf"
+        Using documento As New iTextSharp.text.Document()
+            Using fs As New FileStream(pdf, FileMode.Create)
+                iTextSharp.text.pdf.PdfWriter.GetInstance(documento, fs)
+                documento.Open()
+                documento.Add(New iTextSharp.text.Paragraph("Factura A00000900"))
+                documento.Close()
+            End Using
+        End Using
+        Using imagen As New Drawing.Bitmap(40, 20)
+            imagen.Save(png, Drawing.Imaging.ImageFormat.Png)
+        End Using
+        frmRfc_CancelarFactura.AddWatermarkImage(pdf, salida, png)
+        Dim lector As New iTextSharp.text.pdf.PdfReader(salida)
+        Dim recursos = lector.GetPageN(1).GetAsDict(iTextSharp.text.pdf.PdfName.Resources)
+        Dim objetos = recursos.GetAsDict(iTextSharp.text.pdf.PdfName.Xobject)
+        Assert.NotNull(objetos)
+        Assert.Contains(objetos.Keys.Cast(Of iTextSharp.text.pdf.PdfName)(),
+                        Function(k) iTextSharp.text.pdf.PdfName.Image.Equals(objetos.GetAsStream(k).GetAsName(iTextSharp.text.pdf.PdfName.Subtype)))
+        lector.Close()
+    End Sub
+
     Private Shared Function Raiz() As String
         Dim d As New DirectoryInfo(AppDomain.CurrentDomain.BaseDirectory)
         Do Until File.Exists(Path.Combine(d.FullName, "Suite.slnx"))
