@@ -420,6 +420,33 @@ Public Class MenuPrincipalTests
         lector.Close()
     End Sub
 
+    ''' <summary>
+    ''' Browsing stamped CFDIs: the sales folder of the year is listed one row per XML, and the RFC
+    ''' filter leaves the receiver's.
+    ''' </summary>
+    <Fact>
+    Public Sub ConsultaDeCfdi_ListaLaCarpetaYFiltraPorRfc()
+        DetrasDeLaLicencia()
+        Module1.mFacRec = 0
+        Module1.mBFolFis = False
+        Module1.mBolXml = False
+        Dim carpeta = Trabajo & "/SierraDocs/FE/Ventas/Cfd/" & BasesCydaVik.Ano
+        Directory.CreateDirectory(carpeta)
+        For Each cfdi In {New String() {"1", "AAA010101AAA", "UNO SA"}, New String() {"2", "BBB010101BBB", "DOS SA"}}
+            File.WriteAllText(carpeta & "/A" & cfdi(0) & ".XML",
+                "<cfdi:Comprobante xmlns:cfdi=""http://www.sat.gob.mx/cfd/4"" xmlns:tfd=""http://www.sat.gob.mx/TimbreFiscalDigital"" " &
+                "Version=""4.0"" Serie=""A"" Folio=""" & cfdi(0) & """ Fecha=""2026-01-15T10:00:00"" SubTotal=""100.00"" Total=""116.00"">" &
+                "<cfdi:Emisor Rfc=""EKU9003173C9"" Nombre=""EMPRESA""/><cfdi:Receptor Rfc=""" & cfdi(1) & """ Nombre=""" & cfdi(2) & """/>" &
+                "<cfdi:Complemento><tfd:TimbreFiscalDigital UUID=""UUID-" & cfdi(0) & """/></cfdi:Complemento></cfdi:Comprobante>")
+        Next
+        Using f As New frmRfc_ConsultarFolFis2
+            Abrir(f)
+            Assert.Equal("2", f.lblReg.Text)
+            f.txtRfc.Text = "BBB"
+            Assert.Equal("1", f.lblReg.Text)
+        End Using
+    End Sub
+
     Private Shared Function Raiz() As String
         Dim d As New DirectoryInfo(AppDomain.CurrentDomain.BaseDirectory)
         Do Until File.Exists(Path.Combine(d.FullName, "Suite.slnx"))
