@@ -447,6 +447,29 @@ Public Class MenuPrincipalTests
         End Using
     End Sub
 
+    ''' <summary>
+    ''' The PAC's Utilerias service through the app.config endpoint (stubs/pacws here): a search
+    ''' for an RFC with nothing stamped answers 200 with no CFDIs, and the PDF of an unknown UUID
+    ''' is refused, so the re-print of a payment receipt writes no file.
+    ''' </summary>
+    <Fact>
+    Public Sub Utilerias_BuscarYGenerarPdf()
+        Process.Start(New ProcessStartInfo("sh", "stubs/pacws/start") With {.UseShellExecute = False, .WorkingDirectory = Raiz()}).WaitForExit()
+        Dim cliente As New com.sf.ws.Utilerias.UtileriasPortTypeClient("UtileriasHttpSoap11Endpoint")
+        Dim peticion As New com.sf.ws.Utilerias.ParametrosBuscar With {
+            .emisorRFC = "ZZZ010101ZZZ", .fechaTimbradoInicio = New Date(2026, 1, 1), .fechaTimbradoInicioSpecified = True,
+            .fechaTimbradoFin = New Date(2026, 1, 31), .fechaTimbradoFinSpecified = True, .limit = 50, .limitSpecified = True}
+        Dim respuesta = cliente.buscar("usuario", "clave", peticion)
+        Assert.Equal(200, respuesta.status)
+        Assert.Equal(0, respuesta.cantidad)
+        Dim pdf = Trabajo & "/Rep.pdf"
+        Module1.mUsuPac = "usuario"
+        Module1.mPswPac = "clave"
+        Module1.mVecRfc = New String("0"c, 100)
+        GetPDFFromSolFac("00000000-0000-0000-0000-000000000000", pdf)
+        Assert.False(File.Exists(pdf))
+    End Sub
+
     Private Shared Function Raiz() As String
         Dim d As New DirectoryInfo(AppDomain.CurrentDomain.BaseDirectory)
         Do Until File.Exists(Path.Combine(d.FullName, "Suite.slnx"))
