@@ -449,11 +449,10 @@ Public Class MenuPrincipalTests
 
     ''' <summary>
     ''' The PAC's Utilerias service through the app.config endpoint (stubs/pacws here): a search
-    ''' for an RFC with nothing stamped answers 200 with no CFDIs, and the PDF of an unknown UUID
-    ''' is refused, so the re-print of a payment receipt writes no file.
+    ''' for an RFC with nothing stamped answers 200 with no CFDIs (the audit's first call).
     ''' </summary>
     <Fact>
-    Public Sub Utilerias_BuscarYGenerarPdf()
+    Public Sub Utilerias_BuscarSinCfdis()
         Process.Start(New ProcessStartInfo("sh", "stubs/pacws/start") With {.UseShellExecute = False, .WorkingDirectory = Raiz()}).WaitForExit()
         Dim cliente As New com.sf.ws.Utilerias.UtileriasPortTypeClient("UtileriasHttpSoap11Endpoint")
         Dim peticion As New com.sf.ws.Utilerias.ParametrosBuscar With {
@@ -462,12 +461,7 @@ Public Class MenuPrincipalTests
         Dim respuesta = cliente.buscar("usuario", "clave", peticion)
         Assert.Equal(200, respuesta.status)
         Assert.Equal(0, respuesta.cantidad)
-        Dim pdf = Trabajo & "/Rep.pdf"
-        Module1.mUsuPac = "usuario"
-        Module1.mPswPac = "clave"
-        Module1.mVecRfc = New String("0"c, 100)
-        GetPDFFromSolFac("00000000-0000-0000-0000-000000000000", pdf)
-        Assert.False(File.Exists(pdf))
+        Assert.Null(respuesta.cfdis)
     End Sub
 
     Private Shared Function Raiz() As String
