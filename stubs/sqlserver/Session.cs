@@ -48,6 +48,8 @@ public class Session : IDisposable
     {
         Pg = new NpgsqlConnection(ConnString);
         Pg.Open();
+        // GETDATE() is this machine's local time, as SQL Server's is its host's
+        try { Run("SET TimeZone TO " + Lit(TimeZoneInfo.Local.Id)); } catch (PostgresException) { }
         loginDatabase = database ?? "master";
         try { Use(loginDatabase, false); }
         catch { Pg.Dispose(); throw; }
