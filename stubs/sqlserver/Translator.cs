@@ -167,6 +167,7 @@ public class Translator
             switch (k.K)
             {
                 case TK.Str:
+                    if (i > a && t[i - 1].Is("AS")) { Note(k.T); o.Append(' ').Append("\"" + k.T.ToLowerInvariant().Replace("\"", "\"\"") + "\""); i++; break; } // AS 'alias'
                     o.Append(' ').Append("'").Append(k.T.Replace("'", "''")).Append("'");
                     i++; break;
                 case TK.Num: o.Append(' ').Append(k.T); i++; break;
