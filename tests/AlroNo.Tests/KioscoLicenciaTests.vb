@@ -6,7 +6,8 @@ Imports AlroNo
 
 ''' <summary>
 ''' The start form frmKio_Kiosco runs the licence checks before anything else. Without a licence
-''' it closes at the first check and opens neither kiosk (frmKio_1Rfc nor frmKio_Web).
+''' it says so at the first check (UtiKeyDoc), closes and opens neither kiosk (frmKio_1Rfc nor
+''' frmKio_Web).
 ''' It works in the folder /K, so its SierraDocs is /K/SierraDocs (sierra.txt there skips the
 ''' single-copy check, which would count other Mono processes of the machine).
 ''' </summary>
@@ -31,8 +32,23 @@ Public Class KioscoLicenciaTests
     Public Sub SinLicencia_ElKioscoSeCierraSinAbrirNingunKiosco()
         Module1.modAccesoAutorizado = False
         Dim f As New frmKio_Kiosco
-        f.Show()
-        Application.DoEvents()
+        Dim titulo As String = Nothing
+        ' The refusal's message box would wait for a user: a timer on the same message loop closes it.
+        Using reloj As New Timer With {.Interval = 100}
+            AddHandler reloj.Tick,
+                Sub()
+                    For Each abierta As Form In Application.OpenForms.Cast(Of Form)().ToList()
+                        If abierta IsNot f Then
+                            titulo = abierta.Text
+                            abierta.Close()
+                        End If
+                    Next
+                End Sub
+            reloj.Start()
+            f.Show()
+            Application.DoEvents()
+        End Using
+        Assert.Equal("No autorizado", titulo)
         Assert.True(f.IsDisposed)
         Assert.False(Module1.modAccesoAutorizado)
         Assert.Empty(Application.OpenForms.Cast(Of Form)().Where(Function(x) TypeOf x Is frmKio_Web OrElse TypeOf x Is frmKio_1Rfc))
