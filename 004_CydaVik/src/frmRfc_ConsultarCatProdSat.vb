@@ -3,15 +3,15 @@ Imports System.Data.SqlClient
 ''' <summary>
 ''' Consulta del catálogo de claves de productos y servicios del SAT (vwCatSat): la clave elegida
 ''' (doble clic o Enter) queda en mClave y su descripción en mClaveDes. Cerrar sin elegir deja
-''' mClave vacío.
+''' mClave vacío. Las otras consultas de catálogos del SAT (unidades, países, bancos) heredan
+''' esta forma y cambian la consulta y los campos que llenan.
 ''' </summary>
 Public Class frmRfc_ConsultarCatProdSat
 
     Private davDatos As New DataView
 
     Private Sub frmRfc_ConsultarCatProdSat_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
-        mClave = ""
-        mClaveDes = ""
+        Limpia_campos()
 
         Exhibe_grid()
 
@@ -24,11 +24,27 @@ Public Class frmRfc_ConsultarCatProdSat
         End Try
     End Sub
 
+    Protected Overridable ReadOnly Property strConsulta() As String
+        Get
+            Return "SELECT aCve, aDes FROM vwCatSat ORDER BY aCve"
+        End Get
+    End Property
+
+    Protected Overridable Sub Limpia_campos()
+        mClave = ""
+        mClaveDes = ""
+    End Sub
+
+    Protected Overridable Sub Asigna_seleccion(ByVal drvSel As DataRowView)
+        mClave = Texto(drvSel, 0)
+        mClaveDes = Texto(drvSel, 1)
+    End Sub
+
     Private Sub Exhibe_grid()
         Dim datDatos As New DataTable
         Try
             Using cnnBDRFC As New SqlConnection(modstrcnnBDRFC)
-                Using dapDatos As New SqlDataAdapter("SELECT aCve, aDes FROM vwCatSat ORDER BY aCve", cnnBDRFC)
+                Using dapDatos As New SqlDataAdapter(strConsulta, cnnBDRFC)
                     dapDatos.Fill(datDatos)
                 End Using
             End Using
@@ -75,12 +91,11 @@ Public Class frmRfc_ConsultarCatProdSat
         If grdDatos.CurrentRow Is Nothing Then Exit Sub
         Dim drvSel As DataRowView = TryCast(grdDatos.CurrentRow.DataBoundItem, DataRowView)
         If drvSel Is Nothing Then Exit Sub
-        mClave = Texto(drvSel, 0)
-        mClaveDes = Texto(drvSel, 1)
+        Asigna_seleccion(drvSel)
         Me.Close()
     End Sub
 
-    Private Shared Function Texto(ByVal drvSel As DataRowView, ByVal intCol As Integer) As String
+    Protected Shared Function Texto(ByVal drvSel As DataRowView, ByVal intCol As Integer) As String
         If intCol >= drvSel.Row.Table.Columns.Count OrElse IsDBNull(drvSel(intCol)) Then Return ""
         Return drvSel(intCol).ToString.Trim
     End Function
