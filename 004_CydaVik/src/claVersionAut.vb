@@ -4,7 +4,7 @@
 ''' cannot be verified here, so Validar_VersionAut refuses: modAccesoAutorizado = False, and the
 ''' start form closes.
 ''' </summary>
-Public Class claseVersionAut
+Public Class claVersionAut
     Public Sub Validar_VersionAut()
         modAccesoAutorizado = False
     End Sub

@@ -400,7 +400,7 @@ Partial Public Class frmRfc_RecElePago
 
         Cursor.Current = Cursors.WaitCursor
 
-        Dim frmRfc_ConsultarFolFis As New frmRfc_ConsultarFolFis()
+        Dim frmRfc_ConsultarFolFis As New frmRfc_ConsultarFolFis2()
 
         frmRfc_ConsultarFolFis.ShowDialog()
         frmRfc_ConsultarFolFis.Dispose()
