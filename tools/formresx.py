@@ -69,7 +69,7 @@ HEAD = """<?xml version="1.0" encoding="utf-8"?>
 
 def resx(designer):
     text = open(designer, encoding="utf-8-sig", errors="replace").read()
-    cls = re.search(r"^\s*(?:Partial\s+)?(?:Public\s+|Friend\s+)?(?:Partial\s+)?Class\s+(\w+)", text, re.M | re.I).group(1)
+    cls = re.search(r"^\s*(?:<[^>\n]*>\s*)?(?:Partial\s+)?(?:Public\s+|Friend\s+)?(?:Partial\s+)?Class\s+(\w+)", text, re.M | re.I).group(1)
     out = HEAD
     for name in sorted(set(re.findall(r'resources\.GetObject\("([\w.]+)\.ImageStream"\)', text))):
         keys = [int(n) for n in re.findall(r"Me\.%s\.Images\.SetKeyName\((\d+)," % re.escape(name), text)]
