@@ -174,69 +174,11 @@ Partial Public Class frmKio_Kiosco
     End Sub
 
     ''' <summary>
-    ''' Lee las instancias de SierraDocs: InstPdv.txt e InstLoc.txt (salvo con cedis) e InstRfc.txt
-    ''' (instancia, licencia y sucursal del Cedis).
+    ''' Lee las instancias de SierraDocs (InstPdv.txt e InstLoc.txt salvo con cedis, e InstRfc.txt del
+    ''' Cedis) con la rutina del kiosco web, que deja los mismos globales de Module1.
     ''' </summary>
     Private Sub Leer_Instancias(Optional ByVal cedis As Boolean = False)
-        If Not cedis Then
-            strTxt = Mid(CurDir(), 1, 2) & "\SierraDocs\InstPdv.txt"
-            strLinea = ""
-            Try
-                objStreamReader = New StreamReader(strTxt)
-                strLinea = objStreamReader.ReadLine
-                objStreamReader.Close()
-            Catch exTxt As Exception
-            End Try
-            strInstPdv = strLinea
-            If strInstPdv = "" Then strInstLoc = "(Local)"
-            mInstPdv = strInstPdv
-
-            strTxt = Mid(CurDir(), 1, 2) & "\SierraDocs\InstLoc.txt"
-            strLinea = ""
-            Try
-                objStreamReader = New StreamReader(strTxt)
-                strLinea = objStreamReader.ReadLine
-                objStreamReader.Close()
-            Catch exTxt As Exception
-            End Try
-            strInstLoc = strLinea
-            If strInstLoc = "" Then strInstLoc = "(Local)"
-            mInstLoc = strInstLoc
-        End If
-
-        strTxt = Mid(CurDir(), 1, 2) & "\SierraDocs\InstRfc.txt"
-        mBolCedisRfc = False
-        If File.Exists(strTxt) Then
-            Try
-                FileOpen(3, strTxt, OpenMode.Input)
-                Try
-                    strLinea = LineInput(3).Trim
-                Catch exRfc As Exception
-                    strLinea = ""
-                End Try
-                strInstRfc = strLinea
-                If strInstRfc = "" Then strInstRfc = modSvrSql
-                modSvrSql = strInstRfc
-                Try
-                    strLinea = LineInput(3).Trim
-                Catch exRfc As Exception
-                    strLinea = ""
-                End Try
-                strLicRfcCedis = strLinea
-                If strLicRfcCedis = "" Then strLicRfcCedis = modClaveLicencia
-                modClaveLicencia = strLicRfcCedis
-                Try
-                    strLinea = LineInput(3).Trim
-                Catch exRfc As Exception
-                    strLinea = ""
-                End Try
-                mStrRfcSuc = strLinea
-                FileClose(3)
-            Catch ex As Exception
-                FileClose(3)
-            End Try
-            If Not String.IsNullOrEmpty(strInstRfc) Then mBolCedisRfc = True
-        End If
+        frmKiosco3.Leer_Instancias(cedis)
     End Sub
 
     ''' <summary>

@@ -152,7 +152,7 @@ Partial Public Class frmKio_Web
     ''' <summary>
     ''' With cedis set, InstPdv.txt and InstLoc.txt are skipped and only InstRfc.txt is read.
     ''' </summary>
-    Private Sub Leer_Instancias(Optional cedis As Boolean = False)
+    Friend Sub Leer_Instancias(Optional cedis As Boolean = False)
         If Not cedis Then
             'Instancia txt
             strTxt = Mid(CurDir(), 1, 2) & "\SierraDocs\InstPdv.txt"
