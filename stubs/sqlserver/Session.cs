@@ -35,7 +35,6 @@ public class Session : IDisposable
     public string Database = "master";
     public bool NoCount, FmtOnly;
     public int TranCount;
-    int savepoints;
     public string BulkTable; public List<string> BulkCols;
     ISink sink;
     Dictionary<string, Var> vars = new();

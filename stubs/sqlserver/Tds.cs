@@ -169,7 +169,7 @@ class TdsConnection : ISink
         int dbOff = BitConverter.ToUInt16(d, 68), dbLen = BitConverter.ToUInt16(d, 70);
         string db = dbLen > 0 ? UStr(d, dbOff, dbLen) : "master";
         try { session = new Session(db); loginDb = db; }
-        catch (TsqlException e)
+        catch (TsqlException)
         {
             Error(new TsqlException($"Cannot open database \"{db}\" requested by the login. The login failed.", 4060));
             DoneToken(0xFD, 0x0002, 0, 0); Send();
