@@ -210,7 +210,7 @@ Public Class frmKio_ConCli
                 grdClientes.DataSource = dasClientes.Tables("RfcClientes")
 
                 'Asigna el estilo del grid
-                grdClientes.TableStyles.Add(DataGridTableStyle1)
+                If Not grdClientes.TableStyles.Contains(DataGridTableStyle1) Then grdClientes.TableStyles.Add(DataGridTableStyle1)
 
                 'Data view del dataset
                 davClientes = dasClientes.Tables("RfcClientes").DefaultView

@@ -112,7 +112,7 @@ Public Class frmKio_ConsultarCiudades
                 grdCiudades.DataSource = dasCiudades.Tables("RfcCiudades")
                 ' The style's MappingName "RfcCiudades" must match the table name used in Fill, or
                 ' the grid ignores the column layout.
-                grdCiudades.TableStyles.Add(DataGridTableStyle1)
+                If Not grdCiudades.TableStyles.Contains(DataGridTableStyle1) Then grdCiudades.TableStyles.Add(DataGridTableStyle1)
 
                 ' Every later filter is applied to this view, so the grid and Asigna_campos see
                 ' the same rows.

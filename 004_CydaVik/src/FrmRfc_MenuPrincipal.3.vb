@@ -42,7 +42,9 @@ Partial Public Class FrmRfc_MenuPrincipal
     Private Sub FrmRfc_MenuPrincipal_Closed(ByVal sender As Object, _
                     ByVal e As System.EventArgs) Handles Me.Closed
 
-
+        ' Closed from its own Load (a refused check), the form still finishes being created: with
+        ' no menu left it has none to attach to its destroyed window.
+        Me.Menu = Nothing
         Cursor.Current = Cursors.WaitCursor
         Dim frm_CerrarSesion As New frmRfc_CerrarSesion
         frm_CerrarSesion.ShowDialog()

@@ -117,7 +117,7 @@ Public Class frmRfc_CatalogoCiudades
             If Not dasCiudades Is Nothing Then
 
                 grdCiudades.DataSource = dasCiudades.Tables("RfcCiudades")
-                grdCiudades.TableStyles.Add(DataGridTableStyle1)
+                If Not grdCiudades.TableStyles.Contains(DataGridTableStyle1) Then grdCiudades.TableStyles.Add(DataGridTableStyle1)
 
                 'Obtiene información del dataview
                 davCiudades = dasCiudades.Tables("RfcCiudades").DefaultView

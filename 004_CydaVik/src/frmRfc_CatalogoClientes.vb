@@ -172,7 +172,7 @@ Public Class frmRfc_CatalogoClientes
             If Not (dasClientes Is Nothing) Then
                 grdClientes.DataSource = dasClientes.Tables("RfcClientes")
 
-                grdClientes.TableStyles.Add(DataGridTableStyle1)
+                If Not grdClientes.TableStyles.Contains(DataGridTableStyle1) Then grdClientes.TableStyles.Add(DataGridTableStyle1)
 
                 davClientes = dasClientes.Tables("RfcClientes").DefaultView
 

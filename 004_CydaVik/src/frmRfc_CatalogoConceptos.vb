@@ -115,7 +115,7 @@ Public Class frmRfc_CatalogoConceptos
             dapConceptos.Fill(dasConceptos, "RfcConceptos")
             If Not dasConceptos Is Nothing Then
                 grdConceptos.DataSource = dasConceptos.Tables("RfcConceptos")
-                grdConceptos.TableStyles.Add(Me.DataGridTableStyle1)
+                If Not grdConceptos.TableStyles.Contains(Me.DataGridTableStyle1) Then grdConceptos.TableStyles.Add(Me.DataGridTableStyle1)
 
                 Me.davConceptos = Me.dasConceptos.Tables("RfcConceptos").DefaultView
 

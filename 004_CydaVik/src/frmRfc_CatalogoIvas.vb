@@ -146,7 +146,7 @@ Public Class frmRfc_CatalogoIvas
             dapIvas.Fill(dasIvas, "RfcIvas")
             If Not dasIvas Is Nothing Then
                 grdIvas.DataSource = dasIvas.Tables("RfcIvas")
-                grdIvas.TableStyles.Add(DataGridTableStyle1)
+                If Not grdIvas.TableStyles.Contains(DataGridTableStyle1) Then grdIvas.TableStyles.Add(DataGridTableStyle1)
                 davIvas = dasIvas.Tables("RfcIvas").DefaultView
             End If
         Catch ex As Exception

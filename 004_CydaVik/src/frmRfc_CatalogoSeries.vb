@@ -107,7 +107,7 @@ Public Class frmRfc_CatalogoSeries
 
             If dasSeries IsNot Nothing Then
                 grdSeries.DataSource = dasSeries.Tables("RfcSeries")
-                grdSeries.TableStyles.Add(Me.DataGridTableStyle1)
+                If Not grdSeries.TableStyles.Contains(Me.DataGridTableStyle1) Then grdSeries.TableStyles.Add(Me.DataGridTableStyle1)
                 davSeries = dasSeries.Tables("RfcSeries").DefaultView
             End If
 

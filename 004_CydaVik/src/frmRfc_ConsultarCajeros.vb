@@ -59,7 +59,7 @@ Public Class frmRfc_ConsultarCajeros
             If (Not dasEmpleados Is Nothing) Then
 
                 grdEmp.DataSource = dasEmpleados.Tables("tabEmp")
-                grdEmp.TableStyles.Add(DataGridTableStyle1)
+                If Not grdEmp.TableStyles.Contains(DataGridTableStyle1) Then grdEmp.TableStyles.Add(DataGridTableStyle1)
 
                 davEmpleados = dasEmpleados.Tables("tabEmp").DefaultView
 

@@ -98,7 +98,7 @@ Public Class frmRfc_ConsultarEventos
                 grdConceptos.DataSource = dasConceptos.Tables("RfcConceptos")
                 ' The style's MappingName "RfcConceptos" must match the table name given to Fill,
                 ' or its column layout is not applied.
-                grdConceptos.TableStyles.Add(DataGridTableStyle1)
+                If Not grdConceptos.TableStyles.Contains(DataGridTableStyle1) Then grdConceptos.TableStyles.Add(DataGridTableStyle1)
                 davConceptos = dasConceptos.Tables("RfcConceptos").DefaultView
             End If
         Catch ex As Exception

@@ -134,7 +134,7 @@ Public Class frmRfc_ConsultarRecPag
 
             If Not dasCdx Is Nothing Then
                 grdCdx.DataSource = dasCdx.Tables("tabCdx")
-                grdCdx.TableStyles.Add(DataGridTableStyle1)
+                If Not grdCdx.TableStyles.Contains(DataGridTableStyle1) Then grdCdx.TableStyles.Add(DataGridTableStyle1)
                 davCdx = dasCdx.Tables("tabCdx").DefaultView
             End If
         Catch ex As Exception

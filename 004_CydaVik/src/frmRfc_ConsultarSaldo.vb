@@ -219,7 +219,7 @@ Partial Public Class frmRfc_ConsultarSaldo
 
                 grdCdx.DataSource = dasCdx.Tables("tabCdx")
 
-                grdCdx.TableStyles.Add(DataGridTableStyle1)
+                If Not grdCdx.TableStyles.Contains(DataGridTableStyle1) Then grdCdx.TableStyles.Add(DataGridTableStyle1)
 
                 davCdx = dasCdx.Tables("tabCdx").DefaultView
 
