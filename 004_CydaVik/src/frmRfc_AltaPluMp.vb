@@ -253,8 +253,9 @@ Public Class frmRfc_AltaPluMp
                 davCdx = New DataView
                 davCdx = dasCdx.Tables("tabTab").DefaultView
                 grdCdx.DataSource = davCdx
-
-                If grdCdx.CurrentRowIndex <> -1 Then
+                ' The grid only shows the rows, so an empty one has no row to edit.
+                davCdx.AllowNew = False
+                If davCdx.Count > 0 Then
                     grdCdx.Select(0)
                 End If
 

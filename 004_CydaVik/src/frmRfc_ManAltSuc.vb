@@ -244,8 +244,10 @@ Public Class frmRfc_ManAltSuc
             If Not (dasCdx Is Nothing) Then
                 grdCdx.DataSource = dasCdx.Tables("tabCdx")
                 davCdx = dasCdx.Tables("tabCdx").DefaultView
-                ' Moves the selection to the last row when the grid already has a current row.
-                If grdCdx.CurrentRowIndex <> -1 Then
+                ' The grid only shows the branches, so an empty one has no row to edit.
+                davCdx.AllowNew = False
+                ' Moves the selection to the last row when the grid has rows.
+                If davCdx.Count > 0 Then
                     grdCdx.CurrentRowIndex = davCdx.Count - 1
                     grdCdx.Select(davCdx.Count - 1)
                 End If

@@ -770,9 +770,10 @@ Public Class frmRfc_ManAltaFolios
                 davCdx = New DataView()
                 davCdx = dasCdx.Tables("tblCdx").DefaultView
                 grdCdx.DataSource = davCdx
-                ' CurrentRowIndex is -1 when the view has no rows. In that case intUltFolIni and
-                ' intUltFolFin keep their previous values.
-                If grdCdx.CurrentRowIndex <> -1 Then
+                ' The grid only shows the ranges (none is added through it), so an empty one has no
+                ' row to edit. With no rows intUltFolIni and intUltFolFin keep their previous values.
+                davCdx.AllowNew = False
+                If davCdx.Count > 0 Then
                     grdCdx.CurrentRowIndex = davCdx.Count - 1
                     grdCdx.Select(grdCdx.CurrentRowIndex)
                     intUltFolIni = CInt(davCdx(grdCdx.CurrentRowIndex).Item("aIni"))

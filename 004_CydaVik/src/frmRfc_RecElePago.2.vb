@@ -300,9 +300,9 @@ Partial Public Class frmRfc_RecElePago
             dapCdx.Fill(dasCdx, "tabCdx")
             davCdx = New DataView
             davCdx = dasCdx.Tables("tabCdx").DefaultView
-            ' The grid is bound to the DataView, so rows added or edited through davCdx show
-            ' directly in the grid.
-            grdCdx.DataSource = davCdx
+            ' The grid is bound to the DataView once it has a row (Registra_EnGrid), so rows added
+            ' or edited through davCdx show directly in the grid.
+            grdCdx.DataSource = If(davCdx.Count > 0, davCdx, Nothing)
         Catch ex As Exception
             MessageBox.Show(ex.Message.ToString)
         Finally
@@ -322,6 +322,9 @@ Partial Public Class frmRfc_RecElePago
         ' bolNvoCdx True adds a row; False overwrites the row at the grid's current index.
         If bolNvoCdx Then
             Try
+                ' Mono's read-only grid takes its first row badly while bound (its cursor stays on row 0
+                ' from then on): the row is added unbound and the grid bound again below.
+                If davCdx.Count = 0 Then grdCdx.DataSource = Nothing
                 drwCdx = davCdx.AddNew
                 drwCdx.BeginEdit()
 
@@ -337,6 +340,8 @@ Partial Public Class frmRfc_RecElePago
                 drwCdx("aCli") = strCliFac
                 drwCdx("aTcaFac") = decTcaFac
                 drwCdx("aMetPagFac") = strMetPagFac
+                drwCdx.EndEdit()
+                grdCdx.DataSource = davCdx
 
             Catch ex As Exception
                 MessageBox.Show(ex.Message.ToString)

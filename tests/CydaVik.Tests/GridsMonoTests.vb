@@ -1,0 +1,194 @@
+Imports System.IO
+Imports System.Reflection
+Imports Xunit
+Imports CydaVik
+
+''' <summary>
+''' Jobs whose grids Mono's Windows Forms treats otherwise than .NET: the catalogue report's table
+''' style, the read-only grids that get their rows one by one (the invoice's concepts, the
+''' receipt's payments) and the start form closed from its own Load. Behind the licence, as
+''' MenuPrincipalTests; it works in /V.
+''' </summary>
+Public Class GridsMonoTests
+    Implements IClassFixture(Of BasesCydaVik), IDisposable
+
+    Private Const Trabajo As String = "/V"
+    Private ReadOnly carpetaAnterior As String = Directory.GetCurrentDirectory()
+    Private ReadOnly avisos As New List(Of String)
+    Private ReadOnly cerrador As New Timer With {.Interval = 200}
+    Private formaDePrueba As Form
+
+    Public Sub New(bases As BasesCydaVik)
+        Directory.CreateDirectory(Trabajo & "/SierraDocs")
+        Directory.SetCurrentDirectory(Trabajo)
+        AddHandler cerrador.Tick,
+            Sub()
+                For Each abierta As Form In Application.OpenForms.Cast(Of Form)().ToList()
+                    If abierta IsNot formaDePrueba AndAlso abierta.Modal Then
+                        Dim texto = abierta.GetType().GetField("msgbox_text", BindingFlags.Instance Or BindingFlags.NonPublic)
+                        avisos.Add(If(texto Is Nothing, abierta.GetType().Name & ": " & abierta.Text, CStr(texto.GetValue(abierta))))
+                        abierta.Close()
+                    End If
+                Next
+            End Sub
+        cerrador.Start()
+    End Sub
+
+    Public Sub Dispose() Implements IDisposable.Dispose
+        cerrador.Dispose()
+        Directory.SetCurrentDirectory(carpetaAnterior)
+    End Sub
+
+    Private Shared Sub DetrasDeLaLicencia()
+        Module1.mMet = 0
+        Module1.modSvrSql = "127.0.0.1,1433"
+        Module1.modClaveLicencia = BasesCydaVik.Licencia
+        Module1.modAno = BasesCydaVik.Ano
+        Module1.modClaveUsuario = "9999"
+        Module1.modNombreUsuario = "SUPERVISOR"
+        Module1.modstrCnnBDSEG = BasesCydaVik.Cadena("BDSeg")
+        Module1.modstrBDRFC = BasesCydaVik.Rfc
+        Module1.modstrcnnBDRFC = BasesCydaVik.Cadena(BasesCydaVik.Rfc)
+        Module1.modstrcnnBDRFCciudades = Module1.modstrcnnBDRFC
+        Module1.modstrcnnBDRFCivas = Module1.modstrcnnBDRFC
+        Module1.modstrcnnBDPdv = BasesCydaVik.Cadena("BdPdv")
+        Module1.modstrcnnBDCxc = BasesCydaVik.Cadena("BDCxc_" & BasesCydaVik.Licencia & "_" & BasesCydaVik.Ano)
+    End Sub
+
+    Private Sub Abrir(f As Form)
+        formaDePrueba = f
+        f.Show()
+        Application.DoEvents()
+    End Sub
+
+    Private Shared Function Privado(objeto As Object, nombre As String, ParamArray argumentos() As Object) As Object
+        Return objeto.GetType().GetMethod(nombre, BindingFlags.Instance Or BindingFlags.NonPublic Or BindingFlags.Public).Invoke(objeto, argumentos)
+    End Function
+
+    Private Shared Sub Campo(objeto As Object, nombre As String, valor As Object)
+        objeto.GetType().GetField(nombre, BindingFlags.Instance Or BindingFlags.NonPublic).SetValue(objeto, valor)
+    End Sub
+
+    ''' <summary>
+    ''' Reportes › Catálogos › Ciudades: the grid lists the city and Imprimir hands the report its
+    ''' rows, with no error.
+    ''' </summary>
+    <Fact>
+    Public Sub CatalogoDeCiudades_ImprimeSusRenglones()
+        DetrasDeLaLicencia()
+        Using f As New frmRfc_CatalogoCiudades
+            Abrir(f)
+            Assert.Equal("1", f.lblReg.Text)
+            Privado(f, "ImprimirToolStripButton_Click", f, EventArgs.Empty)
+        End Using
+        Assert.DoesNotContain(avisos, Function(a) a.StartsWith("Error"))
+        Assert.Equal("MONTERREY", CStr(Module1.modDataView(0)("RfcCiudades_NombreCiudad")).Trim)
+    End Sub
+
+    ''' <summary>
+    ''' An invoice of two concepts (1 x 100 and 2 x 15) adds up both lines: subtotal 130.
+    ''' </summary>
+    <Fact>
+    Public Sub FacturaDeDosConceptos_SumaAmbos()
+        DetrasDeLaLicencia()
+        Using f As New frmRfc_FacturaStandard
+            Abrir(f)
+            For Each concepto In {New Object() {"1", 100D}, New Object() {"2", 15D}}
+                Campo(f, "bolNuevoCardex", True)
+                Campo(f, "decUnit", concepto(1))
+                f.txtClaveConcepto.Text = "1"
+                f.txtDescripcionConcepto.Text = "SERVICIO"
+                f.txtCantidad.Text = CStr(concepto(0))
+                Privado(f, "Registra_EnGrid")
+                Privado(f, "Calcula_total")
+            Next
+            Assert.Equal(130D, CDec(f.GetType().GetField("decSubtotal", BindingFlags.Instance Or BindingFlags.NonPublic).GetValue(f)))
+        End Using
+    End Sub
+
+    ''' <summary>
+    ''' A payment receipt with two payments: Borrar on the second removes only that one.
+    ''' </summary>
+    <Fact>
+    Public Sub ReciboDePago_BorrarQuitaSoloElRenglonElegido()
+        DetrasDeLaLicencia()
+        BasesCydaVik.Ejecutar(BasesCydaVik.Rfc, "INSERT INTO RfcFacturas (RfcFacturas_Factura, RfcFacturas_Rfc, RfcFacturas_Fecha, RfcFacturas_Subtotal, RfcFacturas_Iva, RfcFacturas_Propina, RfcFacturas_RetIva, RfcFacturas_RetIsr, RfcFacturas_StatusFac, RfcFacturas_Tip, RfcFacturas_Cli, RfcFacturas_FeSer, RfcFacturas_IepNet, RfcFacturas_Uuid, RfcFacturas_TipSis, RfcFacturas_FeAdu, RfcFacturas_Mon, RfcFacturas_Tca) VALUES (901, 'XAXX010101000', @p0, 100, 16, 0, 0, 0, '1', 'F', '00001', 'A', 0, 'UUID-901', '0', 'PPD', '0', 1)", Today)
+        Using f As New frmRfc_RecElePago
+            Abrir(f)
+            f.txtCli.Text = "00001"
+            Privado(f, "txtCli_KeyDown", f.txtCli, New KeyEventArgs(Keys.Enter))
+            For Each pago In {New String() {"900", "10"}, New String() {"901", "20"}}
+                f.txtFac.Text = pago(0)
+                Privado(f, "txtFac_KeyDown", f.txtFac, New KeyEventArgs(Keys.Enter))
+                f.txtPago.Text = pago(1)
+                Privado(f, "txtPago_KeyDown", f.txtPago, New KeyEventArgs(Keys.Enter))
+            Next
+            Assert.Equal("2", f.lblReg.Text)
+            ' The user clicks the second row.
+            f.grdCdx.CurrentRowIndex = 1
+            Privado(f, "btnBorrar_Click", f, EventArgs.Empty)
+            Assert.Equal("10.00", f.lblTotPag.Text)
+        End Using
+    End Sub
+
+    ''' <summary>
+    ''' First use of the folio ranges: with no range yet the screen opens, its empty grid takes
+    ''' the focus, and the first range 1-100 is stored.
+    ''' </summary>
+    <Fact>
+    Public Sub AltaDeFolios_PrimerRangoSobreTablaVacia()
+        DetrasDeLaLicencia()
+        Module1.mFeSer = "A"
+        BasesCydaVik.Ejecutar(BasesCydaVik.Rfc, "DELETE FROM RfcFeFol")
+        Try
+            Using f As New frmRfc_ManAltaFolios
+                Abrir(f)
+                f.grdCdx.Focus()
+                Application.DoEvents()
+                f.txtFolIni.Text = "1"
+                f.txtFolFin.Text = "100"
+                f.txtNumApr.Text = "1"
+                f.cmbAnoApr.SelectedIndex = 0
+                Privado(f, "btnGrabar_Click", f, EventArgs.Empty)
+                Assert.Equal(1, f.grdCdx.BindingContext(f.grdCdx.DataSource).Count)
+            End Using
+            Assert.Empty(avisos)
+        Finally
+            BasesCydaVik.Ejecutar(BasesCydaVik.Rfc, "DELETE FROM RfcFeFol")
+            BasesCydaVik.Ejecutar(BasesCydaVik.Rfc, "INSERT INTO RfcFeFol VALUES (1, 1000, 1000, 'A', '1', '2026', @p0)", Today)
+        End Try
+    End Sub
+
+    ''' <summary>
+    ''' The branch and PLU screens open on their empty tables and their empty grids take the
+    ''' focus without an error.
+    ''' </summary>
+    <Fact>
+    Public Sub SucursalesYPlu_AbrenConTablasVacias()
+        DetrasDeLaLicencia()
+        Using f As New frmRfc_ManAltSuc
+            Abrir(f)
+            f.grdCdx.Focus()
+            Application.DoEvents()
+        End Using
+        Using f As New frmRfc_AltaPluMp
+            Abrir(f)
+            f.grdCdx.Focus()
+            Application.DoEvents()
+        End Using
+        Assert.Empty(avisos)
+    End Sub
+
+    ''' <summary>
+    ''' Started without a licence, the main program shows its refusal and the logout question and
+    ''' ends without an exception.
+    ''' </summary>
+    <Fact>
+    Public Sub InicioSinLicencia_TerminaSinExcepcion()
+        Dim aplicacion = Activator.CreateInstance(GetType(FrmRfc_MenuPrincipal).Assembly.GetType("CydaVik.My.MyApplication"), True)
+        aplicacion.GetType().GetMethod("Run", {GetType(String())}).Invoke(aplicacion, {New String() {}})
+        Assert.Contains(avisos, Function(a) a.Contains("UtiKeyDoc no autorizan"))
+        Assert.Contains(avisos, Function(a) a.StartsWith("frmRfc_CerrarSesion"))
+    End Sub
+
+End Class
