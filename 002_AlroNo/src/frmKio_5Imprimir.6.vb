@@ -435,6 +435,9 @@ Partial Public Class frmKio_5Imprimir
         End If
         If bolNuevoCardex Then
             Try
+                ' Mono's read-only grid takes its first row badly while bound (its cursor stays on row 0
+                ' from then on): the row is added unbound and the grid bound again below.
+                If davCardex.Count = 0 Then grdCardex.DataSource = Nothing
                 With davCardex.AddNew
                     .BeginEdit()
                     .Item("aClave") = strPluX
@@ -446,6 +449,7 @@ Partial Public Class frmKio_5Imprimir
                     .Item("aTabIva") = strTabIva
                     .EndEdit()
                 End With
+                grdCardex.DataSource = davCardex
             Catch ex As Exception
                 MessageBox.Show(ex.Message.ToString)
             End Try

@@ -551,6 +551,9 @@ Partial Public Class frmKio_Web
             dapCardex.Fill(dasCardex, "tblGrid")
             davCardex = New DataView
             davCardex = dasCardex.Tables("tblGrid").DefaultView
+            ' The grid is never shown; Mono's DataGrid moves its cursor (CurrentRowIndex) only once
+            ' it has a window.
+            Dim hndGrid As IntPtr = grdCardex.Handle
             grdCardex.DataSource = davCardex
         Catch ex As Exception
             ' An mMet of 0 shows the error and 1 writes it to the log. Any other value drops it

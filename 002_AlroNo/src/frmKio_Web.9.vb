@@ -110,6 +110,9 @@ Partial Public Class frmKio_Web
 
         If bolNuevoCardex Then
             Try
+                ' Mono's read-only grid takes its first row badly while bound (its cursor stays on row 0
+                ' from then on): the row is added unbound and the grid bound again below.
+                If davCardex.Count = 0 Then grdCardex.DataSource = Nothing
                 With davCardex.AddNew
                     .BeginEdit()
                     .Item("aClave") = strPluX
@@ -148,6 +151,7 @@ Partial Public Class frmKio_Web
                     End If
                     .EndEdit()
                 End With
+                grdCardex.DataSource = davCardex
             Catch ex As Exception
                 ' mMet chooses how errors are reported: 0 shows a message box and 1 writes to the
                 ' log. Any other value drops the error.

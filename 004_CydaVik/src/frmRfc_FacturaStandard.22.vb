@@ -276,6 +276,9 @@ Partial Public Class frmRfc_FacturaStandard
    End Sub
    Private Sub Registra_EnGrid2()
       Try
+         ' Mono's read-only grid takes its first row badly while bound (its cursor stays on row 0
+         ' from then on): the row is added unbound and the grid bound again below.
+         If davCardex.Count = 0 Then grdCardex.DataSource = Nothing
          Dim drvCardex As DataRowView = davCardex.AddNew
          With drvCardex
             .BeginEdit()
@@ -291,6 +294,7 @@ Partial Public Class frmRfc_FacturaStandard
             .Item("aCtaPred") = strCtaPred
             .EndEdit()
          End With
+         grdCardex.DataSource = davCardex
       Catch exc As Exception
          ' mMet 0 only shows the message. Any other value also writes it to the error log through
          ' strMsgTim.

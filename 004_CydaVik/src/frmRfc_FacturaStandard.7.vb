@@ -492,6 +492,9 @@ Partial Public Class frmRfc_FacturaStandard
         ' Rows with a zero or negative amount are not added.
         If decUnit <= 0 Then Exit Sub
         Try
+            ' Mono's read-only grid takes its first row badly while bound (its cursor stays on row 0
+            ' from then on): the row is added unbound and the grid bound again below.
+            If davCardex.Count = 0 Then grdCardex.DataSource = Nothing
             Dim drwNuevo As DataRowView = davCardex.AddNew()
             With drwNuevo
                 .BeginEdit()
@@ -519,6 +522,7 @@ Partial Public Class frmRfc_FacturaStandard
                 .Item("aBasIeps") = decBasIeps
                 .EndEdit()
             End With
+            grdCardex.DataSource = davCardex
         Catch ex As Exception
             Logger.Show(ex.Message.ToString, "Mensaje", MessageBoxButtons.OK, MessageBoxIcon.Information)
         End Try

@@ -107,6 +107,29 @@ Public Class GridsMonoTests
     End Sub
 
     ''' <summary>
+    ''' An invoice of several POS tickets (101 for 100 and 102 for 30, as frmRfc_FacMulPdv hands
+    ''' them over) holds each ticket once: subtotal 130.
+    ''' </summary>
+    <Fact>
+    Public Sub FacturaDeVariosTickets_CadaTicketUnaVez()
+        DetrasDeLaLicencia()
+        Using f As New frmRfc_FacturaStandard
+            Abrir(f)
+            For Each ticket In {New Object() {"101", 100D}, New Object() {"102", 30D}}
+                Campo(f, "strFolCta", ticket(0))
+                Campo(f, "strDes", "TICKET " & CStr(ticket(0)))
+                Campo(f, "strCan", "1")
+                Campo(f, "strUni", "PZA")
+                Campo(f, "decUnit", ticket(1))
+                Privado(f, "Registra_EnGridG")
+            Next
+            f.txtCantidad.Text = "1"
+            Privado(f, "Calcula_total")
+            Assert.Equal(130D, CDec(f.GetType().GetField("decSubtotal", BindingFlags.Instance Or BindingFlags.NonPublic).GetValue(f)))
+        End Using
+    End Sub
+
+    ''' <summary>
     ''' A payment receipt with two payments: Borrar on the second removes only that one.
     ''' </summary>
     <Fact>
