@@ -70,9 +70,9 @@ Partial Public Class frmRfc_FacturasReimprime
         lblIva.Text = Format(decIva, "#,##0.00").ToString
         lblTotal.Text = Format(decTotal, "#,##0.00").ToString
         lblReg.Text = davCdx.Count.ToString
-        ' After the loop, the grid returns to the first row and selects it, but only if it has a
-        ' current row.
-        If grdCdx.CurrentRowIndex <> -1 Then
+        ' After the loop, the grid returns to the first row and selects it, but only if it has
+        ' rows.
+        If davCdx.Count > 0 Then
             grdCdx.CurrentRowIndex = 0
             grdCdx.Select(grdCdx.CurrentRowIndex)
         End If

@@ -86,11 +86,16 @@ Public Class GridsMonoTests
     End Sub
 
     ''' <summary>
-    ''' An invoice of two concepts (1 x 100 and 2 x 15) adds up both lines: subtotal 130.
+    ''' An invoice of two concepts (1 x 100 and 2 x 15): its CFDI holds both lines, subtotal 130.
     ''' </summary>
     <Fact>
-    Public Sub FacturaDeDosConceptos_SumaAmbos()
+    Public Sub FacturaDeDosConceptos_ElCfdiLlevaAmbos()
         DetrasDeLaLicencia()
+        Call New dllActualizaBDRfc.claActBDRfc().AutVerRfc(Module1.modstrcnnBDRFC)
+        Module1.mPathCfd = Trabajo & "/cfd/"
+        Directory.CreateDirectory(Module1.mPathCfd)
+        Module1.mCliNom = "CLIENTE"
+        Module1.mCliRfc = "XAXX010101000"
         Using f As New frmRfc_FacturaStandard
             Abrir(f)
             For Each concepto In {New Object() {"1", 100D}, New Object() {"2", 15D}}
@@ -102,8 +107,12 @@ Public Class GridsMonoTests
                 Privado(f, "Registra_EnGrid")
                 Privado(f, "Calcula_total")
             Next
-            Assert.Equal(130D, CDec(f.GetType().GetField("decSubtotal", BindingFlags.Instance Or BindingFlags.NonPublic).GetValue(f)))
+            Privado(f, "CreaCFDI40_XMLWriter")
         End Using
+        Dim cfdi = XDocument.Load(Module1.mPathCfd & "CFDINoTimbrado.xml")
+        Dim c As XNamespace = "http://www.sat.gob.mx/cfd/4"
+        Assert.Equal({"100.0000", "30.0000"}, cfdi.Descendants(c + "Concepto").Select(Function(x) x.Attribute("Importe").Value))
+        Assert.Equal("130.00", cfdi.Root.Attribute("SubTotal").Value)
     End Sub
 
     ''' <summary>
@@ -130,7 +139,25 @@ Public Class GridsMonoTests
     End Sub
 
     ''' <summary>
-    ''' A payment receipt with two payments: Borrar on the second removes only that one.
+    ''' The reprint screen loads an invoice whose concept lines are missing: its totals show and
+    ''' its empty grid is left alone.
+    ''' </summary>
+    <Fact>
+    Public Sub Reimpresion_FacturaSinConceptos()
+        DetrasDeLaLicencia()
+        BasesCydaVik.Ejecutar(BasesCydaVik.Rfc, "INSERT INTO RfcFacturas (RfcFacturas_Factura, RfcFacturas_Rfc, RfcFacturas_Fecha, RfcFacturas_Subtotal, RfcFacturas_Iva, RfcFacturas_Propina, RfcFacturas_RetIva, RfcFacturas_RetIsr, RfcFacturas_StatusFac, RfcFacturas_Tip, RfcFacturas_Cli, RfcFacturas_FeSer, RfcFacturas_IepNet, RfcFacturas_Uuid, RfcFacturas_TipSis, RfcFacturas_FeAdu, RfcFacturas_Mon, RfcFacturas_Tca) VALUES (902, 'XAXX010101000', @p0, 100, 16, 0, 0, 0, '1', 'F', '00001', 'A', 0, 'UUID-902', '0', 'PUE', '0', 1)", Today)
+        Using f As New frmRfc_FacturasReimprime
+            Abrir(f)
+            f.txtFactura.Text = "902"
+            Privado(f, "txtFactura_KeyDown", f.txtFactura, New KeyEventArgs(Keys.Enter))
+            Assert.Equal("0", f.lblReg.Text)
+            Assert.Equal("0.00", f.lblSubtotal.Text)
+        End Using
+    End Sub
+
+    ''' <summary>
+    ''' A payment receipt: its empty grid takes the focus; with two payments, Borrar on the second
+    ''' removes only that one.
     ''' </summary>
     <Fact>
     Public Sub ReciboDePago_BorrarQuitaSoloElRenglonElegido()
@@ -138,6 +165,9 @@ Public Class GridsMonoTests
         BasesCydaVik.Ejecutar(BasesCydaVik.Rfc, "INSERT INTO RfcFacturas (RfcFacturas_Factura, RfcFacturas_Rfc, RfcFacturas_Fecha, RfcFacturas_Subtotal, RfcFacturas_Iva, RfcFacturas_Propina, RfcFacturas_RetIva, RfcFacturas_RetIsr, RfcFacturas_StatusFac, RfcFacturas_Tip, RfcFacturas_Cli, RfcFacturas_FeSer, RfcFacturas_IepNet, RfcFacturas_Uuid, RfcFacturas_TipSis, RfcFacturas_FeAdu, RfcFacturas_Mon, RfcFacturas_Tca) VALUES (901, 'XAXX010101000', @p0, 100, 16, 0, 0, 0, '1', 'F', '00001', 'A', 0, 'UUID-901', '0', 'PPD', '0', 1)", Today)
         Using f As New frmRfc_RecElePago
             Abrir(f)
+            ' The empty grid takes the focus first (as from txtCon).
+            f.grdCdx.Focus()
+            Application.DoEvents()
             f.txtCli.Text = "00001"
             Privado(f, "txtCli_KeyDown", f.txtCli, New KeyEventArgs(Keys.Enter))
             For Each pago In {New String() {"900", "10"}, New String() {"901", "20"}}
