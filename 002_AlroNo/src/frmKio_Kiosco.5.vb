@@ -112,6 +112,9 @@ Partial Public Class frmKio_Kiosco
 
         If bolNuevoCardex = True Then
             Try
+                ' Mono's read-only grid takes its first row badly while bound (its cursor stays on row 0
+                ' from then on): the row is added unbound and the grid bound again below.
+                If davCardex.Count = 0 Then grdCardex.DataSource = Nothing
                 ' EndEdit commits the new row to the view, so Calcula_total counts it.
                 With davCardex.AddNew()
                     .BeginEdit()
@@ -123,6 +126,7 @@ Partial Public Class frmKio_Kiosco
                     .Item("aUnidad") = strUniX
                     .EndEdit()
                 End With
+                grdCardex.DataSource = davCardex
             Catch exc As Exception
                 ' A failed row write is shown, but totals are still recalculated from the rows
                 ' that are there.
