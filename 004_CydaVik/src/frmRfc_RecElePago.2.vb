@@ -300,9 +300,11 @@ Partial Public Class frmRfc_RecElePago
             dapCdx.Fill(dasCdx, "tabCdx")
             davCdx = New DataView
             davCdx = dasCdx.Tables("tabCdx").DefaultView
-            ' The grid is bound to the DataView once it has a row (Registra_EnGrid), so rows added
-            ' or edited through davCdx show directly in the grid.
-            grdCdx.DataSource = If(davCdx.Count > 0, davCdx, Nothing)
+            ' The grid is bound to the DataView, so rows added or edited through davCdx show
+            ' directly in the grid. Rows are added only by Registra_EnGrid, so an empty grid has
+            ' no row to edit when it takes the focus.
+            grdCdx.DataSource = davCdx
+            davCdx.AllowNew = False
         Catch ex As Exception
             MessageBox.Show(ex.Message.ToString)
         Finally
@@ -325,6 +327,7 @@ Partial Public Class frmRfc_RecElePago
                 ' Mono's read-only grid takes its first row badly while bound (its cursor stays on row 0
                 ' from then on): the row is added unbound and the grid bound again below.
                 If davCdx.Count = 0 Then grdCdx.DataSource = Nothing
+                davCdx.AllowNew = True
                 drwCdx = davCdx.AddNew
                 drwCdx.BeginEdit()
 
@@ -341,6 +344,7 @@ Partial Public Class frmRfc_RecElePago
                 drwCdx("aTcaFac") = decTcaFac
                 drwCdx("aMetPagFac") = strMetPagFac
                 drwCdx.EndEdit()
+                davCdx.AllowNew = False
                 grdCdx.DataSource = davCdx
 
             Catch ex As Exception

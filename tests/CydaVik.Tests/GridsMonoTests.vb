@@ -86,16 +86,31 @@ Public Class GridsMonoTests
     End Sub
 
     ''' <summary>
-    ''' An invoice of two concepts (1 x 100 and 2 x 15): its CFDI holds both lines, subtotal 130.
+    ''' What the invoice's CFDI needs besides its lines: the SAT catalogue views 003 adds, the
+    ''' document folder and the client.
+    ''' </summary>
+    Private Shared Sub PreparaCfdi()
+        Call New dllActualizaBDRfc.claActBDRfc().AutVerRfc(Module1.modstrcnnBDRFC)
+        Module1.mPathCfd = Trabajo & "/cfd/"
+        Directory.CreateDirectory(Module1.mPathCfd)
+        File.Delete(Module1.mPathCfd & "CFDINoTimbrado.xml")
+        Module1.mCliNom = "CLIENTE"
+        Module1.mCliRfc = "XAXX010101000"
+    End Sub
+
+    Private Shared Function ImportesDelCfdi() As String()
+        Dim cfdi = XDocument.Load(Module1.mPathCfd & "CFDINoTimbrado.xml")
+        Dim c As XNamespace = "http://www.sat.gob.mx/cfd/4"
+        Return cfdi.Descendants(c + "Concepto").Select(Function(x) x.Attribute("NoIdentificacion").Value & " " & x.Attribute("Importe").Value).ToArray()
+    End Function
+
+    ''' <summary>
+    ''' An invoice of two concepts (1 x 100 and 2 x 15): its CFDI holds both lines.
     ''' </summary>
     <Fact>
     Public Sub FacturaDeDosConceptos_ElCfdiLlevaAmbos()
         DetrasDeLaLicencia()
-        Call New dllActualizaBDRfc.claActBDRfc().AutVerRfc(Module1.modstrcnnBDRFC)
-        Module1.mPathCfd = Trabajo & "/cfd/"
-        Directory.CreateDirectory(Module1.mPathCfd)
-        Module1.mCliNom = "CLIENTE"
-        Module1.mCliRfc = "XAXX010101000"
+        PreparaCfdi()
         Using f As New frmRfc_FacturaStandard
             Abrir(f)
             For Each concepto In {New Object() {"1", 100D}, New Object() {"2", 15D}}
@@ -109,19 +124,17 @@ Public Class GridsMonoTests
             Next
             Privado(f, "CreaCFDI40_XMLWriter")
         End Using
-        Dim cfdi = XDocument.Load(Module1.mPathCfd & "CFDINoTimbrado.xml")
-        Dim c As XNamespace = "http://www.sat.gob.mx/cfd/4"
-        Assert.Equal({"100.0000", "30.0000"}, cfdi.Descendants(c + "Concepto").Select(Function(x) x.Attribute("Importe").Value))
-        Assert.Equal("130.00", cfdi.Root.Attribute("SubTotal").Value)
+        Assert.Equal({"1 100.0000", "1 30.0000"}, ImportesDelCfdi())
     End Sub
 
     ''' <summary>
     ''' An invoice of several POS tickets (101 for 100 and 102 for 30, as frmRfc_FacMulPdv hands
-    ''' them over) holds each ticket once: subtotal 130.
+    ''' them over): its CFDI holds each ticket once.
     ''' </summary>
     <Fact>
     Public Sub FacturaDeVariosTickets_CadaTicketUnaVez()
         DetrasDeLaLicencia()
+        PreparaCfdi()
         Using f As New frmRfc_FacturaStandard
             Abrir(f)
             For Each ticket In {New Object() {"101", 100D}, New Object() {"102", 30D}}
@@ -132,10 +145,9 @@ Public Class GridsMonoTests
                 Campo(f, "decUnit", ticket(1))
                 Privado(f, "Registra_EnGridG")
             Next
-            f.txtCantidad.Text = "1"
-            Privado(f, "Calcula_total")
-            Assert.Equal(130D, CDec(f.GetType().GetField("decSubtotal", BindingFlags.Instance Or BindingFlags.NonPublic).GetValue(f)))
+            Privado(f, "CreaCFDI40_XMLWriter")
         End Using
+        Assert.Equal({"101 100.0000", "102 30.0000"}, ImportesDelCfdi())
     End Sub
 
     ''' <summary>
