@@ -57,6 +57,14 @@ namespace SF_ConectorWS_TypeLib
     internal static class AlmacenPac
     {
         public const string NsCfdi = "http://www.sat.gob.mx/cfd/4";
+        public const string NsCfdi32 = "http://www.sat.gob.mx/cfd/3";
+
+        /// <summary>An attribute by its 4.0 name, else by the lower-camel name CFDI 3.2 gives it (Rfc/rfc).</summary>
+        public static string Atr(XmlElement e, string nombre)
+        {
+            string v = e.GetAttribute(nombre);
+            return v != "" ? v : e.GetAttribute(char.ToLowerInvariant(nombre[0]) + nombre.Substring(1));
+        }
         public const string NsTfd = "http://www.sat.gob.mx/TimbreFiscalDigital";
         public const string FormatoFecha = "yyyy-MM-ddTHH:mm:ss";
 
@@ -116,19 +124,19 @@ namespace SF_ConectorWS_TypeLib
                 var doc = new XmlDocument();
                 doc.Load(ruta);
                 XmlElement c = doc.DocumentElement;
-                var em = (XmlElement)c.GetElementsByTagName("Emisor", NsCfdi)[0];
-                var re = (XmlElement)c.GetElementsByTagName("Receptor", NsCfdi)[0];
+                var em = (XmlElement)c.GetElementsByTagName("Emisor", c.NamespaceURI)[0];
+                var re = (XmlElement)c.GetElementsByTagName("Receptor", c.NamespaceURI)[0];
                 var tfd = (XmlElement)c.GetElementsByTagName("TimbreFiscalDigital", NsTfd)[0];
                 var r = new RegistroCfdi
                 {
                     Ruta = ruta,
                     Uuid = tfd.GetAttribute("UUID"),
-                    EmisorRfc = em.GetAttribute("Rfc"), EmisorNombre = em.GetAttribute("Nombre"),
-                    ReceptorRfc = re.GetAttribute("Rfc"), ReceptorNombre = re.GetAttribute("Nombre"),
-                    Serie = c.GetAttribute("Serie"), Folio = c.GetAttribute("Folio"),
-                    Tipo = c.GetAttribute("TipoDeComprobante"), Moneda = c.GetAttribute("Moneda"),
-                    Total = c.GetAttribute("Total"), TipoCambio = c.GetAttribute("TipoCambio"),
-                    FechaEmision = Fecha(c.GetAttribute("Fecha")),
+                    EmisorRfc = Atr(em, "Rfc"), EmisorNombre = Atr(em, "Nombre"),
+                    ReceptorRfc = Atr(re, "Rfc"), ReceptorNombre = Atr(re, "Nombre"),
+                    Serie = Atr(c, "Serie"), Folio = Atr(c, "Folio"),
+                    Tipo = Atr(c, "TipoDeComprobante"), Moneda = c.GetAttribute("Moneda"),
+                    Total = Atr(c, "Total"), TipoCambio = c.GetAttribute("TipoCambio"),
+                    FechaEmision = Fecha(Atr(c, "Fecha")),
                     FechaTimbradoUtc = AUtc(Fecha(tfd.GetAttribute("FechaTimbrado")))
                 };
                 string canc = Path.ChangeExtension(ruta, ".canc");

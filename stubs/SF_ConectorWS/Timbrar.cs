@@ -4,7 +4,9 @@
 // and the class carries a ProgId for CreateObject. It does the PAC's work locally, from its input:
 //   timbrarCFDI(usuario, password, rutaXml, modo): reads the signed CFDI file, checks that it is a CFDI 4.0
 //     whose Sello verifies (RSA SHA-256) against its Certificado over the cadena original of
-//     cadenaoriginal_4_0.xslt (embedded), adds a tfd:TimbreFiscalDigital 1.1 (new UUID, stamp date in Mexico's
+//     cadenaoriginal_4_0.xslt (embedded), or a CFDI 3.2 whose sello verifies (RSA SHA-1) over that of
+//     install\Cfdi\cadenaoriginal_3_2.xslt (embedded; it gets a TimbreFiscalDigital 1.0 with the attribute
+//     names of its time), adds a tfd:TimbreFiscalDigital 1.1 (new UUID, stamp date in Mexico's
 //     central time, SAT seal made with the stand-in SAT key), keeps the stamped CFDI in the store (AlmacenPac.cs)
 //     and answers <CFDIResultadoCertificacion><resultado> status, mensaje, modo, <resultados> status, mensaje,
 //     UUID, FechaTimbrado, SelloSAT, CertificadoSAT (number), CadenaOriginal (of the stamp), QRCode (PNG in
@@ -69,27 +71,28 @@ namespace SF_ConectorWS_TypeLib
             var doc = new XmlDocument { PreserveWhitespace = true, XmlResolver = null };
             doc.Load(rutaXml);
             XmlElement c = doc.DocumentElement;
-            if (c.LocalName != "Comprobante" || c.NamespaceURI != AlmacenPac.NsCfdi || c.GetAttribute("Version") != "4.0")
+            bool v32 = c.NamespaceURI == AlmacenPac.NsCfdi32 && c.GetAttribute("version") == "3.2";
+            if (c.LocalName != "Comprobante" || !(v32 || (c.NamespaceURI == AlmacenPac.NsCfdi && c.GetAttribute("Version") == "4.0")))
                 return RespuestaTimbrado(modo, "301", "XML mal formado: el documento no es un CFDI 4.0", null);
 
-            string sello = c.GetAttribute("Sello");
+            string sello = AlmacenPac.Atr(c, "Sello");
             X509Certificate2 cert;
             try
             {
-                cert = new X509Certificate2(Convert.FromBase64String(c.GetAttribute("Certificado")));
+                cert = new X509Certificate2(Convert.FromBase64String(AlmacenPac.Atr(c, "Certificado")));
             }
             catch (Exception)
             {
                 return RespuestaTimbrado(modo, "302", "Sello mal formado o inválido: el Certificado no se puede leer", null);
             }
-            if (NumeroCertificado(cert) != c.GetAttribute("NoCertificado"))
+            if (NumeroCertificado(cert) != AlmacenPac.Atr(c, "NoCertificado"))
                 return RespuestaTimbrado(modo, "302", "Sello mal formado o inválido: NoCertificado no corresponde al Certificado", null);
-            var emisor = (XmlElement)c.GetElementsByTagName("Emisor", AlmacenPac.NsCfdi)[0];
-            string rfc = emisor == null ? "" : emisor.GetAttribute("Rfc");
+            var emisor = (XmlElement)c.GetElementsByTagName("Emisor", c.NamespaceURI)[0];
+            string rfc = emisor == null ? "" : AlmacenPac.Atr(emisor, "Rfc");
             if (rfc == "" || cert.Subject.IndexOf(rfc, StringComparison.OrdinalIgnoreCase) < 0)
                 return RespuestaTimbrado(modo, "303", "Sello no corresponde a emisor", null);
 
-            DateTime fecha = AlmacenPac.Fecha(c.GetAttribute("Fecha"));
+            DateTime fecha = AlmacenPac.Fecha(AlmacenPac.Atr(c, "Fecha"));
             DateTime fechaUtc = AlmacenPac.AUtc(fecha);
             if (fechaUtc < cert.NotBefore.ToUniversalTime() || fechaUtc > cert.NotAfter.ToUniversalTime())
                 return RespuestaTimbrado(modo, "305", "La fecha de emisión no está dentro de la vigencia del CSD del Emisor", null);
@@ -97,11 +100,11 @@ namespace SF_ConectorWS_TypeLib
             if (ahora - fecha > TimeSpan.FromHours(72))
                 return RespuestaTimbrado(modo, "401", "El rango de la fecha de generación no debe de ser mayor a 72 horas para la emisión del timbre", null);
 
-            byte[] cadena = Encoding.UTF8.GetBytes(CadenaOriginal(rutaXml));
+            byte[] cadena = Encoding.UTF8.GetBytes(CadenaOriginal(rutaXml, v32 ? "cadenaoriginal_3_2.xslt" : "cadenaoriginal_4_0.xslt"));
             byte[] firma;
             try { firma = Convert.FromBase64String(sello); } catch (FormatException) { firma = new byte[0]; }
             var rsaEmisor = (RSACryptoServiceProvider)cert.PublicKey.Key;
-            if (firma.Length == 0 || !rsaEmisor.VerifyData(cadena, "SHA256", firma))
+            if (firma.Length == 0 || !rsaEmisor.VerifyData(cadena, v32 ? "SHA1" : "SHA256", firma))
                 return RespuestaTimbrado(modo, "302", "Sello mal formado o inválido", null);
 
             foreach (RegistroCfdi r in AlmacenPac.Todos())
@@ -109,37 +112,38 @@ namespace SF_ConectorWS_TypeLib
                 var previo = new XmlDocument();
                 previo.Load(r.Ruta);
                 var t = (XmlElement)previo.GetElementsByTagName("TimbreFiscalDigital", AlmacenPac.NsTfd)[0];
-                if (t.GetAttribute("SelloCFD") == sello)
+                if (AlmacenPac.Atr(t, "SelloCFD") == sello)
                     return RespuestaTimbrado(modo, "307", "El CFDI contiene un timbre previo", previo);
             }
             if (c.GetElementsByTagName("TimbreFiscalDigital", AlmacenPac.NsTfd).Count > 0)
                 return RespuestaTimbrado(modo, "307", "El CFDI contiene un timbre previo que no es de este PAC", null);
 
-            // The stamp.
+            // The stamp (a CFDI 3.2 gets the TimbreFiscalDigital 1.0 of its time, without RfcProvCertif).
             string uuid = Guid.NewGuid().ToString().ToUpperInvariant();
             string fechaTimbrado = ahora.ToString(AlmacenPac.FormatoFecha, CultureInfo.InvariantCulture);
             string noCertSat = LlaveSat.Numero;
-            string cadenaTfd = "||1.1|" + uuid + "|" + fechaTimbrado + "|" + RfcProvCertif + "|" + sello + "|" + noCertSat + "||";
+            string cadenaTfd = v32 ? "||1.0|" + uuid + "|" + fechaTimbrado + "|" + sello + "|" + noCertSat + "||"
+                : "||1.1|" + uuid + "|" + fechaTimbrado + "|" + RfcProvCertif + "|" + sello + "|" + noCertSat + "||";
             string selloSat = Convert.ToBase64String(LlaveSat.Firmar(Encoding.UTF8.GetBytes(cadenaTfd)));
 
-            var complemento = (XmlElement)c.GetElementsByTagName("Complemento", AlmacenPac.NsCfdi)[0];
+            var complemento = (XmlElement)c.GetElementsByTagName("Complemento", c.NamespaceURI)[0];
             if (complemento == null)
             {
-                complemento = doc.CreateElement("cfdi", "Complemento", AlmacenPac.NsCfdi);
-                var addenda = c.GetElementsByTagName("Addenda", AlmacenPac.NsCfdi)[0];
+                complemento = doc.CreateElement("cfdi", "Complemento", c.NamespaceURI);
+                var addenda = c.GetElementsByTagName("Addenda", c.NamespaceURI)[0];
                 if (addenda != null) c.InsertBefore(complemento, addenda); else c.AppendChild(complemento);
             }
             XmlElement tfd = doc.CreateElement("tfd", "TimbreFiscalDigital", AlmacenPac.NsTfd);
             XmlAttribute ubicacion = doc.CreateAttribute("xsi", "schemaLocation", "http://www.w3.org/2001/XMLSchema-instance");
-            ubicacion.Value = AlmacenPac.NsTfd + " http://www.sat.gob.mx/sitio_internet/cfd/TimbreFiscalDigital/TimbreFiscalDigitalv11.xsd";
+            ubicacion.Value = AlmacenPac.NsTfd + " http://www.sat.gob.mx/sitio_internet/cfd/TimbreFiscalDigital/" + (v32 ? "TimbreFiscalDigital.xsd" : "TimbreFiscalDigitalv11.xsd");
             tfd.Attributes.Append(ubicacion);
-            tfd.SetAttribute("Version", "1.1");
+            tfd.SetAttribute(v32 ? "version" : "Version", v32 ? "1.0" : "1.1");
             tfd.SetAttribute("UUID", uuid);
             tfd.SetAttribute("FechaTimbrado", fechaTimbrado);
-            tfd.SetAttribute("RfcProvCertif", RfcProvCertif);
-            tfd.SetAttribute("SelloCFD", sello);
-            tfd.SetAttribute("NoCertificadoSAT", noCertSat);
-            tfd.SetAttribute("SelloSAT", selloSat);
+            if (!v32) tfd.SetAttribute("RfcProvCertif", RfcProvCertif);
+            tfd.SetAttribute(v32 ? "selloCFD" : "SelloCFD", sello);
+            tfd.SetAttribute(v32 ? "noCertificadoSAT" : "NoCertificadoSAT", noCertSat);
+            tfd.SetAttribute(v32 ? "selloSAT" : "SelloSAT", selloSat);
             complemento.AppendChild(tfd);
 
             doc.Save(AlmacenPac.RutaCfdi(uuid));
@@ -148,11 +152,11 @@ namespace SF_ConectorWS_TypeLib
             return RespuestaTimbrado(modo, "200", "CFDI timbrado", guardado);
         }
 
-        /// <summary>The cadena original of the CFDI in the file, by the embedded XSLT.</summary>
-        internal static string CadenaOriginal(string rutaXml)
+        /// <summary>The cadena original of the CFDI in the file, by the embedded XSLT (4.0, or 3.2 from install\Cfdi).</summary>
+        internal static string CadenaOriginal(string rutaXml, string xsltNombre = "cadenaoriginal_4_0.xslt")
         {
             var xslt = new XslCompiledTransform();
-            using (Stream s = typeof(TimbrarClass).Assembly.GetManifestResourceStream("cadenaoriginal_4_0.xslt"))
+            using (Stream s = typeof(TimbrarClass).Assembly.GetManifestResourceStream(xsltNombre))
             using (XmlReader r = XmlReader.Create(s))
                 xslt.Load(r);
             var salida = new StringWriter();
@@ -185,17 +189,18 @@ namespace SF_ConectorWS_TypeLib
                 {
                     XmlElement c = timbrado.DocumentElement;
                     var tfd = (XmlElement)c.GetElementsByTagName("TimbreFiscalDigital", AlmacenPac.NsTfd)[0];
-                    var em = (XmlElement)c.GetElementsByTagName("Emisor", AlmacenPac.NsCfdi)[0];
-                    var re = (XmlElement)c.GetElementsByTagName("Receptor", AlmacenPac.NsCfdi)[0];
-                    string uuid = tfd.GetAttribute("UUID"), sello = tfd.GetAttribute("SelloCFD");
+                    var em = (XmlElement)c.GetElementsByTagName("Emisor", c.NamespaceURI)[0];
+                    var re = (XmlElement)c.GetElementsByTagName("Receptor", c.NamespaceURI)[0];
+                    string uuid = tfd.GetAttribute("UUID"), sello = AlmacenPac.Atr(tfd, "SelloCFD");
+                    string version = AlmacenPac.Atr(tfd, "Version"), rfcProv = tfd.GetAttribute("RfcProvCertif");
                     w.WriteElementString("UUID", uuid);
                     w.WriteElementString("FechaTimbrado", tfd.GetAttribute("FechaTimbrado"));
-                    w.WriteElementString("SelloSAT", tfd.GetAttribute("SelloSAT"));
-                    w.WriteElementString("CertificadoSAT", tfd.GetAttribute("NoCertificadoSAT"));
-                    w.WriteElementString("CadenaOriginal", "||1.1|" + uuid + "|" + tfd.GetAttribute("FechaTimbrado") + "|" +
-                        tfd.GetAttribute("RfcProvCertif") + "|" + sello + "|" + tfd.GetAttribute("NoCertificadoSAT") + "||");
+                    w.WriteElementString("SelloSAT", AlmacenPac.Atr(tfd, "SelloSAT"));
+                    w.WriteElementString("CertificadoSAT", AlmacenPac.Atr(tfd, "NoCertificadoSAT"));
+                    w.WriteElementString("CadenaOriginal", "||" + version + "|" + uuid + "|" + tfd.GetAttribute("FechaTimbrado") + "|" +
+                        (rfcProv == "" ? "" : rfcProv + "|") + sello + "|" + AlmacenPac.Atr(tfd, "NoCertificadoSAT") + "||");
                     string qr = "https://verificacfdi.facturaelectronica.sat.gob.mx/default.aspx?id=" + uuid +
-                        "&re=" + em.GetAttribute("Rfc") + "&rr=" + re.GetAttribute("Rfc") + "&tt=" + c.GetAttribute("Total") +
+                        "&re=" + AlmacenPac.Atr(em, "Rfc") + "&rr=" + AlmacenPac.Atr(re, "Rfc") + "&tt=" + AlmacenPac.Atr(c, "Total") +
                         "&fe=" + (sello.Length > 8 ? sello.Substring(sello.Length - 8) : sello);
                     w.WriteElementString("QRCode", CodigoQr(qr));
                     w.WriteElementString("CFDI", timbrado.OuterXml);
