@@ -124,6 +124,7 @@ Partial Public Class frmKio_AltCli
                     "," & PreparaStr("") & _
                     "," & PreparaStr("") & _
                     "," & PreparaStr("") & _
+                    "," & PreparaStr("") & _
                     ")"
 
 
@@ -179,7 +180,7 @@ Partial Public Class frmKio_AltCli
         mCliDom = ctxtDomicilio.Text
         mCliNum = txtNum.Text
         mCliCol = ctxtColonia.Text
-        mCliCiu = Module1.modNombreCiudad
+        mCliCiu = strCiuX
         mCliEdo = Module1.mCliEdo
         mCliCp = ctxtCp.Text
         mCliEma = ctxtEmail.Text

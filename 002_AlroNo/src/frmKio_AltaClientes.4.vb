@@ -112,6 +112,7 @@ Partial Public Class frmKio_AltaClientes
                                                                    PreparaStr("") & "," & _
                                                                    PreparaStr("") & "," & _
                                                                    PreparaStr("") & "," & _
+                                                                   PreparaStr("") & "," & _
                                                                    PreparaStr("") & ")"
 
                 dapClientes.InsertCommand = New SqlCommand(strClientes, cnnBDRfc)

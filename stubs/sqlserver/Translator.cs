@@ -545,8 +545,9 @@ public class Translator
             var list = InsertColumns(table);
             if (list != null && list.Count > 0)
             {
-                // positional: SQL Server leaves IDENTITY columns out; supply as many columns as values given
+                // positional: SQL Server leaves IDENTITY columns out; a short VALUES list is its Msg 213
                 int given = CountValues(i);
+                if (given > 0 && given < list.Count && t[i].Is("VALUES")) throw new TsqlException("Column name or number of supplied values does not match table definition.", 213);
                 if (given > 0 && given < list.Count) list = list.Take(given).ToList();
                 cols = " (" + string.Join(",", list.Select(Q)) + ")";
             }
