@@ -442,6 +442,7 @@ Partial Public Class frmKio_5Imprimir
                     Catch ex As Exception
                         mRegFis = ""
                     End Try
+                    mRegFisEmp = mRegFis
 
                     Try
                         mForPag = darParametros.GetString(75).Trim

@@ -148,6 +148,7 @@ Partial Public Class frmKio_5Imprimir
         Catch nEx As Exception
         End Try
 
+        strReferencia = mFeSer & mFac & " " & mFec & " " & mCli
         strDocXml = mPathCfd & strReferencia & ".xml"
 
     End Sub

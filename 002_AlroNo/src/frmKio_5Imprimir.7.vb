@@ -211,7 +211,7 @@ Partial Public Class frmKio_5Imprimir
         Dim docXml As New Xml.XmlDocument()
         docXml.Load(strDocXml)
         attCol = docXml.GetElementsByTagName("Comprobante", "http://www.sat.gob.mx/cfd/3").Item(0).Attributes()
-        attCol.Item("folio").Value = CStr(intFolio)
+        attCol("folio").Value = CStr(intFolio)
         docXml.Save(strDocXml)
     End Sub
     Private Sub Actualizar_Correo()

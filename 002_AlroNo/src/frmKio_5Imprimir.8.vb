@@ -255,7 +255,7 @@ Partial Public Class frmKio_5Imprimir
             ' An empty payment account is stored as "0000".
             If Len(mCtaPag) = 0 Then mCtaPag = "0000"
 
-            ' The INSERT lists 43 values by position with no column names, so they must stay in
+            ' The INSERT lists 50 values by position with no column names, so they must stay in
             ' the table's column order. Blank values go in as NULL, and the type "F" is what
             ' Carga_Facturas filters on, so this invoice counts toward the yearly total.
             strFacturas = "INSERT INTO RfcFacturas VALUES (" _
@@ -301,6 +301,13 @@ Partial Public Class frmKio_5Imprimir
             & PreparaStr("0") & "," _
             & PreparaStr(strFechaG) & "," _
             & PreparaStr(0) & "," _
+            & PreparaStr("0") & "," _
+            & PreparaStr(0) & "," _
+            & PreparaStr(0) & "," _
+            & PreparaStr(0) & "," _
+            & PreparaStr(0) & "," _
+            & PreparaStr(0) & "," _
+            & PreparaStr("0") & "," _
             & PreparaStr("0") & ")"
 
             'Fe 17/Ago/2010

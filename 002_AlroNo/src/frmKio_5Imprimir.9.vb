@@ -9,6 +9,7 @@ Partial Public Class frmKio_5Imprimir
         mFeFecDoc = Format(dtpFecha.Value.Date, "yyyy-MM-dd") + "T" + Format(TimeOfDay, "HH:mm:ss")
         mFac = lblFactura.Text.Trim
         mCli = lblNombre.Text.Trim
+        Nombre_ArchivoXml()
         ' The first character of mVecRfc switches electronic invoicing on; otherwise the signature
         ' and original chain are cleared.
         If Mid(mVecRfc, 1, 1) = "1" Then
