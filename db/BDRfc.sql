@@ -632,7 +632,10 @@ SELECT f.RfcFacturas_Factura AS aNumeroFactura, f.RfcFacturas_Rfc AS aRfc, f.Rfc
        CAST(0 AS decimal(18,6)) AS aIvaTasaCuota, CAST(0 AS decimal(18,2)) AS aIsrRet,
        CAST(0 AS decimal(18,2)) AS aIvaRet, p.RfcConceptos_CtaPredial AS aCtaPred, '-' AS aDescuento,
        k.RfcCardex_Cantidad * k.RfcCardex_Unitario AS aExtension, f.RfcFacturas_Dsc AS aDsc,
-       k.RfcCardex_IepNet AS aIepsNet, k.RfcCardex_Factura AS aFactura
+       k.RfcCardex_IepNet AS aIepsNet, k.RfcCardex_Factura AS aFactura,
+       k.RfcCardex_ClaveConcepto AS aClaveConcepto, '-' AS aImpuesto2, '-' AS aTipoFactor2,
+       '-' AS aTasaOcuota2, '-' AS aImporte2, CAST(0 AS decimal(18,6)) AS aBas16,
+       CAST(0 AS decimal(18,6)) AS aBas8, CAST(0 AS decimal(18,6)) AS aBas0
 FROM RfcFacturas AS f
 INNER JOIN RfcClientes AS c ON c.RfcClientes_Cli = f.RfcFacturas_Cli
 LEFT OUTER JOIN RfcCardex AS k ON k.RfcCardex_Factura = f.RfcFacturas_Factura
@@ -665,13 +668,12 @@ SELECT RfcCardex.RfcCardex_ClaveConcepto AS aClave, RfcCardex.RfcCardex_Descripc
        RfcCardex.RfcCardex_ImpNet AS aImpNet, RfcCardex.RfcCardex_IvaNet AS aIvaNet,
        RfcCardex.RfcCardex_IepNet AS aIepNet, RfcCardex.RfcCardex_TabIeps AS aTabIeps,
        RfcCardex.RfcCardex_PorIva AS aPorIva, RfcCardex.RfcCardex_PorIep AS aPorIep, '-' AS aImpuesto2,
-       '-' AS aTipoFactor2, '-' AS aTasaOcuota2, '-' AS aImporte2, RfcFacturas.RfcFacturas_Factura AS aFol,
+       '-' AS aTipoFactor2, '-' AS aTasaOcuota2, '-' AS aImporte2,
        RfcFacturas.RfcFacturas_FeAdu AS aFeAdu, RfcFacturas.RfcFacturas_Fecha AS aFecha,
        RfcFacturas.RfcFacturas_FolioNota AS aFolioNota, RfcClientes.RfcClientes_Nombre AS aNombre,
        RfcFacturas.RfcFacturas_Propina AS aPropina, RfcFacturas.RfcFacturas_Rfc AS aRfc,
        RfcFacturas.RfcFacturas_Subtotal AS aSubtotal,
-       COALESCE(RfcFacturas.RfcFacturas_Subtotal, 0) + COALESCE(RfcFacturas.RfcFacturas_Iva, 0) AS aTotal,
-       '-' AS aLoc
+       COALESCE(RfcFacturas.RfcFacturas_Subtotal, 0) + COALESCE(RfcFacturas.RfcFacturas_Iva, 0) AS aTotal
 FROM RfcCardex
 INNER JOIN RfcFacturas ON RfcCardex.RfcCardex_Factura = RfcFacturas.RfcFacturas_Factura
 LEFT OUTER JOIN RfcClientes ON RfcClientes.RfcClientes_Cli = RfcFacturas.RfcFacturas_Cli

@@ -252,6 +252,7 @@ Partial Public Class frmKio_Kiosco
         End If
         ' This check runs whether or not Cedis mode is on.
         If Not ModuleCedis.RevisaBdRfcClientesCreditoRango() Then End
+        If Not ModuleCedis.RevisaBdRfcParametros() Then End
 
         ' modSistema changes to "41" only after the year has been read with "20", so this order
         ' must be kept.

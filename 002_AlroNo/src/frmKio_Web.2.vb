@@ -612,7 +612,7 @@ Partial Public Class frmKio_Web
                 cnnBDRFC2.Close()
                 cnnBDRFC2.Dispose()
                 Me.Close()
-
+                Exit Sub
             End If
         End If
 

@@ -29,7 +29,6 @@ Partial Public Class frmKio_Web
         dapCardex = New SqlDataAdapter
         grdCardex.DataSource = Nothing
         Carga_FormatoGrid()
-        Carga_DatosClientes()
         Carga_DatosRfcPlu()
         Carga_DatosRfcSku()
 
@@ -79,6 +78,7 @@ Partial Public Class frmKio_Web
             Module1.dateSemIni = dateSemIni
             Module1.dateSemFin = dateSemFin
         End If
+        Carga_DatosClientes()
 
         If mRangoFechasCli = "00000" Then
             strMsgLog = "Facturacion de todos los clientes activos para factura de credito semanal."
@@ -390,7 +390,6 @@ Partial Public Class frmKio_Web
         Next
 
         Dim davcardexx As DataView = New DataView(dtNew)     'copia de datatable de notas a imprimir o facturar
-        lstTktFacSem = New List(Of Integer)
 
         Dim intP As Integer = 0
         PB1.Maximum = lstFacClientesSemanal.Count
@@ -437,10 +436,9 @@ Partial Public Class frmKio_Web
                         strLocPdv = intR
                         ctxtFolio.Text = "0"
                         ctxtFolio.Enabled = False
+                        ' Only this client's and location's folios are marked with its invoice.
+                        lstTktFacSem = New List(Of Integer)
                         For intY As Integer = 0 To davCardex.Count - 1
-                            ' lstTktFacSem is created once before the client loop and only ever
-                            ' grows, so each MarcarTkt call receives every folio gathered so far
-                            ' for all clients and locations.
                             If Not lstTktFacSem.Contains(CInt(davCardex(intY)("aFol"))) Then
                                 lstTktFacSem.Add(CInt(davCardex(intY)("aFol")))
                             End If

@@ -385,6 +385,7 @@ Partial Public Class frmKio_Web
         Return result
     End Function
     Private Sub PicCfd_DoubleClick(sender As Object, e As EventArgs) Handles PicCfd.DoubleClick
+        tmrPicCfd.Stop()
         ' This prevents a second weekly run from starting while one is still in progress.
         If BGWFacSem.IsBusy Then
             Exit Sub

@@ -303,11 +303,21 @@ Partial Public Class frmKio_Web
         End If
     End Sub
 
+    Private WithEvents tmrPicCfd As New Timer
+
     ''' <summary>
     ''' Consulta de clientes desde el logo CFD, como en frmKio_Kiosco y frmKio_5Imprimir: abre
-    ''' frmKio_ConCli y carga el cliente elegido.
+    ''' frmKio_ConCli con los clientes del RFC capturado y carga el cliente elegido. Se abre al
+    ''' pasar el tiempo de doble clic, para que un doble clic llegue a PicCfd_DoubleClick.
     ''' </summary>
     Private Sub PicCfd_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles PicCfd.Click
+        tmrPicCfd.Interval = SystemInformation.DoubleClickTime
+        tmrPicCfd.Start()
+    End Sub
+
+    Private Sub tmrPicCfd_Tick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles tmrPicCfd.Tick
+        tmrPicCfd.Stop()
+        mCliRfc = txtRfc.Text.Trim
         Cursor.Current = Cursors.WaitCursor
         Dim frmNew As New frmKio_ConCli()
         frmNew.ShowDialog()
