@@ -202,6 +202,8 @@ Public Class KioWebTrabajosTests
         Module1.modAutorizaciones = New String("1"c, 100)
         Module1.modCnx = 0
         Module1.mMet = 0
+        Module1.mPathRfc = Trabajo & "\TrfRfc"
+        Module1.mstrPathRfc = Trabajo & "\TrfRfc"
         Dim k As New frmKio_Kiosco
         Assert.True(ModuleCedis.RevisaBdRfcClientesCreditoRango())
         Assert.True(ModuleCedis.RevisaBdRfcParametros())
