@@ -728,7 +728,7 @@ SELECT f.RfcFacturas_Rfc AS aRfc, c.RfcClientes_Nombre AS aNom, f.RfcFacturas_Fe
            - COALESCE(f.RfcFacturas_RetIsr, 0) + COALESCE(f.RfcFacturas_IepNet, 0) AS aTot,
        f.RfcFacturas_StatusFac AS aSta, '-' AS aIet, f.RfcFacturas_FePed AS aPedImp,
        f.RfcFacturas_FeFei AS aFecImp, f.RfcFacturas_FeAdu AS aAduImp, f.RfcFacturas_FeCanc AS aFecCanc,
-       '-' AS aMesCanc, f.RfcFacturas_Tip AS aTip, f.RfcFacturas_IepNet AS aIepNet
+       CAST(MONTH(f.RfcFacturas_Fecha) AS varchar(2)) AS aMesCanc, f.RfcFacturas_Tip AS aTip, f.RfcFacturas_IepNet AS aIepNet
 FROM RfcFacturas AS f
 LEFT OUTER JOIN RfcClientes AS c ON c.RfcClientes_Cli = f.RfcFacturas_Cli
 GO
@@ -746,7 +746,11 @@ SELECT c.RfcCdxPag_Fol AS aFol, c.RfcCdxPag_Fac AS aFac, c.RfcCdxPag_Ser AS aSer
        c.RfcCdxPag_Cli AS aCli, c.RfcCdxPag_Cli AS aCliFac, c.RfcCdxPag_Uuid AS aUuidFac,
        c.RfcCdxPag_Mon AS aMonFac, c.RfcCdxPag_Tca AS aTcaFac, c.RfcCdxPag_MetPag AS aMetPagFac,
        c.RfcCdxPag_AplIva AS aAplIva, d.RfcDocPag_Fec AS aFec, d.RfcDocPag_Cli AS aPagCli,
-       d.RfcDocPag_Des AS aDes, d.RfcDocPag_NumOpe AS aNumOpe, d.RfcDocPag_Imp AS aImp
+       d.RfcDocPag_Des AS aDes, d.RfcDocPag_NumOpe AS aNumOpe, CAST('' AS varchar(100)) AS aImp,
+       d.RfcDocPag_BcoEmi AS aBcoEmi, d.RfcDocPag_BcoRec AS aBcoRec, CAST('' AS varchar(100)) AS aBas,
+       CAST('' AS varchar(100)) AS aIva, CAST('' AS varchar(100)) AS aTipFac, CAST('' AS varchar(100)) AS aTasCuo,
+       d.RfcDocPag_CadOriCerSat AS aCadOriCerSat, d.RfcDocPag_SelloSat AS aSelloSat,
+       d.RfcDocPag_SelloCfd AS aFeSelDig, d.RfcDocPag_Qrc AS aQrc, CAST(NULL AS varbinary(max)) AS aJpg
 FROM RfcCdxPag AS c
 LEFT OUTER JOIN RfcDocPag AS d ON d.RfcDocPag_Fol = c.RfcCdxPag_Fol
 GO

@@ -928,6 +928,7 @@ Siguiente:
     ''' ready for Asignar_Grid.
     ''' </summary>
     Private Sub Leer_Grid()
+        Alta_vwAfs()
 
         Try
             'Grid principal

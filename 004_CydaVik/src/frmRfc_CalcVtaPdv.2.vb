@@ -493,13 +493,15 @@ Partial Public Class frmRfc_CalcVtaPdv
                 If mbol5000 Then
                     ' All three are cleared first, so an empty list includes no payment type. For
                     ' example, " 91, 93" checks 91 and 93; blanks are trimmed and unknown codes
-                    ' ignored.
+                    ' ignored. The list is split before clearing, since each box's handler
+                    ' rewrites mMetIncludedPayments.
+                    Dim pagos() As String = mMetIncludedPayments.Split(New Char() {","c}, StringSplitOptions.RemoveEmptyEntries)
                     chk91.Checked = False
                     chk92.Checked = False
                     chk93.Checked = False
                     Dim pment As String
                     Dim curPayment As String
-                    For Each pmentVar As String In mMetIncludedPayments.Split(New Char() {","c}, StringSplitOptions.RemoveEmptyEntries)
+                    For Each pmentVar As String In pagos
                         pment = pmentVar
                         curPayment = pment.Trim
                         Select Case curPayment

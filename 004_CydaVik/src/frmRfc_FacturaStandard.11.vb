@@ -563,7 +563,7 @@ Partial Public Class frmRfc_FacturaStandard
     Private Sub Actualiza_DatosCdx()
 
         Try
-            cmdDatos = New SqlCommand(strDatos, cnnBDRFC)
+            cmdDatos = dapFacturas.InsertCommand
             cmdDatos.ExecuteNonQuery()
         Catch ex As Exception
             Logger.Show("Error al actualizar datos: " & ex.Message, "Error", MessageBoxButtons.OK, MessageBoxIcon.Error)

@@ -157,8 +157,6 @@ Partial Public Class frmRfc_FacturaStandard
         dapFacturas.InsertCommand.Parameters.AddWithValue("@Ieps", decIeps)
         ' Every line written from this form gets type "00".
         dapFacturas.InsertCommand.Parameters.AddWithValue("@Tipo", "00")
-        ' The SQL text alone is copied; the values live only in
-        ' dapFacturas.InsertCommand.Parameters.
         strDatos = strFacturas
         Actualiza_DatosCdx()
 

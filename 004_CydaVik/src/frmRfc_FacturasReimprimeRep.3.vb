@@ -78,7 +78,7 @@ Partial Public Class frmRfc_FacturasReimprimeRep
                 If Respuesta = MsgBoxResult.Yes Then
                     Cursor.Current = Cursors.WaitCursor
                     mFac = txtFactura.Text.Trim
-                    mFec = lblFecha.Text
+                    mFec = Format(CDate(lblFecha.Text), "dd-MM-yyyy")
                     mCli = lblNombre.Text.Trim()
                     ' Removes characters that Windows does not allow in file names, because mCli
                     ' becomes part of the PDF file name.

@@ -272,7 +272,6 @@ Partial Public Class frmRfc_RecElePago
     ''' cliente, y el encabezado en RfcDocPag.
     ''' </summary>
     Private Sub Grabar_factura()
-        Genera_Folio()
         If Len(intFolio.ToString) > modintDigFac Then modintDigFac = 8
         mFac = StrDup(modintDigFac - Len(intFolio.ToString), "0") & intFolio.ToString
         mFec = Format(dtpFec.Value.Date, "dd-MM-yyyy")
@@ -296,9 +295,10 @@ Partial Public Class frmRfc_RecElePago
         strFac = "INSERT INTO RfcDocPag (RfcDocPag_Fol, RfcDocPag_FeSer, RfcDocPag_Fec, RfcDocPag_Cli, RfcDocPag_Imp, " &
                  "RfcDocPag_Des, RfcDocPag_Mon, RfcDocPag_Tca, RfcDocPag_FecCert, RfcDocPag_CertSat, RfcDocPag_CadOriCerSat, " &
                  "RfcDocPag_SelloSat, RfcDocPag_Qrc, RfcDocPag_Uuid, RfcDocPag_ForPag, RfcDocPag_CliNom, RfcDocPag_CliRfc, RfcDocPag_NumOpe, " &
-                 "RfcDocPag_FecPag, RfcDocPag_Sta, RfcDocPag_SelloCfd, RfcDocPag_MetPag, RfcDocPag_CliEma) VALUES " &
+                 "RfcDocPag_FecPag, RfcDocPag_Sta, RfcDocPag_SelloCfd, RfcDocPag_MetPag, RfcDocPag_CliEma, RfcDocPag_RfcEmi, RfcDocPag_BcoEmi, " &
+                 "RfcDocPag_CtaEmi, RfcDocPag_RfcRec, RfcDocPag_BcoRec, RfcDocPag_CtaRec) VALUES " &
                  "(@Fol, @FeSer, @Fec, @Cli, @Imp, @Des, @Mon, @Tca, @FecCert, @CertSat, @CadOri, @SelloSat, @Qrc, @Uuid, @ForPag, " &
-                 "@CliNom, @CliRfc, @NumOpe, @FecPag, @Sta, @SelloCfd, @MetPag, @CliEma)"
+                 "@CliNom, @CliRfc, @NumOpe, @FecPag, @Sta, @SelloCfd, @MetPag, @CliEma, @RfcEmi, @BcoEmi, @CtaEmi, @RfcRec, @BcoRec, @CtaRec)"
         Try
             cnnBDRFC.ConnectionString = modstrcnnBDRFC
             cnnBDRFC.Open()
@@ -326,6 +326,12 @@ Partial Public Class frmRfc_RecElePago
                 cmd.Parameters.AddWithValue("@SelloCfd", If(mFeSelDig, ""))
                 cmd.Parameters.AddWithValue("@MetPag", "PPD pago en parcialidades o diferido")
                 cmd.Parameters.AddWithValue("@CliEma", If(strEmail1, "").Trim)
+                cmd.Parameters.AddWithValue("@RfcEmi", txtRfcBcoEmi.Text.Trim)
+                cmd.Parameters.AddWithValue("@BcoEmi", txtNomBcoEmi.Text.Trim)
+                cmd.Parameters.AddWithValue("@CtaEmi", txtCtaBcoEmi.Text.Trim)
+                cmd.Parameters.AddWithValue("@RfcRec", txtRfcBcoRec.Text.Trim)
+                cmd.Parameters.AddWithValue("@BcoRec", txtNomBcoRec.Text.Trim)
+                cmd.Parameters.AddWithValue("@CtaRec", txtCtaBcoRec.Text.Trim)
                 cmd.ExecuteNonQuery()
             End Using
         Catch ex As Exception

@@ -119,7 +119,7 @@ Public Class MenuPrincipalTests
     End Sub
 
     ''' <summary>The globals FrmRfc_MenuPrincipal's Load leaves set once its checks pass.</summary>
-    Private Shared Sub DetrasDeLaLicencia()
+    Friend Shared Sub DetrasDeLaLicencia()
         Module1.mMet = 0
         Module1.modAccesoAutorizado = True
         Module1.modSvrSql = "127.0.0.1,1433"
@@ -164,22 +164,25 @@ Public Class MenuPrincipalTests
     End Sub
 
     ''' <summary>What the menu's Load runs after its checks, before the user picks an option.</summary>
-    Private Shared Sub PreparaMenu(menu As FrmRfc_MenuPrincipal, errores As List(Of String))
+    Friend Shared Sub PreparaMenu(menu As FrmRfc_MenuPrincipal, errores As List(Of String))
         If Not RevisaBdRfcSucSer() Then errores.Add("RevisaBdRfcSucSer")
         If Not RevisaBdRfcTkt() Then errores.Add("RevisaBdRfcTkt")
         If Not RevisaBdRfcSucSerLocCredCont() Then errores.Add("RevisaBdRfcSucSerLocCredCont")
         RevisaBdRfc_FgCaj(True)
         ModuleCtaPtr.RevisarPtrSizes()
+        Dim actualiza = CType(menu.GetType().GetField("ActualizaBDRfc", BindingFlags.Instance Or BindingFlags.NonPublic).GetValue(menu), dllActualizaBDRfc.claActBDRfc)
+        If actualiza.AutVerRfc(Module1.modstrcnnBDRFC) Then errores.Add("AutVerRfc")
         If Not RevisaBdRfcClientesCreditoRango() Then errores.Add("RevisaBdRfcClientesCreditoRango")
         If Not RevisaBdRfc_Cta() Then errores.Add("RevisaBdRfc_Cta")
         If Not RevisaBdCxC_Dox() Then errores.Add("RevisaBdCxC_Dox")
         Privado(menu, "Carga_Combos")
         Privado(menu, "Leer_Parametros")
         Privado(menu, "Verifica_Version")
+        If Not RevisaBdRfcParametros() Then errores.Add("RevisaBdRfcParametros")
         Privado(menu, "Leer_Parametros")
     End Sub
 
-    Private Shared Sub Privado(objeto As Object, nombre As String, ParamArray argumentos() As Object)
+    Friend Shared Sub Privado(objeto As Object, nombre As String, ParamArray argumentos() As Object)
         Dim m = objeto.GetType().GetMethod(nombre, BindingFlags.Instance Or BindingFlags.NonPublic Or BindingFlags.Public)
         m.Invoke(objeto, argumentos)
     End Sub
