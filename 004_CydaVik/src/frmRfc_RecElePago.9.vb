@@ -217,6 +217,7 @@ Partial Public Class frmRfc_RecElePago
         mFec = Format(dtpFec.Value.Date, "dd-MM-yyyy").ToString
         mMetPagDes = "PPD pago en parcialidades o diferido"
 
+        Asignar_EmisorReceptor()
         For intI = 0 To davFac.Count - 1
             davFac.Item(intI)("aBcoEmi") = strBcoEmi
             davFac.Item(intI)("aBcoRec") = mNomBcoRec
