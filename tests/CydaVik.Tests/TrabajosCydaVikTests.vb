@@ -1,0 +1,433 @@
+Imports System.Data.SqlClient
+Imports System.IO
+Imports System.Net
+Imports System.Net.Sockets
+Imports System.Reflection
+Imports Xunit
+Imports CydaVik
+
+''' <summary>
+''' The jobs after stamping, behind the licence as MenuPrincipalTests begins: an invoice of two
+''' concepts, a payment receipt of two invoices, the monthly report, the reprints, the PAC audit
+''' and the unattended global invoice. Signing uses a test CSD made with openssl; the PAC
+''' connector stand-in stamps in-process and stubs/pacws and stubs/smtp run beside. It works in
+''' /V (its SierraDocs is /V/SierraDocs).
+''' </summary>
+Public Class TrabajosCydaVikTests
+    Implements IClassFixture(Of BasesCydaVik), IDisposable
+
+    Private Const Trabajo As String = "/V"
+    Private Const Csd As String = "/tmp/cydavik-csd"
+    Private Const NumCer As String = "30001000000500000001"
+    Private Const PswCsd As String = "12345678a"
+    Private Const RfcEmisor As String = "EKU9003173C9"
+    Private Const Buzon As String = "/tmp/cydavik-smtp"
+    Private ReadOnly carpetaAnterior As String = Directory.GetCurrentDirectory()
+
+    ''' <summary>Message boxes the forms raise, answered Yes/OK by the timer and kept here.</summary>
+    Private ReadOnly avisos As New List(Of String)
+    Private ReadOnly cerrador As New Timer With {.Interval = 200}
+    Private ReadOnly formas As New List(Of Form)
+
+    Public Sub New(bases As BasesCydaVik)
+        If Directory.Exists(Trabajo) Then Directory.Delete(Trabajo, True)
+        Directory.CreateDirectory(Trabajo & "/SierraDocs")
+        Directory.SetCurrentDirectory(Trabajo)
+        AddHandler Application.ThreadException, alError
+        AddHandler cerrador.Tick,
+            Sub()
+                For Each abierta As Form In Application.OpenForms.Cast(Of Form)().ToList()
+                    If Not formas.Contains(abierta) AndAlso abierta.Modal Then
+                        Dim texto = abierta.GetType().GetField("msgbox_text", BindingFlags.Instance Or BindingFlags.NonPublic)
+                        avisos.Add(If(texto Is Nothing, abierta.GetType().Name & ": " & abierta.Text, CStr(texto.GetValue(abierta))))
+                        Dim si = Botones(abierta).OrderBy(Function(b) If(b.Text.Replace("&", "") = "Yes" OrElse b.Text.Replace("&", "") = "Sí", 0, 1)).FirstOrDefault(Function(b) {"Yes", "Sí", "OK", "Aceptar"}.Contains(b.Text.Replace("&", "")))
+                        If si IsNot Nothing Then si.PerformClick() Else abierta.Close()
+                    End If
+                Next
+            End Sub
+    End Sub
+
+    Private ReadOnly alError As Threading.ThreadExceptionEventHandler = Sub(s, e) avisos.Add(e.Exception.ToString())
+
+    Public Sub Dispose() Implements IDisposable.Dispose
+        RemoveHandler Application.ThreadException, alError
+        cerrador.Dispose()
+        Directory.SetCurrentDirectory(carpetaAnterior)
+    End Sub
+
+    Private Shared Function Botones(c As Control) As IEnumerable(Of Button)
+        Return c.Controls.OfType(Of Button)().Concat(c.Controls.Cast(Of Control)().SelectMany(Function(h) Botones(h)))
+    End Function
+
+    Private Shared Function Raiz() As String
+        Dim d As New DirectoryInfo(AppDomain.CurrentDomain.BaseDirectory)
+        Do Until File.Exists(Path.Combine(d.FullName, "Suite.slnx"))
+            d = d.Parent
+        Loop
+        Return d.FullName
+    End Function
+
+    Private Shared Sub Sh(comando As String, Optional entorno As Dictionary(Of String, String) = Nothing)
+        Dim inicio As New ProcessStartInfo("sh", "-c """ & comando.Replace("""", "\""") & """") With {.UseShellExecute = False, .WorkingDirectory = Raiz()}
+        If entorno IsNot Nothing Then
+            For Each v In entorno
+                inicio.EnvironmentVariables(v.Key) = v.Value
+            Next
+        End If
+        Dim p = Process.Start(inicio)
+        p.WaitForExit()
+        If p.ExitCode <> 0 Then Throw New InvalidOperationException(comando & " failed: " & p.ExitCode)
+    End Sub
+
+    Private Shared Function Valor(sql As String, ParamArray parametros() As Object) As Object
+        Using cnn As New SqlConnection(BasesCydaVik.Cadena(BasesCydaVik.Rfc))
+            cnn.Open()
+            Using cmd As New SqlCommand(sql, cnn)
+                For i = 0 To parametros.Length - 1
+                    cmd.Parameters.AddWithValue("@p" & i, parametros(i))
+                Next
+                Return cmd.ExecuteScalar()
+            End Using
+        End Using
+    End Function
+
+    Private Shared proxy As TcpListener
+
+    ''' <summary>
+    ''' What the machine gives the program beside the databases: a test CSD (RSA 2048, serial =
+    ''' certificate number, encrypted PKCS#8 .key, DER .cer, .pfx beside it) stored in
+    ''' RfcParametros as frmRfc_ManDatGrl does; the program folder with the XSLT and the report
+    ''' templates; an HTTP proxy answering 200 for the connectivity probe; stubs/pacws and
+    ''' stubs/smtp. Then the menu's routines after its checks.
+    ''' </summary>
+    Private Sub Preparar()
+        If Not File.Exists(Csd & "/csd.pfx") Then
+            Directory.CreateDirectory(Csd)
+            Dim serie = "0x" & String.Concat(NumCer.Select(Function(c) (AscW(c)).ToString("x2")))
+            Sh("cd " & Csd & " && openssl req -x509 -newkey rsa:2048 -nodes -keyout k.pem -out c.pem -days 1460 -subj '/CN=EMPRESA DE PRUEBA SA DE CV/x500UniqueIdentifier=" & RfcEmisor & "' -set_serial " & serie & " 2>/dev/null" &
+               " && openssl x509 -in c.pem -outform DER -out csd.cer" &
+               " && openssl pkcs8 -topk8 -v2 des3 -in k.pem -outform DER -out csd.key -passout pass:" & PswCsd &
+               " && openssl pkcs12 -export -legacy -inkey k.pem -in c.pem -out csd.pfx -passout pass:" & PswCsd)
+        End If
+        Dim pf = "/tmp/cydavik-pf"
+        For Each sistema In {"Sistemas SIERRA", "Sistemas ORBE", "Sistemas ZAFIRO", "Sistemas NORTIA", "Sistemas ORION", "Sistemas ALTAVISTA", "Northwind Apps", "Nortek"}
+            Dim rfc = pf & "/" & sistema & "/Facturación Rfc"
+            Directory.CreateDirectory(rfc & "/Cfdi40")
+            Directory.CreateDirectory(rfc & "/Reps")
+            File.Copy(Raiz() & "/stubs/SF_ConectorWS/cadenaoriginal_4_0.xslt", rfc & "/Cfdi40/cadenaoriginal_4_0.xslt", True)
+            For Each rep In {"Factura", "cyrCfdiS", "cyrCfdiSD", "cyrCfdiG", "cyrCfdiRe", "cyrCfdiRe2", "cyrNotaCfdiS"}
+                For Each ver In {"", "000", "001", "40"}
+                    File.WriteAllText(rfc & "/Reps/" & rep & ver & ".rpt", "")
+                Next
+            Next
+        Next
+        Environment.SetEnvironmentVariable("programfiles", pf)
+        ' The fixed C:\SierraDocs folders of the code (issue 12 mends them) are made here by hand.
+        Directory.CreateDirectory(Trabajo & "/C:/SierraDocs/BitMaps")
+        Directory.CreateDirectory(Trabajo & "/C:/SierraDocs/Imag")
+        Using imagen As New Drawing.Bitmap(20, 20)
+            imagen.Save(Trabajo & "/C:/SierraDocs/Imag/sierra1x.png", Drawing.Imaging.ImageFormat.Png)
+        End Using
+        If proxy Is Nothing Then
+            proxy = New TcpListener(IPAddress.Loopback, 0)
+            proxy.Start()
+            Dim hilo As New Threading.Thread(
+                Sub()
+                    Do
+                        Using cliente = proxy.AcceptTcpClient()
+                            Dim flujo = cliente.GetStream()
+                            Dim buffer(8191) As Byte
+                            flujo.Read(buffer, 0, buffer.Length)
+                            Dim respuesta = Text.Encoding.ASCII.GetBytes("HTTP/1.1 200 OK" & vbCrLf & "Content-Length: 0" & vbCrLf & "Connection: close" & vbCrLf & vbCrLf)
+                            flujo.Write(respuesta, 0, respuesta.Length)
+                        End Using
+                    Loop
+                End Sub) With {.IsBackground = True}
+            hilo.Start()
+        End If
+        WebRequest.DefaultWebProxy = New WebProxy("http://127.0.0.1:" & CType(proxy.LocalEndpoint, IPEndPoint).Port & "/", True, {"127\.0\.0\.1", "localhost"})
+        If Directory.Exists(Buzon) Then Directory.Delete(Buzon, True)
+        Directory.CreateDirectory(Buzon)
+        Sh("sh stubs/smtp/stop; sh stubs/smtp/start", New Dictionary(Of String, String) From {{"SMTP_SINK_PORT", "2538"}, {"SMTP_SINK_DIR", Buzon}})
+        Sh("sh stubs/pacws/stop; sh stubs/pacws/start", New Dictionary(Of String, String) From {{"PAC_STANDIN_STORE", Trabajo & "/SierraDocs/PacStandIn"}})
+
+        MenuPrincipalTests.DetrasDeLaLicencia()
+        Module1.mStaFac = 1
+        Dim vector = StrDup(100, "0").ToCharArray()
+        vector(0) = "1"c : vector(4) = "1"c : vector(7) = "1"c
+        BasesCydaVik.Ejecutar(BasesCydaVik.Rfc, "UPDATE RfcParametros SET RfcParametros_FeRutSel = @p0, RfcParametros_FeSelPsw = @p1, RfcParametros_FeRutCer = @p2, " &
+            "RfcParametros_FeNumCer = @p3, RfcParametros_FeCadCer = @p4, RfcParametros_Rfc = @p5, RfcParametros_Cp = '64000', RfcParametros_LugExp = '64000', " &
+            "RfcParametros_FeSer = 'A', RfcParametros_SvrSmtp = '127.0.0.1', RfcParametros_PtoSmtp = '2538', RfcParametros_SegSmtp = '0', " &
+            "RfcParametros_DeEmi = 'facturas@example.com', RfcParametros_PswEmi = 'x', RfcParametros_AsuEmi = ' Factura', RfcParametros_VecRfc = @p6, " &
+            "RfcParametros_Dom = 'AV CONSTITUCION', RfcParametros_Num = '100', RfcParametros_Col = 'CENTRO', RfcParametros_Ciu = 'MONTERREY', RfcParametros_Mun = 'MONTERREY', RfcParametros_CveCiu = '001', " &
+            "RfcParametros_DomExe = 'AV CONSTITUCION', RfcParametros_NumExe = '100', RfcParametros_ColExe = 'CENTRO', RfcParametros_ExpEn = 'MONTERREY', RfcParametros_CpExe = '64000', RfcParametros_MunExe = 'MONTERREY', " &
+            "RfcParametros_Usuario = 'usuario', RfcParametros_Password = 'clave', RfcParametros_Emisor = 'EMPRESA DE PRUEBA SA DE CV'",
+            Csd & "/csd.key", PswCsd, Csd & "/csd.cer", NumCer, Today.AddYears(3).ToString("yyyy-MM-dd"), RfcEmisor, New String(vector))
+        BasesCydaVik.Ejecutar(BasesCydaVik.Rfc, "UPDATE RfcClientes SET RfcClientes_ClaveRfc = 'XAXX010101000', RfcClientes_Domicilio = 'CALLE 1', RfcClientes_Num = '10', RfcClientes_Colonia = 'CENTRO', RfcClientes_Cp = '64000', RfcClientes_RegFis = '601' WHERE RfcClientes_Cli = '00001'")
+        Dim menu As New FrmRfc_MenuPrincipal
+        Dim errores As New List(Of String)
+        MenuPrincipalTests.PreparaMenu(menu, errores)
+        menu.Dispose()
+        Assert.Empty(errores)
+    End Sub
+
+    Private Sub Abrir(f As Form)
+        formas.Add(f)
+        cerrador.Start()
+        f.Show()
+        Application.DoEvents()
+        ' Mono's DataGrid takes a current row only once its window exists (issue 13 mends the
+        ' forms); here each grid gets its window at once.
+        For Each grid In Rejillas(f)
+            Dim h = grid.Handle
+        Next
+    End Sub
+
+    Private Shared Function Rejillas(c As Control) As IEnumerable(Of DataGrid)
+        Return c.Controls.OfType(Of DataGrid)().Concat(c.Controls.Cast(Of Control)().SelectMany(Function(h) Rejillas(h)))
+    End Function
+
+    Private Sub Tecla(f As Object, control As String, texto As String)
+        Dim c = CType(f.GetType().GetProperty(control, BindingFlags.Instance Or BindingFlags.NonPublic Or BindingFlags.Public Or BindingFlags.IgnoreCase).GetValue(f), Control)
+        c.Text = texto
+        Dim m = f.GetType().GetMethod(control & "_KeyDown", BindingFlags.Instance Or BindingFlags.NonPublic Or BindingFlags.Public Or BindingFlags.IgnoreCase)
+        ' An exception of a key handler reaches the user as the program's error window, who
+        ' continues; it is kept with the messages.
+        Try
+            m.Invoke(f, {c, New KeyEventArgs(Keys.Enter)})
+        Catch ex As TargetInvocationException
+            avisos.Add(control & ": " & ex.InnerException.ToString())
+        End Try
+        Application.DoEvents()
+    End Sub
+
+    ''' <summary>Invoices concepts 0001 (2 x 100) and 0002 (1 x 250) to client 00001 through
+    ''' frmRfc_FacturaStandard; gives the new folio.</summary>
+    Private Function FacturarDosConceptos() As Integer
+        BasesCydaVik.Ejecutar(BasesCydaVik.Rfc, "DELETE FROM RfcConceptos WHERE RfcConceptos_ClaveConcepto IN ('0001', '0002')")
+        BasesCydaVik.Ejecutar(BasesCydaVik.Rfc, "INSERT INTO RfcConceptos (RfcConceptos_ClaveConcepto, RfcConceptos_Descripcion, RfcConceptos_Unitario, RfcConceptos_Unidad, RfcConceptos_CveSat, RfcConceptos_UniSat) VALUES ('0001', 'SERVICIO', 100, 'PZA', '01010101', 'H87'), ('0002', 'ASESORIA', 250, 'PZA', '01010101', 'H87')")
+        Using f As New frmRfc_FacturaStandard
+            Abrir(f)
+            Tecla(f, "txtCli", "00001")
+            Tecla(f, "txtClaveConcepto", "1")
+            Tecla(f, "txtCantidad", "2")
+            Tecla(f, "txtUnitario", "100")
+            Tecla(f, "txtClaveConcepto", "2")
+            Tecla(f, "txtCantidad", "1")
+            Tecla(f, "txtUnitario", "250")
+            MenuPrincipalTests.Privado(f, "ImprimirToolStripButton_Click", f, EventArgs.Empty)
+        End Using
+        Dim factura = Valor("SELECT MAX(RfcFacturas_Factura) FROM RfcFacturas WHERE RfcFacturas_Uuid NOT LIKE 'UUID-%'")
+        Assert.False(IsDBNull(factura), String.Join(vbLf, avisos))
+        Return CInt(factura)
+    End Function
+
+    ''' <summary>
+    ''' An invoice of two concepts for client 00001 is stamped, and both lines reach RfcCardex
+    ''' and the invoice PDF.
+    ''' </summary>
+    <Fact>
+    Public Sub Factura_DosConceptos_CardexYPdf()
+        Preparar()
+        Dim factura = FacturarDosConceptos()
+        Assert.True(2 = CInt(Valor("SELECT COUNT(*) FROM RfcCardex WHERE RfcCardex_Factura = @p0", factura)), String.Join(vbLf, avisos))
+        Dim texto = File.ReadAllText(Directory.GetFiles(Module1.mPathPdf.Replace("\", "/"), "*.pdf").Single())
+        Assert.Contains("SERVICIO", texto)
+        Assert.Contains("ASESORIA", texto)
+    End Sub
+
+    ''' <summary>
+    ''' Reprinting the invoice finds its XML (named with the folio padded to the digits of the
+    ''' parameters) and writes its PDF again.
+    ''' </summary>
+    <Fact>
+    Public Sub Reimpresion_Factura_EscribeSuPdf()
+        Preparar()
+        Dim factura = FacturarDosConceptos()
+        Dim pdf = Directory.GetFiles(Module1.mPathPdf.Replace("\", "/"), "*.pdf").Single()
+        File.Delete(pdf)
+        Module1.mSta = "0"
+        Module1.modTip = 0
+        Using f As New frmRfc_FacturasReimprime
+            Abrir(f)
+            Tecla(f, "txtFactura", factura.ToString)
+            MenuPrincipalTests.Privado(f, "ImprimirToolStripButton_Click", f, EventArgs.Empty)
+        End Using
+        Assert.True(File.Exists(pdf), String.Join(vbLf, avisos))
+        Assert.Contains("ASESORIA", File.ReadAllText(pdf))
+    End Sub
+
+    ''' <summary>
+    ''' Mantenimiento › Informe mensual de comprobantes emitidos: the month's invoice (900) is
+    ''' listed and the report file of the month is written.
+    ''' </summary>
+    <Fact>
+    Public Sub InformeMensual_ListaLasFacturasDelMesYEscribeSuArchivo()
+        Preparar()
+        Module1.mSta = "1"
+        Module1.modTip = 0
+        Using f As New frmRfc_FacturasReimprime
+            Abrir(f)
+            f.cmbMes.SelectedIndex = Today.Month - 1
+            MenuPrincipalTests.Privado(f, "InfromeToolStripButton1_Click", f, EventArgs.Empty)
+        End Using
+        Module1.mSta = "0"
+        Dim archivos = Directory.GetFiles(Module1.mPathImce.Replace("\", "/"), "*.txt")
+        Assert.True(archivos.Length = 1, String.Join(vbLf, avisos))
+        Dim archivo = archivos(0)
+        Assert.Contains("|900|", File.ReadAllText(archivo))
+        Assert.DoesNotContain(avisos, Function(a) a.Contains("No hay facturas"))
+    End Sub
+
+    ''' <summary>
+    ''' A receipt through frmRfc_RecElePago paying invoice 900's balance (66) and a new PPD
+    ''' invoice 901 (232) by transfer from BBVA; gives the receipt's folio.
+    ''' </summary>
+    Private Function ReciboDosFacturas() As Integer
+        BasesCydaVik.Ejecutar(BasesCydaVik.Rfc, "DELETE FROM RfcCdxPag WHERE RfcCdxPag_Fol > 1")
+        BasesCydaVik.Ejecutar(BasesCydaVik.Rfc, "DELETE FROM RfcDocPag WHERE RfcDocPag_Fol > 1")
+        BasesCydaVik.Ejecutar(BasesCydaVik.Rfc, "DELETE FROM RfcFacturas WHERE RfcFacturas_Factura = 901")
+        BasesCydaVik.Ejecutar(BasesCydaVik.Rfc, "INSERT INTO RfcFacturas (RfcFacturas_Factura, RfcFacturas_Rfc, RfcFacturas_Fecha, RfcFacturas_Subtotal, RfcFacturas_Iva, RfcFacturas_Propina, RfcFacturas_RetIva, RfcFacturas_RetIsr, RfcFacturas_StatusFac, RfcFacturas_Tip, RfcFacturas_Cli, RfcFacturas_FeSer, RfcFacturas_IepNet, RfcFacturas_Uuid, RfcFacturas_TipSis, RfcFacturas_FeAdu, RfcFacturas_Mon, RfcFacturas_Tca) VALUES (901, 'XAXX010101000', @p0, 200, 32, 0, 0, 0, '1', 'F', '00001', 'A', 0, 'UUID-901', '0', 'PPD', '0', 1)", Today)
+        ' Receipt 1 (the fixture's payment on invoice 900) already exists.
+        BasesCydaVik.Ejecutar(BasesCydaVik.Rfc, "UPDATE RfcParametros SET RfcParametros_FolPag = 1")
+        Dim folio = CInt(Valor("SELECT RfcParametros_FolPag FROM RfcParametros"))
+        Using f As New frmRfc_RecElePago
+            Abrir(f)
+            Tecla(f, "txtCli", "00001")
+            Tecla(f, "txtFac", "900")
+            Tecla(f, "txtPago", "66")
+            Tecla(f, "txtFac", "901")
+            Tecla(f, "txtPago", "232")
+            f.cmbForPag.SelectedIndex = f.cmbForPag.Items.IndexOf("03 Transferencia electrónica de fondos")
+            f.txtImp.Text = "298.00"
+            f.txtNumOpe.Text = "123456"
+            f.txtCon.Text = "PAGO DE FACTURAS"
+            f.txtRfcBcoEmi.Text = "BBA830831LJ2"
+            f.txtNomBcoEmi.Text = "BBVA MEXICO"
+            f.txtCtaBcoEmi.Text = "0123456789"
+            f.txtRfcBcoRec.Text = "BNM840515VB1"
+            f.txtNomBcoRec.Text = "BANAMEX"
+            f.txtCtaBcoRec.Text = "9876543210"
+            MenuPrincipalTests.Privado(f, "ImprimirToolStripButton_Click", f, EventArgs.Empty)
+        End Using
+        Assert.True(folio + 1 = CInt(Valor("SELECT RfcParametros_FolPag FROM RfcParametros")), "one folio: " & String.Join(vbLf, avisos))
+        Return folio + 1
+    End Function
+
+    ''' <summary>
+    ''' A payment receipt paying two PPD invoices by transfer is stamped with one folio, stored
+    ''' with its bank data, its PDF written and e-mailed to the client through the SMTP sink, and
+    ''' the client's tax regime (601) reaches the CFDI.
+    ''' </summary>
+    <Fact>
+    Public Sub ReciboDePago_DosFacturas_TimbradoGuardadoImpresoYEnviado()
+        Preparar()
+        Dim folio = ReciboDosFacturas()
+        Assert.Equal("BBVA MEXICO", CStr(Valor("SELECT RfcDocPag_BcoEmi FROM RfcDocPag WHERE RfcDocPag_Fol = @p0", folio)).Trim)
+        Assert.Equal(2, CInt(Valor("SELECT COUNT(*) FROM RfcCdxPag WHERE RfcCdxPag_Fol = @p0", folio)))
+        Dim xml = Directory.GetFiles(Module1.mPathCfdRe.Replace("\", "/"), "A*.xml").Single()
+        Assert.Contains("RegimenFiscalReceptor=""601""", File.ReadAllText(xml))
+        Dim pdf = Directory.GetFiles(Module1.mPathPdfRe.Replace("\", "/"), "*.pdf").Single()
+        Assert.Contains("BBVA MEXICO", File.ReadAllText(pdf))
+        Dim correo = File.ReadAllText(Directory.GetFiles(Buzon, "*.eml").Single())
+        Assert.Contains("cliente@example.com", correo)
+        Assert.Contains(Path.GetFileName(pdf), correo)
+    End Sub
+
+    ''' <summary>
+    ''' Reprinting the receipt (Reportes › Reimprimir REP) saves the PDF the PAC's generarPDF
+    ''' gives, named with the receipt's date as dd-MM-yyyy.
+    ''' </summary>
+    <Fact>
+    Public Sub Reimpresion_Recibo_GuardaElPdfDelPac()
+        Preparar()
+        Dim folio = ReciboDosFacturas()
+        For Each pdf In Directory.GetFiles(Module1.mPathPdfRe.Replace("\", "/"), "*.pdf")
+            File.Delete(pdf)
+        Next
+        Using f As New frmRfc_FacturasReimprimeRep
+            Abrir(f)
+            Tecla(f, "txtFactura", folio.ToString)
+            MenuPrincipalTests.Privado(f, "tbaPrincipal_ButtonClick", f.tbaPrincipal, New ToolBarButtonClickEventArgs(f.tbaPrincipal.Buttons(4)))
+        End Using
+        Dim nuevos = Directory.GetFiles(Module1.mPathPdfRe.Replace("\", "/"), "*.pdf")
+        Assert.True(nuevos.Length = 1, String.Join(vbLf, avisos))
+        Dim nuevo = nuevos(0)
+        Assert.Contains(Today.ToString("dd-MM-yyyy"), nuevo)
+        Assert.StartsWith("%PDF", File.ReadAllText(nuevo))
+    End Sub
+
+    ''' <summary>
+    ''' An invoice stamped at the PAC but missing from RfcFacturas (an orphan): the invoice of
+    ''' two concepts with its row deleted; gives its UUID.
+    ''' </summary>
+    Private Function Huerfana() As String
+        Dim factura = FacturarDosConceptos()
+        Dim uuid = CStr(Valor("SELECT RfcFacturas_Uuid FROM RfcFacturas WHERE RfcFacturas_Factura = @p0", factura)).Trim
+        BasesCydaVik.Ejecutar(BasesCydaVik.Rfc, "DELETE FROM RfcFacturas WHERE RfcFacturas_Factura = @p0", factura)
+        ' FacCanAut.txt, the audit's log of cancellations, goes in <drive>\ZafiroDocs (issue 12
+        ' mends the folder names); the folder is made here by hand.
+        Directory.CreateDirectory(Trabajo & "/ZafiroDocs")
+        Return uuid
+    End Function
+
+    ''' <summary>
+    ''' Parámetros › AudFacSat: the audit of the month lists the invoice the PAC stamped that
+    ''' is not in RfcFacturas, and "Cancelar" cancels it at the PAC and records it in RfcCanc.
+    ''' </summary>
+    <Fact>
+    Public Sub AuditoriaPac_ListaYCancelaLaHuerfana()
+        Preparar()
+        Dim uuid = Huerfana()
+        Using f As New frmRfc_AuditoriaFacSat
+            Abrir(f)
+            f.cmbMes.SelectedIndex = Today.Month - 1
+            MenuPrincipalTests.Privado(f, "btnAudit_Click", f, EventArgs.Empty)
+            Assert.True(f.lblFolSat.Text = "1", String.Join(vbLf, avisos))
+            MenuPrincipalTests.Privado(f, "btnCanc_Click", f, EventArgs.Empty)
+        End Using
+        Assert.True(1 = CInt(Valor("SELECT COUNT(*) FROM RfcCanc WHERE RfcCanc_Uuid = @p0", uuid)), String.Join(vbLf, avisos))
+        Assert.Contains(avisos, Function(a) a.Contains("Fueron canceladas 1 facturas"))
+    End Sub
+
+    ''' <summary>
+    ''' CydaVik.exe 1 (mMet 1): the menu opens the audit, whose Load audits last month, cancels
+    ''' the orphan stamped then, and closes.
+    ''' </summary>
+    <Fact>
+    Public Sub AuditoriaPac_Desatendida_CancelaYCierra()
+        Preparar()
+        Dim uuid = Huerfana()
+        ' The orphan is moved to last month in the PAC's store, as if stamped then.
+        Dim original = Path.Combine(Trabajo & "/SierraDocs/PacStandIn/cfdi", uuid.ToUpperInvariant() & ".xml")
+        Dim cfdi As New Xml.XmlDocument
+        cfdi.Load(original)
+        Dim timbre = CType(cfdi.GetElementsByTagName("tfd:TimbreFiscalDigital")(0), Xml.XmlElement)
+        Dim anterior = Guid.NewGuid().ToString().ToUpperInvariant()
+        timbre.SetAttribute("UUID", anterior)
+        timbre.SetAttribute("FechaTimbrado", Date.Parse(timbre.GetAttribute("FechaTimbrado")).AddMonths(-1).ToString("yyyy-MM-ddTHH:mm:ss"))
+        cfdi.DocumentElement.SetAttribute("Fecha", Date.Parse(cfdi.DocumentElement.GetAttribute("Fecha")).AddMonths(-1).ToString("yyyy-MM-ddTHH:mm:ss"))
+        File.Delete(original)
+        cfdi.Save(Path.Combine(Path.GetDirectoryName(original), anterior & ".xml"))
+        Module1.mMet = 1
+        Try
+            Using f As New frmRfc_AuditoriaFacSat
+                formas.Add(f)
+                cerrador.Start()
+                Dim limite As New Timer With {.Interval = 60000}
+                AddHandler limite.Tick, Sub()
+                                            avisos.Add("no se cerró")
+                                            f.Close()
+                                        End Sub
+                limite.Start()
+                f.ShowDialog()
+                limite.Dispose()
+            End Using
+        Finally
+            Module1.mMet = 0
+        End Try
+        Assert.True(1 = CInt(Valor("SELECT COUNT(*) FROM RfcCanc WHERE RfcCanc_Uuid = @p0", anterior)), String.Join(vbLf, avisos))
+        Assert.Contains(anterior, File.ReadAllText(Trabajo & "/ZafiroDocs/FacCanAut.txt"))
+    End Sub
+
+End Class
