@@ -343,6 +343,9 @@ Partial Public Class frmRfc_CalcVtaPdv
     ''' Load, minimized, for the previous day.
     ''' </summary>
     Private Sub frmCnt_ManCarVta_Load(ByVal sender As Object, ByVal e As EventArgs) Handles MyBase.Load
+        ' The payment forms of the command line (CydaVik.exe 2), taken before the boxes below
+        ' rewrite mMetIncludedPayments through their handler.
+        Dim pagos() As String = Split(mMetIncludedPayments, ",")
         If mMet = 2 Then
             Me.WindowState = FormWindowState.Minimized
         End If
@@ -493,9 +496,7 @@ Partial Public Class frmRfc_CalcVtaPdv
                 If mbol5000 Then
                     ' All three are cleared first, so an empty list includes no payment type. For
                     ' example, " 91, 93" checks 91 and 93; blanks are trimmed and unknown codes
-                    ' ignored. The list is split before clearing, since each box's handler
-                    ' rewrites mMetIncludedPayments.
-                    Dim pagos() As String = mMetIncludedPayments.Split(New Char() {","c}, StringSplitOptions.RemoveEmptyEntries)
+                    ' ignored.
                     chk91.Checked = False
                     chk92.Checked = False
                     chk93.Checked = False

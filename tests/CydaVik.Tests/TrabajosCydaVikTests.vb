@@ -183,6 +183,21 @@ Public Class TrabajosCydaVikTests
         Next
     End Sub
 
+    ''' <summary>Shows an unattended form as its caller does (ShowDialog); one that does not
+    ''' close by itself within 30 s is closed and noted.</summary>
+    Private Sub Dialogo(f As Form)
+        formas.Add(f)
+        cerrador.Start()
+        Using limite As New Timer With {.Interval = 30000}
+            AddHandler limite.Tick, Sub()
+                                        avisos.Add("no se cerró")
+                                        f.Close()
+                                    End Sub
+            limite.Start()
+            f.ShowDialog()
+        End Using
+    End Sub
+
     Private Shared Function Rejillas(c As Control) As IEnumerable(Of DataGrid)
         Return c.Controls.OfType(Of DataGrid)().Concat(c.Controls.Cast(Of Control)().SelectMany(Function(h) Rejillas(h)))
     End Function
@@ -412,22 +427,41 @@ Public Class TrabajosCydaVikTests
         Module1.mMet = 1
         Try
             Using f As New frmRfc_AuditoriaFacSat
-                formas.Add(f)
-                cerrador.Start()
-                Dim limite As New Timer With {.Interval = 60000}
-                AddHandler limite.Tick, Sub()
-                                            avisos.Add("no se cerró")
-                                            f.Close()
-                                        End Sub
-                limite.Start()
-                f.ShowDialog()
-                limite.Dispose()
+                Dialogo(f)
             End Using
         Finally
             Module1.mMet = 0
         End Try
         Assert.True(1 = CInt(Valor("SELECT COUNT(*) FROM RfcCanc WHERE RfcCanc_Uuid = @p0", anterior)), String.Join(vbLf, avisos))
         Assert.Contains(anterior, File.ReadAllText(Trabajo & "/ZafiroDocs/FacCanAut.txt"))
+    End Sub
+
+    ''' <summary>
+    ''' CydaVik.exe 2 &lt;loc&gt; 91,93 t: the global invoice of the day takes the payment forms
+    ''' of its command line (cash and credits, not cards) for the day's tickets.
+    ''' </summary>
+    <Fact>
+    Public Sub FacturaGlobalDesatendida_TomaLasFormasDePagoDelArgumento()
+        Preparar()
+        Dim vector = Module1.mVecRfc.ToCharArray()
+        vector(52) = "1"c : vector(71) = "1"c
+        Module1.mVecRfc = New String(vector)
+        Module1.mMet = 2
+        Module1.mMetLoc = 999999
+        Module1.mMetIncludedPayments = "91,93"
+        Module1.mMetBolToday = True
+        Module1.mbol5000 = True
+        ModuleCedis.lstFacGlobMsg = New List(Of String)
+        Try
+            Using f As New frmRfc_CalcVtaPdv
+                Abrir(f)
+                Assert.True(f.chk91.Checked AndAlso Not f.chk92.Checked AndAlso f.chk93.Checked, String.Join(vbLf, ModuleCedis.lstFacGlobMsg.Concat(avisos)))
+            End Using
+        Finally
+            Module1.mMet = 0
+            Module1.mbol5000 = False
+        End Try
+        Assert.Contains(ModuleCedis.lstFacGlobMsg, Function(m) m.Contains("Calculando venta fecha: " & Today.ToString("yyyy-MM-dd") & ", Pagos: 91,93"))
     End Sub
 
 End Class
