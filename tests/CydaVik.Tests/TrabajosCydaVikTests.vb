@@ -97,8 +97,8 @@ Public Class TrabajosCydaVikTests
     ''' What the machine gives the program beside the databases: a test CSD (RSA 2048, serial =
     ''' certificate number, encrypted PKCS#8 .key, DER .cer, .pfx beside it) stored in
     ''' RfcParametros as frmRfc_ManDatGrl does; the program folder with the XSLT and the report
-    ''' templates; an HTTP proxy answering 200 for the connectivity probe; stubs/pacws and
-    ''' stubs/smtp. Then the menu's routines after its checks.
+    ''' templates; an HTTP proxy answering 200 for the receipt's connectivity probe (issue 11 gives
+    ''' the programs theirs); stubs/pacws and stubs/smtp. Then the menu's routines after its checks.
     ''' </summary>
     Private Sub Preparar()
         If Not File.Exists(Csd & "/csd.pfx") Then
@@ -109,6 +109,7 @@ Public Class TrabajosCydaVikTests
                " && openssl pkcs8 -topk8 -v2 des3 -in k.pem -outform DER -out csd.key -passout pass:" & PswCsd &
                " && openssl pkcs12 -export -legacy -inkey k.pem -in c.pem -out csd.pfx -passout pass:" & PswCsd)
         End If
+        ' The program folder under each name the code gives it (issue 12 mends the names).
         Dim pf = "/tmp/cydavik-pf"
         For Each sistema In {"Sistemas SIERRA", "Sistemas ORBE", "Sistemas ZAFIRO", "Sistemas NORTIA", "Sistemas ORION", "Sistemas ALTAVISTA", "Northwind Apps", "Nortek"}
             Dim rfc = pf & "/" & sistema & "/Facturación Rfc"
