@@ -343,6 +343,9 @@ Partial Public Class frmRfc_CalcVtaPdv
     ''' Load, minimized, for the previous day.
     ''' </summary>
     Private Sub frmCnt_ManCarVta_Load(ByVal sender As Object, ByVal e As EventArgs) Handles MyBase.Load
+        ' The payment forms of the command line (CydaVik.exe 2), taken before the boxes below
+        ' rewrite mMetIncludedPayments through their handler.
+        Dim pagos() As String = Split(mMetIncludedPayments, ",")
         If mMet = 2 Then
             Me.WindowState = FormWindowState.Minimized
         End If
@@ -499,7 +502,7 @@ Partial Public Class frmRfc_CalcVtaPdv
                     chk93.Checked = False
                     Dim pment As String
                     Dim curPayment As String
-                    For Each pmentVar As String In mMetIncludedPayments.Split(New Char() {","c}, StringSplitOptions.RemoveEmptyEntries)
+                    For Each pmentVar As String In pagos
                         pment = pmentVar
                         curPayment = pment.Trim
                         Select Case curPayment
