@@ -152,7 +152,7 @@ Partial Public Class frmKio_AltCli
             If strVerSO >= "6" Then
                 Process.Start("c:\Windows\System32\Osk.exe")
             Else
-                Process.Start(strPF & "\Softcorp Ejemplo\Facturación Rfc\FreeVK.exe")
+                Process.Start(strPF & "\Sistemas SIERRA\Facturación Rfc\FreeVK.exe")
             End If
 
             btnTeclado.Visible = True

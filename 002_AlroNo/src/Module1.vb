@@ -19,13 +19,13 @@ Module Module1
 
     ''' <summary>
     ''' Mid(CurDir, 1, 2) keeps the first two characters of the current directory when the module is
-    ''' first used. For example, "D:\Kiosk" gives "D:\AppDocs\Imag". Later CurDir changes do not
+    ''' first used. For example, "D:\Kiosk" gives "D:\SierraDocs\Imag". Later CurDir changes do not
     ''' move these paths.
     ''' </summary>
-    Public modPathImag As String = Mid(CurDir, 1, 2) & "\AppDocs\Imag"
-    Public modPathPdf As String = Mid(CurDir, 1, 2) & "\AppDocs\Pdf"
-    Public modPathPps As String = Mid(CurDir, 1, 2) & "\AppDocs\Pps"
-    Public modPathLics As String = Mid(CurDir, 1, 2) & "\AppLics"
+    Public modPathImag As String = Mid(CurDir, 1, 2) & "\SierraDocs\Imag"
+    Public modPathPdf As String = Mid(CurDir, 1, 2) & "\SierraDocs\Pdf"
+    Public modPathPps As String = Mid(CurDir, 1, 2) & "\SierraDocs\Pps"
+    Public modPathLics As String = Mid(CurDir, 1, 2) & "\SierraLics"
 
     ''' <summary>
     ''' One empty DataView shared by all callers. It has no table until one is set.
@@ -33,7 +33,7 @@ Module Module1
     Public modDataView As DataView = New DataView
     Public modVersionSoftware As String = "Nov-2008"
     Public modSistema As String = "41"
-    Public modPathBD As String = Mid(CurDir, 1, 2) & "\AppBD"
+    Public modPathBD As String = Mid(CurDir, 1, 2) & "\SierraBD"
     Public modMaxSistemas As Integer = 50
 
     'CONEXIONES BASE DE DATOS
@@ -463,22 +463,22 @@ Module Module1
     ''' Declared without a type, so it is an Object, and callers need a conversion where a String is
     ''' expected.
     ''' </summary>
-    Public mLogo = "C:\Program Files (x86)\Vendor\Facturación Rfc\Logos\Logo.png"
+    Public mLogo = "C:\Program Files (x86)\Sistemas SIERRA\Facturación Rfc\Logos\Logo.png"
     Public modQrCodeTxt As String = "QRCode.txt"
     Public modQrCodeBmp As String = "QRCode.bmp"
     ''' <summary>
     ''' Ends with a backslash, so file names are appended directly, unlike the ZBack paths below.
     ''' </summary>
-    Public modPathBmp As String = "C:\AppDocs\BitMaps\"
+    Public modPathBmp As String = Mid(CurDir, 1, 2) & "\SierraDocs\BitMaps\"
     ''' <summary>
     ''' Each ZBack folder comes as a backslash form and a slash form ending in "/". Keep each pair
     ''' pointing at the same folder.
     ''' </summary>
-    Public modPathVenta As String = "C:\BDrive\ZBack"
+    Public modPathVenta As String = Mid(CurDir, 1, 2) & "\BDrive\ZBack"
     Public modPathVenta2 As String = "/BDrive/ZBack/"
-    Public modPathVentaStd As String = "C:\BDrive\ZBack"
+    Public modPathVentaStd As String = Mid(CurDir, 1, 2) & "\BDrive\ZBack"
     Public modPathVentaStd2 As String = "/BDrive/ZBack/"
-    Public modPathVentaRes As String = "C:\BDrive\ZBack2"
+    Public modPathVentaRes As String = Mid(CurDir, 1, 2) & "\BDrive\ZBack2"
     Public modPathVentaRes2 As String = "/BDrive/ZBack2/"
     Public modPathUrl As String = ""
     ''' <summary>

@@ -65,12 +65,12 @@ Public Class frmKio_1Rfc
         End If
         ' A missing or unreadable logo only leaves the picture empty. The kiosk still starts.
         Try
-            Me.picLogoCli.Image = Image.FromFile(strPF + "\Proveedor Demo\Facturación Rfc\Logos\LogoCli.png")
+            Me.picLogoCli.Image = Image.FromStream(New IO.MemoryStream(IO.File.ReadAllBytes(strPF + "\Sistemas SIERRA\Facturación Rfc\Logos\LogoCli.png")))
         Catch ex As Exception
             Me.picLogoCli.Image = Nothing
         End Try
         Try
-            Me.picKiosco.Image = Image.FromFile(strPF + "\Proveedor Demo\Facturación Rfc\Logos\KioscoDeFacturacion.png")
+            Me.picKiosco.Image = Image.FromStream(New IO.MemoryStream(IO.File.ReadAllBytes(strPF + "\Sistemas SIERRA\Facturación Rfc\Logos\KioscoDeFacturacion.png")))
         Catch ex As Exception
             Me.picKiosco.Image = Nothing
         End Try

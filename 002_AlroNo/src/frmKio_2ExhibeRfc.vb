@@ -13,7 +13,7 @@ Public Class frmKio_2ExhibeRfc
             strPF = Environment.GetEnvironmentVariable("programfiles")
         End If
         Try
-            picLogoCli.Image = Image.FromFile(strPF & "\Sistemas JALSANIX\Facturación Rfc\Logos\LogoCli.png")
+            picLogoCli.Image = Image.FromStream(New IO.MemoryStream(IO.File.ReadAllBytes(strPF & "\Sistemas SIERRA\Facturación Rfc\Logos\LogoCli.png")))
         Catch ex As Exception
             picLogoCli.Image = Nothing
         End Try

@@ -54,7 +54,7 @@ Public Class frmKio_3Escanear
         strNum = ""
 
         Try
-            picLogoCli.Image = Image.FromFile(strPF & "\Soluciones Norvalia\Facturación Rfc\Logos\LogoCli.png")
+            picLogoCli.Image = Image.FromStream(New IO.MemoryStream(IO.File.ReadAllBytes(strPF & "\Sistemas SIERRA\Facturación Rfc\Logos\LogoCli.png")))
         Catch ex As Exception
             ' A missing or unreadable logo leaves the box empty instead of stopping the screen.
             picLogoCli.Image = Nothing

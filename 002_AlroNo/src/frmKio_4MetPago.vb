@@ -32,7 +32,7 @@ Public Class frmKio_4MetPago
         End If
         Try
             ' A missing or unreadable logo leaves the picture empty instead of stopping the load.
-            picLogoCli.Image = Image.FromFile(strPF & "\Proveedor Demo\Facturación Rfc\Logos\LogoCli.png")
+            picLogoCli.Image = Image.FromStream(New IO.MemoryStream(IO.File.ReadAllBytes(strPF & "\Sistemas SIERRA\Facturación Rfc\Logos\LogoCli.png")))
         Catch ex As Exception
             picLogoCli.Image = Nothing
         End Try
@@ -237,11 +237,11 @@ Public Class frmKio_4MetPago
     Private Sub Asigna_color()
         For intI = 1 To 6
             If intI = intSel Then
-                btn(intI).BackgroundImage = Image.FromFile("C:\DemoDocs\Pdv\Botones\Cuadrados\40.bmp")
+                btn(intI).BackgroundImage = Image.FromStream(New IO.MemoryStream(IO.File.ReadAllBytes(Mid(CurDir, 1, 2) & "\SierraDocs\Pdv\Botones\Cuadrados\40.bmp")))
                 btn(intI).ForeColor = Color.White
                 intSel = intI
             Else
-                btn(intI).BackgroundImage = Image.FromFile("C:\DemoDocs\Pdv\Botones\Cuadrados\39.bmp")
+                btn(intI).BackgroundImage = Image.FromStream(New IO.MemoryStream(IO.File.ReadAllBytes(Mid(CurDir, 1, 2) & "\SierraDocs\Pdv\Botones\Cuadrados\39.bmp")))
                 btn(intI).ForeColor = Color.White
             End If
         Next
@@ -250,7 +250,7 @@ Public Class frmKio_4MetPago
 
     Private Sub Inicializa_color()
         For intI = 1 To 6
-            btn(intI).BackgroundImage = Image.FromFile("C:\DemoDocs\Pdv\Botones\Cuadrados\39.bmp")
+            btn(intI).BackgroundImage = Image.FromStream(New IO.MemoryStream(IO.File.ReadAllBytes(Mid(CurDir, 1, 2) & "\SierraDocs\Pdv\Botones\Cuadrados\39.bmp")))
             btn(intI).ForeColor = Color.White
         Next
     End Sub

@@ -141,7 +141,7 @@ Partial Public Class frmKio_5Imprimir
                 intMax = davCli.Count
                 Parametros_ProgressBar()
                 ' ------------------------------------------------
-                strArch = ("C:\SierraDocs\Varios\ResultadoRfc.csv")
+                strArch = (Mid(CurDir, 1, 2) & "\SierraDocs\Varios\ResultadoRfc.csv")
 
                 Try
                     ' The delete is wrapped so that a missing report file does not stop the run.
@@ -451,7 +451,7 @@ Partial Public Class frmKio_5Imprimir
                 intMax = davCli.Count
                 Parametros_ProgressBar()
                 ' ------------------------------------------------
-                strArch = "C:\SierraDocs\Varios\ResultadoMail.csv"
+                strArch = Mid(CurDir, 1, 2) & "\SierraDocs\Varios\ResultadoMail.csv"
 
                 Try
                     Kill(strArch)

@@ -29,7 +29,7 @@ Private Sub frmRfc_FacturaStandard_Load(ByVal sender As Object, ByVal e As Syste
     End If
     Try
         ' A missing logo leaves the picture empty instead of stopping the load.
-        picLogoCli.Image = System.Drawing.Bitmap.FromFile(strPF & "\Sistemas SIERRA\Facturación Rfc\Logos\LogoCli.png")
+        picLogoCli.Image = System.Drawing.Bitmap.FromStream(New IO.MemoryStream(IO.File.ReadAllBytes(strPF & "\Sistemas SIERRA\Facturación Rfc\Logos\LogoCli.png")))
     Catch ex As Exception
         picLogoCli.Image = Nothing
     End Try
@@ -166,20 +166,20 @@ Private Sub frmRfc_FacturaStandard_Load(ByVal sender As Object, ByVal e As Syste
         chkPdfXml()
         If Mid(mVecRfc, 22, 1) = "1" Then
             Try
-                PicCfd.Image = System.Drawing.Bitmap.FromFile(strPF & "\Sistemas SIERRA\Facturación Rfc\Logos\CBB.png")
+                PicCfd.Image = System.Drawing.Bitmap.FromStream(New IO.MemoryStream(IO.File.ReadAllBytes(strPF & "\Sistemas SIERRA\Facturación Rfc\Logos\CBB.png")))
             Catch ex As Exception
 
             End Try
 
         ElseIf Mid(mVecRfc, 8, 1) = "1" Then
             Try
-                PicCfd.Image = System.Drawing.Bitmap.FromFile(strPF & "\Sistemas SIERRA\Facturación Rfc\Logos\Cfdi.jpg")
+                PicCfd.Image = System.Drawing.Bitmap.FromStream(New IO.MemoryStream(IO.File.ReadAllBytes(strPF & "\Sistemas SIERRA\Facturación Rfc\Logos\Cfdi.jpg")))
             Catch ex As Exception
 
             End Try
         Else
             Try
-                PicCfd.Image = System.Drawing.Bitmap.FromFile(strPF & "\Sistemas SIERRA\Facturación Rfc\Logos\Cfd.jpg")
+                PicCfd.Image = System.Drawing.Bitmap.FromStream(New IO.MemoryStream(IO.File.ReadAllBytes(strPF & "\Sistemas SIERRA\Facturación Rfc\Logos\Cfd.jpg")))
             Catch ex As Exception
 
             End Try

@@ -10,7 +10,7 @@ Public Class frmKio_6Fin
             strPF = Environment.GetEnvironmentVariable("programfiles")
         End If
         Try
-            picLogoCli.Image = Image.FromFile(strPF & "\NorteSoft\Facturación Rfc\Logos\LogoCli.png")
+            picLogoCli.Image = Image.FromStream(New IO.MemoryStream(IO.File.ReadAllBytes(strPF & "\Sistemas SIERRA\Facturación Rfc\Logos\LogoCli.png")))
         Catch exc As Exception
             picLogoCli.Image = Nothing
         End Try

@@ -49,7 +49,7 @@ Partial Public Class frmKio_AltaClientes
         If strVerSO >= "6" Then
             Process.Start("c:\Windows\System32\Osk.exe")
         Else
-            Process.Start(strPF & "\Software Ejemplo\Facturación Rfc\FreeVK.exe")
+            Process.Start(strPF & "\Sistemas SIERRA\Facturación Rfc\FreeVK.exe")
         End If
 
         'deshabilitar controles show clientes
@@ -310,7 +310,7 @@ Partial Public Class frmKio_AltaClientes
         If strVerSO >= "6" Then
             Process.Start("c:\Windows\System32\Osk.exe")
         Else
-            Process.Start(strPF & "\Software Ejemplo\Facturación Rfc\FreeVK.exe")
+            Process.Start(strPF & "\Sistemas SIERRA\Facturación Rfc\FreeVK.exe")
         End If
 
         If modClaveCiudad = "" Then

@@ -185,7 +185,7 @@ Partial Public Class frmKio_Kiosco
         intMax = davCli.Count
         Parametros_ProgressBar()
 
-        strArch = "C:\SierraDocs\Varios\ResultadoRfc.csv"
+        strArch = Mid(CurDir, 1, 2) & "\SierraDocs\Varios\ResultadoRfc.csv"
         ' The old report is deleted, and the error is ignored when the file does not exist yet.
         Try : Kill(strArch) : Catch exc As Exception : End Try
 

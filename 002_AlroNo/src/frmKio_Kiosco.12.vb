@@ -22,7 +22,7 @@ Partial Public Class frmKio_Kiosco
             If davCli.Count > 0 Then
                 intMax = davCli.Count : Call Parametros_ProgressBar()
 
-                strArch = "C:\SierraDocs\Varios\ResultadoMail.csv"
+                strArch = Mid(CurDir, 1, 2) & "\SierraDocs\Varios\ResultadoMail.csv"
                 ' Errors are ignored so a missing report file from an earlier run does not stop
                 ' the check.
                 Try : Kill(strArch) : Catch ex As Exception : End Try

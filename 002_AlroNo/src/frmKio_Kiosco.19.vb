@@ -179,7 +179,7 @@ Partial Public Class frmKio_Kiosco
         If strVerSO >= "6" Then
             Process.Start("c:\Windows\System32\Osk.exe")
         Else
-            Process.Start(strPF & "\BraveMex\Facturación Rfc\FreeVK.exe")
+            Process.Start(strPF & "\Sistemas SIERRA\Facturación Rfc\FreeVK.exe")
         End If
         ' A non-empty modClaveRfc after the dialog loads that customer and moves on to item entry.
         If modClaveRfc <> "" Then

@@ -217,17 +217,17 @@ Partial Public Class frmKio_Kiosco
         ' 8, else the default image. If the file is missing, PicCfd is left without an image.
         If Mid(mVecRfc, 22, 1) = "1" Then
             Try
-                PicCfd.Image = System.Drawing.Bitmap.FromFile(strPF & "\Nimbo Soft\Facturación Rfc\Logos\CBB.png")
+                PicCfd.Image = System.Drawing.Bitmap.FromStream(New IO.MemoryStream(IO.File.ReadAllBytes(strPF & "\Sistemas SIERRA\Facturación Rfc\Logos\CBB.png")))
             Catch eX1
             End Try
         ElseIf Mid(mVecRfc, 8, 1) = "1" Then
             Try
-                PicCfd.Image = System.Drawing.Bitmap.FromFile(strPF & "\Nimbo Soft\Facturación Rfc\Logos\Cfdi.jpg")
+                PicCfd.Image = System.Drawing.Bitmap.FromStream(New IO.MemoryStream(IO.File.ReadAllBytes(strPF & "\Sistemas SIERRA\Facturación Rfc\Logos\Cfdi.jpg")))
             Catch eX2
             End Try
         Else
             Try
-                PicCfd.Image = System.Drawing.Bitmap.FromFile(strPF & "\Nimbo Soft\Facturación Rfc\Logos\Cfd.jpg")
+                PicCfd.Image = System.Drawing.Bitmap.FromStream(New IO.MemoryStream(IO.File.ReadAllBytes(strPF & "\Sistemas SIERRA\Facturación Rfc\Logos\Cfd.jpg")))
             Catch eX3
             End Try
         End If
@@ -248,7 +248,7 @@ Partial Public Class frmKio_Kiosco
         strRfcAnt = ""
         txtEmail.Text = ""
         txtEmail.Enabled = False
-        strPath = "\Nimbo Soft\Facturación Rfc\"
+        strPath = "\Sistemas SIERRA\Facturación Rfc\"
         strSft = "AlroNo.Exe"
         strSft = strPF + strPath + strSft
         Dim FileInfo As System.Diagnostics.FileVersionInfo = System.Diagnostics.FileVersionInfo.GetVersionInfo(strSft)
@@ -319,7 +319,7 @@ Partial Public Class frmKio_Kiosco
                     If davCli.Count > 0 Then
                         intMax = davCli.Count
                         Parametros_ProgressBar()
-                        strArch = "C:\NimboDocs\Varios\ResultadoRfc.csv"
+                        strArch = Mid(CurDir, 1, 2) & "\SierraDocs\Varios\ResultadoRfc.csv"
                         Try
                             ' Any previous report is deleted first. The error when no report
                             ' exists yet is ignored.

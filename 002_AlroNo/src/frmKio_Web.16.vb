@@ -423,7 +423,7 @@ Partial Public Class frmKio_Web
             Else
                 intMax = davCli.Count
                 Parametros_ProgressBar()
-                strArch = "C:\SierraDocs\Varios\ResultadoRfc.csv" 'ref 2011-08-14
+                strArch = Mid(CurDir, 1, 2) & "\SierraDocs\Varios\ResultadoRfc.csv" 'ref 2011-08-14
                 Try
                     ' This deletes the previous report. A failure, such as the file not being
                     ' there, is ignored because OpenMode.Output creates or truncates the file

@@ -98,7 +98,7 @@ Partial Public Class frmKio_Web
                 intMax = davCli.Count
                 Parametros_ProgressBar()
                 'Archivo
-                strArch = "C:\SierraDocs\Varios\ResultadoMail.csv"
+                strArch = Mid(CurDir, 1, 2) & "\SierraDocs\Varios\ResultadoMail.csv"
                 'Borrar archivo
                 Try
                     ' A missing report makes Kill throw. That is ignored so the first run still

@@ -229,19 +229,19 @@ Partial Public Class frmKio_Web
 
         If Mid(mVecRfc, 22, 1) = "1" Then
             Try
-                PicCfd.Image = Image.FromFile(strPF & "\Sistemas SIERRA\Facturación Rfc\Logos\CBB.png")
+                PicCfd.Image = Image.FromStream(New IO.MemoryStream(IO.File.ReadAllBytes(strPF & "\Sistemas SIERRA\Facturación Rfc\Logos\CBB.png")))
             Catch ex As Exception
 
             End Try
         ElseIf Mid(mVecRfc, 8, 1) = "1" Then
             Try
-                PicCfd.Image = Image.FromFile(strPF & "\Sistemas SIERRA\Facturación Rfc\Logos\Cfdi.jpg")
+                PicCfd.Image = Image.FromStream(New IO.MemoryStream(IO.File.ReadAllBytes(strPF & "\Sistemas SIERRA\Facturación Rfc\Logos\Cfdi.jpg")))
             Catch ex As Exception
 
             End Try
         Else
             Try
-                PicCfd.Image = Image.FromFile(strPF & "\Sistemas SIERRA\Facturación Rfc\Logos\Cfd.jpg")
+                PicCfd.Image = Image.FromStream(New IO.MemoryStream(IO.File.ReadAllBytes(strPF & "\Sistemas SIERRA\Facturación Rfc\Logos\Cfd.jpg")))
             Catch ex As Exception
 
             End Try
@@ -370,9 +370,8 @@ Partial Public Class frmKio_Web
 
             PictureBox5.Image = Nothing
             PictureBox5.SizeMode = PictureBoxSizeMode.Zoom
-            ' Image.FromFile keeps the file locked until the image is disposed.
-            PictureBox5.Image = System.Drawing.Image.FromFile(
-            Mid(CurDir(), 1, 2) & "\SierraDocs\Imag\" & strLogo)
+            PictureBox5.Image = System.Drawing.Image.FromStream(New IO.MemoryStream(IO.File.ReadAllBytes(
+            Mid(CurDir(), 1, 2) & "\SierraDocs\Imag\" & strLogo)))
         End If
 
         strPath = "\Sistemas SIERRA\Facturación Rfc\"
@@ -500,11 +499,11 @@ Partial Public Class frmKio_Web
         ' yesterday's backup, named "BK" & yyyyMMdd & ".zip", through Instalar_VentaPdv. 2 runs
         ' the weekly process and closes.
         If mMet = 1 Then
-            modPathVenta = "C:\SierraBDBak\Pdv"
+            modPathVenta = Mid(CurDir, 1, 2) & "\SierraBDBak\Pdv"
             modPathVenta2 = "/SierraBDBak/Pdv"
-            modPathVentaStd = "C:\SierraBDBak\Pdv"
+            modPathVentaStd = Mid(CurDir, 1, 2) & "\SierraBDBak\Pdv"
             modPathVentaStd2 = "/SierraBDBak/Pdv"
-            modPathVentaRes = "C:\BDrive\ZBack2\ZBack"
+            modPathVentaRes = Mid(CurDir, 1, 2) & "\BDrive\ZBack2\ZBack"
             modPathVentaRes2 = "/BDrive/ZBack2/ZBack"
             Select Case intOpc
                 Case 0

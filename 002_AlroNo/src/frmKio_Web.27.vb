@@ -402,11 +402,11 @@ Partial Public Class frmKio_Web
             If mRangoFechaSem = True Then
                 ' Sales paths are pointed at the backup locations, in both backslash and
                 ' forward-slash forms, before the run starts.
-                modPathVenta = "C:\SierraBDBak\Pdv"
+                modPathVenta = Mid(CurDir, 1, 2) & "\SierraBDBak\Pdv"
                 modPathVenta2 = "/SierraBDBak/Pdv"
-                modPathVentaStd = "C:\SierraBDBak\Pdv"
+                modPathVentaStd = Mid(CurDir, 1, 2) & "\SierraBDBak\Pdv"
                 modPathVentaStd2 = "/SierraBDBak/Pdv"
-                modPathVentaRes = "C:\BDrive\ZBack2\ZBack"
+                modPathVentaRes = Mid(CurDir, 1, 2) & "\BDrive\ZBack2\ZBack"
                 modPathVentaRes2 = "/BDrive/ZBack2/ZBack" 'SERVER2
 
                 IniciaProceso_semanal()

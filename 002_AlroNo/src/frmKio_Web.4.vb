@@ -243,11 +243,11 @@ Partial Public Class frmKio_Web
                     End Select
                 Next
             Else
-                modPathVenta = "C:\SierraBDBak\Pdv"
+                modPathVenta = Mid(CurDir, 1, 2) & "\SierraBDBak\Pdv"
                 modPathVenta2 = "/SierraBDBak/Pdv"
-                modPathVentaStd = "C:\SierraBDBak\Pdv"
+                modPathVentaStd = Mid(CurDir, 1, 2) & "\SierraBDBak\Pdv"
                 modPathVentaStd2 = "/SierraBDBak/Pdv"
-                modPathVentaRes = "C:\BDrive\ZBack2\ZBack"
+                modPathVentaRes = Mid(CurDir, 1, 2) & "\BDrive\ZBack2\ZBack"
                 modPathVentaRes2 = "/BDrive/ZBack2/ZBack"
                 ' From here on, mFecX holds DD/MM/20YY instead of the code's MMDDYY. TryParse
                 ' follows the current culture's date order and leaves Date.MinValue when it fails.

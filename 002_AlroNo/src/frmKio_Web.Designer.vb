@@ -169,7 +169,7 @@ Partial Class frmKio_Web
         Adu = New String(100) {}
         intVal = New Integer(13) {}
         proLoc = New Process()
-        strDirSie = "\Northwind Soft"
+        strDirSie = "\Sistemas SIERRA"
         strDirCfdi = "\Facturación Rfc\Cfdi"
         bLoad = True
         doc = New System.Xml.XmlDocument()
@@ -178,7 +178,7 @@ Partial Class frmKio_Web
         validSchema = True
         strOrder1 = "ORDER1.QUE"
         strBKmmddaaaa = "BKddmmaaaa.zip"
-        strPathDocs = Mid(CurDir(), 1, 2) & "\NorthwindDocs"
+        strPathDocs = Mid(CurDir(), 1, 2) & "\SierraDocs"
         strRegTem = Nothing
         ZipForge1 = New ComponentAce.Compression.ZipForge.ZipForge()
         intFolFac = 0

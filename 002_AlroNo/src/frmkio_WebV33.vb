@@ -586,7 +586,7 @@ Partial Public Class frmKio_Web
                     ' error is logged and that row gets no image.
                     fs = New System.IO.FileStream(modPathBmp & "QRcfdi.jpg", System.IO.FileMode.Open)
                 Else
-                    fs = New System.IO.FileStream("C:\SierraDocs\Imag\sierra1x.png", System.IO.FileMode.Open)
+                    fs = New System.IO.FileStream(Mid(CurDir, 1, 2) & "\SierraDocs\Imag\sierra1x.png", System.IO.FileMode.Open)
                 End If
 
                 br = New System.IO.BinaryReader(fs)

@@ -492,7 +492,7 @@ Partial Public Class claActBDRfc
         'el archivo originalmente fue bajado del SAT como archivo .xls
         'fue trabajado para que cada campo quedara bien formado
         'fue convertido a un archivo CSV separado por comas, con el nombre original (c_ClaveProdServ)
-        strArch = strPF & "\Ejemplo Software\Facturación Rfc\TxtSat\c_ClaveProdServ.csv"
+        strArch = strPF & "\Sistemas SIERRA\Facturación Rfc\TxtSat\c_ClaveProdServ.csv"
         '-se importo en BDRfc en la tabla RfcCatSat
         FileOpen(1, strArch, OpenMode.Input)
         Try
@@ -565,7 +565,7 @@ Partial Public Class claActBDRfc
         'fue trabajado para que cada campo quedara bien formado
         'fue convertido a un archivo CSV separado por comas, con el nombre original (c_ClaveUnidad)
         ' -se importo en BDRfc en la tabla RfcUniSat
-        strArch = strPF & "\Ejemplo Software\Facturación Rfc\TxtSat\c_ClaveUnidad.csv"
+        strArch = strPF & "\Sistemas SIERRA\Facturación Rfc\TxtSat\c_ClaveUnidad.csv"
         FileOpen(1, strArch, OpenMode.Input)
         Try
             cnnBDRFC.ConnectionString = modstrcnnBDRfc

@@ -132,7 +132,7 @@ Partial Public Class FrmRfc_AltaClientes
     ''' Both folder values begin with a backslash. Either one used on its own is therefore rooted at
     ''' the current drive.
     ''' </summary>
-    Dim strDirSie As String = "\Soluciones Demo"
+    Dim strDirSie As String = "\Sistemas SIERRA"
     Dim strDirFac As String = "\Facturación Rfc\Reps"
 
     Dim strRfc As String

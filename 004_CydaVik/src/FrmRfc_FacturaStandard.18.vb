@@ -86,7 +86,7 @@ Partial Public Class frmRfc_FacturaStandard
             If davCli.Count > 0 Then
                 intMax = davCli.Count
                 Parametros_ProgressBar()
-                strArch = "C:\SierraDocs\Varios\ResultadoMail.csv"
+                strArch = Mid(CurDir, 1, 2) & "\SierraDocs\Varios\ResultadoMail.csv"
                 Try
                     Kill(strArch)
                 Catch ex As Exception

@@ -69,11 +69,11 @@ Partial Public Class frmRfc_FacturaStandard
                 End Select
             Next
         Else ' Obtener Ventas en Res
-            modPathVenta = "C:\SierraBDBak\Pdv"
+            modPathVenta = Mid(CurDir, 1, 2) & "\SierraBDBak\Pdv"
             modPathVenta2 = "/SierraBDBak/Pdv"
-            modPathVentaStd = "C:\SierraBDBak\Pdv"
+            modPathVentaStd = Mid(CurDir, 1, 2) & "\SierraBDBak\Pdv"
             modPathVentaStd2 = "/SierraBDBak/Pdv"
-            modPathVentaRes = "C:\JalsaRo\BDBak"
+            modPathVentaRes = Mid(CurDir, 1, 2) & "\JalsaRo\BDBak"
             modPathVentaRes2 = "/JalsaRo/BDBak"
             strFechaBk = CStr(dtpFecOpe.Value.Year) & Format(dtpFecOpe.Value.Month, "00") & Format(dtpFecOpe.Value.Day, "00")
             datFecTkt = dtpFecOpe.Value.Date

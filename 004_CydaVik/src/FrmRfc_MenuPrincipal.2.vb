@@ -318,7 +318,7 @@ Partial Public Class FrmRfc_MenuPrincipal
                                 modPswSql & ";Initial Catalog=" & _
                                 modstrBDRFC & ";POOLING=FALSE"
 
-            If File.Exists("c:\nortekdocs\l.txt") Then
+            If File.Exists(Mid(CurDir(), 1, 2) & "\SierraDocs\l.txt") Then
                 MsgBox(modstrcnnBDRFC)
             End If
 
@@ -573,20 +573,20 @@ Partial Public Class FrmRfc_MenuPrincipal
 
             If strPF2 = "AMD64" Then
                 Try
-                    Kill(strPF & "\Nortek\Facturación Rfc\diCrPKI32.dll")
+                    Kill(strPF & "\Sistemas SIERRA\Facturación Rfc\diCrPKI32.dll")
                 Catch ex As Exception
                 End Try
                 Try
-                    Rename(strPF & "\Nortek\Facturación Rfc\diCrPKI64.dll", strPF & "\Nortek\Facturación Rfc\diCrPKI.dll")
+                    Rename(strPF & "\Sistemas SIERRA\Facturación Rfc\diCrPKI64.dll", strPF & "\Sistemas SIERRA\Facturación Rfc\diCrPKI.dll")
                 Catch ex As Exception
                 End Try
             Else
                 Try
-                    Kill(strPF & "\Nortek\Facturación Rfc\diCrPKI64.dll")
+                    Kill(strPF & "\Sistemas SIERRA\Facturación Rfc\diCrPKI64.dll")
                 Catch ex As Exception
                 End Try
                 Try
-                    Rename(strPF & "\Nortek\Facturación Rfc\diCrPKI32.dll", strPF & "\Nortek\Facturación Rfc\diCrPKI.dll")
+                    Rename(strPF & "\Sistemas SIERRA\Facturación Rfc\diCrPKI32.dll", strPF & "\Sistemas SIERRA\Facturación Rfc\diCrPKI.dll")
                 Catch ex As Exception
                 End Try
 
@@ -595,7 +595,7 @@ Partial Public Class FrmRfc_MenuPrincipal
 
             Try
 
-                strFue = strPF & "\Nortek\Facturación Rfc\diCrPKI.dll"
+                strFue = strPF & "\Sistemas SIERRA\Facturación Rfc\diCrPKI.dll"
                 strDes = Mid(CurDir(), 1, 2) & "\Windows\System32\diCrPKI.dll"
                 FileCopy(strFue, strDes)
             Catch ex As Exception
@@ -615,33 +615,33 @@ Partial Public Class FrmRfc_MenuPrincipal
         Select Case modCnx
             Case "0", "2"
 
-                mPathPdf = Mid(CurDir(), 1, 2) & "\NortekDocs\FE\Ventas\Pdf\" & modAno & "\"
-                mPathCfd = Mid(CurDir(), 1, 2) & "\NortekDocs\FE\Ventas\Cfd\" & modAno & "\"
+                mPathPdf = Mid(CurDir(), 1, 2) & "\SierraDocs\FE\Ventas\Pdf\" & modAno & "\"
+                mPathCfd = Mid(CurDir(), 1, 2) & "\SierraDocs\FE\Ventas\Cfd\" & modAno & "\"
 
-                mPathPdfRe = Mid(CurDir(), 1, 2) & "\NortekDocs\FE\Ventas\PdfRe\" & modAno & "\"
-                mPathCfdRe = Mid(CurDir(), 1, 2) & "\NortekDocs\FE\Ventas\CfdRe\" & modAno & "\"
+                mPathPdfRe = Mid(CurDir(), 1, 2) & "\SierraDocs\FE\Ventas\PdfRe\" & modAno & "\"
+                mPathCfdRe = Mid(CurDir(), 1, 2) & "\SierraDocs\FE\Ventas\CfdRe\" & modAno & "\"
 
-                mPathImce = Mid(CurDir(), 1, 2) & "\NortekDocs\FE\Ventas\Imce\" & modAno & "\"
-                mPathCer = Mid(CurDir(), 1, 2) & "\NortekDocs\FE\Ventas\Cer\"
+                mPathImce = Mid(CurDir(), 1, 2) & "\SierraDocs\FE\Ventas\Imce\" & modAno & "\"
+                mPathCer = Mid(CurDir(), 1, 2) & "\SierraDocs\FE\Ventas\Cer\"
 
-                modPathBDxxx = Mid(CurDir(), 1, 2) & "\NortekBD\Rfc"
+                modPathBDxxx = Mid(CurDir(), 1, 2) & "\SierraBD\Rfc"
 
-                mPathTxt = Mid(CurDir(), 1, 2) & "\NortekDocs\FE\Ventas\Sum\"
+                mPathTxt = Mid(CurDir(), 1, 2) & "\SierraDocs\FE\Ventas\Sum\"
 
             Case "1"
 
-                mPathPdf = "\\" & modNomSvrSql & "\c\NortekDocs\FE\Ventas\Pdf\" & modAno & "\"
-                mPathCfd = "\\" & modNomSvrSql & "\c\NortekDocs\FE\Ventas\Cfd\" & modAno & "\"
+                mPathPdf = "\\" & modNomSvrSql & "\c\SierraDocs\FE\Ventas\Pdf\" & modAno & "\"
+                mPathCfd = "\\" & modNomSvrSql & "\c\SierraDocs\FE\Ventas\Cfd\" & modAno & "\"
 
-                mPathPdfRe = "\\" & modNomSvrSql & "\c\NortekDocs\FE\Ventas\PdfRe\" & modAno & "\"
-                mPathCfdRe = "\\" & modNomSvrSql & "\c\NortekDocs\FE\Ventas\CfdRe\" & modAno & "\"
+                mPathPdfRe = "\\" & modNomSvrSql & "\c\SierraDocs\FE\Ventas\PdfRe\" & modAno & "\"
+                mPathCfdRe = "\\" & modNomSvrSql & "\c\SierraDocs\FE\Ventas\CfdRe\" & modAno & "\"
 
-                mPathImce = "\\" & modNomSvrSql & "\c\NortekDocs\FE\Ventas\Imce\" & modAno & "\"
-                mPathCer = "\\" & modNomSvrSql & "\c\NortekDocs\FE\Ventas\Cer\"
+                mPathImce = "\\" & modNomSvrSql & "\c\SierraDocs\FE\Ventas\Imce\" & modAno & "\"
+                mPathCer = "\\" & modNomSvrSql & "\c\SierraDocs\FE\Ventas\Cer\"
 
-                modPathBDxxx = "\\" & modNomSvrSql & "\c\NortekBD\Rfc"
+                modPathBDxxx = "\\" & modNomSvrSql & "\c\SierraBD\Rfc"
 
-                mPathTxt = "\\" & modNomSvrSql & "\c\NortekDocs\FE\Ventas\Sum\"
+                mPathTxt = "\\" & modNomSvrSql & "\c\SierraDocs\FE\Ventas\Sum\"
         End Select
 
 
@@ -653,10 +653,10 @@ Partial Public Class FrmRfc_MenuPrincipal
             cStrServidor = cStrServidor.Split("\"c)(0)
             cStrServidor = cStrServidor.Split(","c)(0)
 
-            mPathPdfCedis = "\\" & cStrServidor & "\c\NortekDocs\FE\Ventas\Pdf\" & modAno & "\"
-            mPathCfdCedis = "\\" & cStrServidor & "\c\NortekDocs\FE\Ventas\Cfd\" & modAno & "\"
-            mPathPdfReCedis = "\\" & cStrServidor & "\c\NortekDocs\FE\Ventas\PdfRe\" & modAno & "\"
-            mPathCfdReCedis = "\\" & cStrServidor & "\c\NortekDocs\FE\Ventas\CfdRe\" & modAno & "\"
+            mPathPdfCedis = "\\" & cStrServidor & "\c\SierraDocs\FE\Ventas\Pdf\" & modAno & "\"
+            mPathCfdCedis = "\\" & cStrServidor & "\c\SierraDocs\FE\Ventas\Cfd\" & modAno & "\"
+            mPathPdfReCedis = "\\" & cStrServidor & "\c\SierraDocs\FE\Ventas\PdfRe\" & modAno & "\"
+            mPathCfdReCedis = "\\" & cStrServidor & "\c\SierraDocs\FE\Ventas\CfdRe\" & modAno & "\"
         End If
 
 
@@ -674,20 +674,20 @@ Partial Public Class FrmRfc_MenuPrincipal
         If Mid(mVecRfc, 22, 1) = "1" Then
             ' Muestra logo de cbb
             Try
-                PicCfd.Image = System.Drawing.Image.FromFile(strPF & "\Nortek\Facturación Rfc\Logos\CBB.png")
+                PicCfd.Image = System.Drawing.Image.FromFile(strPF & "\Sistemas SIERRA\Facturación Rfc\Logos\CBB.png")
             Catch ex As Exception
             End Try
         Else
             If Mid(mVecRfc, 8, 1) = "1" Then
                 Try
-                    PicCfd.Image = System.Drawing.Image.FromFile(strPF & "\Nortek\Facturación Rfc\Logos\Cfdi.jpg")
+                    PicCfd.Image = System.Drawing.Image.FromFile(strPF & "\Sistemas SIERRA\Facturación Rfc\Logos\Cfdi.jpg")
                 Catch ex As Exception
                 End Try
 
             Else
                 If Mid(mVecRfc, 1, 1) = "1" Then
                     Try
-                        PicCfd.Image = System.Drawing.Image.FromFile(strPF & "\Nortek\Facturación Rfc\Logos\Cfd.jpg")
+                        PicCfd.Image = System.Drawing.Image.FromFile(strPF & "\Sistemas SIERRA\Facturación Rfc\Logos\Cfd.jpg")
                     Catch ex As Exception
                     End Try
 
@@ -695,7 +695,7 @@ Partial Public Class FrmRfc_MenuPrincipal
             End If
         End If
         ' Muestra versión de Sft
-        strPath = "\Nortek\Facturación Rfc\"
+        strPath = "\Sistemas SIERRA\Facturación Rfc\"
         strSft = "CydaVik.Exe"
 
         strSft = strPF & strPath & strSft
@@ -712,7 +712,7 @@ Partial Public Class FrmRfc_MenuPrincipal
 
         Verifica_Version()
 
-        If File.Exists(Mid(CurDir(), 1, 2) & "\NortekDocs\SocMerc.txt") = False Then
+        If File.Exists(Mid(CurDir(), 1, 2) & "\SierraDocs\SocMerc.txt") = False Then
             Crear_SocMerc()
         End If
 

@@ -377,8 +377,8 @@ Partial Public Class FrmRfc_MenuPrincipal
         Try
 
             ' The file sits on the drive of the current directory. A current directory of
-            ' C:\Anything gives C:\BorealisDocs\User.dat.
-            strLinea = Mid(CurDir, 1, 2) & "\BorealisDocs\User.dat"
+            ' C:\Anything gives C:\SierraDocs\User.dat.
+            strLinea = Mid(CurDir, 1, 2) & "\SierraDocs\User.dat"
             objStreamReader = New System.IO.StreamReader(strLinea)
             strLinea2 = objStreamReader.ReadLine()
             objStreamReader.Close()
@@ -423,7 +423,7 @@ Partial Public Class FrmRfc_MenuPrincipal
         Try
 
             ' False overwrites the file, so it only ever holds one line.
-            objStreamWriter = My.Computer.FileSystem.OpenTextFileWriter(Mid(CurDir, 1, 2) & "\BorealisDocs\User.dat", False)
+            objStreamWriter = My.Computer.FileSystem.OpenTextFileWriter(Mid(CurDir, 1, 2) & "\SierraDocs\User.dat", False)
             ' The line is rebuilt in the layout Verifica_Usr reads back: a 4-character key, then a
             ' 10-character date, then the name. This only lines up if modClaveUsuario is exactly 4
             ' characters and the short date format gives 10 characters; otherwise the date and
@@ -622,20 +622,20 @@ Partial Public Class FrmRfc_MenuPrincipal
         ' leaves the previous image in place.
         If Mid(mVecRfc, 22, 1) = "1" Then
             Try
-                PicCfd.Image = Image.FromFile(strPF & "\Sistemas Borealis\Facturación Rfc\Logos\CBB.png")
+                PicCfd.Image = Image.FromFile(strPF & "\Sistemas SIERRA\Facturación Rfc\Logos\CBB.png")
             Catch ex As System.Exception
             End Try
         Else
             If Mid(mVecRfc, 8, 1) = "1" Then
                 Try
 
-                    PicCfd.Image = Image.FromFile(strPF & "\Sistemas Borealis\Facturación Rfc\Logos\Cfdi.jpg")
+                    PicCfd.Image = Image.FromFile(strPF & "\Sistemas SIERRA\Facturación Rfc\Logos\Cfdi.jpg")
                 Catch ex As System.Exception
                 End Try
             Else
                 Try
 
-                    PicCfd.Image = Image.FromFile(strPF & "\Sistemas Borealis\Facturación Rfc\Logos\Cfd.jpg")
+                    PicCfd.Image = Image.FromFile(strPF & "\Sistemas SIERRA\Facturación Rfc\Logos\Cfd.jpg")
                 Catch ex As System.Exception
                 End Try
             End If

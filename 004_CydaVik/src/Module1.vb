@@ -731,10 +731,10 @@ Module Module1
     Public modPathLics As String = Mid(CurDir(), 1, 2) & "\SierraLics"
     Public modPathBD As String = Mid(CurDir(), 1, 2) & "\SierraBD"
     ''' <summary>
-    ''' This one is fixed to drive C and already ends with a separator, unlike the drive-relative
+    ''' This one already ends with a separator, unlike the drive-relative
     ''' paths above, so file names are appended directly.
     ''' </summary>
-    Public modPathBmp As String = "C:\SierraDocs\BitMaps\"
+    Public modPathBmp As String = Mid(CurDir, 1, 2) & "\SierraDocs\BitMaps\"
     Public modQrCodeTxt As String = "QRCode.txt"
     Public modQrCodeBmp As String = "QRCode.bmp"
     Public modPathUrl As String = ""
@@ -765,24 +765,24 @@ Module Module1
     ''' Each backslash path is paired with a forward-slash form of the same folder; change both
     ''' together.
     ''' </summary>
-    Public modPathVentaStd As String = "C:\BDrive\ZBack"
+    Public modPathVentaStd As String = Mid(CurDir, 1, 2) & "\BDrive\ZBack"
     Public modPathVentaStd2 As String = "/BDrive/ZBack/"
-    Public modPathVenta As String = "C:\BDrive\ZBack"
+    Public modPathVenta As String = Mid(CurDir, 1, 2) & "\BDrive\ZBack"
     Public modPathVenta2 As String = "/BDrive/ZBack/"
-    Public modPathVentaRes As String = "C:\BDrive\ZBack2"
+    Public modPathVentaRes As String = Mid(CurDir, 1, 2) & "\BDrive\ZBack2"
     Public modPathVentaRes2 As String = "/BDrive/ZBack2/"
 
     '*** Rutas Donde se Guardan los Backup's del Servidor ***
     '*** Conpacto ***
-    Public modPathVentaStdPdv As String = "C:\SierraBDBak\Pdv"
+    Public modPathVentaStdPdv As String = Mid(CurDir, 1, 2) & "\SierraBDBak\Pdv"
     Public modPathVentaStd2Pdv As String = "/SierraBDBak/Pdv/"
 
     '*** 12 Meses ***
-    Public modPathVentaPdv As String = "C:\SierraBdBak\Pdv"
+    Public modPathVentaPdv As String = Mid(CurDir, 1, 2) & "\SierraBDBak\Pdv"
     Public modPathVenta2Pdv As String = "/SierraBDBak/Pdv/"
 
     '*** Restauración ***
-    Public modPathVentaResPdv As String = "C:\ManSft\Back"
+    Public modPathVentaResPdv As String = Mid(CurDir, 1, 2) & "\ManSft\Back"
     Public modPathVentaRes2Pdv As String = "/ManSft/Back/"
 
 End Module

@@ -509,7 +509,7 @@ Module ModuleCntPol
             Dim StrIntFol As Object = StrDup(Math.Max(0, 8 - Len(intFacFolForCnt.ToString())), "0") & intFacFolForCnt.ToString()
             ' Appends to a fixed file path. Any failure opening or writing the file is swallowed,
             ' so logging never throws to the caller.
-            Dim LogFile As IO.StreamWriter = My.Computer.FileSystem.OpenTextFileWriter("c:\SierraDocs\ErrorTimbrado.log", True)
+            Dim LogFile As IO.StreamWriter = My.Computer.FileSystem.OpenTextFileWriter(Mid(CurDir, 1, 2) & "\SierraDocs\ErrorTimbrado.log", True)
             LogFile.WriteLine("Error:" & strErr & "  Folio:" & StrIntFol & "  " & Format(Now, "dd-MMM-yyyy HH:mm:ss  ").ToUpper() & strMsgTim, False)
             LogFile.Close()
         Catch ex As Exception

@@ -201,12 +201,12 @@ Module ModuleMetForPago
 
         ' Created first so the dialog can open there. CreateDirectory does nothing if the folder
         ' already exists.
-        System.IO.Directory.CreateDirectory("C:\SierraDocs\Csv")
+        System.IO.Directory.CreateDirectory(Mid(CurDir, 1, 2) & "\SierraDocs\Csv")
         Dim datefilename As String
         Dim csvpath As String
-        Dim initPath As String = "C:\SierraDocs\Csv"
+        Dim initPath As String = Mid(CurDir, 1, 2) & "\SierraDocs\Csv"
         If Not System.IO.Directory.Exists(initPath) Then
-            initPath = "C:\"
+            initPath = Mid(CurDir, 1, 2) & "\"
         End If
 
         Dim fbd As New FolderBrowserDialog With {

@@ -513,12 +513,12 @@ Public Class frmRfc_AltaPluSat
         strBKmmddaaaa = "BK" & strFechaBk & ".zip"
         Borrar_archivos()
 
-        ' An empty strPathUrl means the backup is read from the local C drive. Otherwise it is
+        ' An empty strPathUrl means the backup is read from the program's own drive. Otherwise it is
         ' read from the C share on that host.
         If strPathUrl = "" Then
-            strFue = "c:\Bdrive\Zback\" & strBKmmddaaaa
+            strFue = Mid(CurDir, 1, 2) & "\BDrive\ZBack\" & strBKmmddaaaa
         Else
-            strFue = "\\" & strPathUrl & "\c\Bdrive\Zback\" & strBKmmddaaaa
+            strFue = "\\" & strPathUrl & "\c\BDrive\ZBack\" & strBKmmddaaaa
         End If
         strDes = strPathRfc & "\" & strBKmmddaaaa
         ' A failed copy is ignored here. It surfaces later because the extracted files are missing
@@ -1537,7 +1537,7 @@ Public Class frmRfc_AltaPluSat
                 MessageBox.Show("Catálogo actualizado...", "Fin de proceso...", MessageBoxButtons.OK, MessageBoxIcon.Information)
             Else
                 Beep()
-                strFue = "\\" & strPathUrl & "\c\Bdrive\Zback\" & strBKmmddaaaa
+                strFue = "\\" & strPathUrl & "\c\BDrive\ZBack\" & strBKmmddaaaa
             End If
             Cursor.Current = Cursors.Default
         End If

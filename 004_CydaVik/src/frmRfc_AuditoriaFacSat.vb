@@ -101,7 +101,7 @@ Public Class frmRfc_AuditoriaFacSat
 
     'Declaraciones para procesos de cancelación y búsqueda de facturas:
     Dim proProc As New Process
-    Dim strDirSie As String = "\Sistemas ZAFIRO"  'Ruta de la document
+    Dim strDirSie As String = "\Sistemas SIERRA"  'Ruta de la document
     Dim strDirFac As String = "\Facturación Rfc\Reps"  'Ruta de la document
     Dim strTxt As String 'Nombre del archivo de texto
     Dim strLinea As String
@@ -720,9 +720,9 @@ FinObtieneResponse:
 
         Cursor.Current = Cursors.WaitCursor
         ' The path is built from the drive of the current directory. For example, "C:\Apps" gives
-        ' "C:\ZafiroDocs\FacCanAut.txt". Nothing here creates the ZafiroDocs folder, so it must
+        ' "C:\SierraDocs\FacCanAut.txt". The start creates the SierraDocs folder, so it must
         ' already exist.
-        strTxt = Mid(CurDir(), 1, 2) + "\ZafiroDocs\" + "FacCanAut.txt"
+        strTxt = Mid(CurDir(), 1, 2) + "\SierraDocs\" + "FacCanAut.txt"
 
         'Crea archivo si NO existe, si existe lo abre.
         '###################################################
@@ -736,7 +736,7 @@ FinObtieneResponse:
             Catch ex As Exception
             End Try
             Try
-                objArch = My.Computer.FileSystem.OpenTextFileWriter(Mid(CurDir(), 1, 2) + "\ZafiroDocs\" + _
+                objArch = My.Computer.FileSystem.OpenTextFileWriter(Mid(CurDir(), 1, 2) + "\SierraDocs\" + _
                 "FacCanAut.txt", True)
                 objArch.WriteLine(strLinea, False)
                 objArch.Close()
@@ -875,7 +875,7 @@ FinObtieneResponse:
                         Catch ex As Exception
                         End Try
                         Try
-                            objArch = My.Computer.FileSystem.OpenTextFileWriter(Mid(CurDir(), 1, 2) + "\ZafiroDocs\" + _
+                            objArch = My.Computer.FileSystem.OpenTextFileWriter(Mid(CurDir(), 1, 2) + "\SierraDocs\" + _
                             "FacCanAut.txt", True)
                             objArch.WriteLine(Format(Now, "dd-MMM-yyyy HH:mm:ss  ").ToUpper + strLinea, False)
                             objArch.Close()

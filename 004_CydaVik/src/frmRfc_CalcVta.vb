@@ -198,7 +198,7 @@ Public Class frmRfc_CalcVta
             strPF = System.Environment.GetEnvironmentVariable("programfiles")
         End If
 
-        strPathWget = strPF & "\Utilerias Sierra\Utilerias de Base de Datos SQL\wget.exe"
+        strPathWget = strPF & "\Utilerias SIERRA\Utilerias de Base de Datos SQL\wget.exe"
 
         ' With eight "1" digits, each supercategory 1-8 maps to decTip(2).
         modVecSup = "11111111"

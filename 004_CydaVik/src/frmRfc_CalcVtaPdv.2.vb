@@ -368,7 +368,7 @@ Partial Public Class frmRfc_CalcVtaPdv
         Else
             strPF = System.Environment.GetEnvironmentVariable("programfiles")
         End If
-        strPathWget = strPF & "\Utilerias Sierra\Utilerias de Base de Datos SQL\wget.exe"
+        strPathWget = strPF & "\Utilerias SIERRA\Utilerias de Base de Datos SQL\wget.exe"
         modVecSup = "11111111"
         dtpFecha.Value = Today.Date
 

@@ -261,10 +261,10 @@ Partial Public Class frmRfc_CalcVtaPdv
 
         Select Case mCarp
             Case "0"
-                modPathVenta = "C:\SierraBDBak\Pdv"
+                modPathVenta = Mid(CurDir, 1, 2) & "\SierraBDBak\Pdv"
                 modPathVenta2 = "/SierraBDBak/Pdv"
             Case "1"
-                modPathVenta = "C:\JalsaRo\BDBak"
+                modPathVenta = Mid(CurDir, 1, 2) & "\JalsaRo\BDBak"
                 modPathVenta2 = "/JalsaRo/BDBak"
         End Select
 

@@ -66,7 +66,7 @@ Public Class frmRfc_CanRecElePag
     Dim strPF As String
     Dim strPdf As String
     Dim strDirSie As String = "\Sistemas SIERRA"
-    Dim strDirUti As String = "\Utilerias SIERRA\Utilerias de Base de datos SQL"
+    Dim strDirUti As String = "\Utilerias SIERRA\Utilerias de Base de Datos SQL"
     Dim strDirFac As String = "\Facturación Rfc\Reps"
     Dim strDirCfdi As String = "\Facturación Rfc\Cfdi"
 

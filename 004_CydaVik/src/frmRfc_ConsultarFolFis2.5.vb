@@ -357,7 +357,7 @@ Partial Public Class frmRfc_ConsultarFolFis2
 
                 Else
 
-                    fs = New FileStream("C:\SierraDocs\Imag\sierra1x.png", FileMode.Open)
+                    fs = New FileStream(Mid(CurDir, 1, 2) & "\SierraDocs\Imag\sierra1x.png", FileMode.Open)
 
                 End If
 

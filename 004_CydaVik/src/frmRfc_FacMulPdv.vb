@@ -389,11 +389,11 @@ Public Class frmRfc_FacMulPdv
         If mUseBdPdvVentas Then
             Leer_FacturaPdv()
         Else
-            modPathVenta = "C:\SierraBDBak\Pdv"
+            modPathVenta = Mid(CurDir, 1, 2) & "\SierraBDBak\Pdv"
             modPathVenta2 = "/SierraBDBak/Pdv"
-            modPathVentaStd = "C:\SierraBDBak\Pdv"
+            modPathVentaStd = Mid(CurDir, 1, 2) & "\SierraBDBak\Pdv"
             modPathVentaStd2 = "/SierraBDBak/Pdv"
-            modPathVentaRes = "C:\JalsaRo\BDBak"
+            modPathVentaRes = Mid(CurDir, 1, 2) & "\JalsaRo\BDBak"
             modPathVentaRes2 = "/JalsaRo/BDBak"
             ' strFechaBk is eight digits: year, month, day. The zip is "BK" plus those digits plus
             ' ".zip", and the restored database is "BDPdv" plus the same digits.

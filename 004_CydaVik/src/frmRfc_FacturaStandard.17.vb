@@ -334,7 +334,7 @@ Partial Public Class frmRfc_FacturaStandard
         intMax = davCli.Count
         Parametros_ProgressBar()
 
-        strArch = "C:\SierraDocs\Varios\ResultadoRfc.csv"
+        strArch = Mid(CurDir, 1, 2) & "\SierraDocs\Varios\ResultadoRfc.csv"
         Try
             ' Removes the previous report. The error raised when no file exists is ignored.
             Kill(strArch)

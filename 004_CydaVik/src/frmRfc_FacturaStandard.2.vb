@@ -99,8 +99,8 @@ Partial Public Class frmRfc_FacturaStandard
     ''' These folder fragments start with a backslash and have no trailing one. They are meant to
     ''' follow a drive or root, and file names appended to them need their own separator.
     ''' </summary>
-    Dim strDirSie As String = "\Sistemas ORBE"
-    Dim strDirUti As String = "\Utilerias ORBE\Utilerias de Base de datos SQL"
+    Dim strDirSie As String = "\Sistemas SIERRA"
+    Dim strDirUti As String = "\Utilerias SIERRA\Utilerias de Base de Datos SQL"
     Dim strDirFac As String = "\Facturación Rfc\Reps"
     Dim strDirCfdi As String = "\Facturación Rfc\Cfdi"
     Dim strBKaaaammdd As String = "BKaaaammdd.zip", strOrder1 As String = "order1.que"
@@ -137,10 +137,10 @@ Partial Public Class frmRfc_FacturaStandard
     Private strPluToCsv As String = "PLUtoCSV.csv"
     ''' <summary>
     ''' Takes the first two characters of the working directory at construction time. For "C:\Apps"
-    ''' this gives "C:" and the path "C:\OrbeDocs". A later change of directory does not update it.
+    ''' this gives "C:" and the path "C:\SierraDocs". A later change of directory does not update it.
     ''' A UNC working directory yields "\\" instead of a drive letter.
     ''' </summary>
-    Dim strPathDocs As String = Mid(CurDir(), 1, 2) + "\OrbeDocs"
+    Dim strPathDocs As String = Mid(CurDir(), 1, 2) + "\SierraDocs"
     Dim ZipForge1 As New ComponentAce.Compression.ZipForge.ZipForge
     ''' <summary>
     ''' Six slots, indexed 0 to 5.

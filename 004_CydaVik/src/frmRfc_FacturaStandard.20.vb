@@ -89,14 +89,14 @@ Partial Public Class frmRfc_FacturaStandard
                 If File.Exists(modPathBmp & "QRcfdi.jpg") Then
                     fs = New FileStream(modPathBmp & "QRcfdi.jpg", FileMode.Open)
                 Else
-                    fs = New FileStream("C:\SierraDocs\Imag\sierra1x.png", FileMode.Open) 'encontrarlo
+                    fs = New FileStream(Mid(CurDir, 1, 2) & "\SierraDocs\Imag\sierra1x.png", FileMode.Open) 'encontrarlo
                 End If
                 br = New BinaryReader(fs)
                 Dim imgBytes() As Byte = New Byte(fs.Length) {}
                 imgBytes = br.ReadBytes(Convert.ToInt32(fs.Length))
                 dr1.Item("aJpg") = imgBytes
             Catch ex As Exception
-                fs = New FileStream("C:\SierraDocs\Imag\sierra1x.png", FileMode.Open) 'encontrarlo
+                fs = New FileStream(Mid(CurDir, 1, 2) & "\SierraDocs\Imag\sierra1x.png", FileMode.Open) 'encontrarlo
                 ' mMet is switched to 2 only around the message and then restored.
                 Dim mMetSav As Integer : mMetSav = mMet : mMet = 2
                 Logger.Show("No existe la imagen " & modPathBmp & "QRcfdi.jpg", "Status", _

@@ -263,7 +263,7 @@ Continua:
             Dim log As StreamWriter
             ' Appends to a fixed file. If c:\SierraDocs does not exist, the open throws and
             ' nothing is logged.
-            log = My.Computer.FileSystem.OpenTextFileWriter("c:\SierraDocs\" & "ErrorTimbrado.log", True)
+            log = My.Computer.FileSystem.OpenTextFileWriter(Mid(CurDir, 1, 2) & "\SierraDocs\" & "ErrorTimbrado.log", True)
 
             ' The trailing False selects the format overload of WriteLine. A message containing {
             ' or } makes it throw and the entry is lost. The month abbreviation follows the
@@ -284,7 +284,7 @@ Continua:
         Try
             strFolio = StrDup(8 - Len(intFolio), "0") & intFolio.ToString
             Dim log As StreamWriter
-            log = My.Computer.FileSystem.OpenTextFileWriter("c:\SierraDocs\" & "ErrorTimbrado.Msg", True)
+            log = My.Computer.FileSystem.OpenTextFileWriter(Mid(CurDir, 1, 2) & "\SierraDocs\" & "ErrorTimbrado.Msg", True)
 
             log.WriteLine("Folio:" & strFolio & "  " & strMsgError, False)
 

@@ -1493,7 +1493,7 @@ Partial Public Class frmRfc_FacturaStandard
             ' If anything above throws, the Catch below shows the message and this file is not
             ' written by the call.
             CFDICompleto.Save(mPathCfd & "CFDINoTimbrado.xml")
-            strArch = "C:\" & "SierraDocs" & "\FacGloXml.csv"
+            strArch = Mid(CurDir, 1, 2) & "\" & "SierraDocs" & "\FacGloXml.csv"
             Call Crear_Bitacora()
 
         Catch ex As Exception

@@ -227,7 +227,7 @@ Partial Public Class frmRfc_FacturaStandard
         If Mid(mVecRfc, 22, 1) = "1" Then
             ' A missing logo file is ignored and the picture keeps whatever it had.
             Try
-                PicCfd.Image = System.Drawing.Image.FromFile(strPF & "\Northwind Apps\Facturación Rfc\Logos\CBB.png")
+                PicCfd.Image = System.Drawing.Image.FromFile(strPF & "\Sistemas SIERRA\Facturación Rfc\Logos\CBB.png")
             Catch ex As Exception
             End Try
             fraFe.Visible = False
@@ -235,7 +235,7 @@ Partial Public Class frmRfc_FacturaStandard
             lblUsuPac.Text = ""
         ElseIf Mid(mVecRfc, 8, 1) = "1" Then
             Try
-                PicCfd.Image = System.Drawing.Image.FromFile(strPF & "\Northwind Apps\Facturación Rfc\Logos\Cfdi.jpg")
+                PicCfd.Image = System.Drawing.Image.FromFile(strPF & "\Sistemas SIERRA\Facturación Rfc\Logos\Cfdi.jpg")
             Catch ex As Exception
             End Try
             fraFe.Visible = False
@@ -243,7 +243,7 @@ Partial Public Class frmRfc_FacturaStandard
             lblUsuPac.Text = mUsuPac.Trim
         Else
             Try
-                PicCfd.Image = System.Drawing.Image.FromFile(strPF & "\Northwind Apps\Facturación Rfc\Logos\Cfd.jpg")
+                PicCfd.Image = System.Drawing.Image.FromFile(strPF & "\Sistemas SIERRA\Facturación Rfc\Logos\Cfd.jpg")
             Catch ex As Exception
             End Try
             fraFe.Visible = True
@@ -444,7 +444,7 @@ Partial Public Class frmRfc_FacturaStandard
         strSvr = My.Computer.Name.ToString
         ' Mid(CurDir(), 1, 2) takes the drive of the current directory, such as "C:", not the
         ' drive of the executable.
-        strTxt = Mid(CurDir(), 1, 2) & "\NorthwindDocs\InstLoc.txt"
+        strTxt = Mid(CurDir(), 1, 2) & "\SierraDocs\InstLoc.txt"
 
         Try
             FileOpen(1, strTxt, OpenMode.Input)
@@ -463,7 +463,7 @@ Partial Public Class frmRfc_FacturaStandard
         End If
         FileClose(1)
 
-        strTxt = Mid(CurDir(), 1, 2) & "\NorthwindDocs\InstLoc.txt"
+        strTxt = Mid(CurDir(), 1, 2) & "\SierraDocs\InstLoc.txt"
         Try
             objStreamReader = New StreamReader(strTxt)
             strLinea = objStreamReader.ReadLine
@@ -477,9 +477,9 @@ Partial Public Class frmRfc_FacturaStandard
 
         strAnoOri = modAno
 
-        If Not Directory.Exists(Mid(CurDir(), 1, 2) & "\NorthwindDocs\Refacturar") Then
+        If Not Directory.Exists(Mid(CurDir(), 1, 2) & "\SierraDocs\Refacturar") Then
             Try
-                Directory.CreateDirectory(Mid(CurDir(), 1, 2) & "\NorthwindDocs\Refacturar")
+                Directory.CreateDirectory(Mid(CurDir(), 1, 2) & "\SierraDocs\Refacturar")
             Catch ex As Exception
             End Try
         End If

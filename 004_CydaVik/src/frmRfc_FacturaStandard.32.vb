@@ -367,7 +367,7 @@ END;"
             If (davCli.Count > 0) Then
                 intMax = davCli.Count
                 Call Parametros_ProgressBar()
-                strArch = "C:\SierraDocs\Varios\ResultadoRfc.csv"
+                strArch = Mid(CurDir, 1, 2) & "\SierraDocs\Varios\ResultadoRfc.csv"
                 Try
                     ' Removes the previous report. If the file is missing, the exception is
                     ' ignored, so the first run also works.

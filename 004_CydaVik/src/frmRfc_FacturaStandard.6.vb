@@ -599,7 +599,7 @@ Partial Public Class frmRfc_FacturaStandard
                                 End If
                             End If
                             ' strArch is set to the grid log path just before crear_bitacora.
-                            strArch = "C:\SierraDocs\FacGloGrd.csv"
+                            strArch = Mid(CurDir, 1, 2) & "\SierraDocs\FacGloGrd.csv"
                             Call crear_bitacora()
                             lblSubtotal.Text = Format(decSubtotal, "#,##0.00").ToString
                             lblIva.Text = Format(mIva, "#,##0.00").ToString

@@ -94,7 +94,7 @@ Partial Public Class frmRfc_FacturaStandard
                 ' Any earlier message file is removed before this failure is recorded, and a
                 ' missing file is ignored.
                 Try
-                    Kill("c:\SierraDocs\ErrorTimbrado.Msg")
+                    Kill(Mid(CurDir, 1, 2) & "\SierraDocs\ErrorTimbrado.Msg")
                 Catch ex As Exception
                 End Try
                 Grabar_ErrLogMsg()  'Registrar el mensaje de error en disco

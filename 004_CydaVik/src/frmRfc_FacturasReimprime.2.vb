@@ -399,7 +399,7 @@ Partial Public Class frmRfc_FacturasReimprime
                 If File.Exists(modPathBmp & modQrCodeBmp) Then
                     fs = New FileStream(modPathBmp & modQrCodeBmp, FileMode.Open)
                 Else
-                    fs = New FileStream("C:\SierraDocs\Imag\sierra1x.png", FileMode.Open)
+                    fs = New FileStream(Mid(CurDir, 1, 2) & "\SierraDocs\Imag\sierra1x.png", FileMode.Open)
                 End If
 
                 br = New BinaryReader(fs)

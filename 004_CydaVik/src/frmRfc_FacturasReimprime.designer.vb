@@ -207,7 +207,7 @@ Partial Class frmRfc_FacturasReimprime
     Private datFecCanc As Date
     Private Respuesta As Object
     Private strDirSie As String = "\Sistemas NORTIA"
-    Private strDirUti As String = "\Utilerias NORTIA\Utilerias de Base de Datos SQL"
+    Private strDirUti As String = "\Utilerias SIERRA\Utilerias de Base de Datos SQL"
     Private strDirCfdi As String = "\Facturación Rfc\Cfdi"
     Private dr1 As System.Data.DataRow
     Private dr2 As System.Data.DataRow

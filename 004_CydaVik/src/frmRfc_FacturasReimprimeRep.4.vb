@@ -30,7 +30,7 @@ Partial Public Class frmRfc_FacturasReimprimeRep
                 If File.Exists(modPathBmp & modQrCodeBmp) Then
                     fs = New System.IO.FileStream((modPathBmp & modQrCodeBmp), IO.FileMode.Open)
                 Else
-                    fs = New System.IO.FileStream(("C:\SierraDocs\Imag\sierra1x.png"), IO.FileMode.Open)
+                    fs = New System.IO.FileStream((Mid(CurDir, 1, 2) & "\SierraDocs\Imag\sierra1x.png"), IO.FileMode.Open)
                 End If
                 ' Initialize a new BinaryReader.
                 br = New BinaryReader(fs)

@@ -240,7 +240,7 @@ Partial Public Class frmRfc_FacturasReimprimeRep
     ''' separator.
     ''' </summary>
     Private strDirSie As String = "\Sistemas ALTAVISTA"
-    Private strDirUti As String = "\Utilerias ALTAVISTA\Utilerias de Base de Datos SQL"
+    Private strDirUti As String = "\Utilerias SIERRA\Utilerias de Base de Datos SQL"
 
     Private strDirCfdi As String = "\Facturación Rfc\Cfdi"
     Private dr1 As DataRow

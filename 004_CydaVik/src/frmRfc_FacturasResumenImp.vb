@@ -767,12 +767,12 @@ Public Class frmRfc_FacturasResumenImp
     End Sub
 
     Public Sub ReadXmlFromFolder()
-        ' This is only the dialog's starting folder; the user may pick any folder, and C:\ is used
+        ' This is only the dialog's starting folder; the user may pick any folder, and the drive's root is used
         ' when this one does not exist.
-        Dim carpeta As String = "C:\SierraDocs\FE\Ventas\Cfd\" & DateTime.Now.Year.ToString
+        Dim carpeta As String = Mid(CurDir, 1, 2) & "\SierraDocs\FE\Ventas\Cfd\" & DateTime.Now.Year.ToString
 
         If Not Directory.Exists(carpeta) Then
-            carpeta = "C:\"
+            carpeta = Mid(CurDir, 1, 2) & "\"
         End If
 
         Dim fbd As New FolderBrowserDialog()

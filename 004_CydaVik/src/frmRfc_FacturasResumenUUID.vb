@@ -787,11 +787,11 @@ Public Class frmRfc_FacturasResumenUUID
     Public Sub ReadXmlFromFolder()
 
         ' Defining Common Variables
-        Dim folder As String = "C:\SierraDocs\FE\Ventas\Cfd\" & DateTime.Now.Year.ToString
+        Dim folder As String = Mid(CurDir, 1, 2) & "\SierraDocs\FE\Ventas\Cfd\" & DateTime.Now.Year.ToString
 
         ' Falls back to the drive root when this year's folder is missing.
         If Not Directory.Exists(folder) Then
-            folder = "C:\"
+            folder = Mid(CurDir, 1, 2) & "\"
         End If
 
         ' Creating an object for Folder Browser Dialog

@@ -18,7 +18,7 @@ Partial Public Class frmRfc_MantParametros
     ''' and drops the first part, so they only attach to a base directory by plain string
     ''' joining.
     ''' </summary>
-    Dim strDirSie As String = "\Soluciones Ejemplo"
+    Dim strDirSie As String = "\Sistemas SIERRA"
     Dim strDirRfc As String = "\Facturación Rfc\Reps"
     Dim strFolios As String = "Folios.txt"
     Private claRegSeg As New claseRegistraSeguridad

@@ -219,8 +219,8 @@ Partial Class frmRfc_RecElePago
     Private bolTimbrar As Boolean = False
     Private okValida As Boolean = False
     Private bLoad As Boolean = False
-    Private strDirSie As String = "\Sistemas ORION"
-    Private strDirUti As String = "\Utilerias ORION\Utilerias de Base de datos SQL"
+    Private strDirSie As String = "\Sistemas SIERRA"
+    Private strDirUti As String = "\Utilerias SIERRA\Utilerias de Base de Datos SQL"
     Private strDirFac As String = "\Facturación Rfc\Reps"
     Private strDirCfdi As String = "\Facturación Rfc\Cfdi"
     Private cfdiBase As String

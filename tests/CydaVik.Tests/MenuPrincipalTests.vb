@@ -150,14 +150,14 @@ Public Class MenuPrincipalTests
         Module1.mCnxCxc = 1
         Module1.mCnxCnt = 1
         Dim unidad = Mid(CurDir(), 1, 2)
-        Module1.mPathPdf = unidad & "\NortekDocs\FE\Ventas\Pdf\" & Module1.modAno & "\"
-        Module1.mPathCfd = unidad & "\NortekDocs\FE\Ventas\Cfd\" & Module1.modAno & "\"
-        Module1.mPathPdfRe = unidad & "\NortekDocs\FE\Ventas\PdfRe\" & Module1.modAno & "\"
-        Module1.mPathCfdRe = unidad & "\NortekDocs\FE\Ventas\CfdRe\" & Module1.modAno & "\"
-        Module1.mPathImce = unidad & "\NortekDocs\FE\Ventas\Imce\" & Module1.modAno & "\"
-        Module1.mPathCer = unidad & "\NortekDocs\FE\Ventas\Cer\"
-        Module1.modPathBDxxx = unidad & "\NortekBD\Rfc"
-        Module1.mPathTxt = unidad & "\NortekDocs\FE\Ventas\Sum\"
+        Module1.mPathPdf = unidad & "\SierraDocs\FE\Ventas\Pdf\" & Module1.modAno & "\"
+        Module1.mPathCfd = unidad & "\SierraDocs\FE\Ventas\Cfd\" & Module1.modAno & "\"
+        Module1.mPathPdfRe = unidad & "\SierraDocs\FE\Ventas\PdfRe\" & Module1.modAno & "\"
+        Module1.mPathCfdRe = unidad & "\SierraDocs\FE\Ventas\CfdRe\" & Module1.modAno & "\"
+        Module1.mPathImce = unidad & "\SierraDocs\FE\Ventas\Imce\" & Module1.modAno & "\"
+        Module1.mPathCer = unidad & "\SierraDocs\FE\Ventas\Cer\"
+        Module1.modPathBDxxx = unidad & "\SierraBD\Rfc"
+        Module1.mPathTxt = unidad & "\SierraDocs\FE\Ventas\Sum\"
         For Each carpeta In {Module1.mPathPdf, Module1.mPathCfd, Module1.mPathPdfRe, Module1.mPathCfdRe, Module1.mPathImce, Module1.mPathCer, Module1.mPathTxt}
             Directory.CreateDirectory(carpeta.Replace("\", "/"))
         Next
