@@ -221,7 +221,9 @@ Partial Public Class frmKio_Web
                     Dim msImage As New MemoryStream(bytImage, 0, bytImage.Length)
                     Dim bmpImage As Image = Image.FromStream(msImage)
                     Dim strSaveAs As String = modPathBmp & "QRcfdi.jpg"
-                    bmpImage.Save(strSaveAs, ImageFormat.Jpeg)
+                    Using fsQr As New FileStream(strSaveAs, FileMode.Create)
+                        bmpImage.Save(fsQr, ImageFormat.Jpeg)
+                    End Using
 
                     ' The same base64 QR data is decoded again into a new stream. The image saved
                     ' above is used for printing, and ZXing reads the encoded text from this

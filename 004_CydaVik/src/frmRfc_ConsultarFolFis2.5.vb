@@ -321,9 +321,11 @@ Partial Public Class frmRfc_ConsultarFolFis2
 
             Dim result As Object = Writer.Write(str)
 
-            ' The bytes written are PNG even though the name ends in .jpg. If writing fails, no
-            ' file remains, so Cargar_Imagen falls back to the default image.
-            result.Save(mPathCfdRe & "QRcfdi.jpg", ImageFormat.Png)
+            ' The bytes written are PNG even though the name ends in .jpg. If writing fails, an empty
+            ' file may remain in place of the image.
+            Using fsQr As New FileStream(mPathCfdRe & "QRcfdi.jpg", FileMode.Create)
+                result.Save(fsQr, ImageFormat.Png)
+            End Using
 
         Catch ex As Exception
 

@@ -223,7 +223,9 @@ Partial Public Class frmRfc_FacturaStandard
                             strErr = "09C"
                             Dim ruta01 As String = modPathBmp + "QRcfdi.jpg"
                             strErr = "09D"
-                            qrImage.Save(ruta01, System.Drawing.Imaging.ImageFormat.Jpeg)
+                            Using fsQr As New FileStream(ruta01, FileMode.Create)
+                                qrImage.Save(fsQr, System.Drawing.Imaging.ImageFormat.Jpeg)
+                            End Using
                             strErr = "09E"
 
                             'Lee los qr del xml timbrado para obtener mQrcode que se imprimirá en el PDF
@@ -305,7 +307,9 @@ Partial Public Class frmRfc_FacturaStandard
                                 Dim img2 As System.Drawing.Bitmap = writer.Write(mQrcode)
                                 Dim thumbpath As String = (modPathBmp + "QRcfdi.jpg")
 
-                                img2.Save(thumbpath, System.Drawing.Imaging.ImageFormat.Jpeg)
+                                Using fsQr As New FileStream(thumbpath, FileMode.Create)
+                                    img2.Save(fsQr, System.Drawing.Imaging.ImageFormat.Jpeg)
+                                End Using
                             Catch ex8 As Exception
                                 mMet = 2
                                 Logger.Show("Error creating QRcfdi vysledek -- " & ex8.Message, "Mensaje", MessageBoxButtons.OK, MessageBoxIcon.Information)

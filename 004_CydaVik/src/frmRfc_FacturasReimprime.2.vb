@@ -434,7 +434,9 @@ Partial Public Class frmRfc_FacturasReimprime
         writer.Options.Width = 300
         Dim result As Object = writer.Write(str)
         ' Saved as PNG whatever extension modQrCodeBmp carries.
-        result.Save(modPathBmp & modQrCodeBmp, Imaging.ImageFormat.Png)
+        Using fsQr As New FileStream(modPathBmp & modQrCodeBmp, FileMode.Create)
+            result.Save(fsQr, Imaging.ImageFormat.Png)
+        End Using
 
     End Sub
 

@@ -62,7 +62,9 @@ Partial Public Class frmRfc_FacturasReimprimeRep
             .Options.Height = 300
             .Options.Width = 300
             qrCode = oQR.Write(str)
-            qrCode.Save(modPathBmp & modQrCodeBmp, System.Drawing.Imaging.ImageFormat.Png)
+            Using fsQr As New FileStream(modPathBmp & modQrCodeBmp, FileMode.Create)
+                qrCode.Save(fsQr, System.Drawing.Imaging.ImageFormat.Png)
+            End Using
         End With
     End Sub
     Private Sub Leer_Factura2()

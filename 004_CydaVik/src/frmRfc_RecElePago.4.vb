@@ -280,7 +280,9 @@ Partial Public Class frmRfc_RecElePago
                         Dim ms As New System.IO.MemoryStream(qrArray, 0, qrArray.Length)
                         imgQR = System.Drawing.Image.FromStream(ms)
                         pathQR = mPathCfdRe & "QRcfdi.jpg"
-                        imgQR.Save(pathQR, System.Drawing.Imaging.ImageFormat.Jpeg)
+                        Using fsQr As New FileStream(pathQR, FileMode.Create)
+                            imgQR.Save(fsQr, System.Drawing.Imaging.ImageFormat.Jpeg)
+                        End Using
 
                         ' The same bytes are decoded again to read the text held in the QR. If
                         ' Decode returns Nothing, ToString throws and the fallback below runs.
@@ -330,7 +332,9 @@ Partial Public Class frmRfc_RecElePago
                             barcodeWriter.Options.Width = 200
                             barcodeWriter.Options.Margin = 1
                             Dim bm3 As System.Drawing.Bitmap = barcodeWriter.Write(mQrcode)
-                            bm3.Save(mPathCfdRe & "QRcfdi.jpg", System.Drawing.Imaging.ImageFormat.Jpeg)
+                            Using fsQr As New FileStream(mPathCfdRe & "QRcfdi.jpg", FileMode.Create)
+                                bm3.Save(fsQr, System.Drawing.Imaging.ImageFormat.Jpeg)
+                            End Using
                         Catch ex2 As Exception
                         End Try
                     End Try
