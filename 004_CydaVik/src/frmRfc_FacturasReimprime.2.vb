@@ -399,7 +399,7 @@ Partial Public Class frmRfc_FacturasReimprime
                 If File.Exists(modPathBmp & modQrCodeBmp) Then
                     fs = New FileStream(modPathBmp & modQrCodeBmp, FileMode.Open)
                 Else
-                    fs = New FileStream("C:\SierraDocs\Imag\sierra1x.png", FileMode.Open)
+                    fs = New FileStream(Mid(CurDir, 1, 2) & "\SierraDocs\Imag\sierra1x.png", FileMode.Open)
                 End If
 
                 br = New BinaryReader(fs)
@@ -434,7 +434,9 @@ Partial Public Class frmRfc_FacturasReimprime
         writer.Options.Width = 300
         Dim result As Object = writer.Write(str)
         ' Saved as PNG whatever extension modQrCodeBmp carries.
-        result.Save(modPathBmp & modQrCodeBmp, Imaging.ImageFormat.Png)
+        Using fsQr As New FileStream(modPathBmp & modQrCodeBmp, FileMode.Create)
+            result.Save(fsQr, Imaging.ImageFormat.Png)
+        End Using
 
     End Sub
 
