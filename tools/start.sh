@@ -1,6 +1,10 @@
 #!/bin/sh
-# Starts one program of the suite under Xvfb: sh tools/start.sh RfcCnf|AlroNo|CydaVik
-# The program works in the caller's folder: its <drive>\SierraDocs is /<first letter of that folder>/SierraDocs.
+# Starts one program of the suite under Xvfb, as installed: sh tools/start.sh RfcCnf|AlroNo|CydaVik
+# The program runs from its install folder, `programfiles` (.run/programfiles, filled by tools/programfiles.sh)
+# + \Sistemas SIERRA\Facturación Rfc, and works in the caller's folder: its <drive>\SierraDocs is
+# /<first letter of that folder>/SierraDocs (the kiosk's blank payment buttons, install/SierraDocs, go there).
+# It runs as on a Mexican machine (LANG=es_MX.UTF-8, TZ=America/Mexico_City); its connectivity probe
+# (a GET of http://www.google.com/) goes through the proxy of stubs/pacws, the rest of 127.0.0.1 directly.
 set -e
 root=$(cd "$(dirname "$0")/.." && pwd)
 case "$1" in
@@ -11,9 +15,16 @@ case "$1" in
 esac
 sh "$root/tools/install.sh"
 dotnet build "$root/$dir/$1.vbproj"
+dotnet build "$root/stubs/QRCode/QRCode.csproj" -v q
 if [ -n "$standins" ]; then
     for s in sqlserver pacws smtp; do
         if [ -f "$root/stubs/$s/start" ]; then sh "$root/stubs/$s/start"; fi
     done
 fi
-MONO_IOMAP=all exec xvfb-run -a mono "$root/$dir/bin/Debug/net48/$1.exe"
+pf=$(sh "$root/tools/programfiles.sh")
+docs=$(pwd | cut -c1-2)/SierraDocs
+mkdir -p "$docs"
+cp -rn "$root/install/SierraDocs/." "$docs/"
+export programfiles="$pf" LANG=es_MX.UTF-8 TZ=America/Mexico_City MONO_IOMAP=all
+export http_proxy=http://127.0.0.1:${PACWS_PROXY_PORT:-8086} no_proxy=127.0.0.1,localhost
+exec xvfb-run -a mono "$pf/Sistemas SIERRA/Facturación Rfc/$1.exe"

@@ -1,8 +1,12 @@
 #!/bin/sh
-# The README's one command: installs what is missing, builds the solution and runs every test under Xvfb.
+# The README's one command: installs what is missing, builds the solution and runs every test under Xvfb,
+# as tools/start.sh runs the programs: Mexican culture and time zone, `programfiles` filled with the
+# install folder (tools/programfiles.sh), the connectivity probe through stubs/pacws' proxy.
 set -e
 cd "$(dirname "$0")/.."
 sh tools/install.sh
 dotnet build Suite.slnx
 sh stubs/sqlserver/start
-MONO_IOMAP=all xvfb-run -a dotnet test Suite.slnx --no-build
+export programfiles="$(sh tools/programfiles.sh)" LANG=es_MX.UTF-8 TZ=America/Mexico_City MONO_IOMAP=all
+export http_proxy=http://127.0.0.1:${PACWS_PROXY_PORT:-8086} no_proxy=127.0.0.1,localhost
+xvfb-run -a dotnet test Suite.slnx --no-build

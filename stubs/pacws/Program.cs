@@ -14,6 +14,10 @@
 //               expresionImpresa "?re=..&rr=..&tt=..&id=uuid" -> CodigoEstatus, EsCancelable, Estado
 //               (Vigente/Cancelado), EstatusCancelacion; "N - 602" when no such CFDI.
 // Any other operation answers a SOAP fault. Credentials are not checked.
+// It is also the HTTP proxy the programs' connectivity probe (IsConnectionAvailable: a GET of
+// http://www.google.com/) goes through here: on 127.0.0.1:$PACWS_PROXY_PORT (else 8086) every proxied
+// request is answered 200 with an empty body (tools/start.sh and tools/test.sh set http_proxy to it and
+// no_proxy to 127.0.0.1,localhost, so the SOAP calls above stay direct).
 using System;
 using System.Collections.Generic;
 using System.Globalization;
@@ -39,6 +43,10 @@ namespace SF_ConectorWS_TypeLib
             var oyente = new HttpListener();
             oyente.Prefixes.Add("http://127.0.0.1:" + puerto + "/");
             oyente.Start();
+            string proxy = Environment.GetEnvironmentVariable("PACWS_PROXY_PORT");
+            var sonda = new System.Net.Sockets.TcpListener(IPAddress.Loopback, int.Parse(string.IsNullOrEmpty(proxy) ? "8086" : proxy));
+            sonda.Start();
+            new System.Threading.Thread(() => { while (true) Sondear(sonda.AcceptTcpClient()); }) { IsBackground = true }.Start();
             Console.WriteLine("pacws: http://127.0.0.1:" + puerto + "/  store " + AlmacenPac.Carpeta);
             while (true)
             {
@@ -53,6 +61,25 @@ namespace SF_ConectorWS_TypeLib
                     try { Responder(ctx, 500, Falla(ex.Message)); } catch (Exception) { }
                 }
             }
+        }
+
+        /// <summary>A proxied request of the connectivity probe: its headers are read and 200 is answered.</summary>
+        static void Sondear(System.Net.Sockets.TcpClient cliente)
+        {
+            try
+            {
+                using (cliente)
+                {
+                    var s = cliente.GetStream();
+                    var r = new StreamReader(s, Encoding.ASCII);
+                    string linea = r.ReadLine();
+                    Console.WriteLine("pacws: proxy " + linea);
+                    while (!string.IsNullOrEmpty(linea)) linea = r.ReadLine();
+                    byte[] datos = Encoding.ASCII.GetBytes("HTTP/1.1 200 OK\r\nContent-Length: 0\r\nConnection: close\r\n\r\n");
+                    s.Write(datos, 0, datos.Length);
+                }
+            }
+            catch (Exception ex) { Console.WriteLine("pacws: proxy " + ex.Message); }
         }
 
         static void Atender(HttpListenerContext ctx)

@@ -1,0 +1,1 @@
+../../stubs/SF_ConectorWS/cadenaoriginal_4_0.xslt
