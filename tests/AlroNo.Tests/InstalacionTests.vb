@@ -1,0 +1,85 @@
+Imports System.IO
+Imports Xunit
+Imports AlroNo
+
+''' <summary>
+''' The kiosk run as installed here (tools/test.sh, tools/start.sh): the install folder filled by
+''' tools/programfiles.sh as `programfiles`, the connectivity probe through stubs/pacws' proxy
+''' (http_proxy), Windows' on-screen keyboard as tools/install.sh puts it. Works in /W like
+''' KioWebTests, behind the licence.
+''' </summary>
+Public Class InstalacionKioscoTests
+    Implements IClassFixture(Of ServidorSql), IDisposable
+
+    Private Const Trabajo As String = "/W"
+    Private ReadOnly servidor As ServidorSql
+    Private ReadOnly carpetaAnterior As String = Directory.GetCurrentDirectory()
+    Private ReadOnly pfAnterior As String = Environment.GetEnvironmentVariable("programfiles")
+
+    Public Sub New(servidor As ServidorSql)
+        Me.servidor = servidor
+        Directory.CreateDirectory(Trabajo & "/SierraDocs")
+        Environment.SetEnvironmentVariable("programfiles", Correr("tools/programfiles.sh " & Trabajo & "/pf"))
+        Directory.SetCurrentDirectory(Trabajo)
+        Module1.modAccesoAutorizado = True
+        Module1.modSvrSql = "127.0.0.1,1433"
+        Module1.modPswSql = "x"
+        Module1.modClaveLicencia = "000002"
+        Module1.modAno = "2026"
+        Module1.modstrBDRFC = ServidorSql.Bd
+        Module1.modstrcnnBDRFC = ServidorSql.Cadena(ServidorSql.Bd)
+        Module1.mMet = 0
+    End Sub
+
+    Public Sub Dispose() Implements IDisposable.Dispose
+        Directory.SetCurrentDirectory(carpetaAnterior)
+        Environment.SetEnvironmentVariable("programfiles", pfAnterior)
+        Directory.Delete(Trabajo, True)
+    End Sub
+
+    Private Function Correr(comando As String) As String
+        Dim p = Process.Start(New ProcessStartInfo("sh", comando) With {.WorkingDirectory = servidor.Raiz, .UseShellExecute = False, .RedirectStandardOutput = True})
+        Dim salida = p.StandardOutput.ReadToEnd().Trim()
+        p.WaitForExit()
+        If p.ExitCode <> 0 Then Throw New InvalidOperationException(comando & " failed: " & p.ExitCode)
+        Return salida
+    End Function
+
+    ''' <summary>
+    ''' The probe every stamping job runs first (a GET of http://www.google.com/) is answered through
+    ''' the proxy that tools/test.sh names, so the invoice goes on to the PAC (mMet 1: a failure is
+    ''' logged, not shown).
+    ''' </summary>
+    <Fact>
+    Public Sub LaSondaDeConexionPasaPorElProxy()
+        If Environment.GetEnvironmentVariable("http_proxy") Is Nothing Then
+            Environment.SetEnvironmentVariable("http_proxy", "http://127.0.0.1:8086")
+            Environment.SetEnvironmentVariable("no_proxy", "127.0.0.1,localhost")
+        End If
+        Correr("stubs/pacws/start")
+        Module1.mMet = 1
+        Using f As New frmKio_Web
+            Assert.True(f.IsConnectionAvailable())
+        End Using
+    End Sub
+
+    ''' <summary>
+    ''' The new-customer screen of the touch kiosk starts the on-screen keyboard in its Load and
+    ''' finishes loading: waiting for the RFC.
+    ''' </summary>
+    <Fact>
+    Public Sub AltaDeClienteAbreElTecladoYTerminaDeCargar()
+        ServidorSql.Ejecutar(ServidorSql.Bd, "DELETE FROM RfcIvas")
+        ServidorSql.Ejecutar(ServidorSql.Bd, "INSERT INTO RfcIvas VALUES ('1', 16)")
+        Module1.mTabIva = "1"
+        Module1.mVecRfc = New String("0"c, 100)
+        Module1.mCliRfc = ""
+        Using f As New frmKio_AltCli
+            f.Show()
+            Application.DoEvents()
+            Assert.False(f.IsDisposed)
+            Assert.True(f.btnTeclado.Visible)
+            Assert.False(f.txtRfc.Enabled)
+        End Using
+    End Sub
+End Class
