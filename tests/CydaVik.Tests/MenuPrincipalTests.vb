@@ -119,7 +119,7 @@ Public Class MenuPrincipalTests
     End Sub
 
     ''' <summary>The globals FrmRfc_MenuPrincipal's Load leaves set once its checks pass.</summary>
-    Private Shared Sub DetrasDeLaLicencia()
+    Friend Shared Sub DetrasDeLaLicencia()
         Module1.mMet = 0
         Module1.modAccesoAutorizado = True
         Module1.modSvrSql = "127.0.0.1,1433"
@@ -164,7 +164,7 @@ Public Class MenuPrincipalTests
     End Sub
 
     ''' <summary>What the menu's Load runs after its checks, before the user picks an option.</summary>
-    Private Shared Sub PreparaMenu(menu As FrmRfc_MenuPrincipal, errores As List(Of String))
+    Friend Shared Sub PreparaMenu(menu As FrmRfc_MenuPrincipal, errores As List(Of String))
         If Not RevisaBdRfcSucSer() Then errores.Add("RevisaBdRfcSucSer")
         If Not RevisaBdRfcTkt() Then errores.Add("RevisaBdRfcTkt")
         If Not RevisaBdRfcSucSerLocCredCont() Then errores.Add("RevisaBdRfcSucSerLocCredCont")
