@@ -4,14 +4,29 @@
 // <drive>\SierraDocs\BitMaps\QRCode.bmp. It writes that image (300 x 300) with ZXing.Net from the
 // argument, else from QRCode.txt. <drive> is the first two characters of the working folder, as in
 // the programs (Mid(CurDir, 1, 2)); here /X of /X/...
+// The callers start it by a path with backslashes, from which Mono finds no base folder for zxing.dll:
+// it is loaded from the folder of this program.
 using System;
 using System.Drawing.Imaging;
 using System.IO;
+using System.Reflection;
+using System.Runtime.CompilerServices;
 using ZXing;
 
 static class QRCode
 {
     static int Main(string[] args)
+    {
+        AppDomain.CurrentDomain.AssemblyResolve += (s, e) =>
+        {
+            string dll = Path.Combine(Path.GetDirectoryName(typeof(QRCode).Assembly.Location.Replace('\\', '/')), new AssemblyName(e.Name).Name + ".dll");
+            return File.Exists(dll) ? Assembly.LoadFrom(dll) : null;
+        };
+        return Escribir(args);
+    }
+
+    [MethodImpl(MethodImplOptions.NoInlining)]
+    static int Escribir(string[] args)
     {
         string carpeta = Path.Combine(Directory.GetCurrentDirectory().Substring(0, 2), "SierraDocs", "BitMaps");
         string texto = args.Length > 0 ? string.Join(" ", args) : File.ReadAllText(Path.Combine(carpeta, "QRCode.txt")).Trim();
