@@ -7,6 +7,6 @@ cd "$(dirname "$0")/.."
 sh tools/install.sh
 dotnet build Suite.slnx
 sh stubs/sqlserver/start
-export programfiles="$(sh tools/programfiles.sh)" LANG=es_MX.UTF-8 TZ=America/Mexico_City MONO_IOMAP=all
+export programfiles="$(sh tools/programfiles.sh)" LANG=es_MX.UTF-8 TZ=America/Mexico_City MONO_IOMAP=all DOTNET_CLI_UI_LANGUAGE=en
 export http_proxy=http://127.0.0.1:${PACWS_PROXY_PORT:-8086} no_proxy=127.0.0.1,localhost
 xvfb-run -a dotnet test Suite.slnx --no-build
