@@ -70,7 +70,7 @@ Public Class FacturaTests
     ''' <summary>
     ''' The issuer's CSD (RSA 2048, serial = the 20-digit certificate number as ASCII, the RFC in
     ''' the subject), the .pfx beside the .cer, and the parameters that point at it, stamp with
-    ''' the PAC and mail through the sink on port 2538.
+    ''' the PAC and mail through the sink on port 2539.
     ''' </summary>
     Private Shared Sub Emisor(raiz As String)
         Dim cer = Trabajo & "/SierraDocs/FE/Ventas/Cer"
@@ -86,7 +86,7 @@ Public Class FacturaTests
         BasesCydaVik.Ejecutar(BasesCydaVik.Rfc, "UPDATE RfcParametros SET RfcParametros_FeRutSel = @p0, RfcParametros_FeSelPsw = '12345678a', " &
             "RfcParametros_FeRutCer = @p1, RfcParametros_FeNumCer = '30001000000500003416', RfcParametros_FeCadCer = @p2, " &
             "RfcParametros_Rfc = 'EKU9003173C9', RfcParametros_RfcEmp = 'EKU9003173C9', RfcParametros_Cp = '64000', RfcParametros_LugExp = '64000', " &
-            "RfcParametros_FeSer = 'A', RfcParametros_VecRfc = @p3, RfcParametros_SvrSmtp = '127.0.0.1', RfcParametros_PtoSmtp = '2538', " &
+            "RfcParametros_FeSer = 'A', RfcParametros_VecRfc = @p3, RfcParametros_SvrSmtp = '127.0.0.1', RfcParametros_PtoSmtp = '2539', " &
             "RfcParametros_SegSmtp = '0', RfcParametros_DeEmi = 'facturas@example.com', RfcParametros_PswEmi = 'x', RfcParametros_Usuario = 'usuario', " &
             "RfcParametros_Password = 'clave', RfcParametros_Dom = 'HIDALGO', RfcParametros_Num = '100', RfcParametros_Col = 'CENTRO', RfcParametros_Ciu = 'MONTERREY', RfcParametros_Mun = 'MONTERREY', " &
             "RfcParametros_CveCiu = '001', RfcParametros_DomExe = 'HIDALGO', RfcParametros_NumExe = '100', RfcParametros_ColExe = 'CENTRO', RfcParametros_ExpEn = 'MONTERREY', " &
@@ -97,8 +97,8 @@ Public Class FacturaTests
             "INSERT INTO RfcConceptos (RfcConceptos_ClaveConcepto, RfcConceptos_Descripcion, RfcConceptos_Unitario, RfcConceptos_Unidad, RfcConceptos_CveSat, RfcConceptos_UniSat) VALUES ('0001', 'SERVICIO', 100, 'PZA', '01010101', 'H87')")
         If Directory.Exists(Buzon) Then Directory.Delete(Buzon, True)
         Directory.CreateDirectory(Buzon)
-        Dim inicio As New ProcessStartInfo("sh", "stubs/smtp/start") With {.UseShellExecute = False, .WorkingDirectory = raiz}
-        inicio.EnvironmentVariables("SMTP_SINK_PORT") = "2538"
+        Dim inicio As New ProcessStartInfo("sh", "-c ""sh stubs/smtp/stop; sh stubs/smtp/start""") With {.UseShellExecute = False, .WorkingDirectory = raiz}
+        inicio.EnvironmentVariables("SMTP_SINK_PORT") = "2539"
         inicio.EnvironmentVariables("SMTP_SINK_DIR") = Buzon
         Process.Start(inicio).WaitForExit()
     End Sub

@@ -158,7 +158,9 @@ Public Class MenuPrincipalTests
         Module1.mPathCer = unidad & "\SierraDocs\FE\Ventas\Cer\"
         Module1.modPathBDxxx = unidad & "\SierraBD\Rfc"
         Module1.mPathTxt = unidad & "\SierraDocs\FE\Ventas\Sum\"
-        For Each carpeta In {Module1.mPathPdf, Module1.mPathCfd, Module1.mPathPdfRe, Module1.mPathCfdRe, Module1.mPathImce, Module1.mPathCer, Module1.mPathTxt}
+        ' Module1 takes its drive when first used, which may have been in another test's folder.
+        Module1.modPathBmp = unidad & "\SierraDocs\BitMaps\"
+        For Each carpeta In {Module1.mPathPdf, Module1.mPathCfd, Module1.mPathPdfRe, Module1.mPathCfdRe, Module1.mPathImce, Module1.mPathCer, Module1.mPathTxt, Module1.modPathBmp}
             Directory.CreateDirectory(carpeta.Replace("\", "/"))
         Next
     End Sub
