@@ -244,6 +244,9 @@ Partial Public Class frmRfc_FacturasReimprime
             End Try
             ' File number 1 must be free; Output mode creates the file or truncates it.
             FileOpen(1, strArch, OpenMode.Output)
+            ' The grid is never shown; Mono's DataGrid moves its cursor (CurrentRowIndex) only once
+            ' it has a window.
+            Dim hndGrid As IntPtr = grdInf.Handle
             grdInf.DataSource = davInf
             For intI = 0 To davInf.Count - 1
                 grdInf.CurrentRowIndex = intI

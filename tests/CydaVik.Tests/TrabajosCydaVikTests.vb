@@ -1,7 +1,5 @@
 Imports System.Data.SqlClient
 Imports System.IO
-Imports System.Net
-Imports System.Net.Sockets
 Imports System.Reflection
 Imports Xunit
 Imports CydaVik
@@ -52,6 +50,8 @@ Public Class TrabajosCydaVikTests
     Public Sub Dispose() Implements IDisposable.Dispose
         RemoveHandler Application.ThreadException, alError
         cerrador.Dispose()
+        ' The stand-ins started with this class's mailbox and store stop with it.
+        Sh("sh stubs/smtp/stop; sh stubs/pacws/stop", New Dictionary(Of String, String) From {{"SMTP_SINK_PORT", "2538"}})
         Directory.SetCurrentDirectory(carpetaAnterior)
     End Sub
 
@@ -91,14 +91,11 @@ Public Class TrabajosCydaVikTests
         End Using
     End Function
 
-    Private Shared proxy As TcpListener
-
     ''' <summary>
     ''' What the machine gives the program beside the databases: a test CSD (RSA 2048, serial =
     ''' certificate number, encrypted PKCS#8 .key, DER .cer, .pfx beside it) stored in
-    ''' RfcParametros as frmRfc_ManDatGrl does; the program folder with the XSLT and the report
-    ''' templates; an HTTP proxy answering 200 for the receipt's connectivity probe (issue 11 gives
-    ''' the programs theirs); stubs/pacws and stubs/smtp. Then the menu's routines after its checks.
+    ''' RfcParametros as frmRfc_ManDatGrl does; stubs/pacws (also the connectivity probe's proxy)
+    ''' and stubs/smtp. Then the menu's routines after its checks, and the folders its Load makes.
     ''' </summary>
     Private Sub Preparar()
         If Not File.Exists(Csd & "/csd.pfx") Then
@@ -109,44 +106,6 @@ Public Class TrabajosCydaVikTests
                " && openssl pkcs8 -topk8 -v2 des3 -in k.pem -outform DER -out csd.key -passout pass:" & PswCsd &
                " && openssl pkcs12 -export -legacy -inkey k.pem -in c.pem -out csd.pfx -passout pass:" & PswCsd)
         End If
-        ' The program folder under each name the code gives it (issue 12 mends the names).
-        Dim pf = "/tmp/cydavik-pf"
-        For Each sistema In {"Sistemas SIERRA", "Sistemas ORBE", "Sistemas ZAFIRO", "Sistemas NORTIA", "Sistemas ORION", "Sistemas ALTAVISTA", "Northwind Apps", "Nortek"}
-            Dim rfc = pf & "/" & sistema & "/Facturación Rfc"
-            Directory.CreateDirectory(rfc & "/Cfdi40")
-            Directory.CreateDirectory(rfc & "/Reps")
-            File.Copy(Raiz() & "/stubs/SF_ConectorWS/cadenaoriginal_4_0.xslt", rfc & "/Cfdi40/cadenaoriginal_4_0.xslt", True)
-            For Each rep In {"Factura", "cyrCfdiS", "cyrCfdiSD", "cyrCfdiG", "cyrCfdiRe", "cyrCfdiRe2", "cyrNotaCfdiS"}
-                For Each ver In {"", "000", "001", "40"}
-                    File.WriteAllText(rfc & "/Reps/" & rep & ver & ".rpt", "")
-                Next
-            Next
-        Next
-        Environment.SetEnvironmentVariable("programfiles", pf)
-        ' The fixed C:\SierraDocs folders of the code (issue 12 mends them) are made here by hand.
-        Directory.CreateDirectory(Trabajo & "/C:/SierraDocs/BitMaps")
-        Directory.CreateDirectory(Trabajo & "/C:/SierraDocs/Imag")
-        Using imagen As New Drawing.Bitmap(20, 20)
-            imagen.Save(Trabajo & "/C:/SierraDocs/Imag/sierra1x.png", Drawing.Imaging.ImageFormat.Png)
-        End Using
-        If proxy Is Nothing Then
-            proxy = New TcpListener(IPAddress.Loopback, 0)
-            proxy.Start()
-            Dim hilo As New Threading.Thread(
-                Sub()
-                    Do
-                        Using cliente = proxy.AcceptTcpClient()
-                            Dim flujo = cliente.GetStream()
-                            Dim buffer(8191) As Byte
-                            flujo.Read(buffer, 0, buffer.Length)
-                            Dim respuesta = Text.Encoding.ASCII.GetBytes("HTTP/1.1 200 OK" & vbCrLf & "Content-Length: 0" & vbCrLf & "Connection: close" & vbCrLf & vbCrLf)
-                            flujo.Write(respuesta, 0, respuesta.Length)
-                        End Using
-                    Loop
-                End Sub) With {.IsBackground = True}
-            hilo.Start()
-        End If
-        WebRequest.DefaultWebProxy = New WebProxy("http://127.0.0.1:" & CType(proxy.LocalEndpoint, IPEndPoint).Port & "/", True, {"127\.0\.0\.1", "localhost"})
         If Directory.Exists(Buzon) Then Directory.Delete(Buzon, True)
         Directory.CreateDirectory(Buzon)
         Sh("sh stubs/smtp/stop; sh stubs/smtp/start", New Dictionary(Of String, String) From {{"SMTP_SINK_PORT", "2538"}, {"SMTP_SINK_DIR", Buzon}})
@@ -168,6 +127,9 @@ Public Class TrabajosCydaVikTests
         Dim menu As New FrmRfc_MenuPrincipal
         Dim errores As New List(Of String)
         MenuPrincipalTests.PreparaMenu(menu, errores)
+        For Each rutina In {"Validar_CarpetaFe", "Validar_CarpetaBItmaps", "Crear_Carpetas"}
+            MenuPrincipalTests.Privado(menu, rutina)
+        Next
         menu.Dispose()
         Assert.Empty(errores)
     End Sub
@@ -177,11 +139,6 @@ Public Class TrabajosCydaVikTests
         cerrador.Start()
         f.Show()
         Application.DoEvents()
-        ' Mono's DataGrid takes a current row only once its window exists (issue 13 mends the
-        ' forms); here each grid gets its window at once.
-        For Each grid In Rejillas(f)
-            Dim h = grid.Handle
-        Next
     End Sub
 
     ''' <summary>Shows an unattended form as its caller does (ShowDialog); one that does not
@@ -198,10 +155,6 @@ Public Class TrabajosCydaVikTests
             f.ShowDialog()
         End Using
     End Sub
-
-    Private Shared Function Rejillas(c As Control) As IEnumerable(Of DataGrid)
-        Return c.Controls.OfType(Of DataGrid)().Concat(c.Controls.Cast(Of Control)().SelectMany(Function(h) Rejillas(h)))
-    End Function
 
     Private Sub Tecla(f As Object, control As String, texto As String)
         Dim c = CType(f.GetType().GetProperty(control, BindingFlags.Instance Or BindingFlags.NonPublic Or BindingFlags.Public Or BindingFlags.IgnoreCase).GetValue(f), Control)
@@ -381,9 +334,6 @@ Public Class TrabajosCydaVikTests
         Dim factura = FacturarDosConceptos()
         Dim uuid = CStr(Valor("SELECT RfcFacturas_Uuid FROM RfcFacturas WHERE RfcFacturas_Factura = @p0", factura)).Trim
         BasesCydaVik.Ejecutar(BasesCydaVik.Rfc, "DELETE FROM RfcFacturas WHERE RfcFacturas_Factura = @p0", factura)
-        ' FacCanAut.txt, the audit's log of cancellations, goes in <drive>\ZafiroDocs (issue 12
-        ' mends the folder names); the folder is made here by hand.
-        Directory.CreateDirectory(Trabajo & "/ZafiroDocs")
         Return uuid
     End Function
 
@@ -434,7 +384,7 @@ Public Class TrabajosCydaVikTests
             Module1.mMet = 0
         End Try
         Assert.True(1 = CInt(Valor("SELECT COUNT(*) FROM RfcCanc WHERE RfcCanc_Uuid = @p0", anterior)), String.Join(vbLf, avisos))
-        Assert.Contains(anterior, File.ReadAllText(Trabajo & "/ZafiroDocs/FacCanAut.txt"))
+        Assert.Contains(anterior, File.ReadAllText(Trabajo & "/SierraDocs/FacCanAut.txt"))
     End Sub
 
     ''' <summary>
