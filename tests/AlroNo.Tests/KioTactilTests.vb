@@ -19,6 +19,7 @@ Public Class KioTactilTests
     Private ReadOnly carpetaAnterior As String = Directory.GetCurrentDirectory()
     Private ReadOnly pfAnterior As String = Environment.GetEnvironmentVariable("programfiles")
     Private ReadOnly avisos As New List(Of String)
+    Private ReadOnly raiz As String
 
     Public Sub New(servidor As ServidorSql)
         Dim programa = Trabajo & "/pf/Sistemas SIERRA/Facturación Rfc"
@@ -42,10 +43,8 @@ Public Class KioTactilTests
         p.WaitForExit()
         If Directory.Exists(Buzon) Then Directory.Delete(Buzon, True)
         Directory.CreateDirectory(Buzon)
-        Dim smtp As New ProcessStartInfo("sh", "stubs/smtp/start") With {.UseShellExecute = False, .WorkingDirectory = servidor.Raiz}
-        smtp.EnvironmentVariables("SMTP_SINK_PORT") = "2538"
-        smtp.EnvironmentVariables("SMTP_SINK_DIR") = Buzon
-        Process.Start(smtp).WaitForExit()
+        raiz = servidor.Raiz
+        Sumidero("start")
 
         Dim vec(99) As Char
         For i = 0 To 99 : vec(i) = "0"c : Next
@@ -95,7 +94,17 @@ Public Class KioTactilTests
         End Using
     End Sub
 
+    ' The SMTP sink on 2538, its pid file in /T: a stale one in /tmp would read as running.
+    Private Sub Sumidero(orden As String)
+        Dim smtp As New ProcessStartInfo("sh", "stubs/smtp/" & orden) With {.UseShellExecute = False, .WorkingDirectory = raiz}
+        smtp.EnvironmentVariables("SMTP_SINK_PORT") = "2538"
+        smtp.EnvironmentVariables("SMTP_SINK_DIR") = Buzon
+        smtp.EnvironmentVariables("TMPDIR") = Trabajo
+        Process.Start(smtp).WaitForExit()
+    End Sub
+
     Public Sub Dispose() Implements IDisposable.Dispose
+        Sumidero("stop")
         Directory.SetCurrentDirectory(carpetaAnterior)
         Environment.SetEnvironmentVariable("programfiles", pfAnterior)
         Directory.Delete(Trabajo, True)

@@ -1,7 +1,5 @@
 Imports System.ComponentModel
 Imports System.IO
-Imports System.Net
-Imports System.Net.Sockets
 Imports System.Reflection
 Imports Xunit
 Imports AlroNo
@@ -11,7 +9,7 @@ Imports AlroNo
 ''' kiosk (start paths, RfcParametros_ZonHorEm, parameters, folders), then frmKio_Web driven as a
 ''' user does. It works in /J (its SierraDocs is /J/SierraDocs) with the program installed under
 ''' /J/pf, a CSD made with openssl, the PAC connector stand-in, stubs/smtp and POS data made from
-''' db/BDPdv.sql. Work-arounds of faults other issues mend are marked with their issue.
+''' db/BDPdv.sql; the connectivity probe goes through stubs/pacws' proxy.
 ''' </summary>
 Public Class KioWebTrabajosTests
     Implements IDisposable
@@ -24,8 +22,6 @@ Public Class KioWebTrabajosTests
     Private ReadOnly carpetaAnterior As String = Directory.GetCurrentDirectory()
     Private ReadOnly pfAnterior As String = Environment.GetEnvironmentVariable("programfiles")
     Private ReadOnly tmpAnterior As String = Environment.GetEnvironmentVariable("TMPDIR")
-    Private ReadOnly proxyAnterior As IWebProxy = WebRequest.DefaultWebProxy
-    Private ReadOnly internet As New TcpListener(IPAddress.Loopback, 0)
     Private ReadOnly avisos As New List(Of String)
     Private ReadOnly respuestas As New Dictionary(Of String, Action(Of Form))
 
@@ -48,18 +44,13 @@ Public Class KioWebTrabajosTests
         For Each f In {"Reps/cyrCfdiS000.rpt", "SNC_Export.exe", "POSB_CSV"}
             File.WriteAllText(Instalado & "/" & f, "")
         Next
-        ' Issue 9 (the install data): the report viewer the kiosk opens.
+        ' The report viewer the kiosk opens (a stand-in, as tools/programfiles.sh installs one).
         File.WriteAllText(Instalado & "/notepad.exe", "#!/bin/sh" & vbLf)
         Correr("chmod", "+x """ & Instalado & "/notepad.exe""")
-        ' Issue 10 (the folder-name mends): the signer reads the xslt under "\Northwind Soft".
-        Correr("ln", "-s ""Sistemas SIERRA"" """ & Trabajo & "/pf/Northwind Soft""")
         Environment.SetEnvironmentVariable("programfiles", Trabajo & "/pf")
         Csd()
-        ' Issue 9 (the connectivity probe): IsConnectionAvailable asks the web through a proxy here.
-        internet.Start()
-        internet.BeginAcceptTcpClient(AddressOf Responder, Nothing)
-        WebRequest.DefaultWebProxy = New WebProxy("http://127.0.0.1:" & CType(internet.LocalEndpoint, IPEndPoint).Port)
         Correr("sh", "stubs/sqlserver/start")
+        Correr("sh", "stubs/pacws/start")   ' the connectivity probe's proxy (http_proxy, as tools/test.sh sets it)
         For Each b In {Bd, "BDPdv", "BDCxc_" & Lic & "_2026", "BDCnt_" & Lic & "_2026", "BDOpe_" & Lic & "_2026"}
             ServidorSql.Ejecutar("master", "IF DB_ID('" & b & "') IS NOT NULL DROP DATABASE " & b)
         Next
@@ -77,25 +68,9 @@ Public Class KioWebTrabajosTests
     Public Sub Dispose() Implements IDisposable.Dispose
         Correr("sh", "stubs/smtp/stop")
         Environment.SetEnvironmentVariable("TMPDIR", tmpAnterior)
-        internet.Stop()
-        WebRequest.DefaultWebProxy = proxyAnterior
         Directory.SetCurrentDirectory(carpetaAnterior)
         Environment.SetEnvironmentVariable("programfiles", pfAnterior)
         Directory.Delete(Trabajo, True)
-    End Sub
-
-    Private Sub Responder(r As IAsyncResult)
-        Try
-            Using c = internet.EndAcceptTcpClient(r)
-                Dim s = c.GetStream()
-                Dim b(4095) As Byte
-                s.Read(b, 0, b.Length)
-                Dim ok = Text.Encoding.ASCII.GetBytes("HTTP/1.1 200 OK" & vbCrLf & "Content-Length: 0" & vbCrLf & "Connection: close" & vbCrLf & vbCrLf)
-                s.Write(ok, 0, ok.Length)
-            End Using
-            internet.BeginAcceptTcpClient(AddressOf Responder, Nothing)
-        Catch ex As ObjectDisposedException
-        End Try
     End Sub
 
     Private Sub Correr(programa As String, argumentos As String)
@@ -177,9 +152,7 @@ Public Class KioWebTrabajosTests
         Correr("sh", "stubs/sqlserver/sqlcmd -d PdvRespaldo -i db/BDPdv.sql")
         tickets("PdvRespaldo")
         ServidorSql.Ejecutar("master", "EXEC sp_detach_db 'PdvRespaldo'")
-        ' Issue 10 (the C:\ path mends): modPathVenta "C:\SierraBDBak\Pdv" is read from the folder
-        ' the kiosk changed to (its TrfRfc).
-        Dim destino = Trabajo & "/TrfRfc/C:/SierraBDBak/Pdv/" & fec.Year
+        Dim destino = Trabajo & "/SierraBDBak/Pdv/" & fec.Year
         Directory.CreateDirectory(destino)
         Compression.ZipFile.CreateFromDirectory(carpeta, destino & "/BK" & d & ".zip")
     End Sub
@@ -215,13 +188,10 @@ Public Class KioWebTrabajosTests
         Module1.mPathImce = u & "\SierraDocs\FE\Ventas\Imce\2026\"
         Module1.mPathCer = u & "\SierraDocs\FE\Ventas\Cer\"
         Module1.mPathTxt = u & "\SierraDocs\FE\Ventas\Sum\"
+        Module1.modPathBmp = u & "\SierraDocs\BitMaps\"
         For Each rutina In {"Validar_CarpetaTrf", "Validar_CarpetaPos", "Validar_CarpetaBItmaps", "Crear_Carpetas", "Leer_Parametros2"}
             Invocar(k, rutina)
         Next
-        ' Issue 10 (the C:\ path mends): the QR image and the validation report under "C:\".
-        Directory.CreateDirectory(Trabajo & "/TrfRfc/C:/AppDocs/BitMaps")
-        Directory.CreateDirectory("C:/AppDocs/BitMaps")
-        Directory.CreateDirectory("C:/SierraDocs/Varios")
     End Sub
 
     Private Shared Sub Invocar(o As Object, rutina As String)
@@ -251,9 +221,7 @@ Public Class KioWebTrabajosTests
         reloj.Start()
         f.Show()
         Application.DoEvents()
-        ' Issue 11 (the Mono grid differences): the kiosk walks its hidden grdCardex by CurrentRowIndex.
         Assert.False(f.IsDisposed, String.Join(" | ", avisos))
-        Dim h = f.grdCardex.Handle
         Return f
     End Function
 
@@ -375,8 +343,7 @@ Public Class KioWebTrabajosTests
     End Sub
 
     ''' <summary>
-    ''' Issue 11 (the Mono grid differences): on Mono the weekly worker can touch the hidden grid
-    ''' neither without a handle nor, from a pool thread, with one (X11). The form's worker is
+    ''' On Mono (X11) the weekly worker hangs touching the hidden grid from a pool thread. The form's worker is
     ''' replaced by one that hands Proceso_Semanal to the window's thread, reporting as before.
     ''' </summary>
     Private Shared Sub SemanaEnElHiloDeLaVentana(f As frmKio_Web)
