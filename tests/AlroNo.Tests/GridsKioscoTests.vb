@@ -94,6 +94,8 @@ Public Class GridsKioscoTests
     <Fact>
     Public Sub KioscoTactil_TicketDeDosLineasSumaAmbas()
         Module1.modClaveFacManual = "0001"
+        Module1.mCliRfc = ""   ' no customer or ticket carried in (KioTactilTests leaves one)
+        Module1.mSku = ""
         Using f As New frmKio_5Imprimir
             Abrir(f)
             For Each linea In {New Decimal() {1, 100}, New Decimal() {2, 15}}

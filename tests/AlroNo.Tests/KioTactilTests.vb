@@ -44,6 +44,7 @@ Public Class KioTactilTests
         If Directory.Exists(Buzon) Then Directory.Delete(Buzon, True)
         Directory.CreateDirectory(Buzon)
         raiz = servidor.Raiz
+        Sumidero("stop")   ' one left by a run whose Dispose did not come
         Sumidero("start")
 
         Dim vec(99) As Char
