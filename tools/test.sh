@@ -9,4 +9,5 @@ dotnet build Suite.slnx
 sh stubs/sqlserver/start
 export programfiles="$(sh tools/programfiles.sh)" LANG=es_MX.UTF-8 TZ=America/Mexico_City MONO_IOMAP=all DOTNET_CLI_UI_LANGUAGE=en
 export http_proxy=http://127.0.0.1:${PACWS_PROXY_PORT:-8086} no_proxy=127.0.0.1,localhost
-xvfb-run -a dotnet test Suite.slnx --no-build
+# one test project at a time: they share the stand-ins (SQL Server, pacws, SMTP ports) and drive folders
+xvfb-run -a dotnet test Suite.slnx --no-build -m:1

@@ -42,6 +42,8 @@ Public Class CatalogosSatTests
         Dim pfAnterior = Environment.GetEnvironmentVariable("programfiles")
         Environment.SetEnvironmentVariable("programfiles", Correr("tools/programfiles.sh"))
         Try
+            ' VB's file numbers belong to the process: an earlier AutVerRfc of this run may hold #1.
+            FileSystem.FileClose()
             Dim act As New dllActualizaBDRfc.claActBDRfc
             act.AutVerRfc(ServidorSql.Cadena(Bd))
         Finally
