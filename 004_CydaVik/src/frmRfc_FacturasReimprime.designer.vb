@@ -206,7 +206,7 @@ Partial Class frmRfc_FacturasReimprime
     Private datFecDoc As Date
     Private datFecCanc As Date
     Private Respuesta As Object
-    Private strDirSie As String = "\Sistemas NORTIA"
+    Private strDirSie As String = "\Sistemas SIERRA"
     Private strDirUti As String = "\Utilerias SIERRA\Utilerias de Base de Datos SQL"
     Private strDirCfdi As String = "\Facturación Rfc\Cfdi"
     Private dr1 As System.Data.DataRow

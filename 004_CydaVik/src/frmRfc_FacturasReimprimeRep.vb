@@ -239,7 +239,7 @@ Partial Public Class frmRfc_FacturasReimprimeRep
     ''' and the root would be dropped. A root that already ends in a backslash would give a doubled
     ''' separator.
     ''' </summary>
-    Private strDirSie As String = "\Sistemas ALTAVISTA"
+    Private strDirSie As String = "\Sistemas SIERRA"
     Private strDirUti As String = "\Utilerias SIERRA\Utilerias de Base de Datos SQL"
 
     Private strDirCfdi As String = "\Facturación Rfc\Cfdi"
