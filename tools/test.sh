@@ -9,5 +9,6 @@ dotnet build Suite.slnx
 sh stubs/sqlserver/start
 export programfiles="$(sh tools/programfiles.sh)" LANG=es_MX.UTF-8 TZ=America/Mexico_City MONO_IOMAP=all DOTNET_CLI_UI_LANGUAGE=en
 export http_proxy=http://127.0.0.1:${PACWS_PROXY_PORT:-8086} no_proxy=127.0.0.1,localhost
-# one test project at a time: they share the stand-ins (SQL Server, pacws, SMTP ports) and drive folders
-xvfb-run -a dotnet test Suite.slnx --no-build -m:1
+# one test project at a time: they share the stand-ins (SQL Server, pacws, SMTP ports) and drive folders;
+# -noreset: Xvfb stays up between them (a reset as the last client leaves refuses the next one)
+xvfb-run -a -s "-screen 0 1280x1024x24 -noreset" dotnet test Suite.slnx --no-build -m:1
