@@ -127,12 +127,6 @@ Partial Public Class frmKio_Kiosco
         strPathBdriveZBack = Mid(CurDir(), 1, 2) & "\BDrive\ZBack"
         strPathBdriveZBack2 = Mid(CurDir(), 1, 2) & "\BDrive\ZBack2"
         strCarpReport = Mid(CurDir(), 1, 2) & "\SierraDocs\Reportes"
-        strPF = Environment.GetEnvironmentVariable("processor_architecture")
-        If strPF = "AMD64" Then
-            strPF = Environment.GetEnvironmentVariable("programfiles(x86)")
-        Else
-            strPF = Environment.GetEnvironmentVariable("programfiles")
-        End If
         bLoad = True
         doc = New System.Xml.XmlDocument()
         tim = New System.Xml.XmlDocument()

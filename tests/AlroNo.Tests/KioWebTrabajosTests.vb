@@ -178,6 +178,8 @@ Public Class KioWebTrabajosTests
         Module1.mPathRfc = Trabajo & "\TrfRfc"
         Module1.mstrPathRfc = Trabajo & "\TrfRfc"
         Dim k As New frmKio_Kiosco
+        ' strPF as Menu_Principal sets it before its licence checks.
+        GetType(frmKio_Kiosco).GetField("strPF", BindingFlags.Instance Or BindingFlags.NonPublic).SetValue(k, Environment.GetEnvironmentVariable("programfiles"))
         Assert.True(ModuleCedis.RevisaBdRfcClientesCreditoRango())
         Assert.True(ModuleCedis.RevisaBdRfcParametros())
         Invocar(k, "Leer_Parametros")
