@@ -1,6 +1,5 @@
 Imports System.Data.SqlClient
 Imports System.IO
-Imports System.Reflection
 Imports Xunit
 Imports CydaVik
 
@@ -12,25 +11,18 @@ Imports CydaVik
 ''' It works in /V (its SierraDocs is /V/SierraDocs).
 ''' </summary>
 Public Class FacturaTests
-    Implements IClassFixture(Of BasesCydaVik), IDisposable
+    Inherits EnUnidad
+    Implements IClassFixture(Of BasesCydaVik)
 
     Private Const Trabajo As String = "/V"
     Private Const Buzon As String = "/tmp/cydavik-factura-smtp"
-    Private ReadOnly carpetaAnterior As String = Directory.GetCurrentDirectory()
-    Private ReadOnly pfAnterior As String = Environment.GetEnvironmentVariable("programfiles")
-    Private ReadOnly raiz As String
-    Private ReadOnly avisos As New List(Of String)
-    Private ReadOnly cerrador As New Timer With {.Interval = 200}
-    Private formaDePrueba As Form
 
     Public Sub New(bases As BasesCydaVik)
-        raiz = bases.Raiz
-        Directory.CreateDirectory(Trabajo & "/SierraDocs")
-        Directory.SetCurrentDirectory(Trabajo)
+        MyBase.New(Trabajo)
         Dim instalado = Trabajo & "/pf/Sistemas SIERRA/Facturación Rfc"
         Directory.CreateDirectory(instalado & "/Cfdi40")
         Directory.CreateDirectory(instalado & "/Reps")
-        File.Copy(bases.Raiz & "/stubs/SF_ConectorWS/cadenaoriginal_4_0.xslt", instalado & "/Cfdi40/cadenaoriginal_4_0.xslt", True)
+        File.Copy(Raiz() & "/stubs/SF_ConectorWS/cadenaoriginal_4_0.xslt", instalado & "/Cfdi40/cadenaoriginal_4_0.xslt", True)
         For Each rpt In {"cyrCfdiS", "cyrCfdiSD", "cyrCfdiSDE", "cyrCfdiG", "cyrCfdiGE", "Factura"}
             File.WriteAllText(instalado & "/Reps/" & rpt & "000.rpt", "")
         Next
@@ -39,32 +31,6 @@ Public Class FacturaTests
         File.WriteAllText(instalado & "/TxtSat/c_ClaveProdServ.csv", cabecera & "01010101,No existe en el catalogo" & vbCrLf)
         File.WriteAllText(instalado & "/TxtSat/c_ClaveUnidad.csv", cabecera & "H87,Pieza" & vbCrLf)
         Environment.SetEnvironmentVariable("programfiles", Trabajo & "/pf")
-        AddHandler cerrador.Tick,
-            Sub()
-                For Each abierta As Form In Application.OpenForms.Cast(Of Form)().ToList()
-                    If abierta IsNot formaDePrueba AndAlso abierta.Modal Then
-                        Dim texto = abierta.GetType().GetField("msgbox_text", BindingFlags.Instance Or BindingFlags.NonPublic)
-                        avisos.Add(If(texto Is Nothing, abierta.Text, CStr(texto.GetValue(abierta))))
-                        abierta.Close()
-                    End If
-                Next
-            End Sub
-    End Sub
-
-    Public Sub Dispose() Implements IDisposable.Dispose
-        cerrador.Dispose()
-        Environment.SetEnvironmentVariable("programfiles", pfAnterior)
-        Directory.SetCurrentDirectory(carpetaAnterior)
-        Try
-            Directory.Delete(Trabajo, True)
-        Catch ex As Exception
-        End Try
-    End Sub
-
-    Private Shared Sub Correr(comando As String)
-        Dim p = Process.Start(New ProcessStartInfo("sh", "-c """ & comando & """") With {.UseShellExecute = False})
-        p.WaitForExit()
-        If p.ExitCode <> 0 Then Throw New InvalidOperationException(comando & " failed: " & p.ExitCode)
     End Sub
 
     ''' <summary>
@@ -72,10 +38,10 @@ Public Class FacturaTests
     ''' the subject), the .pfx beside the .cer, and the parameters that point at it, stamp with
     ''' the PAC and mail through the sink on port 2539.
     ''' </summary>
-    Private Shared Sub Emisor(raiz As String)
+    Private Shared Sub Emisor()
         Dim cer = Trabajo & "/SierraDocs/FE/Ventas/Cer"
         Directory.CreateDirectory(cer)
-        Correr("cd " & cer & " && openssl req -x509 -newkey rsa:2048 -nodes -keyout csd.pem -out csd.crt -days 365 " &
+        Sh("cd " & cer & " && openssl req -x509 -newkey rsa:2048 -nodes -keyout csd.pem -out csd.crt -days 365 " &
                "-subj '/CN=EMPRESA DE PRUEBA/x500UniqueIdentifier=EKU9003173C9' -set_serial 0x3330303031303030303030353030303033343136 2>/dev/null" &
                " && openssl x509 -in csd.crt -outform DER -out csd.cer && openssl pkcs8 -topk8 -in csd.pem -outform DER -out csd.key -passout pass:12345678a" &
                " && openssl pkcs12 -export -certpbe PBE-SHA1-3DES -keypbe PBE-SHA1-3DES -macalg sha1 -inkey csd.pem -in csd.crt -out csd.pfx -passout pass:12345678a")
@@ -97,14 +63,7 @@ Public Class FacturaTests
             "INSERT INTO RfcConceptos (RfcConceptos_ClaveConcepto, RfcConceptos_Descripcion, RfcConceptos_Unitario, RfcConceptos_Unidad, RfcConceptos_CveSat, RfcConceptos_UniSat) VALUES ('0001', 'SERVICIO', 100, 'PZA', '01010101', 'H87')")
         If Directory.Exists(Buzon) Then Directory.Delete(Buzon, True)
         Directory.CreateDirectory(Buzon)
-        Dim inicio As New ProcessStartInfo("sh", "-c ""sh stubs/smtp/stop; sh stubs/smtp/start""") With {.UseShellExecute = False, .WorkingDirectory = raiz}
-        inicio.EnvironmentVariables("SMTP_SINK_PORT") = "2539"
-        inicio.EnvironmentVariables("SMTP_SINK_DIR") = Buzon
-        Process.Start(inicio).WaitForExit()
-    End Sub
-
-    Private Shared Sub Privado(objeto As Object, nombre As String, ParamArray argumentos() As Object)
-        objeto.GetType().GetMethod(nombre, BindingFlags.Instance Or BindingFlags.NonPublic Or BindingFlags.Public).Invoke(objeto, argumentos)
+        Sh("sh stubs/smtp/stop; sh stubs/smtp/start", New Dictionary(Of String, String) From {{"SMTP_SINK_PORT", "2539"}, {"SMTP_SINK_DIR", Buzon}})
     End Sub
 
     ''' <summary>One invoice typed as a user does: client, one concept, quantity, then Guardar.</summary>
@@ -131,7 +90,7 @@ Public Class FacturaTests
     <Fact>
     Public Sub Factura_EscribeXmlQrPdfYCorreo()
         MenuPrincipalTests.DetrasDeLaLicencia()
-        Emisor(raiz)
+        Emisor()
         Dim errores As New List(Of String)
         Using menu As New FrmRfc_MenuPrincipal
             Dim actualiza As New dllActualizaBDRfc.claActBDRfc()
@@ -146,10 +105,7 @@ Public Class FacturaTests
         Dim alError As System.Threading.ThreadExceptionEventHandler = Sub(s, e) avisos.Add(e.Exception.ToString())
         AddHandler Application.ThreadException, alError
         Using f As New frmRfc_FacturaStandard
-            formaDePrueba = f
-            cerrador.Start()
-            f.Show()
-            Application.DoEvents()
+            Abrir(f)
             Assert.False(f.IsDisposed, String.Join(" | ", avisos))
             ' Mono's DataGrid refuses CurrentRowIndex before its handle exists (issue 13's ground).
             f.grdCardex.CreateControl()

@@ -1,5 +1,4 @@
 Imports System.IO
-Imports System.Reflection
 Imports Xunit
 Imports CydaVik
 
@@ -10,63 +9,18 @@ Imports CydaVik
 ''' MenuPrincipalTests; it works in /V.
 ''' </summary>
 Public Class GridsMonoTests
-    Implements IClassFixture(Of BasesCydaVik), IDisposable
+    Inherits EnUnidad
+    Implements IClassFixture(Of BasesCydaVik)
 
     Private Const Trabajo As String = "/V"
-    Private ReadOnly carpetaAnterior As String = Directory.GetCurrentDirectory()
-    Private ReadOnly avisos As New List(Of String)
-    Private ReadOnly cerrador As New Timer With {.Interval = 200}
-    Private formaDePrueba As Form
 
     Public Sub New(bases As BasesCydaVik)
-        Directory.CreateDirectory(Trabajo & "/SierraDocs")
-        Directory.SetCurrentDirectory(Trabajo)
-        AddHandler cerrador.Tick,
-            Sub()
-                For Each abierta As Form In Application.OpenForms.Cast(Of Form)().ToList()
-                    If abierta IsNot formaDePrueba AndAlso abierta.Modal Then
-                        Dim texto = abierta.GetType().GetField("msgbox_text", BindingFlags.Instance Or BindingFlags.NonPublic)
-                        avisos.Add(If(texto Is Nothing, abierta.GetType().Name & ": " & abierta.Text, CStr(texto.GetValue(abierta))))
-                        abierta.Close()
-                    End If
-                Next
-            End Sub
+        MyBase.New(Trabajo, borrar:=False)
         cerrador.Start()
     End Sub
 
-    Public Sub Dispose() Implements IDisposable.Dispose
-        cerrador.Dispose()
-        Directory.SetCurrentDirectory(carpetaAnterior)
-    End Sub
-
     Private Shared Sub DetrasDeLaLicencia()
-        Module1.mMet = 0
-        Module1.modSvrSql = "127.0.0.1,1433"
-        Module1.modClaveLicencia = BasesCydaVik.Licencia
-        Module1.modAno = BasesCydaVik.Ano
-        Module1.modClaveUsuario = "9999"
-        Module1.modNombreUsuario = "SUPERVISOR"
-        Module1.modstrCnnBDSEG = BasesCydaVik.Cadena("BDSeg")
-        Module1.modstrBDRFC = BasesCydaVik.Rfc
-        Module1.modstrcnnBDRFC = BasesCydaVik.Cadena(BasesCydaVik.Rfc)
-        Module1.modstrcnnBDRFCciudades = Module1.modstrcnnBDRFC
-        Module1.modstrcnnBDRFCivas = Module1.modstrcnnBDRFC
-        Module1.modstrcnnBDPdv = BasesCydaVik.Cadena("BdPdv")
-        Module1.modstrcnnBDCxc = BasesCydaVik.Cadena("BDCxc_" & BasesCydaVik.Licencia & "_" & BasesCydaVik.Ano)
-    End Sub
-
-    Private Sub Abrir(f As Form)
-        formaDePrueba = f
-        f.Show()
-        Application.DoEvents()
-    End Sub
-
-    Private Shared Function Privado(objeto As Object, nombre As String, ParamArray argumentos() As Object) As Object
-        Return objeto.GetType().GetMethod(nombre, BindingFlags.Instance Or BindingFlags.NonPublic Or BindingFlags.Public).Invoke(objeto, argumentos)
-    End Function
-
-    Private Shared Sub Campo(objeto As Object, nombre As String, valor As Object)
-        objeto.GetType().GetField(nombre, BindingFlags.Instance Or BindingFlags.NonPublic).SetValue(objeto, valor)
+        MenuPrincipalTests.DetrasDeLaLicencia()
     End Sub
 
     ''' <summary>

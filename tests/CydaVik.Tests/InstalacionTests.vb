@@ -10,53 +10,16 @@ Imports CydaVik
 ''' the licence.
 ''' </summary>
 Public Class InstalacionTests
-    Implements IClassFixture(Of BasesCydaVik), IDisposable
+    Inherits EnUnidad
+    Implements IClassFixture(Of BasesCydaVik)
 
     Private Const Trabajo As String = "/V"
-    Private ReadOnly bases As BasesCydaVik
-    Private ReadOnly carpetaAnterior As String = Directory.GetCurrentDirectory()
-    Private ReadOnly pfAnterior As String = Environment.GetEnvironmentVariable("programfiles")
-    ''' <summary>Message boxes the forms raise, closed by a timer on the same message loop.</summary>
-    Private ReadOnly avisos As New List(Of String)
-    Private ReadOnly cerrador As New Timer With {.Interval = 200}
-    Private forma As Form
 
     Public Sub New(bases As BasesCydaVik)
-        Me.bases = bases
-        Directory.CreateDirectory(Trabajo & "/SierraDocs")
-        Environment.SetEnvironmentVariable("programfiles", Correr("tools/programfiles.sh " & Trabajo & "/pf"))
-        Directory.SetCurrentDirectory(Trabajo)
+        MyBase.New(Trabajo)
+        Environment.SetEnvironmentVariable("programfiles", Sh("sh tools/programfiles.sh " & Trabajo & "/pf", leer:=True))
         MenuPrincipalTests.DetrasDeLaLicencia()
-        AddHandler cerrador.Tick,
-            Sub()
-                For Each abierta As Form In Application.OpenForms.Cast(Of Form)().ToList()
-                    If abierta IsNot forma AndAlso abierta.Modal Then
-                        Dim texto = abierta.GetType().GetField("msgbox_text", BindingFlags.Instance Or BindingFlags.NonPublic)
-                        avisos.Add(If(texto Is Nothing, abierta.Text, CStr(texto.GetValue(abierta))))
-                        abierta.Close()
-                    End If
-                Next
-            End Sub
         cerrador.Start()
-    End Sub
-
-    Public Sub Dispose() Implements IDisposable.Dispose
-        cerrador.Dispose()
-        Directory.SetCurrentDirectory(carpetaAnterior)
-        Environment.SetEnvironmentVariable("programfiles", pfAnterior)
-        Directory.Delete(Trabajo, True)
-    End Sub
-
-    Private Function Correr(comando As String) As String
-        Dim p = Process.Start(New ProcessStartInfo("sh", comando) With {.WorkingDirectory = bases.Raiz, .UseShellExecute = False, .RedirectStandardOutput = True})
-        Dim salida = p.StandardOutput.ReadToEnd().Trim()
-        p.WaitForExit()
-        If p.ExitCode <> 0 Then Throw New InvalidOperationException(comando & " failed: " & p.ExitCode)
-        Return salida
-    End Function
-
-    Private Shared Sub Privado(objeto As Object, nombre As String, ParamArray argumentos() As Object)
-        objeto.GetType().GetMethod(nombre, BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(objeto, argumentos)
     End Sub
 
     ''' <summary>
@@ -65,12 +28,10 @@ Public Class InstalacionTests
     ''' </summary>
     <Fact>
     Public Sub LaAuditoriaDelPacLeeLosFolios()
-        Correr("stubs/pacws/start")
+        Sh("sh stubs/pacws/start")
         Module1.modRfc = "EKU9003173C9"
         Using f As New frmRfc_AuditoriaFacSat
-            forma = f
-            f.Show()
-            Application.DoEvents()
+            Abrir(f)
             ' What the form does after the read (its grid of missing invoices) is not this test's.
             Dim falla = Record.Exception(Sub() Privado(f, "btnLeerFolios_Click", Nothing, EventArgs.Empty))
             Assert.False(TypeOf falla?.InnerException Is TimeZoneNotFoundException)
@@ -89,9 +50,7 @@ Public Class InstalacionTests
             MenuPrincipalTests.PreparaMenu(menu, errores)
         End Using
         Using f As New frmRfc_MantParametros
-            forma = f
-            f.Show()
-            Application.DoEvents()
+            Abrir(f)
             Privado(f, "Valida_version")
             Assert.True(CBool(GetType(frmRfc_MantParametros).GetField("bolVersion", BindingFlags.Instance Or BindingFlags.NonPublic).GetValue(f)))
         End Using

@@ -11,7 +11,7 @@ Imports CydaVik
 ''' the main menu connects to for licence 000001 and year 2026, as a DBA would on SQL Server.
 ''' </summary>
 Public Class BasesCydaVik
-    Public ReadOnly Raiz As String
+    Inherits Pruebas
     Public Const Licencia As String = "000001"
     Public Const Ano As String = "2026"
 
@@ -25,16 +25,11 @@ Public Class BasesCydaVik
         {"SKU", "db/SKU.sql"}}
 
     Public Sub New()
-        Dim d As New DirectoryInfo(AppDomain.CurrentDomain.BaseDirectory)
-        Do Until File.Exists(Path.Combine(d.FullName, "Suite.slnx"))
-            d = d.Parent
-        Loop
-        Raiz = d.FullName
-        Correr("stubs/sqlserver/start")
+        Sh("sh stubs/sqlserver/start")
         For i = 0 To Bases.GetLength(0) - 1
             Ejecutar("master", "IF DB_ID('" & Bases(i, 0) & "') IS NOT NULL DROP DATABASE " & Bases(i, 0))
             Ejecutar("master", "CREATE DATABASE " & Bases(i, 0))
-            Correr("stubs/sqlserver/sqlcmd -d " & Bases(i, 0) & " -i " & Bases(i, 1))
+            Sh("sh stubs/sqlserver/sqlcmd -d " & Bases(i, 0) & " -i " & Bases(i, 1))
         Next
         ' The month being billed is the current one; each catalogue holds one row (Mono's DataGrid
         ' fails when an empty grid takes the focus).
@@ -52,28 +47,6 @@ Public Class BasesCydaVik
     End Sub
 
     Public Shared ReadOnly Rfc As String = "BDRfc_" & Licencia & "_" & Ano
-
-    Private Sub Correr(comando As String)
-        Dim p = Process.Start(New ProcessStartInfo("sh", comando) With {.WorkingDirectory = Raiz, .UseShellExecute = False})
-        p.WaitForExit()
-        If p.ExitCode <> 0 Then Throw New InvalidOperationException(comando & " failed: " & p.ExitCode)
-    End Sub
-
-    Public Shared Function Cadena(bd As String) As String
-        Return "Data Source=127.0.0.1,1433;User ID=sa;Password=x;Initial Catalog=" & bd & ";POOLING=FALSE"
-    End Function
-
-    Public Shared Sub Ejecutar(bd As String, sql As String, ParamArray parametros() As Object)
-        Using cnn As New SqlConnection(Cadena(bd))
-            cnn.Open()
-            Using cmd As New SqlCommand(sql, cnn)
-                For i = 0 To parametros.Length - 1
-                    cmd.Parameters.AddWithValue("@p" & i, parametros(i))
-                Next
-                cmd.ExecuteNonQuery()
-            End Using
-        End Using
-    End Sub
 End Class
 
 ''' <summary>
@@ -84,38 +57,13 @@ End Class
 ''' chosen through its own handler. It works in /V (its SierraDocs is /V/SierraDocs).
 ''' </summary>
 Public Class MenuPrincipalTests
-    Implements IClassFixture(Of BasesCydaVik), IDisposable
+    Inherits EnUnidad
+    Implements IClassFixture(Of BasesCydaVik)
 
     Private Const Trabajo As String = "/V"
-    Private ReadOnly carpetaAnterior As String = Directory.GetCurrentDirectory()
-
-    ''' <summary>Message boxes the forms raise, closed by the timer of each test.</summary>
-    Private ReadOnly avisos As New List(Of String)
-    Private ReadOnly cerrador As New Timer With {.Interval = 200}
-    Private formaDePrueba As Form
 
     Public Sub New(bases As BasesCydaVik)
-        Directory.CreateDirectory(Trabajo & "/SierraDocs")
-        Directory.SetCurrentDirectory(Trabajo)
-        AddHandler cerrador.Tick,
-            Sub()
-                For Each abierta As Form In Application.OpenForms.Cast(Of Form)().ToList()
-                    If abierta IsNot formaDePrueba AndAlso abierta.Modal Then
-                        Dim texto = abierta.GetType().GetField("msgbox_text", BindingFlags.Instance Or BindingFlags.NonPublic)
-                        avisos.Add(If(texto Is Nothing, abierta.Text, CStr(texto.GetValue(abierta))))
-                        abierta.Close()
-                    End If
-                Next
-            End Sub
-    End Sub
-
-    Public Sub Dispose() Implements IDisposable.Dispose
-        cerrador.Dispose()
-        Directory.SetCurrentDirectory(carpetaAnterior)
-        Try
-            Directory.Delete(Trabajo, True)
-        Catch ex As Exception
-        End Try
+        MyBase.New(Trabajo)
     End Sub
 
     ''' <summary>The globals FrmRfc_MenuPrincipal's Load leaves set once its checks pass.</summary>
@@ -182,11 +130,6 @@ Public Class MenuPrincipalTests
         Privado(menu, "Verifica_Version")
         If Not RevisaBdRfcParametros() Then errores.Add("RevisaBdRfcParametros")
         Privado(menu, "Leer_Parametros")
-    End Sub
-
-    Friend Shared Sub Privado(objeto As Object, nombre As String, ParamArray argumentos() As Object)
-        Dim m = objeto.GetType().GetMethod(nombre, BindingFlags.Instance Or BindingFlags.NonPublic Or BindingFlags.Public)
-        m.Invoke(objeto, argumentos)
     End Sub
 
     ''' <summary>
@@ -272,17 +215,6 @@ Public Class MenuPrincipalTests
     End Sub
 
     ''' <summary>
-    ''' Shows a job form; from then on every message box is closed by the timer and its text kept
-    ''' in avisos.
-    ''' </summary>
-    Private Sub Abrir(f As Form)
-        formaDePrueba = f
-        cerrador.Start()
-        f.Show()
-        Application.DoEvents()
-    End Sub
-
-    ''' <summary>
     ''' A payment receipt for an invoice that already had a payment of 50 proposes the rest of the
     ''' invoice (116 - 50) as the previous balance and the second installment.
     ''' </summary>
@@ -333,10 +265,7 @@ Public Class MenuPrincipalTests
         Dim buzon = "/tmp/cydavik-smtp"
         If Directory.Exists(buzon) Then Directory.Delete(buzon, True)
         Directory.CreateDirectory(buzon)
-        Dim inicio As New ProcessStartInfo("sh", "stubs/smtp/start") With {.UseShellExecute = False, .WorkingDirectory = Raiz()}
-        inicio.EnvironmentVariables("SMTP_SINK_PORT") = "2537"
-        inicio.EnvironmentVariables("SMTP_SINK_DIR") = buzon
-        Process.Start(inicio).WaitForExit()
+        Sh("sh stubs/smtp/start", New Dictionary(Of String, String) From {{"SMTP_SINK_PORT", "2537"}, {"SMTP_SINK_DIR", buzon}})
         DetrasDeLaLicencia()
         Module1.mSvrSmtp = "127.0.0.1"
         Module1.mPtoSmtp = "2537"
@@ -364,7 +293,7 @@ Public Class MenuPrincipalTests
     ''' </summary>
     <Fact>
     Public Sub ConsultaSat_CfdiDesconocido()
-        Process.Start(New ProcessStartInfo("sh", "stubs/pacws/start") With {.UseShellExecute = False, .WorkingDirectory = Raiz()}).WaitForExit()
+        Sh("sh stubs/pacws/start")
         Dim cliente As New ValidarXml.ConsultaCFDIServiceClient()
         Dim acuse = cliente.Consulta("?re=AAA010101AAA&rr=XAXX010101000&tt=116.00&id=00000000-0000-0000-0000-000000000000")
         Assert.StartsWith("N", acuse.CodigoEstatus)
@@ -458,7 +387,7 @@ Public Class MenuPrincipalTests
     ''' </summary>
     <Fact>
     Public Sub Utilerias_BuscarSinCfdis()
-        Process.Start(New ProcessStartInfo("sh", "stubs/pacws/start") With {.UseShellExecute = False, .WorkingDirectory = Raiz()}).WaitForExit()
+        Sh("sh stubs/pacws/start")
         Dim cliente As New com.sf.ws.Utilerias.UtileriasPortTypeClient("UtileriasHttpSoap11Endpoint")
         Dim peticion As New com.sf.ws.Utilerias.ParametrosBuscar With {
             .emisorRFC = "ZZZ010101ZZZ", .fechaTimbradoInicio = New Date(2026, 1, 1), .fechaTimbradoInicioSpecified = True,
@@ -468,13 +397,5 @@ Public Class MenuPrincipalTests
         Assert.Equal(0, respuesta.cantidad)
         Assert.Null(respuesta.cfdis)
     End Sub
-
-    Private Shared Function Raiz() As String
-        Dim d As New DirectoryInfo(AppDomain.CurrentDomain.BaseDirectory)
-        Do Until File.Exists(Path.Combine(d.FullName, "Suite.slnx"))
-            d = d.Parent
-        Loop
-        Return d.FullName
-    End Function
 
 End Class

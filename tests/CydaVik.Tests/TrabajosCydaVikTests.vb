@@ -12,7 +12,8 @@ Imports CydaVik
 ''' /V (its SierraDocs is /V/SierraDocs).
 ''' </summary>
 Public Class TrabajosCydaVikTests
-    Implements IClassFixture(Of BasesCydaVik), IDisposable
+    Inherits EnUnidad
+    Implements IClassFixture(Of BasesCydaVik)
 
     Private Const Trabajo As String = "/V"
     Private Const Csd As String = "/tmp/cydavik-csd"
@@ -20,63 +21,25 @@ Public Class TrabajosCydaVikTests
     Private Const PswCsd As String = "12345678a"
     Private Const RfcEmisor As String = "EKU9003173C9"
     Private Const Buzon As String = "/tmp/cydavik-smtp"
-    Private ReadOnly carpetaAnterior As String = Directory.GetCurrentDirectory()
-
-    ''' <summary>Message boxes the forms raise, answered Yes/OK by the timer and kept here.</summary>
-    Private ReadOnly avisos As New List(Of String)
-    Private ReadOnly cerrador As New Timer With {.Interval = 200}
-    Private ReadOnly formas As New List(Of Form)
 
     Public Sub New(bases As BasesCydaVik)
-        If Directory.Exists(Trabajo) Then Directory.Delete(Trabajo, True)
-        Directory.CreateDirectory(Trabajo & "/SierraDocs")
-        Directory.SetCurrentDirectory(Trabajo)
+        MyBase.New(Trabajo, nueva:=True, borrar:=False)
         AddHandler Application.ThreadException, alError
-        AddHandler cerrador.Tick,
-            Sub()
-                For Each abierta As Form In Application.OpenForms.Cast(Of Form)().ToList()
-                    If Not formas.Contains(abierta) AndAlso abierta.Modal Then
-                        Dim texto = abierta.GetType().GetField("msgbox_text", BindingFlags.Instance Or BindingFlags.NonPublic)
-                        avisos.Add(If(texto Is Nothing, abierta.GetType().Name & ": " & abierta.Text, CStr(texto.GetValue(abierta))))
-                        Dim si = Botones(abierta).OrderBy(Function(b) If(b.Text.Replace("&", "") = "Yes" OrElse b.Text.Replace("&", "") = "Sí", 0, 1)).FirstOrDefault(Function(b) {"Yes", "Sí", "OK", "Aceptar"}.Contains(b.Text.Replace("&", "")))
-                        If si IsNot Nothing Then si.PerformClick() Else abierta.Close()
-                    End If
-                Next
-            End Sub
     End Sub
 
     Private ReadOnly alError As Threading.ThreadExceptionEventHandler = Sub(s, e) avisos.Add(e.Exception.ToString())
 
-    Public Sub Dispose() Implements IDisposable.Dispose
+    Public Overrides Sub Dispose()
         RemoveHandler Application.ThreadException, alError
-        cerrador.Dispose()
         ' The stand-ins started with this class's mailbox and store stop with it.
         Sh("sh stubs/smtp/stop; sh stubs/pacws/stop", New Dictionary(Of String, String) From {{"SMTP_SINK_PORT", "2538"}})
-        Directory.SetCurrentDirectory(carpetaAnterior)
+        MyBase.Dispose()
     End Sub
 
-    Private Shared Function Botones(c As Control) As IEnumerable(Of Button)
-        Return c.Controls.OfType(Of Button)().Concat(c.Controls.Cast(Of Control)().SelectMany(Function(h) Botones(h)))
-    End Function
-
-    Private Shared Function Raiz() As String
-        Dim d As New DirectoryInfo(AppDomain.CurrentDomain.BaseDirectory)
-        Do Until File.Exists(Path.Combine(d.FullName, "Suite.slnx"))
-            d = d.Parent
-        Loop
-        Return d.FullName
-    End Function
-
-    Private Shared Sub Sh(comando As String, Optional entorno As Dictionary(Of String, String) = Nothing)
-        Dim inicio As New ProcessStartInfo("sh", "-c """ & comando.Replace("""", "\""") & """") With {.UseShellExecute = False, .WorkingDirectory = Raiz()}
-        If entorno IsNot Nothing Then
-            For Each v In entorno
-                inicio.EnvironmentVariables(v.Key) = v.Value
-            Next
-        End If
-        Dim p = Process.Start(inicio)
-        p.WaitForExit()
-        If p.ExitCode <> 0 Then Throw New InvalidOperationException(comando & " failed: " & p.ExitCode)
+    ''' <summary>Message boxes the forms raise are answered Yes/OK (their text kept in avisos).</summary>
+    Protected Overrides Sub Responder(ventana As Form)
+        Dim si = Botones(ventana).OrderBy(Function(b) If(b.Text.Replace("&", "") = "Yes" OrElse b.Text.Replace("&", "") = "Sí", 0, 1)).FirstOrDefault(Function(b) {"Yes", "Sí", "OK", "Aceptar"}.Contains(b.Text.Replace("&", "")))
+        If si IsNot Nothing Then si.PerformClick() Else ventana.Close()
     End Sub
 
     Private Shared Function Valor(sql As String, ParamArray parametros() As Object) As Object
@@ -132,13 +95,6 @@ Public Class TrabajosCydaVikTests
         Next
         menu.Dispose()
         Assert.Empty(errores)
-    End Sub
-
-    Private Sub Abrir(f As Form)
-        formas.Add(f)
-        cerrador.Start()
-        f.Show()
-        Application.DoEvents()
     End Sub
 
     ''' <summary>Shows an unattended form as its caller does (ShowDialog); one that does not
