@@ -1,5 +1,3 @@
-Imports System.IO
-Imports System.Reflection
 Imports Xunit
 Imports AlroNo
 
@@ -9,70 +7,22 @@ Imports AlroNo
 ''' licence as KioWebTests; it works in /W with the program installed under /W/pf.
 ''' </summary>
 Public Class GridsKioscoTests
-    Implements IClassFixture(Of ServidorSql), IDisposable
+    Inherits EnUnidad
+    Implements IClassFixture(Of ServidorSql)
 
     Private Const Trabajo As String = "/W"
-    Private ReadOnly carpetaAnterior As String = Directory.GetCurrentDirectory()
-    Private ReadOnly pfAnterior As String = Environment.GetEnvironmentVariable("programfiles")
-    Private ReadOnly avisos As New List(Of String)
-    Private ReadOnly cerrador As New Timer With {.Interval = 200}
-    Private formaDePrueba As Form
 
     Public Sub New(servidor As ServidorSql)
-        Directory.CreateDirectory(Trabajo & "/SierraDocs")
-        File.WriteAllText(Trabajo & "/SierraDocs/InstLoc.txt", "127.0.0.1,1433")
-        Dim programa = Trabajo & "/pf/Sistemas SIERRA/Facturación Rfc"
-        Directory.CreateDirectory(programa)
-        File.Copy(GetType(frmKio_Web).Assembly.Location, programa & "/AlroNo.Exe", True)
-        Environment.SetEnvironmentVariable("programfiles", Trabajo & "/pf")
-        Directory.SetCurrentDirectory(Trabajo)
+        MyBase.New(Trabajo)
+        IO.File.WriteAllText(Trabajo & "/SierraDocs/InstLoc.txt", "127.0.0.1,1433")
+        KioWebTests.Instalar(Trabajo)
         ServidorSql.Ejecutar(ServidorSql.Bd, "UPDATE RfcParametros SET RfcParametros_PeriodoMes = @p0, RfcParametros_VecRfc = @p1",
                              Today.Month.ToString("00"), New String("0"c, 100))
         ServidorSql.Ejecutar(ServidorSql.Bd, "DELETE FROM RfcCiudades")
         ServidorSql.Ejecutar(ServidorSql.Bd, "INSERT INTO RfcCiudades VALUES ('001', 'MONTERREY', 'NUEVO LEON', 'MEXICO')")
-        Module1.modAccesoAutorizado = True
-        Module1.modSvrSql = "127.0.0.1,1433"
-        Module1.modPswSql = "x"
-        Module1.modClaveLicencia = "000002"
-        Module1.modAno = "2026"
-        Module1.modSistema = "41"
-        Module1.modstrBDRFC = ServidorSql.Bd
-        Module1.modstrcnnBDRFC = ServidorSql.Cadena(ServidorSql.Bd)
-        Module1.mMet = 0
+        KioWebTests.DetrasDeLaLicencia()
         Module1.mVecRfc = New String("0"c, 100)
-        Module1.modNombreEmpresa = "EMPRESA DE PRUEBA SA DE CV"
-        AddHandler cerrador.Tick,
-            Sub()
-                For Each abierta As Form In Application.OpenForms.Cast(Of Form)().ToList()
-                    If abierta IsNot formaDePrueba AndAlso abierta.Modal Then
-                        Dim texto = abierta.GetType().GetField("msgbox_text", BindingFlags.Instance Or BindingFlags.NonPublic)
-                        avisos.Add(If(texto Is Nothing, abierta.Text, CStr(texto.GetValue(abierta))))
-                        abierta.Close()
-                    End If
-                Next
-            End Sub
         cerrador.Start()
-    End Sub
-
-    Public Sub Dispose() Implements IDisposable.Dispose
-        cerrador.Dispose()
-        Directory.SetCurrentDirectory(carpetaAnterior)
-        Environment.SetEnvironmentVariable("programfiles", pfAnterior)
-        Directory.Delete(Trabajo, True)
-    End Sub
-
-    Private Sub Abrir(f As Form)
-        formaDePrueba = f
-        f.Show()
-        Application.DoEvents()
-    End Sub
-
-    Private Shared Sub Privado(objeto As Object, nombre As String, ParamArray argumentos() As Object)
-        objeto.GetType().GetMethod(nombre, BindingFlags.Instance Or BindingFlags.NonPublic Or BindingFlags.Public).Invoke(objeto, argumentos)
-    End Sub
-
-    Private Shared Sub Campo(objeto As Object, nombre As String, valor As Object)
-        objeto.GetType().GetField(nombre, BindingFlags.Instance Or BindingFlags.NonPublic).SetValue(objeto, valor)
     End Sub
 
     ''' <summary>The touch kiosk's city picker lists the city and a tap takes it.</summary>

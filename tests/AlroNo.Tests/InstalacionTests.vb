@@ -1,4 +1,3 @@
-Imports System.IO
 Imports Xunit
 Imports AlroNo
 
@@ -9,41 +8,16 @@ Imports AlroNo
 ''' KioWebTests, behind the licence.
 ''' </summary>
 Public Class InstalacionKioscoTests
-    Implements IClassFixture(Of ServidorSql), IDisposable
+    Inherits EnUnidad
+    Implements IClassFixture(Of ServidorSql)
 
     Private Const Trabajo As String = "/W"
-    Private ReadOnly servidor As ServidorSql
-    Private ReadOnly carpetaAnterior As String = Directory.GetCurrentDirectory()
-    Private ReadOnly pfAnterior As String = Environment.GetEnvironmentVariable("programfiles")
 
     Public Sub New(servidor As ServidorSql)
-        Me.servidor = servidor
-        Directory.CreateDirectory(Trabajo & "/SierraDocs")
-        Environment.SetEnvironmentVariable("programfiles", Correr("tools/programfiles.sh " & Trabajo & "/pf"))
-        Directory.SetCurrentDirectory(Trabajo)
-        Module1.modAccesoAutorizado = True
-        Module1.modSvrSql = "127.0.0.1,1433"
-        Module1.modPswSql = "x"
-        Module1.modClaveLicencia = "000002"
-        Module1.modAno = "2026"
-        Module1.modstrBDRFC = ServidorSql.Bd
-        Module1.modstrcnnBDRFC = ServidorSql.Cadena(ServidorSql.Bd)
-        Module1.mMet = 0
+        MyBase.New(Trabajo)
+        Environment.SetEnvironmentVariable("programfiles", Sh("sh tools/programfiles.sh " & Trabajo & "/pf", leer:=True))
+        KioWebTests.DetrasDeLaLicencia()
     End Sub
-
-    Public Sub Dispose() Implements IDisposable.Dispose
-        Directory.SetCurrentDirectory(carpetaAnterior)
-        Environment.SetEnvironmentVariable("programfiles", pfAnterior)
-        Directory.Delete(Trabajo, True)
-    End Sub
-
-    Private Function Correr(comando As String) As String
-        Dim p = Process.Start(New ProcessStartInfo("sh", comando) With {.WorkingDirectory = servidor.Raiz, .UseShellExecute = False, .RedirectStandardOutput = True})
-        Dim salida = p.StandardOutput.ReadToEnd().Trim()
-        p.WaitForExit()
-        If p.ExitCode <> 0 Then Throw New InvalidOperationException(comando & " failed: " & p.ExitCode)
-        Return salida
-    End Function
 
     ''' <summary>
     ''' The probe every stamping job runs first (a GET of http://www.google.com/) is answered through
@@ -56,7 +30,7 @@ Public Class InstalacionKioscoTests
             Environment.SetEnvironmentVariable("http_proxy", "http://127.0.0.1:8086")
             Environment.SetEnvironmentVariable("no_proxy", "127.0.0.1,localhost")
         End If
-        Correr("stubs/pacws/start")
+        Sh("sh stubs/pacws/start")
         Module1.mMet = 1
         Using f As New frmKio_Web
             Assert.True(f.IsConnectionAvailable())

@@ -12,38 +12,33 @@ Imports AlroNo
 ''' and the SMTP sink on port 2538.
 ''' </summary>
 Public Class KioTactilTests
-    Implements IClassFixture(Of ServidorSql), IDisposable
+    Inherits EnUnidad
+    Implements IClassFixture(Of ServidorSql)
 
     Private Const Trabajo As String = "/T"
     Private Const Buzon As String = "/tmp/kiotactil-smtp"
-    Private ReadOnly carpetaAnterior As String = Directory.GetCurrentDirectory()
-    Private ReadOnly pfAnterior As String = Environment.GetEnvironmentVariable("programfiles")
-    Private ReadOnly avisos As New List(Of String)
-    Private ReadOnly raiz As String
 
     Public Sub New(servidor As ServidorSql)
-        Dim programa = Trabajo & "/pf/Sistemas SIERRA/Facturación Rfc"
+        MyBase.New(Trabajo)
+        Dim programa = KioWebTests.Instalar(Trabajo)
         For Each d In {programa & "/Cfdi", programa & "/Reps", Trabajo & "/TrfRfc", Trabajo & "/c/pos", Trabajo & "/csd",
                        Trabajo & "/SierraDocs/BitMaps", Trabajo & "/SierraDocs/FE/Ventas/Cfd/2026", Trabajo & "/SierraDocs/FE/Ventas/Pdf/2026"}
             Directory.CreateDirectory(d)
         Next
-        File.Copy(GetType(frmKio_1Rfc).Assembly.Location, programa & "/AlroNo.Exe", True)
-        For Each archivo In Directory.GetFiles(Path.Combine(servidor.Raiz, "install", "Cfdi"))
+        For Each archivo In Directory.GetFiles(Path.Combine(Raiz(), "install", "Cfdi"))
             File.Copy(archivo, programa & "/Cfdi/" & Path.GetFileName(archivo), True)
         Next
         File.WriteAllText(programa & "/Reps/cyrCfdiS000.rpt", "")
         ' A CSD of the issuer AAA010101AAA: serial = the 20-digit certificate number, .key as
         ' encrypted PKCS#8 DER, .cer DER, .pfx beside it (the signer opens the .pfx).
         Dim csd = Trabajo & "/csd/csd"
-        Dim p = Process.Start(New ProcessStartInfo("sh", "-c ""openssl req -x509 -newkey rsa:2048 -nodes -days 30 -keyout " & csd & ".pem -out " & csd & ".crt" &
+        Sh("openssl req -x509 -newkey rsa:2048 -nodes -days 30 -keyout " & csd & ".pem -out " & csd & ".crt" &
             " -subj '/CN=EMPRESA DE PRUEBA SA DE CV/x500UniqueIdentifier=AAA010101AAA' -set_serial 0x3330303031303030303030353030303033343136" &
             " && openssl x509 -in " & csd & ".crt -outform DER -out " & csd & ".cer" &
             " && openssl pkcs8 -topk8 -in " & csd & ".pem -outform DER -v2 des3 -passout pass:12345678a -out " & csd & ".key" &
-            " && openssl pkcs12 -export -legacy -in " & csd & ".crt -inkey " & csd & ".pem -out " & csd & ".pfx -passout pass:12345678a""") With {.UseShellExecute = False})
-        p.WaitForExit()
+            " && openssl pkcs12 -export -legacy -in " & csd & ".crt -inkey " & csd & ".pem -out " & csd & ".pfx -passout pass:12345678a")
         If Directory.Exists(Buzon) Then Directory.Delete(Buzon, True)
         Directory.CreateDirectory(Buzon)
-        raiz = servidor.Raiz
         Sumidero("stop")   ' one left by a run whose Dispose did not come
         Sumidero("start")
 
@@ -63,7 +58,7 @@ Public Class KioTactilTests
             "RfcParametros_CpExe = '44100', RfcParametros_RegFisTxt = 'REGIMEN GENERAL DE LEY PERSONAS MORALES', " &
             "RfcParametros_ForPagTxt = 'PAGO EN UNA SOLA EXHIBICION', RfcParametros_Tca = 1",
             Today.Month.ToString("00"), csd & ".key", csd & ".cer", Today.AddDays(30).ToString("yyyy-MM-dd"), New String(vec))
-        For Each tabla In {"RfcCiudades", "RfcIvas", "RfcConceptos", "RfcClientes", "RfcFacturas", "RfcCardex"}
+        For Each tabla As String In {"RfcCiudades", "RfcIvas", "RfcConceptos", "RfcClientes", "RfcFacturas", "RfcCardex"}
             ServidorSql.Ejecutar(ServidorSql.Bd, "DELETE FROM " & tabla)
         Next
         ServidorSql.Ejecutar(ServidorSql.Bd, "UPDATE RfcParametros SET RfcParametros_Folio = 0, RfcParametros_UltCli = 0")
@@ -71,44 +66,27 @@ Public Class KioTactilTests
         ServidorSql.Ejecutar(ServidorSql.Bd, "INSERT INTO RfcIvas VALUES ('1', 16)")
         ServidorSql.Ejecutar(ServidorSql.Bd, "INSERT INTO RfcConceptos VALUES ('0001', 'VENTA', 0, 'PZA', '01010101', 'H87', '', '', '')")
 
-        Environment.SetEnvironmentVariable("programfiles", Trabajo & "/pf")
-        Directory.SetCurrentDirectory(Trabajo)
         ' The globals frmKio_Kiosco's Menu_Principal leaves set once its licence checks pass, then its
         ' own Leer_Parametros (SvrRed, PAC, issuer's place of issue, SMTP, ...).
-        Module1.modAccesoAutorizado = True
-        Module1.modSvrSql = "127.0.0.1,1433"
-        Module1.modPswSql = "x"
-        Module1.modClaveLicencia = "000002"
-        Module1.modAno = "2026"
-        Module1.modSistema = "41"
-        Module1.modstrBDRFC = ServidorSql.Bd
-        Module1.modstrcnnBDRFC = ServidorSql.Cadena(ServidorSql.Bd)
-        Module1.mMet = 0
-        Module1.modNombreEmpresa = "EMPRESA DE PRUEBA SA DE CV"
+        KioWebTests.DetrasDeLaLicencia()
         Module1.mPathRfc = Trabajo & "\TrfRfc"
         Module1.mstrPathRfc = Trabajo & "\TrfRfc"
         Module1.mPathCfd = Trabajo & "\SierraDocs\FE\Ventas\Cfd\2026\"
         Module1.mPathPdf = Trabajo & "\SierraDocs\FE\Ventas\Pdf\2026\"
         Module1.modPathBmp = Trabajo & "\SierraDocs\BitMaps\"
         Using k As New frmKio_Kiosco
-            GetType(frmKio_Kiosco).GetMethod("Leer_Parametros", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(k, Nothing)
+            Privado(k, "Leer_Parametros")
         End Using
     End Sub
 
     ' The SMTP sink on 2538, its pid file in /T: a stale one in /tmp would read as running.
-    Private Sub Sumidero(orden As String)
-        Dim smtp As New ProcessStartInfo("sh", "stubs/smtp/" & orden) With {.UseShellExecute = False, .WorkingDirectory = raiz}
-        smtp.EnvironmentVariables("SMTP_SINK_PORT") = "2538"
-        smtp.EnvironmentVariables("SMTP_SINK_DIR") = Buzon
-        smtp.EnvironmentVariables("TMPDIR") = Trabajo
-        Process.Start(smtp).WaitForExit()
+    Private Shared Sub Sumidero(orden As String)
+        Sh("sh stubs/smtp/" & orden, New Dictionary(Of String, String) From {{"SMTP_SINK_PORT", "2538"}, {"SMTP_SINK_DIR", Buzon}, {"TMPDIR", Trabajo}})
     End Sub
 
-    Public Sub Dispose() Implements IDisposable.Dispose
+    Public Overrides Sub Dispose()
         Sumidero("stop")
-        Directory.SetCurrentDirectory(carpetaAnterior)
-        Environment.SetEnvironmentVariable("programfiles", pfAnterior)
-        Directory.Delete(Trabajo, True)
+        MyBase.Dispose()
     End Sub
 
     ''' <summary>

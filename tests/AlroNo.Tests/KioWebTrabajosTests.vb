@@ -12,90 +12,63 @@ Imports AlroNo
 ''' db/BDPdv.sql; the connectivity probe goes through stubs/pacws' proxy.
 ''' </summary>
 Public Class KioWebTrabajosTests
-    Implements IDisposable
+    Inherits EnUnidad
 
     Private Const Trabajo As String = "/J"
     Private Const Lic As String = "000004"
     Private Const Bd As String = "BDRfc_000004_2026"
     Private Const Instalado As String = Trabajo & "/pf/Sistemas SIERRA/Facturación Rfc"
-    Private ReadOnly raiz As String
-    Private ReadOnly carpetaAnterior As String = Directory.GetCurrentDirectory()
-    Private ReadOnly pfAnterior As String = Environment.GetEnvironmentVariable("programfiles")
     Private ReadOnly tmpAnterior As String = Environment.GetEnvironmentVariable("TMPDIR")
-    Private ReadOnly avisos As New List(Of String)
     Private ReadOnly respuestas As New Dictionary(Of String, Action(Of Form))
 
     Public Sub New()
-        Dim d As New DirectoryInfo(AppDomain.CurrentDomain.BaseDirectory)
-        Do Until File.Exists(Path.Combine(d.FullName, "Suite.slnx"))
-            d = d.Parent
-        Loop
-        raiz = d.FullName
-        If Directory.Exists(Trabajo) Then Directory.Delete(Trabajo, True)
+        MyBase.New(Trabajo, nueva:=True)
         Directory.CreateDirectory(Trabajo & "/kio")
-        Directory.CreateDirectory(Trabajo & "/SierraDocs")
         File.WriteAllText(Trabajo & "/SierraDocs/InstLoc.txt", "127.0.0.1,1433")
         File.WriteAllText(Trabajo & "/SierraDocs/InstPdv.txt", "127.0.0.1,1433")
         ' The install folder: the CFDI 4.0 xslt, the reports, the files the start copies.
         Directory.CreateDirectory(Instalado & "/Cfdi40")
         Directory.CreateDirectory(Instalado & "/Reps")
-        File.Copy(raiz & "/stubs/SF_ConectorWS/cadenaoriginal_4_0.xslt", Instalado & "/Cfdi40/cadenaoriginal_4_0.xslt")
-        File.Copy(GetType(frmKio_Web).Assembly.Location, Instalado & "/AlroNo.Exe")
+        File.Copy(Raiz() & "/stubs/SF_ConectorWS/cadenaoriginal_4_0.xslt", Instalado & "/Cfdi40/cadenaoriginal_4_0.xslt")
+        KioWebTests.Instalar(Trabajo)
         For Each f In {"Reps/cyrCfdiS000.rpt", "SNC_Export.exe", "POSB_CSV"}
             File.WriteAllText(Instalado & "/" & f, "")
         Next
         ' The report viewer the kiosk opens (a stand-in, as tools/programfiles.sh installs one).
         File.WriteAllText(Instalado & "/notepad.exe", "#!/bin/sh" & vbLf)
-        Correr("chmod", "+x """ & Instalado & "/notepad.exe""")
-        Environment.SetEnvironmentVariable("programfiles", Trabajo & "/pf")
+        Sh("chmod +x """ & Instalado & "/notepad.exe""")
         Csd()
-        Correr("sh", "stubs/sqlserver/start")
-        Correr("sh", "stubs/pacws/start")   ' the connectivity probe's proxy (http_proxy, as tools/test.sh sets it)
+        Sh("sh stubs/sqlserver/start")
+        Sh("sh stubs/pacws/start")   ' the connectivity probe's proxy (http_proxy, as tools/test.sh sets it)
         For Each b In {Bd, "BDPdv", "BDCxc_" & Lic & "_2026", "BDCnt_" & Lic & "_2026", "BDOpe_" & Lic & "_2026"}
             ServidorSql.Ejecutar("master", "IF DB_ID('" & b & "') IS NOT NULL DROP DATABASE " & b)
         Next
-        Correr("sh", "stubs/sqlserver/sqlcmd -d " & Bd & " -i db/BDRfc.sql")
-        Correr("sh", "stubs/sqlserver/sqlcmd -d BDPdv -i db/BDPdv.sql")
-        Correr("sh", "stubs/sqlserver/sqlcmd -d BDCxc_" & Lic & "_2026 -i db/BDCxc.sql")
-        Correr("sh", "stubs/sqlserver/sqlcmd -d BDCnt_" & Lic & "_2026 -i db/BDCnt.sql")
-        Correr("sh", "stubs/sqlserver/sqlcmd -d BDOpe_" & Lic & "_2026 -i db/BDOpe.sql")
+        Sh("sh stubs/sqlserver/sqlcmd -d " & Bd & " -i db/BDRfc.sql")
+        Sh("sh stubs/sqlserver/sqlcmd -d BDPdv -i db/BDPdv.sql")
+        Sh("sh stubs/sqlserver/sqlcmd -d BDCxc_" & Lic & "_2026 -i db/BDCxc.sql")
+        Sh("sh stubs/sqlserver/sqlcmd -d BDCnt_" & Lic & "_2026 -i db/BDCnt.sql")
+        Sh("sh stubs/sqlserver/sqlcmd -d BDOpe_" & Lic & "_2026 -i db/BDOpe.sql")
         Environment.SetEnvironmentVariable("SMTP_SINK_DIR", Trabajo & "/smtp")
         Environment.SetEnvironmentVariable("TMPDIR", Trabajo)   ' the sink's pid file: this test's own
-        Correr("sh", "stubs/smtp/start")
+        Sh("sh stubs/smtp/start")
         Directory.SetCurrentDirectory(Trabajo & "/kio")
     End Sub
 
-    Public Sub Dispose() Implements IDisposable.Dispose
-        Correr("sh", "stubs/smtp/stop")
+    Public Overrides Sub Dispose()
+        Sh("sh stubs/smtp/stop")
         Environment.SetEnvironmentVariable("TMPDIR", tmpAnterior)
-        Directory.SetCurrentDirectory(carpetaAnterior)
-        Environment.SetEnvironmentVariable("programfiles", pfAnterior)
-        Directory.Delete(Trabajo, True)
-    End Sub
-
-    Private Sub Correr(programa As String, argumentos As String)
-        Dim p = Process.Start(New ProcessStartInfo(programa, argumentos) With {.WorkingDirectory = raiz, .UseShellExecute = False})
-        p.WaitForExit()
-        If p.ExitCode <> 0 Then Throw New InvalidOperationException(programa & " " & argumentos & " failed: " & p.ExitCode)
+        MyBase.Dispose()
     End Sub
 
     ''' <summary>A test CSD: RSA 2048, serial = the 20-digit certificate number, .cer/.key/.pfx.</summary>
-    Private Sub Csd()
+    Private Shared Sub Csd()
         Dim c = Trabajo & "/csd"
         Directory.CreateDirectory(c)
-        Correr("openssl", "req -x509 -newkey rsa:2048 -nodes -keyout " & c & "/k.pem -out " & c & "/c.pem -days 730 -subj ""/CN=EMPRESA DE PRUEBA SA DE CV/x500UniqueIdentifier=EKU9003173C9"" -set_serial 0x3330303031303030303030353030303033343136")
-        Correr("openssl", "x509 -in " & c & "/c.pem -outform DER -out " & c & "/csd.cer")
-        Correr("openssl", "pkcs8 -topk8 -in " & c & "/k.pem -outform DER -v2 des3 -passout pass:12345678a -out " & c & "/csd.key")
-        Correr("openssl", "pkcs12 -export -in " & c & "/c.pem -inkey " & c & "/k.pem -passout pass:12345678a -certpbe PBE-SHA1-3DES -keypbe PBE-SHA1-3DES -macalg sha1 -out " & c & "/csd.pfx")
+        Sh("openssl req -x509 -newkey rsa:2048 -nodes -keyout " & c & "/k.pem -out " & c & "/c.pem -days 730 -subj ""/CN=EMPRESA DE PRUEBA SA DE CV/x500UniqueIdentifier=EKU9003173C9"" -set_serial 0x3330303031303030303030353030303033343136")
+        Sh("openssl x509 -in " & c & "/c.pem -outform DER -out " & c & "/csd.cer")
+        Sh("openssl pkcs8 -topk8 -in " & c & "/k.pem -outform DER -v2 des3 -passout pass:12345678a -out " & c & "/csd.key")
+        Sh("openssl pkcs12 -export -in " & c & "/c.pem -inkey " & c & "/k.pem -passout pass:12345678a -certpbe PBE-SHA1-3DES -keypbe PBE-SHA1-3DES -macalg sha1 -out " & c & "/csd.pfx")
     End Sub
-
-    Private Shared Function Tabla(bd As String, sql As String) As DataTable
-        Dim t As New DataTable
-        Using a As New SqlClient.SqlDataAdapter(sql, ServidorSql.Cadena(bd))
-            a.Fill(t)
-        End Using
-        Return t
-    End Function
 
     ''' <summary>
     ''' The issuer's parameters as frmRfc_ManDatGrl stores them: electronic invoicing stamped by the
@@ -149,7 +122,7 @@ Public Class KioWebTrabajosTests
         Directory.CreateDirectory(carpeta & "/BdPdv")
         ServidorSql.Ejecutar("master", "IF DB_ID('PdvRespaldo') IS NOT NULL DROP DATABASE PdvRespaldo")
         ServidorSql.Ejecutar("master", "CREATE DATABASE PdvRespaldo ON (NAME = PdvRespaldo_Data, FILENAME = '" & carpeta & "/BdPdv/BDPdv" & d & "_Data.MDF')")
-        Correr("sh", "stubs/sqlserver/sqlcmd -d PdvRespaldo -i db/BDPdv.sql")
+        Sh("sh stubs/sqlserver/sqlcmd -d PdvRespaldo -i db/BDPdv.sql")
         tickets("PdvRespaldo")
         ServidorSql.Ejecutar("master", "EXEC sp_detach_db 'PdvRespaldo'")
         Dim destino = Trabajo & "/SierraBDBak/Pdv/" & fec.Year
@@ -163,27 +136,18 @@ Public Class KioWebTrabajosTests
     ''' </summary>
     Private Sub DetrasDeLaLicencia()
         Parametros()
-        Module1.modAccesoAutorizado = True
-        Module1.modSvrSql = "127.0.0.1,1433"
-        Module1.modPswSql = "x"
-        Module1.modClaveLicencia = Lic
-        Module1.modAno = "2026"
-        Module1.modSistema = "41"
-        Module1.modstrBDRFC = Bd
-        Module1.modstrcnnBDRFC = ServidorSql.Cadena(Bd)
-        Module1.modNombreEmpresa = "EMPRESA DE PRUEBA SA DE CV"
+        KioWebTests.DetrasDeLaLicencia(Lic, Bd)
         Module1.modAutorizaciones = New String("1"c, 100)
         Module1.modCnx = 0
-        Module1.mMet = 0
         Module1.mPathRfc = Trabajo & "\TrfRfc"
         Module1.mstrPathRfc = Trabajo & "\TrfRfc"
         Dim k As New frmKio_Kiosco
         ' strPF as Menu_Principal sets it before its licence checks.
-        GetType(frmKio_Kiosco).GetField("strPF", BindingFlags.Instance Or BindingFlags.NonPublic).SetValue(k, Environment.GetEnvironmentVariable("programfiles"))
+        Campo(k, "strPF", Environment.GetEnvironmentVariable("programfiles"))
         Assert.True(ModuleCedis.RevisaBdRfcClientesCreditoRango())
         Assert.True(ModuleCedis.RevisaBdRfcParametros())
-        Invocar(k, "Leer_Parametros")
-        Invocar(k, "Validar_CarpetaFe")
+        Privado(k, "Leer_Parametros")
+        Privado(k, "Validar_CarpetaFe")
         Dim u = Mid(CurDir(), 1, 2)
         Module1.mPathPdf = u & "\SierraDocs\FE\Ventas\Pdf\2026\"
         Module1.mPathCfd = u & "\SierraDocs\FE\Ventas\Cfd\2026\"
@@ -192,19 +156,15 @@ Public Class KioWebTrabajosTests
         Module1.mPathTxt = u & "\SierraDocs\FE\Ventas\Sum\"
         Module1.modPathBmp = u & "\SierraDocs\BitMaps\"
         For Each rutina In {"Validar_CarpetaTrf", "Validar_CarpetaPos", "Validar_CarpetaBItmaps", "Crear_Carpetas", "Leer_Parametros2"}
-            Invocar(k, rutina)
+            Privado(k, rutina)
         Next
-    End Sub
-
-    Private Shared Sub Invocar(o As Object, rutina As String)
-        o.GetType().GetMethod(rutina, BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(o, Nothing)
     End Sub
 
     ''' <summary>
     ''' Shows the kiosk. Every other window is answered by respuestas (by class name) or closed,
     ''' its title and MessageBox text kept in avisos.
     ''' </summary>
-    Private Function Abrir() As frmKio_Web
+    Private Overloads Function Abrir() As frmKio_Web
         Dim f As New frmKio_Web
         Dim reloj As New Timer With {.Interval = 250}
         AddHandler reloj.Tick,

@@ -12,42 +12,21 @@ Imports AlroNo
 ''' single-copy check, which would count other Mono processes of the machine).
 ''' </summary>
 Public Class KioscoLicenciaTests
-    Implements IDisposable
+    Inherits EnUnidad
 
     Private Const Trabajo As String = "/K"
-    Private ReadOnly carpetaAnterior As String = Directory.GetCurrentDirectory()
 
     Public Sub New()
-        Directory.CreateDirectory(Trabajo & "/SierraDocs")
+        MyBase.New(Trabajo)
         File.WriteAllText(Trabajo & "/SierraDocs/sierra.txt", "")
-        Directory.SetCurrentDirectory(Trabajo)
-    End Sub
-
-    Public Sub Dispose() Implements IDisposable.Dispose
-        Directory.SetCurrentDirectory(carpetaAnterior)
-        Directory.Delete(Trabajo, True)
     End Sub
 
     <Fact>
     Public Sub SinLicencia_ElKioscoSeCierraSinAbrirNingunKiosco()
         Module1.modAccesoAutorizado = False
         Dim f As New frmKio_Kiosco
-        Dim titulo As String = Nothing
         ' The refusal's message box would wait for a user: a timer on the same message loop closes it.
-        Using reloj As New Timer With {.Interval = 100}
-            AddHandler reloj.Tick,
-                Sub()
-                    For Each abierta As Form In Application.OpenForms.Cast(Of Form)().ToList()
-                        If abierta IsNot f Then
-                            titulo = abierta.Text
-                            abierta.Close()
-                        End If
-                    Next
-                End Sub
-            reloj.Start()
-            f.Show()
-            Application.DoEvents()
-        End Using
+        Dim titulo = Cerrando(f).LastOrDefault()
         Assert.Equal("No autorizado", titulo)
         Assert.True(f.IsDisposed)
         Assert.False(Module1.modAccesoAutorizado)
