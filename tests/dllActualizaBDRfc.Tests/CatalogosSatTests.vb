@@ -1,5 +1,3 @@
-Imports System.Data.SqlClient
-Imports System.IO
 Imports Xunit
 
 ''' <summary>
@@ -8,39 +6,17 @@ Imports Xunit
 ''' `programfiles` filled by tools/programfiles.sh as tools/test.sh and tools/start.sh do.
 ''' </summary>
 Public Class CatalogosSatTests
+    Inherits Pruebas
     Implements IClassFixture(Of ServidorSql)
 
     Private Const Bd As String = "BDRfc_T03_CatSat"
-    Private ReadOnly servidor As ServidorSql
-
-    Public Sub New(servidor As ServidorSql)
-        Me.servidor = servidor
-    End Sub
-
-    Private Function Correr(comando As String) As String
-        Dim p = Process.Start(New ProcessStartInfo("sh", comando) With {.WorkingDirectory = servidor.Raiz, .UseShellExecute = False, .RedirectStandardOutput = True})
-        Dim salida = p.StandardOutput.ReadToEnd().Trim()
-        p.WaitForExit()
-        Assert.Equal(0, p.ExitCode)
-        Return salida
-    End Function
-
-    Private Shared Function Tabla(sql As String) As DataTable
-        Dim dt As New DataTable
-        Using dap As New SqlDataAdapter(sql, ServidorSql.Cadena(Bd))
-            dap.Fill(dt)
-        End Using
-        Return dt
-    End Function
 
     <Fact>
     Public Sub AutVerRfc_CargaLosCatalogosSatDeLaInstalacion()
-        Using dap As New SqlDataAdapter("IF DB_ID('" & Bd & "') IS NOT NULL DROP DATABASE " & Bd & "; CREATE DATABASE " & Bd, ServidorSql.Cadena("master"))
-            dap.Fill(New DataTable)
-        End Using
-        Correr("stubs/sqlserver/sqlcmd -d " & Bd & " -i db/BDRfc.sql")
+        Ejecutar("master", "IF DB_ID('" & Bd & "') IS NOT NULL DROP DATABASE " & Bd & "; CREATE DATABASE " & Bd)
+        Sh("sh stubs/sqlserver/sqlcmd -d " & Bd & " -i db/BDRfc.sql")
         Dim pfAnterior = Environment.GetEnvironmentVariable("programfiles")
-        Environment.SetEnvironmentVariable("programfiles", Correr("tools/programfiles.sh"))
+        Environment.SetEnvironmentVariable("programfiles", Sh("sh tools/programfiles.sh", leer:=True))
         Try
             ' VB's file numbers belong to the process: an earlier AutVerRfc of this run may hold #1.
             FileSystem.FileClose()
@@ -49,7 +25,7 @@ Public Class CatalogosSatTests
         Finally
             Environment.SetEnvironmentVariable("programfiles", pfAnterior)
         End Try
-        Assert.Equal("01010101 No existe en el catálogo", Tabla("SELECT aCve + ' ' + aDes FROM vwCatSat WHERE aCve = '01010101'").Rows(0)(0).ToString.Trim)
-        Assert.Equal("H87 Pieza", Tabla("SELECT aCve + ' ' + aDes FROM vwUniSat WHERE aCve = 'H87'").Rows(0)(0).ToString.Trim)
+        Assert.Equal("01010101 No existe en el catálogo", Tabla(Bd, "SELECT aCve + ' ' + aDes FROM vwCatSat WHERE aCve = '01010101'").Rows(0)(0).ToString.Trim)
+        Assert.Equal("H87 Pieza", Tabla(Bd, "SELECT aCve + ' ' + aDes FROM vwUniSat WHERE aCve = 'H87'").Rows(0)(0).ToString.Trim)
     End Sub
 End Class

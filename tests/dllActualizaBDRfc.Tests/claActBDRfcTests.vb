@@ -1,28 +1,14 @@
-Imports System.Data.SqlClient
-Imports System.IO
 Imports Xunit
 
 ''' <summary>
 ''' Starts the SQL Server stand-in once (stubs/sqlserver/start) for the tests of 003.
 ''' </summary>
 Public Class ServidorSql
-    Public ReadOnly Raiz As String
+    Inherits Pruebas
 
     Public Sub New()
-        Dim d As New DirectoryInfo(AppDomain.CurrentDomain.BaseDirectory)
-        Do Until File.Exists(Path.Combine(d.FullName, "Suite.slnx"))
-            d = d.Parent
-        Loop
-        Raiz = d.FullName
-        Dim p = Process.Start(New ProcessStartInfo("sh", "stubs/sqlserver/start") With {
-            .WorkingDirectory = Raiz, .UseShellExecute = False})
-        p.WaitForExit()
-        If p.ExitCode <> 0 Then Throw New InvalidOperationException("stubs/sqlserver/start failed: " & p.ExitCode)
+        Sh("sh stubs/sqlserver/start")
     End Sub
-
-    Public Shared Function Cadena(bd As String) As String
-        Return "Data Source=127.0.0.1,1433;User ID=sa;Password=x;Initial Catalog=" & bd & ";POOLING=FALSE"
-    End Function
 End Class
 
 ''' <summary>
@@ -30,36 +16,11 @@ End Class
 ''' the stand-in.
 ''' </summary>
 Public Class claActBDRfcTests
+    Inherits Pruebas
     Implements IClassFixture(Of ServidorSql)
 
     ''' <summary>The version vector of the current database: 59 flags set.</summary>
     Private Shared ReadOnly VectorVigente As String = New String("1"c, 59) & New String("0"c, 40)
-
-    Private ReadOnly servidor As ServidorSql
-
-    Public Sub New(servidor As ServidorSql)
-        Me.servidor = servidor
-    End Sub
-
-    Private Shared Sub Ejecutar(bd As String, sql As String, ParamArray parametros() As Object)
-        Using cnn As New SqlConnection(ServidorSql.Cadena(bd))
-            cnn.Open()
-            Using cmd As New SqlCommand(sql, cnn)
-                For i = 0 To parametros.Length - 1
-                    cmd.Parameters.AddWithValue("@p" & i, parametros(i))
-                Next
-                cmd.ExecuteNonQuery()
-            End Using
-        End Using
-    End Sub
-
-    Private Shared Function Tabla(bd As String, sql As String) As DataTable
-        Dim dt As New DataTable
-        Using dap As New SqlDataAdapter(sql, ServidorSql.Cadena(bd))
-            dap.Fill(dt)
-        End Using
-        Return dt
-    End Function
 
     ''' <summary>
     ''' A new BDRfc database made from db/BDRfc.sql, with the given version vector, one bare
@@ -68,10 +29,7 @@ Public Class claActBDRfcTests
     Private Function CrearBd(bd As String, vector As String) As String
         Ejecutar("master", "IF DB_ID('" & bd & "') IS NOT NULL DROP DATABASE " & bd)
         Ejecutar("master", "CREATE DATABASE " & bd)
-        Dim p = Process.Start(New ProcessStartInfo("sh", "stubs/sqlserver/sqlcmd -d " & bd & " -i db/BDRfc.sql") With {
-            .WorkingDirectory = servidor.Raiz, .UseShellExecute = False})
-        p.WaitForExit()
-        Assert.Equal(0, p.ExitCode)
+        Sh("sh stubs/sqlserver/sqlcmd -d " & bd & " -i db/BDRfc.sql")
         Ejecutar(bd, "DELETE FROM RfcParametros")
         Ejecutar(bd, "DELETE FROM RfcVersion")
         Ejecutar(bd, "INSERT INTO RfcVersion (RfcVersion_Vector) VALUES (@p0)", vector)
