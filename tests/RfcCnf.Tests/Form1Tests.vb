@@ -58,21 +58,7 @@ Public Class Form1Tests
     ''' closes it and returns its caption.
     ''' </summary>
     Private Shared Function Guardar(f As Form) As String
-        Dim titulo As String = Nothing
-        Using reloj As New Timer With {.Interval = 100}
-            AddHandler reloj.Tick,
-                Sub()
-                    For Each abierta As Form In Application.OpenForms.Cast(Of Form)().ToList()
-                        If abierta IsNot f Then
-                            titulo = abierta.Text
-                            abierta.Close()
-                        End If
-                    Next
-                End Sub
-            reloj.Start()
-            Ctl(Of ToolStripButton)(f, "GuardarToolStripButton").PerformClick()
-        End Using
-        Return titulo
+        Return Pruebas.Cerrando(f, Sub() Ctl(Of ToolStripButton)(f, "GuardarToolStripButton").PerformClick()).LastOrDefault()
     End Function
 
     Private Shared Sub CedisActivos(f As Form, activos As Boolean)
