@@ -51,7 +51,7 @@ Partial Public Class frmRfc_FacturasReimprime
             Respuesta = MessageBox.Show("Desea imprimir el" & Chr(13) & _
                                         "Informe Mensual de Comprobantes Emitidos de " & cmbMes.SelectedItem & modAno & " ?" & Chr(13) & _
                                         "Esta opción consolida todos los archivos txt " & Chr(13) & _
-                                        "de \SybeDex\FE\Ventas, en un sólo archivo." & Chr(13) & _
+                                        "de \SierraDocs\FE\Ventas, en un sólo archivo." & Chr(13) & _
                                         "", _
                                         "Confirmar...", _
                                         MessageBoxButtons.YesNo, _
