@@ -388,31 +388,64 @@ Public Class TrabajosCydaVikTests
     End Sub
 
     ''' <summary>
-    ''' CydaVik.exe 2 &lt;loc&gt; 91,93 t: the global invoice of the day takes the payment forms
-    ''' of its command line (cash and credits, not cards) for the day's tickets.
+    ''' CydaVik.exe 2 &lt;loc&gt; 91,93 t (mMet 2): the menu opens the invoice form, which invoices
+    ''' concept 5000 "Venta del día" to the general public for today's POS tickets in BDPdv paid
+    ''' with the payment forms of its command line (cash and credit; the card ticket is left out):
+    ''' one stamped invoice of their total, its XML and PDF, the tickets marked as invoiced.
     ''' </summary>
     <Fact>
-    Public Sub FacturaGlobalDesatendida_TomaLasFormasDePagoDelArgumento()
+    Public Sub FacturaGlobalDesatendida_FacturaLosTicketsDelDiaDeLasFormasDePago()
         Preparar()
+        ' Tickets 101 (cash), 102 (credit) and 103 (card) of one line each, 16% VAT.
+        For Each t In {({1, 101, 100, 91}), ({2, 102, 200, 93}), ({3, 103, 50, 92})}
+            Dim total = t(2) * 1.16D
+            BasesCydaVik.Ejecutar("BdPdv", "INSERT INTO PdvCta (PdvCta_Con, PdvCta_Hor, PdvCta_Fec, PdvCta_Pos, PdvCta_Cta, PdvCta_Per, PdvCta_Not, PdvCta_Abr, PdvCta_Cla, PdvCta_Cli, PdvCta_Sub, PdvCta_Iva, PdvCta_Cre, PdvCta_Cam, PdvCta_Caj, PdvCta_Fol, PdvCta_Loc, PdvCta_Hrc, PdvCta_Sta, PdvCta_StaAbi, PdvCta_FolTxt, " &
+                "PdvCta_91, PdvCta_92, PdvCta_93, PdvCta_94, PdvCta_95, PdvCta_96, PdvCta_97, PdvCta_98, PdvCta_99, PdvCta_Pro, PdvCta_Tip, PdvCta_Hom, PdvCta_Fwd, PdvCta_SubCalc, PdvCta_IvaCalc, PdvCta_IepsCalc, PdvCta_DscCalc) " &
+                "VALUES (@p0, '12:00:00', @p1, '1', '1', 1, '1', '1', '1', '', @p2, @p3, '0', 0, '1', @p4, '1', '12:30:00', '1', '1', @p5, " &
+                "@p6, @p7, @p8, 0, 0, 0, 0, 0, 0, 0, '1', 0, 'N', 0, 0, 0, 0)",
+                t(0), Today, t(2), total - t(2), t(1), t(1).ToString("000000"), If(t(3) = 91, total, 0D), If(t(3) = 92, total, 0D), If(t(3) = 93, total, 0D))
+            BasesCydaVik.Ejecutar("BdPdv", "INSERT INTO PdvCdx (PdvCdx_Cve, PdvCdx_Ptr, PdvCdx_Plu, PdvCdx_NomPluL, PdvCdx_NomPluC, PdvCdx_Can, PdvCdx_Uni, PdvCdx_Sub, PdvCdx_Iva, PdvCdx_Vod, PdvCdx_Fwd, PdvCdx_TabIva, PdvCdx_StaAbi, PdvCdx_SubCalc, PdvCdx_IvaCalc, PdvCdx_IepsCalc, PdvCdx_DscCalc) " &
+                "VALUES (@p0, @p0, '100', 'COMIDA', 'COMIDA', 1, @p1, @p1, @p2, 'N', 'N', '01', '1', 0, 0, 0, 0)", t(0), total, total - t(2))
+            BasesCydaVik.Ejecutar("BdPdv", "INSERT INTO PdvPag (PdvPag_Ptr, PdvPag_Plu, PdvPag_Des, PdvPag_Imp, PdvPag_Pro) VALUES (@p0, @p1, 'PAGO', @p2, 0)", t(0), t(3).ToString, total)
+        Next
+        BasesCydaVik.Ejecutar("BdPdv", "INSERT INTO PdvIva VALUES ('01', 16)")
+        ' The general public (the menu's client 99999) and concept 5000 of the catalogue.
+        BasesCydaVik.Ejecutar(BasesCydaVik.Rfc, "INSERT INTO RfcClientes (RfcClientes_Cli, RfcClientes_ClaveRfc, RfcClientes_Nombre, RfcClientes_ClaveCiudad, RfcClientes_Email, RfcClientes_Domicilio, RfcClientes_Num, RfcClientes_Colonia, RfcClientes_Cp, RfcClientes_RegFis, RfcClientes_ClaveIva) VALUES ('99999', 'XAXX010101000', 'PUBLICO EN GENERAL', '001', 'cliente@example.com', 'CALLE 1', '10', 'CENTRO', '64000', '616', '1')")
+        BasesCydaVik.Ejecutar(BasesCydaVik.Rfc, "INSERT INTO RfcConceptos (RfcConceptos_ClaveConcepto, RfcConceptos_Descripcion, RfcConceptos_Unitario, RfcConceptos_Unidad, RfcConceptos_CveSat, RfcConceptos_UniSat) VALUES ('5000', 'VENTA DEL DIA', 0, 'ACT', '01010101', 'ACT')")
+        ' Invoices from the POS (flag 53) with the payment forms of the command line (flag 72);
+        ' the run's messages are mailed to MailPrv.
         Dim vector = Module1.mVecRfc.ToCharArray()
         vector(52) = "1"c : vector(71) = "1"c
-        Module1.mVecRfc = New String(vector)
+        BasesCydaVik.Ejecutar(BasesCydaVik.Rfc, "UPDATE RfcParametros SET RfcParametros_VecRfc = @p0, RfcParametros_MailPrv = 'sistemas@example.com'", New String(vector))
+        ' What the menu's Load reads before it opens the invoice form: the POS and local servers
+        ' (InstPdv.txt, InstLoc.txt), the general public, and the command line.
+        File.WriteAllText(Trabajo & "/SierraDocs/InstLoc.txt", Module1.modSvrSql & vbCrLf)
+        Module1.mInstPdv = Module1.modSvrSql
+        ModuleCedis.mStrCliPubGen = "99999"
         Module1.mMet = 2
         Module1.mMetLoc = 999999
         Module1.mMetIncludedPayments = "91,93"
         Module1.mMetBolToday = True
-        Module1.mbol5000 = True
         ModuleCedis.lstFacGlobMsg = New List(Of String)
         Try
-            Using f As New frmRfc_CalcVtaPdv
-                Abrir(f)
-                Assert.True(f.chk91.Checked AndAlso Not f.chk92.Checked AndAlso f.chk93.Checked, String.Join(vbLf, ModuleCedis.lstFacGlobMsg.Concat(avisos)))
+            Using f As New frmRfc_FacturaStandard
+                Dialogo(f)
             End Using
         Finally
             Module1.mMet = 0
-            Module1.mbol5000 = False
         End Try
-        Assert.Contains(ModuleCedis.lstFacGlobMsg, Function(m) m.Contains("Calculando venta fecha: " & Today.ToString("yyyy-MM-dd") & ", Pagos: 91,93"))
+        Dim mensajes = String.Join(vbLf, ModuleCedis.lstFacGlobMsg.Concat(avisos))
+        Dim factura = Valor("SELECT MAX(RfcFacturas_Factura) FROM RfcFacturas WHERE RfcFacturas_Cli = '99999'")
+        Assert.False(IsDBNull(factura), mensajes)
+        Assert.Equal(300D, CDec(Valor("SELECT RfcFacturas_Subtotal FROM RfcFacturas WHERE RfcFacturas_Factura = @p0", factura)))
+        Assert.Equal(48D, CDec(Valor("SELECT RfcFacturas_Iva FROM RfcFacturas WHERE RfcFacturas_Factura = @p0", factura)))
+        ' The invoiced tickets are marked in RfcTkt with the invoice's folio; the card ticket is not.
+        Assert.Equal(2, CInt(Valor("SELECT COUNT(*) FROM RfcTkt WHERE RfcTkt_Fac = @p0 AND RfcTkt_Tkt IN (101, 102)", factura)))
+        Assert.Equal(0, CInt(Valor("SELECT COUNT(*) FROM RfcTkt WHERE RfcTkt_Tkt = 103")))
+        Dim xml = File.ReadAllText(Directory.GetFiles(Module1.mPathCfd.Replace("\", "/"), "A*.xml").Single())
+        Assert.Contains("Total=""348.00""", xml)
+        Assert.Single(Directory.GetFiles(Module1.mPathPdf.Replace("\", "/"), "*.pdf"))
+        Assert.Contains("Factura timbrada con exito", File.ReadAllText(Directory.GetFiles(Buzon, "*.eml").Single()))
     End Sub
 
 End Class
