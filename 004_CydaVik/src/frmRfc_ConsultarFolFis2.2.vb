@@ -246,7 +246,7 @@ Partial Public Class frmRfc_ConsultarFolFis2
         intKont = 0
         ' Only the top level of strPathCfd is listed, and intKont ends as the number of files
         ' added. GetFiles throws if the folder does not exist.
-        For Each strArvs As String In My.Computer.FileSystem.GetFiles(strPathCfd, FileIO.SearchOption.SearchTopLevelOnly, "*.XML")
+        For Each strArvs As String In My.Computer.FileSystem.GetFiles(strPathCfd, FileIO.SearchOption.SearchTopLevelOnly, "*.XML", "*.xml")
             strNom = My.Computer.FileSystem.GetName(strArvs)
             ListBox1.Items.Add(strNom)
             intKont = intKont + 1

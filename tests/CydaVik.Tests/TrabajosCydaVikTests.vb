@@ -415,4 +415,71 @@ Public Class TrabajosCydaVikTests
         Assert.Contains(ModuleCedis.lstFacGlobMsg, Function(m) m.Contains("Calculando venta fecha: " & Today.ToString("yyyy-MM-dd") & ", Pagos: 91,93"))
     End Sub
 
+    ''' <summary>
+    ''' CydaVik.exe 3 opens frmRfc_RecElePago, whose "Consultar" opens
+    ''' frmRfc_ConsultarFolFis2 on the receipts' CfdRe folder: it lists the receipt just stamped
+    ''' and, filtered by its folio and clicked, shows its UUID and the client's RFC.
+    ''' </summary>
+    <Fact>
+    Public Sub ConsultaRecibos_ListaElReciboTimbrado()
+        Preparar()
+        Dim folio = ReciboDosFacturas()
+        Dim uuid = CStr(Valor("SELECT RfcDocPag_Uuid FROM RfcDocPag WHERE RfcDocPag_Fol = @p0", folio)).Trim
+        Dim filas As New List(Of String)
+        Dim elegido As String = ""
+        ' Each window opens modally inside the one before; a timer ahead of the message-box closer
+        ' drives the two of this job, as a user clicks.
+        cerrador.Stop()
+        Dim reloj = Stopwatch.StartNew()
+        Using conductor As New Timer With {.Interval = 100}
+            AddHandler conductor.Tick,
+                Sub()
+                    For Each abierta In Application.OpenForms.Cast(Of Form)().Where(Function(a) Not formas.Contains(a)).ToList()
+                        If TypeOf abierta Is frmRfc_RecElePago OrElse TypeOf abierta Is frmRfc_ConsultarFolFis2 Then formas.Add(abierta)
+                        ' Its "Consultar" opens the query modally, so it is clicked outside this tick.
+                        If TypeOf abierta Is frmRfc_RecElePago Then
+                            abierta.BeginInvoke(Sub()
+                                                    MenuPrincipalTests.Privado(abierta, "ConsultarToolStripButton_Click", abierta, EventArgs.Empty)
+                                                    abierta.Close()
+                                                End Sub)
+                        End If
+                    Next
+                    Dim c = Application.OpenForms.OfType(Of frmRfc_ConsultarFolFis2)().FirstOrDefault()
+                    If c IsNot Nothing AndAlso c.Visible AndAlso elegido = "" Then
+                        Dim vista = CType(c.grdCdx.DataSource, DataView)
+                        filas.AddRange(vista.Cast(Of DataRowView)().Select(Function(r) r("aSer").ToString & r("aFol").ToString & "|" & r("aUuid").ToString & "|" & r("aRfc").ToString))
+                        c.txtFol.Text = folio.ToString
+                        Dim renglon = vista.Cast(Of DataRowView)().ToList().FindIndex(Function(r) r("aUuid").ToString = uuid)
+                        If renglon >= 0 Then
+                            Dim hndGrid As IntPtr = c.grdCdx.Handle
+                            c.grdCdx.CurrentRowIndex = renglon
+                            MenuPrincipalTests.Privado(c, "grdCdx_Click", c.grdCdx, EventArgs.Empty)
+                        End If
+                        elegido = c.lblFolio.Text & "|" & c.lblUuid.Text & "|" & c.lblRfc.Text
+                        c.Close()
+                    End If
+                    MenuPrincipalTests.Privado(cerrador, "OnTick", EventArgs.Empty)
+                    If reloj.Elapsed.TotalSeconds > 60 Then
+                        For Each abierta In Application.OpenForms.Cast(Of Form)().Reverse().ToList()
+                            avisos.Add("no se cerró " & abierta.Name)
+                            abierta.Close()
+                        Next
+                    End If
+                End Sub
+            conductor.Start()
+            ' CydaVik.exe 3: the menu's Load opens the invoice form, whose Load opens the receipt's.
+            Module1.mMet = 3
+            Try
+                Using f As New frmRfc_FacturaStandard
+                    formas.Add(f)
+                    f.ShowDialog()
+                End Using
+            Finally
+                Module1.mMet = 0
+            End Try
+        End Using
+        Assert.True(filas.Contains("A" & folio & "|" & uuid & "|XAXX010101000"), String.Join(vbLf, filas.Concat(avisos)))
+        Assert.Equal(folio & "|" & uuid & "|XAXX010101000", elegido)
+    End Sub
+
 End Class
