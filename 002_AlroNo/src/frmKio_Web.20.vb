@@ -274,7 +274,7 @@ Partial Public Class frmKio_Web
                     ' The reads below index davCardex through grdCardex.CurrentRowIndex, while the
                     ' writes use intJ. The grid must be bound to davCardex in the same order so
                     ' both point at the same row.
-                    MoverCursorGrid(intJ)
+                    grdCardex.CurrentRowIndex = intJ
 
                     ' Every column read falls back to 0 or "" when the value is missing or not
                     ' convertible, so a bad row yields a zero line instead of an exception.
@@ -1068,7 +1068,7 @@ Partial Public Class frmKio_Web
             ' This leaves the grid positioned on the last row, and does nothing when there are no
             ' rows.
             For intJ = 0 To davCardex.Count - 1
-                MoverCursorGrid(intJ)
+                grdCardex.CurrentRowIndex = intJ
             Next
         End If
     End Sub

@@ -167,18 +167,6 @@ Partial Public Class frmKio_Web
     End Sub
 
     ''' <summary>
-    ''' A cursor move from a worker thread is sent to the grid's UI thread too: Mono's DataGrid
-    ''' scrolls its window to the row and waits for X's answer, which the UI thread's DoEvents takes.
-    ''' </summary>
-    Private Sub MoverCursorGrid(intFila As Integer)
-        If grdCardex.InvokeRequired Then
-            grdCardex.Invoke(New Action(Of Integer)(AddressOf MoverCursorGrid), intFila)
-        Else
-            grdCardex.CurrentRowIndex = intFila
-        End If
-    End Sub
-
-    ''' <summary>
     ''' The list uses each zone's base offset, so daylight saving time does not affect the shown
     ''' offset or the order.
     ''' </summary>

@@ -281,7 +281,7 @@ Partial Public Class frmKio_Web
             intReg = CInt(davCardex.Count.ToString)
             ' The loop walks the view through the grid's current row, so the grid must show
             ' davCardex in the same order.
-            MoverCursorGrid(0)
+            grdCardex.CurrentRowIndex = 0
             For intI = 1 To intReg
                 lblSub.Text = CStr(CDec(davCardex(grdCardex.CurrentRowIndex).Item("aExtension")))
                 strClaveIva = CStr(davCardex(grdCardex.CurrentRowIndex).Item("aClave"))
@@ -298,7 +298,7 @@ Partial Public Class frmKio_Web
                         decSubtotal += CDec(davCardex(grdCardex.CurrentRowIndex).Item("aExtension"))
                     End If
                 End If
-                MoverCursorGrid(intI)
+                grdCardex.CurrentRowIndex = intI
             Next intI
             decSubtotal = Math.Round(decSubtotal, 6)
             If modIvaIncluido = "1" Then
@@ -333,7 +333,7 @@ Partial Public Class frmKio_Web
             lblTot.Text = Format(decTotal, "#,##0.00").ToString
             lblReg.Text = davCardex.Count.ToString
             ' This leaves the grid on the last line, or -1 when the ticket is empty.
-            MoverCursorGrid(intReg - 1)
+            grdCardex.CurrentRowIndex = intReg - 1
             If Val(lblReg.Text) > 0 Then
                 txtPropina.Enabled = True
                 ctxtFolio.Enabled = False
@@ -357,7 +357,7 @@ Partial Public Class frmKio_Web
         decPorcIva = mPorcIva
         decTotIva = 0.0
         intReg = CInt(davCardex.Count.ToString)
-        MoverCursorGrid(0)
+        grdCardex.CurrentRowIndex = 0
         bolIvasDif = False
         For intI = 1 To intReg
             lblSub.Text = CStr(CDec(davCardex(grdCardex.CurrentRowIndex).Item("aExtension")))
@@ -402,7 +402,7 @@ Partial Public Class frmKio_Web
                     bolIvasDif = True
                 End If
             End If
-            MoverCursorGrid(intI)
+            grdCardex.CurrentRowIndex = intI
         Next intI
         decSubtotal = Math.Round(decSubtotal, 6)
         If modIvaIncluido = "1" Then
@@ -442,7 +442,7 @@ Partial Public Class frmKio_Web
         ' stay readable by CDec.
         lblTot.Text = Format(decTotTkt, "#,##0.00").ToString
         lblReg.Text = davCardex.Count.ToString
-        MoverCursorGrid(intReg - 1)
+        grdCardex.CurrentRowIndex = intReg - 1
         If Val(lblReg.Text) > 0 Then
             txtPropina.Enabled = True
             ctxtFolio.Enabled = False
