@@ -305,8 +305,11 @@ Public Class KioWebTrabajosTests
     End Sub
 
     ''' <summary>
-    ''' On Mono (X11) the weekly worker hangs touching the hidden grid from a pool thread. The form's worker is
-    ''' replaced by one that hands Proceso_Semanal to the window's thread, reporting as before.
+    ''' On Mono (X11) the weekly worker cannot touch the form's controls from a pool thread while the window's
+    ''' thread pumps DoEvents: the hidden grid's cursor (DataGrid.CurrentRowIndex, Total_Pdv) scrolls its window
+    ''' and waits in XIfEvent for an event the window's pump takes (a hang), and PB1, the labels and text boxes
+    ''' it sets are painted by the window's thread at the same time (a SIGSEGV in libgdiplus now and then). The
+    ''' form's worker is replaced by one that hands Proceso_Semanal to the window's thread, reporting as before.
     ''' </summary>
     Private Shared Sub SemanaEnElHiloDeLaVentana(f As frmKio_Web)
         Dim bf = BindingFlags.Instance Or BindingFlags.NonPublic
