@@ -752,7 +752,8 @@ SELECT c.RfcCdxPag_Fol AS aFol, c.RfcCdxPag_Fac AS aFac, c.RfcCdxPag_Ser AS aSer
        d.RfcDocPag_BcoEmi AS aBcoEmi, d.RfcDocPag_BcoRec AS aBcoRec, CAST('' AS varchar(100)) AS aBas,
        CAST('' AS varchar(100)) AS aIva, CAST('' AS varchar(100)) AS aTipFac, CAST('' AS varchar(100)) AS aTasCuo,
        d.RfcDocPag_CadOriCerSat AS aCadOriCerSat, d.RfcDocPag_SelloSat AS aSelloSat,
-       d.RfcDocPag_SelloCfd AS aFeSelDig, d.RfcDocPag_Qrc AS aQrc, CAST(NULL AS varbinary(max)) AS aJpg
+       d.RfcDocPag_SelloCfd AS aFeSelDig, d.RfcDocPag_Qrc AS aQrc, CAST(NULL AS varbinary(max)) AS aJpg,
+       d.RfcDocPag_CliNom AS aCliNom, d.RfcDocPag_CliEma AS aCliEma, LEFT(d.RfcDocPag_ForPag, 2) AS aForPag, d.RfcDocPag_Pol AS aPol
 FROM RfcCdxPag AS c
 LEFT OUTER JOIN RfcDocPag AS d ON d.RfcDocPag_Fol = c.RfcCdxPag_Fol
 GO

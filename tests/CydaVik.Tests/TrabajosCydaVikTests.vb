@@ -407,13 +407,17 @@ Public Class TrabajosCydaVikTests
     ''' <summary>
     ''' CydaVik.exe 3 opens frmRfc_RecElePago, whose "Consultar" opens
     ''' frmRfc_ConsultarFolFis2 on the receipts' CfdRe folder: it lists the receipt just stamped
-    ''' and, filtered by its folio and clicked, shows its UUID and the client's RFC.
+    ''' and, filtered by its folio and clicked, shows its UUID and the client's RFC; its
+    ''' "Crear Pdf" writes the receipt's PDF.
     ''' </summary>
     <Fact>
-    Public Sub ConsultaRecibos_ListaElReciboTimbrado()
+    Public Sub ConsultaRecibos_ListaElReciboTimbradoYCreaSuPdf()
         Preparar()
         Dim folio = ReciboDosFacturas()
         Dim uuid = CStr(Valor("SELECT RfcDocPag_Uuid FROM RfcDocPag WHERE RfcDocPag_Fol = @p0", folio)).Trim
+        For Each pdf In Directory.GetFiles(Module1.mPathPdfRe.Replace("\", "/"), "*.pdf")
+            File.Delete(pdf)
+        Next
         Dim filas As New List(Of String)
         Dim elegido As String = ""
         ' Each window opens modally inside the one before; a timer ahead of the message-box closer
@@ -445,7 +449,11 @@ Public Class TrabajosCydaVikTests
                             MenuPrincipalTests.Privado(c, "grdCdx_Click", c.grdCdx, EventArgs.Empty)
                         End If
                         elegido = c.lblFolio.Text & "|" & c.lblUuid.Text & "|" & c.lblRfc.Text
-                        c.Close()
+                        ' "Crear Pdf" opens the report modally, so it is clicked outside this tick.
+                        c.BeginInvoke(Sub()
+                                          MenuPrincipalTests.Privado(c, "PdfToolStripButton1_Click", c, EventArgs.Empty)
+                                          c.Close()
+                                      End Sub)
                     End If
                     MenuPrincipalTests.Privado(cerrador, "OnTick", EventArgs.Empty)
                     If reloj.Elapsed.TotalSeconds > 60 Then
@@ -469,6 +477,10 @@ Public Class TrabajosCydaVikTests
         End Using
         Assert.True(filas.Contains("A" & folio & "|" & uuid & "|XAXX010101000"), String.Join(vbLf, filas.Concat(avisos)))
         Assert.Equal(folio & "|" & uuid & "|XAXX010101000", elegido)
+        Dim nuevos = Directory.GetFiles(Module1.mPathPdfRe.Replace("\", "/"), "*.pdf")
+        Assert.True(nuevos.Length = 1, String.Join(vbLf, avisos))
+        Assert.Contains(uuid, File.ReadAllText(nuevos(0)))
+        Assert.Contains("ForPag = 03 Transferencia", File.ReadAllText(nuevos(0)))
     End Sub
 
 End Class
