@@ -7,6 +7,8 @@ cd "$(dirname "$0")/.."
 sh tools/install.sh
 dotnet build Suite.slnx
 sh stubs/sqlserver/start
+# the run leaves nothing behind: the SQL Server stand-in, and the SMTP sinks and pacws the tests start
+trap 'for p in 2525 2537 2538 2539; do SMTP_SINK_PORT=$p sh stubs/smtp/stop; done; sh stubs/pacws/stop; sh stubs/sqlserver/stop' EXIT
 export programfiles="$(sh tools/programfiles.sh)" LANG=es_MX.UTF-8 TZ=America/Mexico_City MONO_IOMAP=all DOTNET_CLI_UI_LANGUAGE=en
 export http_proxy=http://127.0.0.1:${PACWS_PROXY_PORT:-8086} no_proxy=127.0.0.1,localhost
 # one test project at a time: they share the stand-ins (SQL Server, pacws, SMTP ports) and drive folders;
