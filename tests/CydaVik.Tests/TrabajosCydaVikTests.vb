@@ -343,23 +343,19 @@ Public Class TrabajosCydaVikTests
         Assert.Contains(anterior, File.ReadAllText(Trabajo & "/SierraDocs/FacCanAut.txt"))
     End Sub
 
-    ''' <summary>
-    ''' CydaVik.exe 2 &lt;loc&gt; 91,93 t (mMet 2): the menu opens the invoice form, which invoices
-    ''' concept 5000 "Venta del día" to the general public for today's POS tickets in BDPdv paid
-    ''' with the payment forms of its command line (cash and credit; the card ticket is left out):
-    ''' one stamped invoice of their total, its XML and PDF, the tickets marked as invoiced.
-    ''' </summary>
-    <Fact>
-    Public Sub FacturaGlobalDesatendida_FacturaLosTicketsDelDiaDeLasFormasDePago()
-        Preparar()
-        ' Tickets 101 (cash), 102 (credit) and 103 (card) of one line each, 16% VAT.
-        For Each t In {({1, 101, 100, 91}), ({2, 102, 200, 93}), ({3, 103, 50, 92})}
+    ''' <summary>Today's POS tickets in BdPdv ({PdvCta_Con, folio, subtotal, payment form, cashier},
+    ''' one line each, 16% VAT) in place of any earlier ones, the general public and concept 5000,
+    ''' and what the menu's Load reads before it opens the invoice form.</summary>
+    Private Sub TicketsDelDia(tickets As Integer()())
+        BasesCydaVik.Ejecutar("BdPdv", "DELETE FROM PdvCdx; DELETE FROM PdvPag; DELETE FROM PdvCta; DELETE FROM PdvIva")
+        BasesCydaVik.Ejecutar(BasesCydaVik.Rfc, "DELETE FROM RfcClientes WHERE RfcClientes_Cli = '99999'; DELETE FROM RfcConceptos WHERE RfcConceptos_ClaveConcepto = '5000'")
+        For Each t In tickets
             Dim total = t(2) * 1.16D
             BasesCydaVik.Ejecutar("BdPdv", "INSERT INTO PdvCta (PdvCta_Con, PdvCta_Hor, PdvCta_Fec, PdvCta_Pos, PdvCta_Cta, PdvCta_Per, PdvCta_Not, PdvCta_Abr, PdvCta_Cla, PdvCta_Cli, PdvCta_Sub, PdvCta_Iva, PdvCta_Cre, PdvCta_Cam, PdvCta_Caj, PdvCta_Fol, PdvCta_Loc, PdvCta_Hrc, PdvCta_Sta, PdvCta_StaAbi, PdvCta_FolTxt, " &
                 "PdvCta_91, PdvCta_92, PdvCta_93, PdvCta_94, PdvCta_95, PdvCta_96, PdvCta_97, PdvCta_98, PdvCta_99, PdvCta_Pro, PdvCta_Tip, PdvCta_Hom, PdvCta_Fwd, PdvCta_SubCalc, PdvCta_IvaCalc, PdvCta_IepsCalc, PdvCta_DscCalc) " &
-                "VALUES (@p0, '12:00:00', @p1, '1', '1', 1, '1', '1', '1', '', @p2, @p3, '0', 0, '1', @p4, '1', '12:30:00', '1', '1', @p5, " &
+                "VALUES (@p0, '12:00:00', @p1, '1', '1', 1, '1', '1', '1', '', @p2, @p3, '0', 0, @p9, @p4, '1', '12:30:00', '1', '1', @p5, " &
                 "@p6, @p7, @p8, 0, 0, 0, 0, 0, 0, 0, '1', 0, 'N', 0, 0, 0, 0)",
-                t(0), Today, t(2), total - t(2), t(1), t(1).ToString("000000"), If(t(3) = 91, total, 0D), If(t(3) = 92, total, 0D), If(t(3) = 93, total, 0D))
+                t(0), Today, t(2), total - t(2), t(1), t(1).ToString("000000"), If(t(3) = 91, total, 0D), If(t(3) = 92, total, 0D), If(t(3) = 93, total, 0D), t(4).ToString)
             BasesCydaVik.Ejecutar("BdPdv", "INSERT INTO PdvCdx (PdvCdx_Cve, PdvCdx_Ptr, PdvCdx_Plu, PdvCdx_NomPluL, PdvCdx_NomPluC, PdvCdx_Can, PdvCdx_Uni, PdvCdx_Sub, PdvCdx_Iva, PdvCdx_Vod, PdvCdx_Fwd, PdvCdx_TabIva, PdvCdx_StaAbi, PdvCdx_SubCalc, PdvCdx_IvaCalc, PdvCdx_IepsCalc, PdvCdx_DscCalc) " &
                 "VALUES (@p0, @p0, '100', 'COMIDA', 'COMIDA', 1, @p1, @p1, @p2, 'N', 'N', '01', '1', 0, 0, 0, 0)", t(0), total, total - t(2))
             BasesCydaVik.Ejecutar("BdPdv", "INSERT INTO PdvPag (PdvPag_Ptr, PdvPag_Plu, PdvPag_Des, PdvPag_Imp, PdvPag_Pro) VALUES (@p0, @p1, 'PAGO', @p2, 0)", t(0), t(3).ToString, total)
@@ -374,10 +370,23 @@ Public Class TrabajosCydaVikTests
         vector(52) = "1"c : vector(71) = "1"c
         BasesCydaVik.Ejecutar(BasesCydaVik.Rfc, "UPDATE RfcParametros SET RfcParametros_VecRfc = @p0, RfcParametros_MailPrv = 'sistemas@example.com'", New String(vector))
         ' What the menu's Load reads before it opens the invoice form: the POS and local servers
-        ' (InstPdv.txt, InstLoc.txt), the general public, and the command line.
+        ' (InstPdv.txt, InstLoc.txt) and the general public.
         File.WriteAllText(Trabajo & "/SierraDocs/InstLoc.txt", Module1.modSvrSql & vbCrLf)
         Module1.mInstPdv = Module1.modSvrSql
         ModuleCedis.mStrCliPubGen = "99999"
+    End Sub
+
+    ''' <summary>
+    ''' CydaVik.exe 2 &lt;loc&gt; 91,93 t (mMet 2): the menu opens the invoice form, which invoices
+    ''' concept 5000 "Venta del día" to the general public for today's POS tickets in BDPdv paid
+    ''' with the payment forms of its command line (cash and credit; the card ticket is left out):
+    ''' one stamped invoice of their total, its XML and PDF, the tickets marked as invoiced.
+    ''' </summary>
+    <Fact>
+    Public Sub FacturaGlobalDesatendida_FacturaLosTicketsDelDiaDeLasFormasDePago()
+        Preparar()
+        ' Tickets 101 (cash), 102 (credit) and 103 (card) of one line each, 16% VAT.
+        TicketsDelDia({({1, 101, 100, 91, 1}), ({2, 102, 200, 93, 1}), ({3, 103, 50, 92, 1})})
         Module1.mMet = 2
         Module1.mMetLoc = 999999
         Module1.mMetIncludedPayments = "91,93"
@@ -481,6 +490,52 @@ Public Class TrabajosCydaVikTests
         Assert.True(nuevos.Length = 1, String.Join(vbLf, avisos))
         Assert.Contains(uuid, File.ReadAllText(nuevos(0)))
         Assert.Contains("ForPag = 03 Transferencia", File.ReadAllText(nuevos(0)))
+    End Sub
+
+    ''' <summary>
+    ''' CydaVik.exe 4 (mMet 4): the same branch opens frmRfc_CalcVtaPdv with "same day" and "by
+    ''' cashier" ticked and locked; the user picks cashier 2 in its list of today's cashiers and
+    ''' clicks Iniciar: one stamped invoice of only that cashier's ticket.
+    ''' </summary>
+    <Fact>
+    Public Sub FacturaGlobalPorCajero_FacturaSoloLosTicketsDelCajeroElegido()
+        Preparar()
+        ' Tickets 201 (cash) and 202 (card) of cashier 1, 203 (card) of cashier 2.
+        TicketsDelDia({({4, 201, 100, 91, 1}), ({5, 202, 200, 92, 1}), ({6, 203, 50, 92, 2})})
+        BasesCydaVik.Ejecutar("BdPdv", "DELETE FROM PdvEmp; INSERT INTO PdvEmp VALUES ('1', 'ANA', 'ANA', '1', '1'), ('2', 'BETO', 'BETO', '1', '1')")
+        Dim anterior = CInt(Valor("SELECT ISNULL(MAX(RfcFacturas_Factura), 0) FROM RfcFacturas WHERE RfcFacturas_Cli = '99999'"))
+        Dim cajeros As New List(Of String)
+        cerrador.Stop()
+        Using conductor As New Timer With {.Interval = 100}
+            AddHandler conductor.Tick,
+                Sub()
+                    Dim c = Application.OpenForms.OfType(Of frmRfc_CalcVtaPdv)().FirstOrDefault()
+                    If c IsNot Nothing AndAlso c.Visible AndAlso Not formas.Contains(c) Then
+                        formas.Add(c)
+                        cajeros.AddRange(c.CboCaj.Items.Cast(Of DataRowView)().Select(Function(r) r("aCveNom").ToString))
+                        c.CboCaj.SelectedValue = "2"
+                        ' Iniciar runs the calculation, whose messages are modal, outside this tick.
+                        c.BeginInvoke(Sub() c.IniciarToolStripButton.PerformClick())
+                    End If
+                    MenuPrincipalTests.Privado(cerrador, "OnTick", EventArgs.Empty)
+                End Sub
+            conductor.Start()
+            Module1.mMet = 4
+            Try
+                Using f As New frmRfc_FacturaStandard
+                    Dialogo(f)
+                End Using
+            Finally
+                Module1.mMet = 0
+            End Try
+        End Using
+        Dim mensajes = String.Join(vbLf, cajeros.Concat(avisos))
+        Assert.True({"1 - ANA", "2 - BETO"}.SequenceEqual(cajeros), mensajes)
+        Dim factura = CInt(Valor("SELECT ISNULL(MAX(RfcFacturas_Factura), 0) FROM RfcFacturas WHERE RfcFacturas_Cli = '99999'"))
+        Assert.True(factura > anterior, mensajes)
+        Assert.Equal(50D, CDec(Valor("SELECT RfcFacturas_Subtotal FROM RfcFacturas WHERE RfcFacturas_Factura = @p0", factura)))
+        Assert.Equal(203, CInt(Valor("SELECT RfcTkt_Tkt FROM RfcTkt WHERE RfcTkt_Fac = @p0", factura)))
+        Assert.Equal(0, CInt(Valor("SELECT COUNT(*) FROM RfcTkt WHERE RfcTkt_Tkt IN (201, 202)")))
     End Sub
 
 End Class
