@@ -122,16 +122,19 @@ Public MustInherit Class EnUnidad
         If nueva AndAlso Directory.Exists(unidad) Then Directory.Delete(unidad, True)
         Directory.CreateDirectory(unidad & "/SierraDocs")
         Directory.SetCurrentDirectory(unidad)
-        AddHandler cerrador.Tick,
-            Sub()
-                For Each abierta As Form In Application.OpenForms.Cast(Of Form)().ToList()
-                    If Not formas.Contains(abierta) AndAlso abierta.Modal Then
-                        Dim texto = abierta.GetType().GetField("msgbox_text", BindingFlags.Instance Or BindingFlags.NonPublic)
-                        avisos.Add(If(texto Is Nothing, abierta.GetType().Name & ": " & abierta.Text, CStr(texto.GetValue(abierta))))
-                        Responder(abierta)
-                    End If
-                Next
-            End Sub
+        AddHandler cerrador.Tick, Sub() Contestar()
+    End Sub
+
+    ''' <summary>What cerrador does each tick: answers the modal windows other than the forms under
+    ''' test, their text kept in avisos.</summary>
+    Protected Sub Contestar()
+        For Each abierta As Form In Application.OpenForms.Cast(Of Form)().ToList()
+            If Not formas.Contains(abierta) AndAlso abierta.Modal Then
+                Dim texto = abierta.GetType().GetField("msgbox_text", BindingFlags.Instance Or BindingFlags.NonPublic)
+                avisos.Add(If(texto Is Nothing, abierta.GetType().Name & ": " & abierta.Text, CStr(texto.GetValue(abierta))))
+                Responder(abierta)
+            End If
+        Next
     End Sub
 
     Public Overridable Sub Dispose() Implements IDisposable.Dispose

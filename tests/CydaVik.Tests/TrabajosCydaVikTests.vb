@@ -464,7 +464,7 @@ Public Class TrabajosCydaVikTests
                                           c.Close()
                                       End Sub)
                     End If
-                    MenuPrincipalTests.Privado(cerrador, "OnTick", EventArgs.Empty)
+                    Contestar()
                     If reloj.Elapsed.TotalSeconds > 60 Then
                         For Each abierta In Application.OpenForms.Cast(Of Form)().Reverse().ToList()
                             avisos.Add("no se cerró " & abierta.Name)
@@ -517,7 +517,7 @@ Public Class TrabajosCydaVikTests
                         ' Iniciar runs the calculation, whose messages are modal, outside this tick.
                         c.BeginInvoke(Sub() c.IniciarToolStripButton.PerformClick())
                     End If
-                    MenuPrincipalTests.Privado(cerrador, "OnTick", EventArgs.Empty)
+                    Contestar()
                 End Sub
             conductor.Start()
             Module1.mMet = 4
