@@ -121,6 +121,7 @@ Public MustInherit Class EnUnidad
         Me.borrar = borrar
         If nueva AndAlso Directory.Exists(unidad) Then Directory.Delete(unidad, True)
         Directory.CreateDirectory(unidad & "/SierraDocs")
+        Directory.CreateDirectory(unidad & "/Windows/System32")   ' as a Windows drive has it
         Directory.SetCurrentDirectory(unidad)
         AddHandler cerrador.Tick, Sub() Contestar()
     End Sub
