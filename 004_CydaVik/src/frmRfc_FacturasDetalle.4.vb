@@ -178,7 +178,7 @@ Partial Public Class frmRfc_FacturasDetalle
         If Len(txtClaveConcepto.Text) > 0 Then
             Try
                 strFecha1 = Format(dtpFechaIni.Value.Date, "yyyyMMdd").ToString
-                strFecha2 = Format(dtpFechaFin.Value.Date, "yyyyMMdd").ToString
+                strFecha2 = Format(dtpFechaFin.Value.Date, "yyyyMMdd 23:59:59").ToString
                 strFilFecha = "(aFec >= " & PreparaStr(strFecha1) & " AND aFec <= " & PreparaStr(strFecha2) & ")"
                 strFiltro = strFilFecha
                 mFiltro = "Del " & dtpFechaIni.Value.ToShortDateString & " al " & dtpFechaFin.Value.ToShortDateString

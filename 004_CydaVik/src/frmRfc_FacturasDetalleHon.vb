@@ -223,7 +223,7 @@ Public Class frmRfc_FacturasDetalleHon
         strFecha1 = Format(dtpFechaIni.Value.Date, "yyyyMMdd")
         strFecha2 = Format(dtpFechaFin.Value.Date, "yyyyMMdd")
         strFilFecha = "(aFecha >= " & PreparaStr(dtpFechaIni.Value.ToShortDateString) & " AND " & _
-                      "aFecha <= " & PreparaStr(dtpFechaFin.Value.ToShortDateString) & ")"
+                      "aFecha <= " & PreparaStr(dtpFechaFin.Value.ToShortDateString & " 23:59:59") & ")"
 
         'Para el rango de facturas
         If Len(txtFacIni.Text) = 0 Then

@@ -279,14 +279,13 @@ Public Class frmRfc_FacturasResumenHM
         Try
             cnnBDRFC.ConnectionString = modstrcnnBDRFC
             cnnBDRFC.Open()
-            ' The dates are stored as eight digits, year then month then day.
+            ' The dates are year, month and day; the end date carries the last second of the day,
+            ' so the procedure's <= takes in the whole final day.
             strFechaIni = Format(CDate(dtpFechaIni.Text), "yyyyMMdd").ToString()
-            strFechaFin = Format(CDate(dtpFechaFin.Text), "yyyyMMdd").ToString()
+            strFechaFin = Format(CDate(dtpFechaFin.Text), "yyyyMMdd 23:59:59").ToString()
             modFechaIni = strFechaIni
             modFechaFin = strFechaFin
-            ' The procedure gets the date range as quoted short-date text in the current culture
-            ' format.
-            strCdx = "sp_RfcFacturasResumen " & PreparaStr(dtpFechaIni.Value.ToShortDateString()) & "," & PreparaStr(dtpFechaFin.Value.ToShortDateString())
+            strCdx = "sp_RfcFacturasResumen " & PreparaStr(strFechaIni) & "," & PreparaStr(strFechaFin)
             dapCdx.SelectCommand = New SqlClient.SqlCommand(strCdx, cnnBDRFC)
             dasCdx = New DataSet()
             ' The table name "tblGrid" must match DataGridTableStyle1.MappingName, or the column
