@@ -115,6 +115,11 @@ Partial Public Class frmRfc_FacturasReimprime
                 ' and it never withholds ISR.
                 decTotRetIva = mTotIvaRet
                 mTotIsrRet = 0
+            Case "4"
+                decTotRetIsr = 0
+                decTotRetIva = decIva
+                mTotIsrRet = 0
+                mTotIvaRet = decTotRetIva
         End Select
     End Sub
     Private Sub Carga_InfMes()
