@@ -226,6 +226,7 @@ Partial Public Class frmRfc_FacturaStandard
         ctxtFolio.Text = " "
 
         lblReg.Text = ""
+        txtMensaje.Text = ""
         txtMensaje.Visible = False
 
         lblMes.Text = modMesOpe

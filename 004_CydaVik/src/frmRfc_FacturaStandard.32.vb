@@ -338,12 +338,8 @@ END;"
     ''' QuitarTextDeFacturaToolStripMenuItem_Click
     ''' </summary>
     Private Sub QuitarTextDeFacturaToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles QuitarTextDeFacturaToolStripMenuItem.Click
-        If txtMensaje.Visible Then
-            txtMensaje.Visible = False
-        Else
-            txtMensaje.Visible = True
-            txtMensaje.Focus()
-        End If
+        txtMensaje.Text = ""
+        txtMensaje.Visible = False
     End Sub
 
     ''' <summary>

@@ -38,4 +38,35 @@ Partial Public Class TrabajosCydaVikTests
         Assert.Contains("TRESCIENTOS OCHENTA Y SIETE PESOS 93/100", File.ReadAllText(pdf))
     End Sub
 
+    ''' <summary>
+    ''' MasOpciones › "Quitar texto de factura" after a text was added: that invoice's PDF does not
+    ''' carry it; the next invoice's text is printed, and the invoice after it carries none.
+    ''' </summary>
+    <Fact>
+    Public Sub QuitarTexto_NiEstaFacturaNiLaSiguienteLoImprimen()
+        Preparar()
+        BasesCydaVik.Ejecutar(BasesCydaVik.Rfc, "IF NOT EXISTS (SELECT 1 FROM RfcConceptos WHERE RfcConceptos_ClaveConcepto = '0001') " &
+            "INSERT INTO RfcConceptos (RfcConceptos_ClaveConcepto, RfcConceptos_Descripcion, RfcConceptos_Unitario, RfcConceptos_Unidad, RfcConceptos_CveSat, RfcConceptos_UniSat) VALUES ('0001', 'SERVICIO', 100, 'PZA', '01010101', 'H87')")
+        Using f As New frmRfc_FacturaStandard
+            Abrir(f)
+            For Each texto In {"TEXTO QUITADO", "TEXTO AGREGADO", ""}
+                If texto <> "" Then
+                    MenuPrincipalTests.Privado(f, "AgregarTextoAFacturaToolStripMenuItem_Click", f, EventArgs.Empty)
+                    f.txtMensaje.Text = texto
+                End If
+                If texto = "TEXTO QUITADO" Then MenuPrincipalTests.Privado(f, "QuitarTextDeFacturaToolStripMenuItem_Click", f, EventArgs.Empty)
+                Tecla(f, "txtCli", "00001")
+                Tecla(f, "txtClaveConcepto", "1")
+                Tecla(f, "txtCantidad", "1")
+                Tecla(f, "txtUnitario", "100")
+                MenuPrincipalTests.Privado(f, "ImprimirToolStripButton_Click", f, EventArgs.Empty)
+            Next
+        End Using
+        Dim pdfs = Directory.GetFiles(Module1.mPathPdf.Replace("\", "/"), "*.pdf").OrderBy(Function(p) Path.GetFileName(p)).Select(Function(p) File.ReadAllText(p)).ToArray()
+        Assert.True(pdfs.Length = 3, String.Join(vbLf, avisos))
+        Assert.DoesNotContain("TEXTO QUITADO", pdfs(0))
+        Assert.Contains("TEXTO AGREGADO", pdfs(1))
+        Assert.DoesNotContain("TEXTO AGREGADO", pdfs(2))
+    End Sub
+
 End Class
