@@ -4,7 +4,6 @@ Imports System.Data.SqlClient
 Partial Public Class FrmRfc_AltaClientes
     Inherits System.Windows.Forms.Form
 
-    Dim strDirZalvirio As String
     Private Sub NuevoToolStripButton_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles NuevoToolStripButton.Click
         Try
             Cursor.Current = Cursors.WaitCursor
@@ -87,7 +86,7 @@ Partial Public Class FrmRfc_AltaClientes
     Private Sub AyudaToolStripButton1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles AyudaToolStripButton1.Click
         ' Parts are joined with no separators added, so each must bring its own leading backslash,
         ' e.g. "C:\Sis" & "\Ren" & "\Fac".
-        strPdf = strPF & strDirZalvirio & strDirFac & "\Ins_ConsultarRfcEnSAT.pdf"
+        strPdf = strPF & strDirSie & strDirFac & "\Ins_ConsultarRfcEnSAT.pdf"
 
         Try
             proProc = New System.Diagnostics.Process

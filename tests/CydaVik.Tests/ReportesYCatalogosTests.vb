@@ -59,3 +59,39 @@ Public Class ReportesDelDiaTests
         Assert.True({900, 950}.SequenceEqual(facturas), String.Join(", ", facturas) & vbLf & String.Join(vbLf, avisos))
     End Sub
 End Class
+
+''' <summary>
+''' The catalogue screens' side jobs: the client screen's help document and the PLU catalogue's
+''' update log. Behind the licence, as MenuPrincipalTests; it works in /V.
+''' </summary>
+Public Class CatalogosTests
+    Inherits EnUnidad
+    Implements IClassFixture(Of BasesCydaVik)
+
+    Public Sub New(bases As BasesCydaVik)
+        MyBase.New("/V")
+        MenuPrincipalTests.DetrasDeLaLicencia()
+    End Sub
+
+    ''' <summary>Message boxes are answered Yes/OK (their text kept in avisos).</summary>
+    Protected Overrides Sub Responder(ventana As Form)
+        Dim si = Botones(ventana).FirstOrDefault(Function(b) {"Yes", "Sí", "OK", "Aceptar"}.Contains(b.Text.Replace("&", "")))
+        If si IsNot Nothing Then si.PerformClick() Else ventana.Close()
+    End Sub
+
+    ''' <summary>
+    ''' Altas › Clientes, Ayuda: the document it opens is Reps\Ins_ConsultarRfcEnSAT.pdf of the
+    ''' installed suite folder (Mono opens no document; the path handed to the process is read).
+    ''' </summary>
+    <Fact>
+    Public Sub AltaClientes_AyudaAbreElDocumentoDeLaCarpetaDelSistema()
+        Using f As New FrmRfc_AltaClientes
+            Abrir(f)
+            Privado(f, "AyudaToolStripButton1_Click", f, EventArgs.Empty)
+            Dim proceso = CType(f.GetType().GetField("proProc", BindingFlags.Instance Or BindingFlags.NonPublic).GetValue(f), Process)
+            Dim documento = proceso.StartInfo.FileName
+            Assert.Equal(Environment.GetEnvironmentVariable("programfiles") & "\Sistemas SIERRA\Facturación Rfc\Reps\Ins_ConsultarRfcEnSAT.pdf", documento)
+            Assert.True(Directory.Exists(Path.GetDirectoryName(documento.Replace("\", "/"))), documento)
+        End Using
+    End Sub
+End Class
