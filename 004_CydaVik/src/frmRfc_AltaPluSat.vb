@@ -918,7 +918,7 @@ Public Class frmRfc_AltaPluSat
     ''' validation fails, so the dated database is not left attached.
     ''' </summary>
     Private Sub Alta_CatalogoPlusPdv()
-        Dim datFec As Date = Today
+        datFec = Today
         modAno = datFec.AddDays(-1).Year.ToString
 
         modPathVenta = Mid(CurDir, 1, 2) & "\SierraBDBak\Pdv"
@@ -1323,6 +1323,7 @@ Public Class frmRfc_AltaPluSat
     ''' step.
     ''' </summary>
     Private Sub Alta_CatalogoPlusPdvV2()
+        datFec = Today
         Crear_Catalogo_plusPdvV2()
     End Sub
     Private Sub Crear_Catalogo_plusPdvV2()

@@ -94,4 +94,59 @@ Public Class CatalogosTests
             Assert.True(Directory.Exists(Path.GetDirectoryName(documento.Replace("\", "/"))), documento)
         End Using
     End Sub
+
+    ''' <summary>
+    ''' Parámetros › Alta de Plus, "Plus" (POS PLUs, flag 53): read from the live BDPdv_Ventas
+    ''' (flag 67) and from yesterday's backup BK&lt;yyyyMMdd&gt;.zip of BDPdv; each run loads the
+    ''' PLU and logs the date it set.
+    ''' </summary>
+    <Fact>
+    Public Sub AltaPlus_RegistraLaFechaDeLaActualizacion()
+        Dim vecRfc = Module1.mVecRfc
+        Dim vector = StrDup(100, "0").ToCharArray()
+        vector(52) = "1"c : vector(66) = "1"c
+        Module1.mVecRfc = New String(vector)
+        Module1.mInstPdv = Module1.modSvrSql
+        Module1.modNumLoc = ""
+        Module1.modCnx = 0
+        Module1.mstrPathRfc = "/V\TrfRfc"
+        Directory.CreateDirectory("/V/TrfRfc")
+        ' The live sales database, with one sale and PLU 10001.
+        Ejecutar("master", "IF DB_ID('BDPdv_Ventas') IS NOT NULL DROP DATABASE BDPdv_Ventas")
+        Ejecutar("master", "CREATE DATABASE BDPdv_Ventas")
+        Try
+            Sh("sh stubs/sqlserver/sqlcmd -d BDPdv_Ventas -i db/BDPdv.sql")
+            Ejecutar("BDPdv_Ventas", "INSERT INTO PdvCta (PdvCta_Con, PdvCta_Fec) VALUES (1, @p0)", Today)
+            Ejecutar("BDPdv_Ventas", "INSERT INTO PdvPlu VALUES ('10001', 'CAFE AMERICANO', 'CAFE', '1', '0')")
+            ' Yesterday's backup, as the POS leaves it in SierraBDBak\Pdv\<year>: PLU 10002.
+            Dim ayer = Today.AddDays(-1)
+            Dim d = ayer.ToString("yyyyMMdd")
+            Directory.CreateDirectory("/V/bk/BDPdv")
+            Ejecutar("master", "IF DB_ID('PdvRespaldo') IS NOT NULL DROP DATABASE PdvRespaldo")
+            Ejecutar("master", "CREATE DATABASE PdvRespaldo ON (NAME = PdvRespaldo_Data, FILENAME = '/V/bk/BDPdv/BDPdv" & d & "_Data.mdf')")
+            Sh("sh stubs/sqlserver/sqlcmd -d PdvRespaldo -i db/BDPdv.sql")
+            Ejecutar("PdvRespaldo", "INSERT INTO PdvPlu VALUES ('10002', 'PASTEL', 'PASTEL', '1', '0')")
+            Ejecutar("master", "EXEC sp_detach_db 'PdvRespaldo'")
+            Directory.CreateDirectory("/V/SierraBDBak/Pdv/" & ayer.Year)
+            Compression.ZipFile.CreateFromDirectory("/V/bk", "/V/SierraBDBak/Pdv/" & ayer.Year & "/BK" & d & ".zip")
+
+            Dim bitacora As New List(Of String)
+            For Each ventas In {True, False}
+                ' Without a sale in BDPdv_Ventas the screen takes the backup's route.
+                If Not ventas Then Ejecutar("BDPdv_Ventas", "DELETE FROM PdvCta")
+                Ejecutar(BasesCydaVik.Rfc, "DELETE FROM RfcSeguridad")
+                Using f As New frmRfc_AltaPluSat
+                    Abrir(f)
+                    Privado(f, "ActualizarPlusToolStripButton1_Click", f, EventArgs.Empty)
+                End Using
+                bitacora.AddRange(Tabla(BasesCydaVik.Rfc, "SELECT RfcSeguridad_Actividad FROM RfcSeguridad WHERE RfcSeguridad_Tipo = 'P'").Rows.Cast(Of DataRow)().Select(Function(r) CStr(r(0)).Trim))
+            Next
+            Dim informe = String.Join(vbLf, bitacora.Concat(avisos))
+            Assert.True(2 = CInt(Tabla(BasesCydaVik.Rfc, "SELECT COUNT(*) FROM RfcPlu WHERE RfcPlu_Cve IN ('10001', '10002')").Rows(0)(0)), informe)
+            Assert.True(Enumerable.Repeat("Se actualizó catálogo de plus al " & Today.ToShortDateString, 2).SequenceEqual(bitacora), informe)
+        Finally
+            Module1.mVecRfc = vecRfc
+            Ejecutar("master", "IF DB_ID('BDPdv_Ventas') IS NOT NULL DROP DATABASE BDPdv_Ventas")
+        End Try
+    End Sub
 End Class
