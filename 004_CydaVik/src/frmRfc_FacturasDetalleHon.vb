@@ -328,7 +328,7 @@ Public Class frmRfc_FacturasDetalleHon
                 decTot(1) = datCdx.Compute("SUM(aSubtotal)", strFiltro)
                 decTot(2) = datCdx.Compute("SUM(aIva)", strFiltro)
                 decTot(3) = datCdx.Compute("SUM(aTotal)", strFiltro)
-                decTot(4) = datCdx.Compute("SUM(aPpropina)", strFiltro)
+                decTot(4) = datCdx.Compute("SUM(aPropina)", strFiltro)
                 decTot(5) = datCdx.Compute("SUM(aRetIsr)", strFiltro)
                 decTot(6) = datCdx.Compute("SUM(aRetIva)", strFiltro)
 

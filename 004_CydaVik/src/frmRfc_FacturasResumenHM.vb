@@ -237,7 +237,7 @@ Public Class frmRfc_FacturasResumenHM
                 decTot(1) = CDec(datCdx.Compute("SUM(aSubtotal)", strFiltro))
                 decTot(2) = CDec(datCdx.Compute("SUM(aIva)", strFiltro))
                 decTot(3) = CDec(datCdx.Compute("SUM(aTotal)", strFiltro))
-                decTot(4) = CDec(datCdx.Compute("SUM(aPpropina)", strFiltro))
+                decTot(4) = CDec(datCdx.Compute("SUM(aPropina)", strFiltro))
                 decTot(5) = CDec(datCdx.Compute("SUM(aFacs)", strFiltro))
                 decTot(6) = CDec(datCdx.Compute("SUM(aRetIsr)", strFiltro))
                 decTot(7) = CDec(datCdx.Compute("SUM(aRetIva)", strFiltro))

@@ -33,6 +33,8 @@ Public Class ReportesDelDiaTests
             Assert.Equal("2", f.lblRegistros.Text)
             Assert.Equal("1,100.00", f.lblSubtotal.Text)
             Assert.Equal("1,069.33", f.lblTotal.Text)
+            Assert.Equal("100.00", f.lblIsrRet.Text)
+            Assert.Equal("106.67", f.lblIvaRet.Text)
         End Using
     End Sub
 
@@ -44,6 +46,9 @@ Public Class ReportesDelDiaTests
             Assert.True(f.lblRegistros.Text = "1", String.Join(vbLf, avisos))
             Assert.Equal("1,100.00", f.lblSubtotal.Text)
             Assert.Equal("1,069.33", f.lblTotal.Text)
+            Assert.Equal("100.00", f.lblIsrRet.Text)
+            Assert.Equal("106.67", f.lblIvaRet.Text)
+            Assert.Equal("2", f.lblFacturas.Text)
         End Using
     End Sub
 
