@@ -1,5 +1,7 @@
 Imports Xunit
 
+<Assembly: CollectionBehavior(DisableTestParallelization:=True)>
+
 ''' <summary>
 ''' 003 loads the SAT's product and unit catalogues (RfcCatSat, RfcUniSat: the concept form's
 ''' look-ups) from the install folder's TxtSat\c_ClaveProdServ.csv and c_ClaveUnidad.csv, with
