@@ -1,8 +1,9 @@
 #!/bin/sh
 # Starts one program of the suite under Xvfb, as installed: sh tools/start.sh RfcCnf|AlroNo|CydaVik
-# The program runs from its install folder, `programfiles` (.run/programfiles, filled by tools/programfiles.sh)
-# + \Sistemas SIERRA\Facturación Rfc, and works in the caller's folder: its <drive>\SierraDocs is
-# /<first letter of that folder>/SierraDocs (the kiosk's blank payment buttons, install/SierraDocs, go there).
+# It works in the caller's folder, whose first letter is its drive: /X for /X/...; it runs from its install folder on
+# that drive as on Windows, `programfiles` = /X/Program Files (filled by tools/programfiles.sh)
+# + \Sistemas SIERRA\Facturación Rfc; its <drive>\SierraDocs is /X/SierraDocs (the kiosk's blank payment buttons,
+# install/SierraDocs, go there) and the drive has a Windows\System32 folder as a Windows drive does.
 # It runs as on a Mexican machine (LANG=es_MX.UTF-8, TZ=America/Mexico_City); its connectivity probe
 # (a GET of http://www.google.com/) goes through the proxy of stubs/pacws, the rest of 127.0.0.1 directly.
 set -e
@@ -22,9 +23,9 @@ if [ -n "$standins" ]; then
     done
 fi
 pf=$(sh "$root/tools/programfiles.sh")
-docs=$(pwd | cut -c1-2)/SierraDocs
-mkdir -p "$docs"
-cp -rn "$root/install/SierraDocs/." "$docs/"
+drive=$(pwd | cut -c1-2)
+mkdir -p "$drive/SierraDocs" "$drive/Windows/System32"
+cp -rn "$root/install/SierraDocs/." "$drive/SierraDocs/"
 export programfiles="$pf" LANG=es_MX.UTF-8 TZ=America/Mexico_City MONO_IOMAP=all
 export http_proxy=http://127.0.0.1:${PACWS_PROXY_PORT:-8086} no_proxy=127.0.0.1,localhost
 exec xvfb-run -a mono "$pf/Sistemas SIERRA/Facturación Rfc/$1.exe"

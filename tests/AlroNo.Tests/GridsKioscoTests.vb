@@ -4,7 +4,7 @@ Imports AlroNo
 ''' <summary>
 ''' Kiosk jobs whose grids Mono's Windows Forms treats otherwise than .NET: the city picker's
 ''' table style and the ticket lines walked through a read-only (or hidden) grid. Behind the
-''' licence as KioWebTests; it works in /W with the program installed under /W/pf.
+''' licence as KioWebTests; it works in /W with the program installed in /W/Program Files.
 ''' </summary>
 Public Class GridsKioscoTests
     Inherits EnUnidad
@@ -15,7 +15,6 @@ Public Class GridsKioscoTests
     Public Sub New(servidor As ServidorSql)
         MyBase.New(Trabajo)
         IO.File.WriteAllText(Trabajo & "/SierraDocs/InstLoc.txt", "127.0.0.1,1433")
-        KioWebTests.Instalar(Trabajo)
         ServidorSql.Ejecutar(ServidorSql.Bd, "UPDATE RfcParametros SET RfcParametros_PeriodoMes = @p0, RfcParametros_VecRfc = @p1",
                              Today.Month.ToString("00"), New String("0"c, 100))
         ServidorSql.Ejecutar(ServidorSql.Bd, "DELETE FROM RfcCiudades")

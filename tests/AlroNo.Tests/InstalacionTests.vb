@@ -3,7 +3,7 @@ Imports AlroNo
 
 ''' <summary>
 ''' The kiosk run as installed here (tools/test.sh, tools/start.sh): the install folder filled by
-''' tools/programfiles.sh as `programfiles`, the connectivity probe through stubs/pacws' proxy
+''' tools/programfiles.sh as `programfiles` (EnUnidad), the connectivity probe through stubs/pacws' proxy
 ''' (http_proxy), Windows' on-screen keyboard as tools/install.sh puts it. Works in /W like
 ''' KioWebTests, behind the licence.
 ''' </summary>
@@ -15,7 +15,6 @@ Public Class InstalacionKioscoTests
 
     Public Sub New(servidor As ServidorSql)
         MyBase.New(Trabajo)
-        Environment.SetEnvironmentVariable("programfiles", Sh("sh tools/programfiles.sh " & Trabajo & "/pf", leer:=True))
         KioWebTests.DetrasDeLaLicencia()
     End Sub
 

@@ -8,7 +8,7 @@ Imports AlroNo
 ''' The touch kiosk (mVecRfc position 27 "1": frmKio_1Rfc → AltCli → 2ExhibeRfc → Email → 3Escanear
 ''' → 4MetPago → 5Imprimir → 6Fin) behind the licence, on the CFDI 3.2 route (install/Cfdi) with the
 ''' PAC connector stand-in. It works in /T (its SierraDocs is /T/SierraDocs), with the program
-''' installed under /T/pf, the POS host's ticket at \\T\c\pos\order.que (RfcParametros_SvrRed "T")
+''' installed in /T/Program Files, the POS host's ticket at \\T\c\pos\order.que (RfcParametros_SvrRed "T")
 ''' and the SMTP sink on port 2538.
 ''' </summary>
 Public Class KioTactilTests
@@ -20,15 +20,10 @@ Public Class KioTactilTests
 
     Public Sub New(servidor As ServidorSql)
         MyBase.New(Trabajo)
-        Dim programa = KioWebTests.Instalar(Trabajo)
-        For Each d In {programa & "/Cfdi", programa & "/Reps", Trabajo & "/TrfRfc", Trabajo & "/c/pos", Trabajo & "/csd",
+        For Each d In {Trabajo & "/TrfRfc", Trabajo & "/c/pos", Trabajo & "/csd",
                        Trabajo & "/SierraDocs/BitMaps", Trabajo & "/SierraDocs/FE/Ventas/Cfd/2026", Trabajo & "/SierraDocs/FE/Ventas/Pdf/2026"}
             Directory.CreateDirectory(d)
         Next
-        For Each archivo In Directory.GetFiles(Path.Combine(Raiz(), "install", "Cfdi"))
-            File.Copy(archivo, programa & "/Cfdi/" & Path.GetFileName(archivo), True)
-        Next
-        File.WriteAllText(programa & "/Reps/cyrCfdiS000.rpt", "")
         ' A CSD of the issuer AAA010101AAA: serial = the 20-digit certificate number, .key as
         ' encrypted PKCS#8 DER, .cer DER, .pfx beside it (the signer opens the .pfx).
         Dim csd = Trabajo & "/csd/csd"

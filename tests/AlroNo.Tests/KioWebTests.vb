@@ -22,7 +22,7 @@ End Class
 ''' The single-screen kiosk (frmKio_Web), behind the licence: the Module1 globals frmKio_Kiosco
 ''' sets after its checks (connection to BDRfc_&lt;licence&gt;_&lt;year&gt;, SQL server and password,
 ''' year, licence) are set here, then the form is opened. It works in /W (its SierraDocs is
-''' /W/SierraDocs) with the program installed under /W/pf (the programfiles folder).
+''' /W/SierraDocs) with the program installed in /W/Program Files.
 ''' </summary>
 Public Class KioWebTests
     Inherits EnUnidad
@@ -33,17 +33,7 @@ Public Class KioWebTests
     Public Sub New(servidor As ServidorSql)
         MyBase.New(Trabajo)
         File.WriteAllText(Trabajo & "/SierraDocs/InstLoc.txt", "127.0.0.1,1433")
-        Instalar(Trabajo)
     End Sub
-
-    ''' <summary>The kiosk installed under &lt;unidad&gt;/pf, the programfiles folder; gives its folder.</summary>
-    Friend Shared Function Instalar(unidad As String) As String
-        Dim programa = unidad & "/pf/Sistemas SIERRA/Facturación Rfc"
-        Directory.CreateDirectory(programa)
-        File.Copy(GetType(frmKio_Web).Assembly.Location, programa & "/AlroNo.Exe", True)
-        Environment.SetEnvironmentVariable("programfiles", unidad & "/pf")
-        Return programa
-    End Function
 
     ''' <summary>The globals frmKio_Kiosco leaves set once its licence and database checks pass.</summary>
     Friend Shared Sub DetrasDeLaLicencia(Optional lic As String = "000002", Optional bd As String = ServidorSql.Bd)

@@ -7,8 +7,8 @@ Imports AlroNo
 ''' <summary>
 ''' The web kiosk's jobs, behind the licence: frmKio_Kiosco's routines after its checks on an unshown
 ''' kiosk (start paths, RfcParametros_ZonHorEm, parameters, folders), then frmKio_Web driven as a
-''' user does. It works in /J (its SierraDocs is /J/SierraDocs) with the program installed under
-''' /J/pf, a CSD made with openssl, the PAC connector stand-in, stubs/smtp and POS data made from
+''' user does. It works in /J (its SierraDocs is /J/SierraDocs) with the program installed in
+''' /J/Program Files, a CSD made with openssl, the PAC connector stand-in, stubs/smtp and POS data made from
 ''' db/BDPdv.sql; the connectivity probe goes through stubs/pacws' proxy.
 ''' </summary>
 Public Class KioWebTrabajosTests
@@ -17,7 +17,6 @@ Public Class KioWebTrabajosTests
     Private Const Trabajo As String = "/J"
     Private Const Lic As String = "000004"
     Private Const Bd As String = "BDRfc_000004_2026"
-    Private Const Instalado As String = Trabajo & "/pf/Sistemas SIERRA/Facturación Rfc"
     Private ReadOnly tmpAnterior As String = Environment.GetEnvironmentVariable("TMPDIR")
     Private ReadOnly respuestas As New Dictionary(Of String, Action(Of Form))
 
@@ -26,17 +25,6 @@ Public Class KioWebTrabajosTests
         Directory.CreateDirectory(Trabajo & "/kio")
         File.WriteAllText(Trabajo & "/SierraDocs/InstLoc.txt", "127.0.0.1,1433")
         File.WriteAllText(Trabajo & "/SierraDocs/InstPdv.txt", "127.0.0.1,1433")
-        ' The install folder: the CFDI 4.0 xslt, the reports, the files the start copies.
-        Directory.CreateDirectory(Instalado & "/Cfdi40")
-        Directory.CreateDirectory(Instalado & "/Reps")
-        File.Copy(Raiz() & "/stubs/SF_ConectorWS/cadenaoriginal_4_0.xslt", Instalado & "/Cfdi40/cadenaoriginal_4_0.xslt")
-        KioWebTests.Instalar(Trabajo)
-        For Each f In {"Reps/cyrCfdiS000.rpt", "SNC_Export.exe", "POSB_CSV"}
-            File.WriteAllText(Instalado & "/" & f, "")
-        Next
-        ' The report viewer the kiosk opens (a stand-in, as tools/programfiles.sh installs one).
-        File.WriteAllText(Instalado & "/notepad.exe", "#!/bin/sh" & vbLf)
-        Sh("chmod +x """ & Instalado & "/notepad.exe""")
         Csd()
         Sh("sh stubs/sqlserver/start")
         Sh("sh stubs/pacws/start")   ' the connectivity probe's proxy (http_proxy, as tools/test.sh sets it)
@@ -232,7 +220,8 @@ Public Class KioWebTrabajosTests
 
     ''' <summary>
     ''' "Validar Información" on the customer box's menu checks every customer and writes the
-    ''' report naming the RFC whose check digit is wrong.
+    ''' report naming the RFC whose check digit is wrong; opening it from the install folder
+    ''' (ChDir there) leaves the drive of the working folder.
     ''' </summary>
     <Fact>
     Public Sub ValidarInformacion_ElReporteNombraElRfcInvalido()
@@ -251,6 +240,7 @@ Public Class KioWebTrabajosTests
         Dim reporte = File.ReadAllText(Directory.GetFiles(Trabajo, "ResultadoRfc.csv", SearchOption.AllDirectories).Single())
         Assert.Contains("XIQB891116QE5", reporte)
         Assert.DoesNotContain("XIQB891116QE4", reporte)
+        Assert.Equal(Trabajo, Mid(CurDir(), 1, 2))
     End Sub
 
     ''' <summary>

@@ -99,10 +99,12 @@ Public Class Pruebas
 End Class
 
 ''' <summary>
-''' A test class that works in a drive folder (its SierraDocs is &lt;unidad&gt;/SierraDocs): made (anew
-''' if nueva) and made current; at the end the previous folder and `programfiles` come back and the
-''' folder goes (unless borrar is False). The timer cerrador, started by Abrir, answers the modal
-''' windows other than the forms under test (Responder), their text kept in avisos.
+''' A test class that works in a drive folder as tools/start.sh runs a program there: its SierraDocs is
+''' &lt;unidad&gt;/SierraDocs, its install folder (`programfiles`) &lt;unidad&gt;/Program Files, filled by
+''' tools/programfiles.sh. The folder is made (anew if nueva) and made current; at the end the
+''' previous folder and `programfiles` come back and the folder goes (unless borrar is False). The
+''' timer cerrador, started by Abrir, answers the modal windows other than the forms under test
+''' (Responder), their text kept in avisos.
 ''' </summary>
 Public MustInherit Class EnUnidad
     Inherits Pruebas
@@ -122,6 +124,7 @@ Public MustInherit Class EnUnidad
         If nueva AndAlso Directory.Exists(unidad) Then Directory.Delete(unidad, True)
         Directory.CreateDirectory(unidad & "/SierraDocs")
         Directory.CreateDirectory(unidad & "/Windows/System32")   ' as a Windows drive has it
+        Environment.SetEnvironmentVariable("programfiles", Sh("cd " & unidad & " && sh " & Raiz() & "/tools/programfiles.sh", leer:=True))
         Directory.SetCurrentDirectory(unidad)
         AddHandler cerrador.Tick, Sub() Contestar()
     End Sub

@@ -6,8 +6,8 @@ Imports CydaVik
 ''' <summary>
 ''' Altas › Facturar (frmRfc_FacturaStandard) behind the licence, as the menu opens it: the issuer's
 ''' CSD is made with openssl and stored in RfcParametros as frmRfc_ManDatGrl stores it, the program
-''' is installed under /V/pf (the programfiles folder: Cfdi40\cadenaoriginal_4_0.xslt and the
-''' report files), the PAC connector stand-in stamps in-process and the SMTP sink takes the mail.
+''' is installed in /V/Program Files (Cfdi40\cadenaoriginal_4_0.xslt and the report files among
+''' its files), the PAC connector stand-in stamps in-process and the SMTP sink takes the mail.
 ''' It works in /V (its SierraDocs is /V/SierraDocs).
 ''' </summary>
 Public Class FacturaTests
@@ -19,18 +19,6 @@ Public Class FacturaTests
 
     Public Sub New(bases As BasesCydaVik)
         MyBase.New(Trabajo)
-        Dim instalado = Trabajo & "/pf/Sistemas SIERRA/Facturación Rfc"
-        Directory.CreateDirectory(instalado & "/Cfdi40")
-        Directory.CreateDirectory(instalado & "/Reps")
-        File.Copy(Raiz() & "/stubs/SF_ConectorWS/cadenaoriginal_4_0.xslt", instalado & "/Cfdi40/cadenaoriginal_4_0.xslt", True)
-        For Each rpt In {"cyrCfdiS", "cyrCfdiSD", "cyrCfdiSDE", "cyrCfdiG", "cyrCfdiGE", "Factura"}
-            File.WriteAllText(instalado & "/Reps/" & rpt & "000.rpt", "")
-        Next
-        Directory.CreateDirectory(instalado & "/TxtSat")
-        Dim cabecera = String.Concat(Enumerable.Repeat("c_Clave,Descripcion" & vbCrLf, 5))
-        File.WriteAllText(instalado & "/TxtSat/c_ClaveProdServ.csv", cabecera & "01010101,No existe en el catalogo" & vbCrLf)
-        File.WriteAllText(instalado & "/TxtSat/c_ClaveUnidad.csv", cabecera & "H87,Pieza" & vbCrLf)
-        Environment.SetEnvironmentVariable("programfiles", Trabajo & "/pf")
     End Sub
 
     ''' <summary>

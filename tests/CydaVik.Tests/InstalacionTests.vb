@@ -5,7 +5,7 @@ Imports CydaVik
 
 ''' <summary>
 ''' The main program run as installed here (tools/test.sh, tools/start.sh): the install folder that
-''' tools/programfiles.sh fills as `programfiles`, Mexico's time zone under its Windows id as
+''' tools/programfiles.sh fills as `programfiles` (EnUnidad), Mexico's time zone under its Windows id as
 ''' tools/install.sh sets it, stubs/pacws beside it. Works in /V like MenuPrincipalTests, behind
 ''' the licence.
 ''' </summary>
@@ -17,7 +17,6 @@ Public Class InstalacionTests
 
     Public Sub New(bases As BasesCydaVik)
         MyBase.New(Trabajo)
-        Environment.SetEnvironmentVariable("programfiles", Sh("sh tools/programfiles.sh " & Trabajo & "/pf", leer:=True))
         MenuPrincipalTests.DetrasDeLaLicencia()
         cerrador.Start()
     End Sub
@@ -37,6 +36,20 @@ Public Class InstalacionTests
             Assert.False(TypeOf falla?.InnerException Is TimeZoneNotFoundException)
             Assert.IsType(Of DataTable)(f.dgvList.DataSource)
         End Using
+    End Sub
+
+    ''' <summary>
+    ''' Opciones › Calculadora starts the suite's calculator from the install's utilities folder
+    ''' (Utilerias SIERRA\Utilerias de Base de Datos SQL\Calc.exe) without an error.
+    ''' </summary>
+    <Fact>
+    Public Sub LaCalculadoraArrancaDeLasUtilerias()
+        Using menu As New FrmRfc_MenuPrincipal
+            ' strPF as the menu's Load sets it from programfiles.
+            Campo(menu, "strPF", Environment.GetEnvironmentVariable("programfiles"))
+            Privado(menu, "CalculadoraToolStripMenuItem_Click", menu, EventArgs.Empty)
+        End Using
+        Assert.Empty(avisos)
     End Sub
 
     ''' <summary>
