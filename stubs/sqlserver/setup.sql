@@ -47,6 +47,16 @@ BEGIN
 END $$;
 -- 1/0 stored into bit columns
 UPDATE pg_cast SET castcontext = 'a' WHERE castsource = 'integer'::regtype AND casttarget = 'boolean'::regtype;
+-- text stored into number, date, bit and uniqueidentifier columns (INSERT, UPDATE ... SET): SQL Server converts it
+DO $$
+DECLARE s text; t text;
+BEGIN
+  FOREACH s IN ARRAY ARRAY['text', 'character varying', 'character'] LOOP
+    FOREACH t IN ARRAY ARRAY['smallint', 'integer', 'bigint', 'numeric', 'real', 'double precision', 'timestamp', 'date', 'boolean', 'uuid'] LOOP
+      BEGIN EXECUTE format('CREATE CAST (%s AS %s) WITH INOUT AS ASSIGNMENT', s, t); EXCEPTION WHEN duplicate_object THEN NULL; END;
+    END LOOP;
+  END LOOP;
+END $$;
 
 -- functions
 CREATE OR REPLACE FUNCTION tsql.len(a text) RETURNS integer LANGUAGE sql IMMUTABLE STRICT AS $$SELECT length(rtrim(a, ' '))$$;
