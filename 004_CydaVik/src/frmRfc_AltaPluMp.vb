@@ -289,7 +289,7 @@ Public Class frmRfc_AltaPluMp
 
     Private Sub grdCdx_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles grdCdx.Click
 
-        If grdCdx.CurrentRowIndex <> -1 Then
+        If davCdx.Count > 0 Then
             grdCdx.Select(grdCdx.CurrentRowIndex)
             Try
                 ' Setting a 5-digit PLU here fires txtPlu_TextChanged, which runs Leer_Plu and

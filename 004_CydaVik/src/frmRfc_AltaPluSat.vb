@@ -234,6 +234,7 @@ Public Class frmRfc_AltaPluSat
                 davCdx = New DataView
                 davCdx = dasCdx.Tables("tabTab").DefaultView
                 grdCdx.DataSource = davCdx
+                davCdx.AllowNew = False
             End If
         Catch ex As Exception
             MessageBox.Show(ex.Message.ToString, "Error", MessageBoxButtons.OK, MessageBoxIcon.Error)
@@ -284,7 +285,7 @@ Public Class frmRfc_AltaPluSat
     ''' every field. The grid's description then overwrites txtDes.
     ''' </summary>
     Private Sub grdCdx_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles grdCdx.Click
-        If grdCdx.CurrentRowIndex <> -1 Then
+        If davCdx.Count > 0 Then
             grdCdx.Select(grdCdx.CurrentRowIndex)
 
             Try

@@ -206,13 +206,14 @@ Public Class frmRfc_CatalogoClientes
         '       modStrFiltro = Me.ejecuta filtros
         ' ********************************************************************
 
+        grdClientes.DataSource = Nothing
         Call Ejecuta_Proceso()
 
         ' The grid is rebound to the filtered view so the rows shown and davClientes stay in the
         ' same order.
         grdClientes.DataSource = Me.davClientes
 
-        If Me.grdClientes.CurrentRowIndex <> -1 Then
+        If davClientes.Count > 0 Then
             Me.grdClientes.Select(0)
         End If
 

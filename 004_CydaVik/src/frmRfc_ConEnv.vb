@@ -198,10 +198,11 @@ Public Class frmRfc_ConEnv
     End Sub
 
     Private Sub Procesa_grid()
+        grdPrv.DataSource = Nothing
         Ejecuta_Proceso()
         grdPrv.DataSource = davPrv
 
-        If grdPrv.CurrentRowIndex <> -1 Then
+        If davPrv.Count > 0 Then
             grdPrv.Select(grdPrv.CurrentRowIndex)
         End If
     End Sub

@@ -186,6 +186,7 @@ Public Class frmRfc_ConsultarForPag
                 davCdx = New DataView
                 davCdx = dasCdx.Tables("tabTab").DefaultView
                 grdCdx.DataSource = davCdx
+                davCdx.AllowNew = False
             End If
 
         Catch expromb As System.Exception

@@ -400,6 +400,7 @@ Partial Public Class frmRfc_FacturasDetalle
 
     Private Sub Procesa_grid()
         FilasSeleccionadas.Clear()
+        grdCdx.DataSource = Nothing
         Ejecuta_Proceso()
         grdCdx.DataSource = davCdx
         ' FilasSeleccionadas holds DataRow objects and is emptied above, but SelectedKeys

@@ -173,10 +173,11 @@ Public Class frmRfc_FacturasResumenHM
     End Sub
 
     Private Sub Procesa_grid()
+        grdCdx.DataSource = Nothing
         Ejecuta_Proceso()
         grdCdx.DataSource = davCdx
         ' The first row is selected only when the filtered view is not empty.
-        If Not grdCdx.CurrentRowIndex = -1 Then
+        If davCdx.Count > 0 Then
             Me.grdCdx.Select(0)
         End If
     End Sub
@@ -297,7 +298,7 @@ Public Class frmRfc_FacturasResumenHM
                 davCdx = New DataView()
                 davCdx = dasCdx.Tables.Item("tblGrid").DefaultView()
                 grdCdx.DataSource = davCdx
-                If Not Me.grdCdx.CurrentRowIndex = -1 Then
+                If davCdx.Count > 0 Then
                     Me.grdCdx.Select(0)
                 End If
             End If

@@ -189,7 +189,7 @@ Public Class frmRfc_ManAltSuc
 
 
         intCRI = grdCdx.CurrentRowIndex
-        grdCdx.CurrentRowIndex = intCRI
+        If davCdx.Count > 0 Then grdCdx.CurrentRowIndex = intCRI
 
         ' With an empty view no field is loaded and the save mode is left as it was.
         If Val(davCdx.Count) > 0 Then

@@ -568,7 +568,7 @@ Public Class frmRfc_ManAltaFolios
     Private Sub grdCdx_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles grdCdx.Click, grdCdx.DoubleClick
 
         intCRI = grdCdx.CurrentRowIndex
-        grdCdx.CurrentRowIndex = intCRI
+        If davCdx.Count > 0 Then grdCdx.CurrentRowIndex = intCRI
 
         ' Clicks on an empty grid do nothing.
         If davCdx.Count > 0 Then

@@ -1049,6 +1049,7 @@ Public Class frmRfc_ManExpFac
     ''' The filter must be applied before rebinding and totaling.
     ''' </summary>
     Private Sub Procesa_grid()
+        grdRfc.DataSource = Nothing
         Ejecuta_Proceso()
         grdRfc.DataSource = davRfc
         Exhibe_Total()

@@ -17,6 +17,15 @@ Public Class GridsMonoTests
     Public Sub New(bases As BasesCydaVik)
         MyBase.New(Trabajo, borrar:=False)
         cerrador.Start()
+        AddHandler Application.ThreadException, alError
+    End Sub
+
+    ' An exception the window's loop catches (a form's Load, a handler) is kept with the messages.
+    Private ReadOnly alError As Threading.ThreadExceptionEventHandler = Sub(s, e) avisos.Add(e.Exception.ToString())
+
+    Public Overrides Sub Dispose()
+        RemoveHandler Application.ThreadException, alError
+        MyBase.Dispose()
     End Sub
 
     Private Shared Sub DetrasDeLaLicencia()
@@ -152,7 +161,7 @@ Public Class GridsMonoTests
 
     ''' <summary>
     ''' First use of the folio ranges: with no range yet the screen opens, its empty grid takes
-    ''' the focus, and the first range 1-100 is stored.
+    ''' the focus and a click, and the first range 1-100 is stored.
     ''' </summary>
     <Fact>
     Public Sub AltaDeFolios_PrimerRangoSobreTablaVacia()
@@ -164,6 +173,7 @@ Public Class GridsMonoTests
                 Abrir(f)
                 f.grdCdx.Focus()
                 Application.DoEvents()
+                Privado(f, "grdCdx_Click", f.grdCdx, EventArgs.Empty)
                 f.txtFolIni.Text = "1"
                 f.txtFolFin.Text = "100"
                 f.txtNumApr.Text = "1"
@@ -180,22 +190,169 @@ Public Class GridsMonoTests
 
     ''' <summary>
     ''' The branch and PLU screens open on their empty tables and their empty grids take the
-    ''' focus without an error.
+    ''' focus and a click without an error.
     ''' </summary>
     <Fact>
     Public Sub SucursalesYPlu_AbrenConTablasVacias()
         DetrasDeLaLicencia()
-        Using f As New frmRfc_ManAltSuc
+        For Each f As Form In {New frmRfc_ManAltSuc, New frmRfc_AltaPluMp, New frmRfc_AltaPluSat}
+            Using f
+                Abrir(f)
+                Dim grid = CType(f.Controls.Find("grdCdx", True).Single(), DataGrid)
+                grid.Focus()
+                Application.DoEvents()
+                Privado(f, "grdCdx_Click", grid, EventArgs.Empty)
+            End Using
+        Next
+        Assert.Empty(avisos)
+    End Sub
+
+    ''' <summary>
+    ''' Reportes › Catálogos › Clientes: a name filter that matches nothing leaves an empty grid
+    ''' counted 0; cleared, it lists every client again.
+    ''' </summary>
+    <Fact>
+    Public Sub CatalogoDeClientes_FiltroSinCoincidenciasYDeNuevoTodos()
+        DetrasDeLaLicencia()
+        Dim todos = Tabla(BasesCydaVik.Rfc, "SELECT * FROM RfcClientes").Rows.Count
+        Using f As New frmRfc_CatalogoClientes
             Abrir(f)
-            f.grdCdx.Focus()
-            Application.DoEvents()
+            f.txtNombre.Text = "ZZZ"
+            Assert.Equal("0", f.lblReg.Text)
+            f.txtNombre.Text = ""
+            Assert.Equal(todos.ToString, f.lblReg.Text)
         End Using
-        Using f As New frmRfc_AltaPluMp
+    End Sub
+
+    ''' <summary>
+    ''' Mantenimiento › Consultar correos enviados: a name that matches nothing, then Nuevo, lists
+    ''' the sent mail again.
+    ''' </summary>
+    <Fact>
+    Public Sub CorreosEnviados_FiltroPorNombreYNuevo()
+        DetrasDeLaLicencia()
+        Using f As New frmRfc_ConEnv
             Abrir(f)
-            f.grdCdx.Focus()
-            Application.DoEvents()
+            f.txtNombre.Text = "ZZZ"
+            Assert.Equal(0, f.grdPrv.BindingContext(f.grdPrv.DataSource).Count)
+            Privado(f, "tsCancelar_Click_1", f, EventArgs.Empty)
+            Assert.Equal(1, f.grdPrv.BindingContext(f.grdPrv.DataSource).Count)
+        End Using
+    End Sub
+
+    ''' <summary>
+    ''' Exportar póliza: the cancellations of a day with none give an empty grid; Nuevo returns to
+    ''' the day's invoices and totals each of them.
+    ''' </summary>
+    <Fact>
+    Public Sub ExportarPoliza_NuevoTrasFiltroVacio()
+        DetrasDeLaLicencia()
+        Ejecutar(BasesCydaVik.Rfc, "INSERT INTO RfcFacturas (RfcFacturas_Factura, RfcFacturas_Rfc, RfcFacturas_Fecha, RfcFacturas_Subtotal, RfcFacturas_Iva, RfcFacturas_Propina, RfcFacturas_RetIva, RfcFacturas_RetIsr, RfcFacturas_StatusFac, RfcFacturas_Tip, RfcFacturas_Cli, RfcFacturas_FeSer, RfcFacturas_IepNet, RfcFacturas_Uuid, RfcFacturas_TipSis, RfcFacturas_FeAdu, RfcFacturas_Mon, RfcFacturas_Tca) VALUES (905, 'XAXX010101000', @p0, 200, 32, 0, 0, 0, '1', 'F', '00001', 'A', 0, 'UUID-905', '0', 'PUE', '0', 1)", Today)
+        Dim dia = Tabla(BasesCydaVik.Rfc, "SELECT RfcFacturas_Subtotal + RfcFacturas_Iva - RfcFacturas_RetIva - RfcFacturas_RetIsr AS t FROM RfcFacturas WHERE RfcFacturas_Tip = 'F'").Rows.Cast(Of DataRow)()
+        Using f As New frmRfc_ManExpFac
+            Abrir(f)
+            f.cmbStaFac.SelectedIndex = 0
+            Assert.Equal("0", f.lblRegs.Text)
+            Privado(f, "NuevoToolStripButton_Click", f, EventArgs.Empty)
+            Assert.Equal(dia.Count.ToString, f.lblRegs.Text)
+            Assert.Equal(Format(dia.Sum(Function(r) CDec(r("t"))), "#,##0.00"), f.lblTotal.Text)
+        End Using
+    End Sub
+
+    ''' <summary>
+    ''' Altas › Facturar, concept 5001: the Plu button's payment-form look-up opens on an empty
+    ''' list (no PLU payment forms yet).
+    ''' </summary>
+    <Fact>
+    Public Sub FacturaMultiple_ConsultaDeFormasDePagoSobreListaVacia()
+        DetrasDeLaLicencia()
+        Using f As New frmRfc_FacMul
+            Abrir(f)
+            Privado(f, "PluPagoToolStripButton1_Click", f, EventArgs.Empty)
+        End Using
+        Assert.Contains(avisos, Function(a) a.StartsWith("frmRfc_ConsultarForPag"))
+    End Sub
+
+    ''' <summary>
+    ''' Reportes › Resumen with system type 1 on a year's database with no invoices yet: the fee
+    ''' summary opens empty.
+    ''' </summary>
+    <Fact>
+    Public Sub ResumenHonorarios_BaseSinFacturasAbreVacio()
+        DetrasDeLaLicencia()
+        Module1.modstrcnnBDRFC = BaseSinFacturas()
+        Using f As New frmRfc_FacturasResumenHM
+            Abrir(f)
+            Assert.Equal("0", f.lblRegistros.Text)
+        End Using
+        ' On this year's database an RFC that matches nothing, then cleared, lists the client again.
+        DetrasDeLaLicencia()
+        Using f As New frmRfc_FacturasResumenHM
+            Abrir(f)
+            f.txtRfc.Text = "ZZZ"
+            Assert.Equal("0", f.lblRegistros.Text)
+            f.txtRfc.Text = ""
+            Assert.Equal("1", f.lblRegistros.Text)
         End Using
         Assert.Empty(avisos)
+    End Sub
+
+    ''' <summary>A year's database as it starts, with no invoices or clients yet (made once).</summary>
+    Private Shared Function BaseSinFacturas() As String
+        Dim vacia = "BDRfc_" & BasesCydaVik.Licencia & "_2025"
+        If Tabla("master", "SELECT name FROM master.dbo.sysdatabases WHERE name = '" & vacia & "'").Rows.Count = 0 Then
+            Ejecutar("master", "CREATE DATABASE " & vacia)
+            Sh("sh stubs/sqlserver/sqlcmd -d " & vacia & " -i db/BDRfc.sql")
+        End If
+        Return Cadena(vacia)
+    End Function
+
+    ''' <summary>
+    ''' Reimprimir's "Facturas" look-up (frmRfc_FacturasDetalle) lists the invoices in its grid; a
+    ''' double-click on the second row and closing the look-up load that invoice.
+    ''' </summary>
+    <Fact>
+    Public Sub Reimpresion_LaFacturaElegidaEnLaConsultaSeCarga()
+        DetrasDeLaLicencia()
+        For Each factura In {903, 904}
+            Ejecutar(BasesCydaVik.Rfc, "INSERT INTO RfcFacturas (RfcFacturas_Factura, RfcFacturas_Rfc, RfcFacturas_Fecha, RfcFacturas_Subtotal, RfcFacturas_Iva, RfcFacturas_Propina, RfcFacturas_RetIva, RfcFacturas_RetIsr, RfcFacturas_StatusFac, RfcFacturas_Tip, RfcFacturas_Cli, RfcFacturas_FeSer, RfcFacturas_IepNet, RfcFacturas_Uuid, RfcFacturas_TipSis, RfcFacturas_FeAdu, RfcFacturas_Mon, RfcFacturas_Tca) VALUES (@p0, 'XAXX010101000', @p1, 100, 16, 0, 0, 0, '1', 'F', '00001', 'A', 0, @p2, '0', 'PUE', '0', 1)", factura, Today, "UUID-" & factura)
+        Next
+        Dim segunda As String = Nothing
+        ' A timer ahead of the message-box closer drives the look-up, as a user clicks.
+        cerrador.Stop()
+        Using conductor As New Timer With {.Interval = 100}
+            AddHandler conductor.Tick,
+                Sub()
+                    Dim c = Application.OpenForms.OfType(Of frmRfc_FacturasDetalle)().FirstOrDefault()
+                    If c Is Nothing OrElse Not c.Visible OrElse segunda IsNot Nothing Then
+                        Contestar()
+                        Return
+                    End If
+                    formas.Add(c)
+                    segunda = CType(c.grdCdx.DataSource, DataView)(1)("aFactura").ToString.Trim
+                    ' The user double-clicks where the grid shows its second row, then closes it.
+                    Dim x = c.grdCdx.RowHeaderWidth + 10
+                    Dim y = Enumerable.Range(0, c.grdCdx.Height).FirstOrDefault(Function(p) c.grdCdx.HitTest(x, p).Row = 1 AndAlso c.grdCdx.HitTest(x, p).Type = DataGrid.HitTestType.Cell)
+                    If y > 0 Then
+                        Raton(c.grdCdx, "OnMouseDown", New MouseEventArgs(MouseButtons.Left, 1, x, y, 0))
+                        Raton(c.grdCdx, "OnDoubleClick", EventArgs.Empty)
+                    End If
+                    c.Close()
+                End Sub
+            conductor.Start()
+            Using f As New frmRfc_FacturasReimprime
+                Abrir(f)
+                Privado(f, "FacturasToolStripButton_Click", f, EventArgs.Empty)
+                Assert.NotNull(segunda)
+                Assert.NotEqual("900", segunda)
+                Assert.True(segunda = f.txtFactura.Text, String.Join(vbLf, avisos))
+            End Using
+        End Using
+    End Sub
+
+    ''' <summary>What a mouse does on a control: its protected On... routine.</summary>
+    Private Shared Sub Raton(c As Control, nombre As String, e As EventArgs)
+        GetType(Control).GetMethod(nombre, Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).Invoke(c, {e})
     End Sub
 
     ''' <summary>
