@@ -86,6 +86,8 @@ Partial Public Class FrmRfc_MenuPrincipal
         intSisFacWeb = CInt(modSistema)
         ' Opciones del vector de SegOpciones que autoriza el menú (Autoriza_Opciones llega a la 28).
         intMaxOpc = 28
+        ' La opción que le sigue, 29, deja al usuario elegir el año de operación (frmAnoOperacion).
+        intAA = intMaxOpc + 1
         ' El logo gira cada minuto; FactDup.log se respalda al pasar de 5 MB.
         intSegundos = 60
         intMaxTam = 5

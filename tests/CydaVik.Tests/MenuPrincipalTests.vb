@@ -44,6 +44,11 @@ Public Class BasesCydaVik
         Ejecutar(Rfc, "INSERT INTO RfcCardex (RfcCardex_Factura, RfcCardex_Rfc, RfcCardex_Fecha, RfcCardex_StatusFac, RfcCardex_ClaveConcepto, RfcCardex_DescripcionConcepto, RfcCardex_Cantidad, RfcCardex_Unitario) VALUES (900, 'XAXX010101000', @p0, '1', '1', 'SERVICIO', 1, 100)", Today)
         ' A payment of 50 already made on invoice 900 (UUID-900).
         Ejecutar(Rfc, "INSERT INTO RfcCdxPag VALUES (1, '900', 'A', 116, '1', 50, '00001', 'UUID-900', 'MXN', 1, 'PPD', 0)")
+        ' The install's settings: the supervisor (user 9999 of system 20) with every menu option, as
+        ' the security program stores it; the servers of BDOpe, BDCxc, BDCnt (PdvPrm) and SKU.
+        Ejecutar("BDSeg", "INSERT INTO SegOpciones VALUES ('999920', 'SUPERVISOR', @p0)", StrDup(28, "1"))
+        Ejecutar("BdPdv", "UPDATE PdvPrm SET PdvPrm_SvrOpe = @p0, PdvPrm_SvrCxc = @p0, PdvPrm_SvrCnt = @p0", "127.0.0.1,1433")
+        Ejecutar(Rfc, "UPDATE RfcParametros SET RfcParametros_InsSku = @p0", "127.0.0.1,1433")
     End Sub
 
     Public Shared ReadOnly Rfc As String = "BDRfc_" & Licencia & "_" & Ano
@@ -52,9 +57,8 @@ End Class
 ''' <summary>
 ''' The main menu (FrmRfc_MenuPrincipal) behind the licence: the Module1 globals its Load sets once
 ''' the licence and database checks pass are set here (server, password, licence, year, user,
-''' connection strings, document folders), then the menu's own routines that follow the checks
-''' run (table checks of ModuleCedis, Carga_Combos, Leer_Parametros), and each menu option is
-''' chosen through its own handler. It works in /V (its SierraDocs is /V/SierraDocs).
+''' connection strings, document folders), then the routines its Load runs after them, in its
+''' order (PreparaMenu), and each menu option is chosen through its own handler. It works in /V (its SierraDocs is /V/SierraDocs).
 ''' </summary>
 Public Class MenuPrincipalTests
     Inherits EnUnidad
@@ -69,6 +73,13 @@ Public Class MenuPrincipalTests
     ''' <summary>The globals FrmRfc_MenuPrincipal's Load leaves set once its checks pass.</summary>
     Friend Shared Sub DetrasDeLaLicencia()
         Module1.mMet = 0
+        Module1.mVecCnx = StrDup(10, "0")
+        ModuleCedis.mBolCedisRfc = False
+        ModuleCedis.mStrCliPubGen = "99999"
+        Module1.mInstPdv = "127.0.0.1,1433"
+        Module1.modSistema = "20"
+        Module1.modAutorizaciones = StrDup(50, "1")
+        Module1.modAutorizacionesDemo = StrDup(50, "0")
         Module1.modAccesoAutorizado = True
         Module1.modSvrSql = "127.0.0.1,1433"
         Module1.modPswSql = "x"
@@ -113,23 +124,123 @@ Public Class MenuPrincipalTests
         Next
     End Sub
 
-    ''' <summary>What the menu's Load runs after its checks, before the user picks an option.</summary>
+    ''' <summary>
+    ''' What FrmRfc_MenuPrincipal's Load runs after its licence, version and user checks, in its
+    ''' order, as installed: the install folder is the one tools/programfiles.sh fills. The
+    ''' checks leave the licence's trial dates in the menu (strFechaPruebaSS); the window's own
+    ''' dressing (status bar, clock, logo, size, title) is left out. Each refusal the Load would
+    ''' show (and close on) is noted in errores.
+    ''' </summary>
     Friend Shared Sub PreparaMenu(menu As FrmRfc_MenuPrincipal, errores As List(Of String))
-        If Not RevisaBdRfcSucSer() Then errores.Add("RevisaBdRfcSucSer")
-        If Not RevisaBdRfcTkt() Then errores.Add("RevisaBdRfcTkt")
-        If Not RevisaBdRfcSucSerLocCredCont() Then errores.Add("RevisaBdRfcSucSerLocCredCont")
+        Environment.SetEnvironmentVariable("programfiles", Sh("sh tools/programfiles.sh '" & Environment.GetEnvironmentVariable("programfiles") & "'", leer:=True))
+        Campo(menu, "strClaveAnos", "0001")
+        Campo(menu, "strFechaPruebaSS", String.Concat(Enumerable.Repeat(Today.ToString("dd/MM/yyyy"), 30)))
+        Dim paso = Sub(rutina As String) Privado(menu, rutina)
+        Dim cadena = Function(servidor As String, bd As String) "Data Source=" & servidor & ";User ID=sa;Password=" & Module1.modPswSql & ";Initial Catalog=" & bd & ";POOLING=FALSE"
+        Dim leer = Function(campo As String) menu.GetType().GetField(campo, BindingFlags.Instance Or BindingFlags.NonPublic).GetValue(menu)
+        Campo(menu, "strUsuarioSistema", Module1.modClaveUsuario & Module1.modSistema)
+        paso("Leer_Opciones")
+        If CInt(leer("intOpc")) = 0 Then errores.Add("No tiene opciones asignadas")
+        Campo(menu, "strVectorOpciones", Module1.modOpciones)
+        paso("Leer_VectorAnos")
+        Module1.modAno = Mid(CStr(leer("strVectorAnos")), 4 * (CInt(Module1.modSistema) - 1) + 1, 4)
+        Privado(menu, "Leer_Instancias", True)
+        If ModuleCedis.mBolCedisRfc Then errores.Add("Cedis")
+        Module1.modstrBDRFC = "BDRfc_" & Module1.modClaveLicencia & "_" & Module1.modAno
+        Module1.modstrcnnBDRFC = cadena(Module1.modSvrSql, Module1.modstrBDRFC)
+        If Mid(CStr(leer("strVectorOpciones")), CInt(leer("intAA")), 1) = "1" Then errores.Add("Año de operación")
         RevisaBdRfc_FgCaj(True)
         ModuleCtaPtr.RevisarPtrSizes()
-        Dim actualiza = CType(menu.GetType().GetField("ActualizaBDRfc", BindingFlags.Instance Or BindingFlags.NonPublic).GetValue(menu), dllActualizaBDRfc.claActBDRfc)
-        If actualiza.AutVerRfc(Module1.modstrcnnBDRFC) Then errores.Add("AutVerRfc")
+        If menu.PruebaConexion_BDRfc("", "", "") <> "" Then errores.Add("PruebaConexion_BDRfc")
+        Module1.modstrBDPdv = "BdPdv"
+        Module1.modstrcnnBDPdv = cadena(Module1.mInstPdv, "BDPdv")
+        paso("PruebaConexion_BDPdv")
+        paso("Leer_InstanciaPdv")
+        ' BDOpe, BDCxc and BDCnt are the licence's of the year (or those mVecLic names) on the
+        ' servers PdvPrm names; one without a server is not connected.
+        Dim base = Function(posicion As Integer, prefijo As String) prefijo & If(Mid(Module1.mVecLic, posicion, 6).Trim = "", Module1.modClaveLicencia, Mid(Module1.mVecLic, posicion, 6).Trim) & "_" & Module1.modAno
+        Module1.modstrBDOpe = base(19, "BDOpe_")
+        Module1.modstrcnnBDOpe = cadena(Module1.mSvrOpe, Module1.modstrBDOpe)
+        Module1.mStrSvrCxc = base(31, "BDCxc_")
+        Module1.modstrBDCxc = Module1.mStrSvrCxc
+        Module1.modstrcnnBDCxc = cadena(Module1.mSvrCxc, Module1.modstrBDCxc)
+        Module1.mStrSvrCnt = base(61, "BDCnt_")
+        Module1.modstrBDCnt = Module1.mStrSvrCnt
+        Module1.modstrcnnBDCnt = cadena(Module1.mSvrCnt, Module1.modstrBDCnt)
+        If String.IsNullOrEmpty(Module1.mSvrOpe) Then Module1.mCnxOpe = 0 Else paso("PruebaConexion_BDOpe")
+        If String.IsNullOrEmpty(Module1.mSvrCxc) Then Module1.mCnxCxc = 0 Else paso("PruebaConexion_BDCxc")
+        If String.IsNullOrEmpty(Module1.mSvrCnt) Then Module1.mCnxCnt = 0 Else paso("PruebaConexion_BDCnt")
+        paso("Leer_Suc")
+        If CType(leer("ActualizaBDRfc"), dllActualizaBDRfc.claActBDRfc).AutVerRfc(Module1.modstrcnnBDRFC) Then errores.Add("AutVerRfc")
         If Not RevisaBdRfcClientesCreditoRango() Then errores.Add("RevisaBdRfcClientesCreditoRango")
         If Not RevisaBdRfc_Cta() Then errores.Add("RevisaBdRfc_Cta")
-        If Not RevisaBdCxC_Dox() Then errores.Add("RevisaBdCxC_Dox")
-        Privado(menu, "Carga_Combos")
-        Privado(menu, "Leer_Parametros")
-        Privado(menu, "Verifica_Version")
+        If Module1.mCnxCxc AndAlso Not RevisaBdCxC_Dox() Then errores.Add("RevisaBdCxC_Dox")
+        paso("Autoriza_Opciones")
+        Module1.strTipo = "E"
+        Module1.strActividad = If(Module1.modCnx = 2, "Entradas", "Entrada")
+        Module1.Registra_seguridad()
+        Module1.modAccesoAutorizado = True
+        Module1.modMesOpe = "01"
+        paso("Carga_Combos")
+        paso("Leer_Parametros")
+        If Mid(Module1.mVecRfc, 56, 1) = "1" Then
+            paso("Actualizar_Periodo")
+            paso("Leer_Parametros")
+        End If
+        Module1.mUseBdPdvVentas = Mid(Module1.mVecRfc, 67, 1) = "1" AndAlso UseBdPdvVentas()
+        Module1.modstrBDSKU = "BdSku"
+        Module1.modstrcnnBDSKU = cadena(Module1.mInsSku, "SKU")
+        paso("PruebaConexion_BDSku")
+        paso("Actualizar_Web")
+        paso("Nombre_Mes")
+        Dim pf = Environment.GetEnvironmentVariable("programfiles")
+        Campo(menu, "strPF2", Environment.GetEnvironmentVariable("processor_architecture"))
+        Campo(menu, "strPF", pf)
+        Module1.mSta = "0"
+        paso("Validar_CarpetaFe")
+        Mid(Module1.mVecRfc, 1, 1) = "1"
+        paso("Grabar_parametros")
+        ' diCrPKI.dll in the drive's Windows\System32, else the install's (the one of the machine's
+        ' word size renamed to it) copied there.
+        Dim unidad = Mid(CurDir(), 1, 2)
+        Dim instalado = pf & "\Sistemas SIERRA\Facturación Rfc\"
+        If Not File.Exists(unidad & "\Windows\System32\diCrPKI.dll") Then
+            Dim propia = If(CStr(leer("strPF2")) = "AMD64", "64", "32")
+            Try
+                Kill(instalado & "diCrPKI" & If(propia = "64", "32", "64") & ".dll")
+            Catch ex As Exception
+            End Try
+            Try
+                Rename(instalado & "diCrPKI" & propia & ".dll", instalado & "diCrPKI.dll")
+            Catch ex As Exception
+            End Try
+            Try
+                FileCopy(instalado & "diCrPKI.dll", unidad & "\Windows\System32\diCrPKI.dll")
+            Catch ex As Exception
+            End Try
+            If Not File.Exists(unidad & "\Windows\System32\diCrPKI.dll") Then errores.Add("Requiere del archivo diCrPKI.dll")
+        End If
+        ' The documents' paths of modCnx 0 are those DetrasDeLaLicencia sets.
+        paso("Validar_CarpetaTrf")
+        paso("Validar_CarpetaPos")
+        paso("Validar_CarpetaBItmaps")
+        menu.lblVer.Text = FileVersionInfo.GetVersionInfo(instalado & "CydaVik.Exe").FileVersion
+        paso("Crear_Carpetas")
+        paso("Verificar_CarpBakAno")
+        paso("Verifica_FactDup")
+        paso("Verifica_CiudadWeb")
+        paso("Verifica_Version")
+        If Not File.Exists(unidad & "\SierraDocs\SocMerc.txt") Then paso("Crear_SocMerc")
+        Campo(menu, "strNombreEmpresa", Module1.modNombreEmpresa)
+        If Mid(Module1.mVecRfc, 61, 1) = "1" Then
+            Module1.mNomEmpXml = Module1.modNombreEmpresa
+        Else
+            paso("Asignar_NomEmpXml")
+            Module1.mNomEmpXml = CStr(leer("strNomEmpXml"))
+        End If
+        Module1.mSoloFac = 0
+        Module1.mStaFac = If(Mid(Module1.mVecRfc, 11, 1) = "1", 0, 1)
         If Not RevisaBdRfcParametros() Then errores.Add("RevisaBdRfcParametros")
-        Privado(menu, "Leer_Parametros")
     End Sub
 
     ''' <summary>
