@@ -882,6 +882,9 @@ Public Class frmRfc_ManDatGrl
             mNumExe = Me.txtNumE.Text.Trim
             mColExe = Me.txtColE.Text.Trim
             mExpEn = Me.txtCiuE.Text.Trim
+            mCiuExe = Me.lblCiuE.Text.Trim
+            mEdoExe = Me.lblEdoE.Text.Trim
+            mPaiExe = Me.lblPaiE.Text.Trim
             mCpExe = Me.txtCpE.Text.Trim
             mMunExe = Me.txtMunE.Text.Trim
             'CEDIS

@@ -162,6 +162,32 @@ Public Class TrabajosCydaVikTests
     End Sub
 
     ''' <summary>
+    ''' FE › Datos generales: a new issuing address (another city) is saved, and the next invoice
+    ''' is stamped and printed with it; its CFDI carries the issuer's name as the menu's start
+    ''' leaves it (the licence's company name without its company type).
+    ''' </summary>
+    <Fact>
+    Public Sub DatosGenerales_LaFacturaSiguienteLosLleva()
+        Preparar()
+        BasesCydaVik.Ejecutar(BasesCydaVik.Rfc, "IF NOT EXISTS (SELECT 1 FROM RfcCiudades WHERE RfcCiudades_ClaveCiudad = '002') INSERT INTO RfcCiudades VALUES ('002', 'GUADALAJARA', 'JALISCO', 'MEXICO')")
+        Using f As New frmRfc_ManDatGrl
+            Abrir(f)
+            f.txtDomE.Text = "AV JUAREZ"
+            f.txtNumE.Text = "200"
+            f.txtColE.Text = "CENTRO"
+            f.txtCiuE.Text = "002"
+            f.txtCpE.Text = "44100"
+            f.txtMunE.Text = "GUADALAJARA"
+            MenuPrincipalTests.Privado(f, "GuardarToolStripButton_Click", f, EventArgs.Empty)
+        End Using
+        Dim factura = FacturarDosConceptos()
+        Assert.Contains("Nombre=""EMPRESA DE PRUEBA""", File.ReadAllText(Directory.GetFiles(Module1.mPathCfd.Replace("\", "/"), "A*.xml").Single()))
+        Dim impreso = File.ReadAllText(Directory.GetFiles(Module1.mPathPdf.Replace("\", "/"), "*.pdf").Single())
+        Assert.Contains("DomExp = AV JUAREZ 200", impreso)
+        Assert.Contains("CiuExp = GUADALAJARA, JALISCO", impreso)
+    End Sub
+
+    ''' <summary>
     ''' Reprinting the invoice finds its XML (named with the folio padded to the digits of the
     ''' parameters) and writes its PDF again.
     ''' </summary>
