@@ -645,7 +645,7 @@ Public Class FrmRfc_MantParametrosCxC
 
     Private Sub BGWCxcDox_DoWork(ByVal sender As System.Object, ByVal e As System.ComponentModel.DoWorkEventArgs) Handles BGWCxcDox.DoWork
         ''---------- Actualiza serie de facturas en CxC ----------''
-        Call Actualizar_FolioEnCxc()
+        Me.Invoke(Sub() Actualizar_FolioEnCxc())
     End Sub
 
     Private Sub BGWCxcDox_ProgressChanged(ByVal sender As System.Object, ByVal e As System.ComponentModel.ProgressChangedEventArgs) Handles BGWCxcDox.ProgressChanged
@@ -1137,7 +1137,7 @@ Public Class FrmRfc_MantParametrosCxC
 
     Private Sub BGWCxcDocRef_DoWork(ByVal sender As System.Object, ByVal e As System.ComponentModel.DoWorkEventArgs) Handles BGWCxcDocRef.DoWork
         ''---------- Actualiza referencias y nombres en CxC ----------''
-        Call Actualizar_RefEnCxcDoc()
+        Me.Invoke(Sub() Actualizar_RefEnCxcDoc())
     End Sub
 
     Private Sub BGWCxcDocRef_ProgressChanged(ByVal sender As System.Object, ByVal e As System.ComponentModel.ProgressChangedEventArgs) Handles BGWCxcDocRef.ProgressChanged

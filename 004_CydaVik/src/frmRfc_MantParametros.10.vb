@@ -347,7 +347,7 @@ Partial Public Class frmRfc_MantParametros
 
     Private Sub BGWCxcDox_DoWork(sender As Object, e As System.ComponentModel.DoWorkEventArgs) Handles BGWCxcDox.DoWork
 
-        Actualizar_FolioEnCxc()
+        Me.Invoke(Sub() Actualizar_FolioEnCxc())
 
     End Sub
 
