@@ -96,7 +96,7 @@ Public Class CatalogosTests
             Dim proceso = CType(f.GetType().GetField("proProc", BindingFlags.Instance Or BindingFlags.NonPublic).GetValue(f), Process)
             Dim documento = proceso.StartInfo.FileName
             Assert.Equal(Environment.GetEnvironmentVariable("programfiles") & "\Sistemas SIERRA\Facturación Rfc\Reps\Ins_ConsultarRfcEnSAT.pdf", documento)
-            Assert.True(Directory.Exists(Path.GetDirectoryName(documento.Replace("\", "/"))), documento)
+            Assert.True(File.Exists(documento.Replace("\", "/")), documento)
         End Using
     End Sub
 
