@@ -293,16 +293,19 @@ Partial Public Class frmKio_Web
     End Sub
 
     ''' <summary>
-    ''' Runs on a pool thread, so it must not touch controls directly. Progress reaches the UI only
-    ''' through ProgressChanged.
+    ''' The job rebinds and moves grdCardex and sets PB1 and the labels, so it runs on the window's
+    ''' thread (Me.Invoke), which the DoEvents loop of IniciaProceso_semanal keeps pumping.
+    ''' Progress reaches the UI through ProgressChanged.
     ''' </summary>
     Private Sub BGWFacSem_DoWork(sender As System.Object, e As System.ComponentModel.DoWorkEventArgs) Handles BGWFacSem.DoWork
 
-        If mUseBdPdvVentas Then
-            Proceso_SemanalV2()
-        Else
-            Proceso_Semanal()
-        End If
+        Me.Invoke(New MethodInvoker(Sub()
+                                        If mUseBdPdvVentas Then
+                                            Proceso_SemanalV2()
+                                        Else
+                                            Proceso_Semanal()
+                                        End If
+                                    End Sub))
 
     End Sub
 

@@ -1,4 +1,3 @@
-Imports System.ComponentModel
 Imports System.IO
 Imports System.Reflection
 Imports Xunit
@@ -288,7 +287,6 @@ Public Class KioWebTrabajosTests
                                                rango.IniciarToolStripButton.PerformClick()
                                            End Sub
         Using f = Abrir()
-            SemanaEnElHiloDeLaVentana(f)
             Dim protegido = BindingFlags.Instance Or BindingFlags.NonPublic
             GetType(Control).GetMethod("OnClick", protegido).Invoke(f.PicCfd, {EventArgs.Empty})
             GetType(Control).GetMethod("OnDoubleClick", protegido).Invoke(f.PicCfd, {EventArgs.Empty})
@@ -302,23 +300,6 @@ Public Class KioWebTrabajosTests
         Dim marcas = Tabla(Bd, "SELECT RfcTkt_Tkt, RfcTkt_Fac FROM RfcTkt ORDER BY RfcTkt_Tkt").Rows.Cast(Of DataRow).Select(Function(r) r(0) & "/" & r(1)).ToArray()
         Assert.Equal({"302/1", "303/1", "402/2", "403/2"}, marcas)
         Assert.Contains(Correos(), Function(c) c.Contains("To: avisos@empresa.mx"))
-    End Sub
-
-    ''' <summary>
-    ''' On Mono (X11) the weekly worker cannot touch the form's controls from a pool thread while the window's
-    ''' thread pumps DoEvents: the hidden grid's cursor (DataGrid.CurrentRowIndex, Total_Pdv) scrolls its window
-    ''' and waits in XIfEvent for an event the window's pump takes (a hang), and PB1, the labels and text boxes
-    ''' it sets are painted by the window's thread at the same time (a SIGSEGV in libgdiplus now and then). The
-    ''' form's worker is replaced by one that hands Proceso_Semanal to the window's thread, reporting as before.
-    ''' </summary>
-    Private Shared Sub SemanaEnElHiloDeLaVentana(f As frmKio_Web)
-        Dim bf = BindingFlags.Instance Or BindingFlags.NonPublic
-        Dim t = GetType(frmKio_Web)
-        Dim trabajador As New BackgroundWorker With {.WorkerReportsProgress = True}
-        AddHandler trabajador.DoWork, Sub() f.Invoke(New Action(Sub() t.GetMethod("Proceso_Semanal", bf).Invoke(f, Nothing)))
-        AddHandler trabajador.ProgressChanged, CType([Delegate].CreateDelegate(GetType(ProgressChangedEventHandler), f, t.GetMethod("BGWFacSem_ProgressChanged", bf)), ProgressChangedEventHandler)
-        AddHandler trabajador.RunWorkerCompleted, CType([Delegate].CreateDelegate(GetType(RunWorkerCompletedEventHandler), f, t.GetMethod("BGWFacSem_RunWorkerCompleted", bf)), RunWorkerCompletedEventHandler)
-        t.GetField("_BGWFacSem", bf).SetValue(f, trabajador)
     End Sub
 
     ''' <summary>The ticket's check digit, weights 1 and 3 over folio and date.</summary>
