@@ -60,15 +60,15 @@ Partial Public Class frmKio_Kiosco
     Private Sub Rango_fecha()
         '
         dtpFecha.MinDate = New System.DateTime(CInt(modAno), 1, 1)
-        ' The whole year is allowed first so the Text assignment below lands inside the range
+        ' The whole year is allowed first so the Value assignment below lands inside the range
         ' before MaxDate is narrowed to today.
         dtpFecha.MaxDate = New System.DateTime(CInt(modAno), 12, 31)
         If modAno = Today.Year Then
-            dtpFecha.Text = Today.ToString
+            dtpFecha.Value = Today.Date
             dtpFecha.MinDate = New System.DateTime(CInt(modAno), 1, 1)
             dtpFecha.MaxDate = Today
         Else
-            dtpFecha.Text = New System.DateTime(CInt(modAno), 12, 31).ToString
+            dtpFecha.Value = New System.DateTime(CInt(modAno), 12, 31)
             dtpFecha.MinDate = New System.DateTime(CInt(modAno), 1, 1)
             dtpFecha.MaxDate = New System.DateTime(CInt(modAno), 12, 31)
         End If
