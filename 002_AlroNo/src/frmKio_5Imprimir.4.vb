@@ -215,9 +215,10 @@ Private Sub frmRfc_FacturaStandard_Load(ByVal sender As Object, ByVal e As Syste
         txtCtaPag.Text = ""
 
         lblEmpresa.Text = modNombreEmpresa
-        ' mintSel is 1-based. A value of 0 maps to -1, which means no selection, and SelectedItem
-        ' is then Nothing.
-        cmbMetPag.SelectedIndex = mintSel - 1
+        ' mintSel is frmKio_4MetPago's code (cash 1, credit card 2, cheque 3, transfer 4, other 5,
+        ' debit 6), mapped to its cmbMetPag item. A value of 0 maps to -1, which means no selection,
+        ' and SelectedItem is then Nothing.
+        cmbMetPag.SelectedIndex = Choose(mintSel + 1, -1, 0, 1, 3, 4, 6, 2)
         mMetPag = cmbMetPag.SelectedItem
 
         txtMetPag.Text = mMetPag
@@ -229,6 +230,8 @@ Private Sub frmRfc_FacturaStandard_Load(ByVal sender As Object, ByVal e As Syste
         Cursor.Current = Cursors.WaitCursor
         ' The tax ID comes prefilled from mCliRfc, so it is validated and looked up right away.
         Proceso_Rfc()
+        ' The address confirmed or changed on frmKio_Email, not the one read with the customer.
+        txtEmail.Text = mCliEma
 
         lblRfc.Text = txtClaveRfc.Text
         lblEma.Text = txtEmail.Text

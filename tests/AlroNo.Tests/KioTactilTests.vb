@@ -195,31 +195,55 @@ Public Class KioTactilTests
     End Function
 
     ''' <summary>
-    ''' Cash payment of a scanned two-item ticket: the CFDI 3.2 is stamped by the connector stand-in,
-    ''' the invoice and its lines are stored, the XML is named by its folio, the PDF is written with
-    ''' the lines, the mail carries PDF and XML, and the closing screen shows.
+    ''' A registered customer's RFC, a changed e-mail ("Modificar e-mail"), a scanned two-item ticket
+    ''' paid by debit card: the invoice screen shows the debit card, the CFDI 3.2 is stamped by the
+    ''' connector stand-in, the invoice and its lines are stored, the XML is named by its folio, the
+    ''' PDF is written with the lines, the mail with PDF and XML goes to the new address, and the
+    ''' closing screen shows.
     ''' </summary>
     <Fact>
-    Public Sub PagoEnEfectivo_TimbraGuardaImprimeYEnvia()
+    Public Sub TicketPagadoConDebito_TimbraGuardaImprimeYEnviaAlCorreoNuevo()
         ServidorSql.Ejecutar(ServidorSql.Bd, "INSERT INTO RfcClientes VALUES ('00001', 'GODE561231GR8', '', 'DIEGO GOMEZ', 'AV VALLARTA', 'AMERICANA', " &
             "'44160', '', '', 'GDL', '', '1', '1', '', 'diego@cliente.example', '200', 'GUADALAJARA', '', '', 'GUADALAJARA', 'JALISCO', 'MEXICO', '', '', '', '', '')")
-        Module1.mCliRfc = "GODE561231GR8"
-        Module1.mSku = Ticket(42)
-        Module1.mintSel = 1
-        Module1.mNum = ""
-        Module1.mMetPagDes = "01"
+        ' The kiosk's payment buttons, which tools/start.sh puts in the documents folder.
+        Sh("cp -rn install/SierraDocs/. " & Trabajo & "/SierraDocs/")
+        Dim pago As String = Nothing
         Dim fin = False
-        Using f As New frmKio_5Imprimir
+        Using f As New frmKio_1Rfc
+            f.Show()
+            Application.DoEvents()
+            f.txtNum.Text = "GODE561231GR8"
             Manejar(Function(actual)
-                        If TypeOf actual Is frmKio_6Fin Then fin = True
-                        Return TypeOf actual Is frmKio_6Fin
-                    End Function,
-                    Sub()
-                        f.Show()
-                        Application.DoEvents()
-                        f.btnImprimir.PerformClick()
-                    End Sub)
+                        If TypeOf actual Is frmKio_2ExhibeRfc Then
+                            Dim c = CType(actual, frmKio_2ExhibeRfc)
+                            c.BeginInvoke(New Action(Sub() c.btnModEmail.PerformClick()))
+                        ElseIf TypeOf actual Is frmKio_Email Then
+                            Dim m = CType(actual, frmKio_Email)
+                            m.txtEmail.Text = "nuevo@cliente.example"
+                            m.BeginInvoke(New Action(Sub() m.btnSiguiente.PerformClick()))
+                        ElseIf TypeOf actual Is frmKio_3Escanear Then
+                            Dim e = CType(actual, frmKio_3Escanear)
+                            e.BeginInvoke(New Action(Sub() e.txtNum.Text = Ticket(42)))
+                        ElseIf TypeOf actual Is frmKio_4MetPago Then
+                            Dim p = CType(actual, frmKio_4MetPago)
+                            p.BeginInvoke(New Action(Sub()
+                                                         p.btnDeb.PerformClick()
+                                                         p.txtNum.Text = "1234"   ' typed: flag 28 hides the keypad
+                                                         p.btnSiguiente.PerformClick()
+                                                     End Sub))
+                        ElseIf TypeOf actual Is frmKio_5Imprimir Then
+                            Dim i = CType(actual, frmKio_5Imprimir)
+                            pago = i.lblMetPago.Text
+                            i.BeginInvoke(New Action(Sub() i.btnImprimir.PerformClick()))
+                        ElseIf TypeOf actual Is frmKio_6Fin Then
+                            fin = True
+                        Else
+                            Return False
+                        End If
+                        Return True
+                    End Function, Sub() f.btnSiguiente.PerformClick())
         End Using
+        Assert.Equal("TARJETA DE DEBITO  1234", pago)
         Assert.Contains("Factura timbrada con exito.", avisos)
         Assert.True(fin)
         Dim nombre = "K00000001 " & Today.ToString("dd-MM-yyyy") & " DIEGO GOMEZ"
@@ -230,12 +254,14 @@ Public Class KioTactilTests
         Assert.Contains("CAFE AMERICA", pdf)
         Assert.Contains("PAN DULCE", pdf)
         Dim correo = File.ReadAllText(Directory.GetFiles(Buzon, "*.eml").Single())
+        Assert.Contains("To: nuevo@cliente.example", correo)
         Assert.Contains(nombre & ".pdf", correo)
         Assert.Contains(nombre & ".xml", correo)
         Using cnn As New SqlConnection(ServidorSql.Cadena(ServidorSql.Bd))
             cnn.Open()
             Assert.Equal(42, CInt(New SqlCommand("SELECT RfcFacturas_FolioNota FROM RfcFacturas WHERE RfcFacturas_Factura = 1 AND RfcFacturas_Uuid <> ''", cnn).ExecuteScalar()))
             Assert.Equal(2, CInt(New SqlCommand("SELECT COUNT(*) FROM RfcCardex WHERE RfcCardex_Factura = 1", cnn).ExecuteScalar()))
+            Assert.Equal("nuevo@cliente.example", CStr(New SqlCommand("SELECT RfcClientes_Email FROM RfcClientes", cnn).ExecuteScalar()).Trim())
         End Using
     End Sub
 
