@@ -562,9 +562,10 @@ Partial Public Class frmKio_Web
                 strPluX = modClaveFacManual
                 strCveSat = mCveSat
                 strUniSat = mUniSat
-                ' The whole ticket becomes one line of quantity 1 priced at the subtotal, e.g. a
-                ' subtotal of 250.00 gives 1 × 250.00 = 250.00.
-                decUniX = decSubTot
+                ' The whole ticket becomes one line of quantity 1 priced at the ticket's amount with
+                ' VAT before its discount (decTotTkt is subtotal + VAT - discount), which the CFDI
+                ' builder splits into net and VAT, e.g. 200.00 + 32.00 gives 1 × 232.00.
+                decUniX = decTotTkt + decDsc
                 decExtX = decUniX
                 decCanX = 1
                 strDesX = strDesConX

@@ -71,11 +71,13 @@ Public Class KioWebTrabajosTests
 
     ''' <summary>
     ''' The issuer's parameters as frmRfc_ManDatGrl stores them: electronic invoicing stamped by the
-    ''' PAC (flags 1, 4, 8), tickets from the SQL POS (flag 53), prices with VAT, the CSD, mail.
+    ''' PAC (flags 1, 4, 8), tickets from the SQL POS (flag 53), prices with VAT, the CSD, mail;
+    ''' with soloConsumo also "Facturar sólo consumo" beside "Facturar" (flag 57 "2").
     ''' </summary>
-    Private Sub Parametros()
+    Private Sub Parametros(soloConsumo As Boolean)
         Dim vec = New String("0"c, 100).ToCharArray()
         For Each i In {1, 4, 8, 53} : vec(i - 1) = "1"c : Next
+        If soloConsumo Then vec(56) = "2"c
         ServidorSql.Ejecutar(Bd, "UPDATE RfcParametros SET RfcParametros_PeriodoMes = @p0, RfcParametros_VecRfc = @p1, RfcParametros_FeSer = 'A', " &
             "RfcParametros_FeRutSel = @p2, RfcParametros_FeSelPsw = '12345678a', RfcParametros_FeRutCer = @p3, RfcParametros_FeNumCer = '30001000000500003416', " &
             "RfcParametros_SvrSmtp = '127.0.0.1', RfcParametros_PtoSmtp = '2525', RfcParametros_SegSmtp = '0', RfcParametros_CveSmtp = 'facturas@empresa.mx', " &
@@ -133,8 +135,8 @@ Public Class KioWebTrabajosTests
     ''' The globals frmKio_Kiosco leaves set once its licence checks pass, then the routines its
     ''' Menu_Principal and Load run after them, on an unshown kiosk.
     ''' </summary>
-    Private Sub DetrasDeLaLicencia()
-        Parametros()
+    Private Sub DetrasDeLaLicencia(Optional soloConsumo As Boolean = False)
+        Parametros(soloConsumo)
         KioWebTests.DetrasDeLaLicencia(Lic, Bd)
         Module1.modAutorizaciones = New String("1"c, 100)
         Module1.modCnx = 0
@@ -191,26 +193,34 @@ Public Class KioWebTrabajosTests
     End Function
 
     ''' <summary>
-    ''' A cash ticket of today is scanned (barcode: branch, folio, MMddyy, check digit), the
-    ''' customer's RFC looked up and "Facturar" pressed: the CFDI is stamped, RfcFacturas and
-    ''' RfcCardex hold it, frmKio_ImpReportes writes its PDF and the customer gets PDF and XML.
+    ''' Shows the kiosk with a cash ticket of today scanned (barcode: branch, folio, MMddyy, check
+    ''' digit) and the customer's RFC looked up, PDF and XML to be mailed.
     ''' </summary>
-    <Fact>
-    Public Sub TicketDelPuntoDeVenta_SeTimbraGuardaImprimeYEnvia()
-        DetrasDeLaLicencia()
+    Private Function TicketEscaneado() As frmKio_Web
         Cliente("00001", "XIQB891116QE4", "BERENICE XIMO QUEZADA", "0", "cliente@correo.mx")
         Dim folio = 123
         Do While Digito(folio.ToString("000000") & Today.ToString("MMddyy")) > 9
             folio += 1
         Loop
         Ticket("BDPdv", 1, folio, Today, "", False)
-        Using f = Abrir()
-            f.txtSku.Text = "001" & folio.ToString("000000") & Today.ToString("MMddyy") & Digito(folio.ToString("000000") & Today.ToString("MMddyy"))
-            Application.DoEvents()
-            f.txtRfc.Text = "XIQB891116QE4"
-            f.btnRfc.PerformClick()
-            f.chkPdf.Checked = True
-            f.chkXml.Checked = True
+        Dim f = Abrir()
+        f.txtSku.Text = "001" & folio.ToString("000000") & Today.ToString("MMddyy") & Digito(folio.ToString("000000") & Today.ToString("MMddyy"))
+        Application.DoEvents()
+        f.txtRfc.Text = "XIQB891116QE4"
+        f.btnRfc.PerformClick()
+        f.chkPdf.Checked = True
+        f.chkXml.Checked = True
+        Return f
+    End Function
+
+    ''' <summary>
+    ''' A scanned cash ticket of today, its customer's RFC looked up and "Facturar" pressed: the CFDI is stamped, RfcFacturas and
+    ''' RfcCardex hold it, frmKio_ImpReportes writes its PDF and the customer gets PDF and XML.
+    ''' </summary>
+    <Fact>
+    Public Sub TicketDelPuntoDeVenta_SeTimbraGuardaImprimeYEnvia()
+        DetrasDeLaLicencia()
+        Using f = TicketEscaneado()
             f.btnFac.PerformClick()
             Application.DoEvents()
         End Using
@@ -227,6 +237,24 @@ Public Class KioWebTrabajosTests
         Assert.Contains("To: cliente@correo.mx", correo)
         Assert.Contains("filename=""" & Path.GetFileName(pdf) & """", correo)
         Assert.Contains("filename=""" & Path.ChangeExtension(Path.GetFileName(pdf), ".xml") & """", correo)
+    End Sub
+
+    ''' <summary>
+    ''' "Facturar sólo consumo" invoices the scanned ticket (prices with VAT) as one line of the
+    ''' kiosk's concept that totals the ticket: 200.00 and 32.00 VAT.
+    ''' </summary>
+    <Fact>
+    Public Sub SoloConsumo_UnaLineaPorElTotalDelTicket()
+        DetrasDeLaLicencia(soloConsumo:=True)
+        Using f = TicketEscaneado()
+            f.btnSoloConsumo.PerformClick()
+            Application.DoEvents()
+        End Using
+
+        Assert.Contains("Timbre autorizado...: Factura timbrada con exito.", avisos)
+        Dim fac = Tabla(Bd, "SELECT RfcFacturas_Subtotal, RfcFacturas_Iva FROM RfcFacturas").Rows.Cast(Of DataRow).Single()
+        Assert.Equal({200D, 32D}, {CDec(fac(0)), CDec(fac(1))})
+        Assert.Equal(1, Tabla(Bd, "SELECT * FROM RfcCardex").Rows.Count)
     End Sub
 
     ''' <summary>
