@@ -294,18 +294,20 @@ Partial Public Class frmKio_Web
 
     ''' <summary>
     ''' The job rebinds and moves grdCardex and sets PB1 and the labels, so it runs on the window's
-    ''' thread (Me.Invoke), which the DoEvents loop of IniciaProceso_semanal keeps pumping.
+    ''' thread, which the DoEvents loop of IniciaProceso_semanal keeps pumping. It is sent there
+    ''' through grdCardex, as ActualizarGrid does: the unattended run starts in the Load, while
+    ''' the form's own window is still being made, when Me.Invoke would run it on this thread.
     ''' Progress reaches the UI through ProgressChanged.
     ''' </summary>
     Private Sub BGWFacSem_DoWork(sender As System.Object, e As System.ComponentModel.DoWorkEventArgs) Handles BGWFacSem.DoWork
 
-        Me.Invoke(New MethodInvoker(Sub()
-                                        If mUseBdPdvVentas Then
-                                            Proceso_SemanalV2()
-                                        Else
-                                            Proceso_Semanal()
-                                        End If
-                                    End Sub))
+        grdCardex.Invoke(New MethodInvoker(Sub()
+                                               If mUseBdPdvVentas Then
+                                                   Proceso_SemanalV2()
+                                               Else
+                                                   Proceso_Semanal()
+                                               End If
+                                           End Sub))
 
     End Sub
 
