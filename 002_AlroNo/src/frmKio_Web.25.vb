@@ -293,16 +293,21 @@ Partial Public Class frmKio_Web
     End Sub
 
     ''' <summary>
-    ''' Runs on a pool thread, so it must not touch controls directly. Progress reaches the UI only
-    ''' through ProgressChanged.
+    ''' The job rebinds and moves grdCardex and sets PB1 and the labels, so it runs on the window's
+    ''' thread, which the DoEvents loop of IniciaProceso_semanal keeps pumping. It is sent there
+    ''' through grdCardex, as ActualizarGrid does: the unattended run starts in the Load, while
+    ''' the form's own window is still being made, when Me.Invoke would run it on this thread.
+    ''' Progress reaches the UI through ProgressChanged.
     ''' </summary>
     Private Sub BGWFacSem_DoWork(sender As System.Object, e As System.ComponentModel.DoWorkEventArgs) Handles BGWFacSem.DoWork
 
-        If mUseBdPdvVentas Then
-            Proceso_SemanalV2()
-        Else
-            Proceso_Semanal()
-        End If
+        grdCardex.Invoke(New MethodInvoker(Sub()
+                                               If mUseBdPdvVentas Then
+                                                   Proceso_SemanalV2()
+                                               Else
+                                                   Proceso_Semanal()
+                                               End If
+                                           End Sub))
 
     End Sub
 
