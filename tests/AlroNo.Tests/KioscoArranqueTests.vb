@@ -7,7 +7,7 @@ Imports AlroNo
 ''' The start form frmKio_Kiosco once its licence checks pass (here they refuse: KioscoLicenciaTests):
 ''' the globals Menu_Principal has set when Autoriza_Licencia passes, its steps after it and then
 ''' the Load's own steps after Menu_Principal, in order, on the kiosk form the program creates. It
-''' works in /K with the install folder tools/programfiles.sh fills under /K/pf, the instance files
+''' works in /K with the install folder tools/programfiles.sh fills (EnUnidad), the instance files
 ''' RfcCnf writes and BDSeg made from db/BDSeg.sql.
 ''' </summary>
 Public Class KioscoArranqueTests
@@ -19,7 +19,6 @@ Public Class KioscoArranqueTests
 
     Public Sub New(servidor As ServidorSql)
         MyBase.New(Trabajo)
-        Environment.SetEnvironmentVariable("programfiles", Sh("sh tools/programfiles.sh " & Trabajo & "/pf", leer:=True))
         File.WriteAllText(Trabajo & "/SierraDocs/InstPdv.txt", "127.0.0.1,1433")
         File.WriteAllText(Trabajo & "/SierraDocs/InstLoc.txt", "127.0.0.1,1433")
         ServidorSql.Ejecutar("master", "IF DB_ID('BDSeg') IS NOT NULL DROP DATABASE BDSeg")
