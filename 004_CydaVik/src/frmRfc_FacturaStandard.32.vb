@@ -489,7 +489,7 @@ END;"
     ''' <summary>
     ''' AyudaComoVerificarRfcEnSATToolStripMenuItem_Click
     ''' </summary>
-    Private Sub AyudaComoVerificarRfcEnSATToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub AyudaComoVerificarRfcEnSATToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles AyudaComoVerificarRfcEnSATToolStripMenuItem1.Click
         strPdf = strPF & strDirSie & strDirFac & "\Ins_ConsultarRfcEnSAT.pdf"
         Try
             proProc = New Process
@@ -560,7 +560,7 @@ END;"
     ''' <summary>
     ''' VerificarConexiónAInternetToolStripMenuItem_Click
     ''' </summary>
-    Private Sub VerificarConexiónAInternetToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub VerificarConexiónAInternetToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles VerificarConexiónAinternetToolStripMenuItem1.Click
         Cursor.Current = Cursors.WaitCursor
         strPdf = strPF & strDirUti & "\SieCxi.exe"
         Try

@@ -17,7 +17,7 @@ Partial Public Class frmRfc_FacturaStandard
     Inherits System.Windows.Forms.Form
 
 
-    Private Sub VerificarXMLToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub VerificarXMLToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles VerificarXMLToolStripMenuItem1.Click
         Cursor.Current = Cursors.WaitCursor
         Dim frmRfc_ConsultarSpei As New frmRfc_ConsultarSpei
         frmRfc_ConsultarSpei.ShowDialog()

@@ -469,7 +469,7 @@ Partial Public Class frmRfc_MantParametros
 
     End Sub
 
-    Private Sub Button1_Click(sender As System.Object, e As System.EventArgs)
+    Private Sub Button1_Click(sender As System.Object, e As System.EventArgs) Handles btnAceptar.Click
         If txtCli1.Text = "" Then
             Beep()
             MessageBox.Show("Asignar número al emisor.", "No autorizado.", MessageBoxButtons.OK, MessageBoxIcon.Warning)
@@ -612,7 +612,7 @@ Partial Public Class frmRfc_MantParametros
 
     End Sub
 
-    Private Sub Button1_Click_1(sender As System.Object, e As System.EventArgs)
+    Private Sub Button1_Click_1(sender As System.Object, e As System.EventArgs) Handles Button1.Click
         GroupBox17.Visible = False
     End Sub
 

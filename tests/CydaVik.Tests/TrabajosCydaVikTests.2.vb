@@ -1,0 +1,86 @@
+Imports System.IO
+Imports System.Reflection
+Imports Xunit
+Imports CydaVik
+
+''' <summary>
+''' Menu items and toolbar buttons of the screens the menu opens, each clicked on its own form as
+''' a user clicks it, and the receipt's SPEI pick and exchange rate; behind the licence and with the
+''' helpers of TrabajosCydaVikTests.vb (Preparar, Tecla, the stamped invoice and receipt).
+''' </summary>
+Partial Public Class TrabajosCydaVikTests
+
+    ''' <summary>Runs accion (a click that opens a modal window) while a timer hands each window
+    ''' that opens, other than the forms under test, to paso; a window paso drives (True) joins the
+    ''' forms under test, and the others are answered as cerrador answers them.</summary>
+    Private Sub Conduciendo(paso As Func(Of Form, Boolean), accion As Action)
+        cerrador.Stop()
+        Using conductor As New Timer With {.Interval = 100}
+            AddHandler conductor.Tick,
+                Sub()
+                    For Each abierta In Application.OpenForms.Cast(Of Form)().Where(Function(a) a.Visible AndAlso Not formas.Contains(a)).ToList()
+                        If paso(abierta) Then formas.Add(abierta)
+                    Next
+                    Contestar()
+                End Sub
+            conductor.Start()
+            accion()
+        End Using
+        cerrador.Start()
+    End Sub
+
+    ''' <summary>
+    ''' Altas › Facturar, toolbar MasOpciones: Validar › Ayuda tries the help PDF of the install
+    ''' folder's Reps and Verificar › Conexión a internet the utilities' SieCxi.exe (neither is
+    ''' installed here: the program's own message), and Verificar › XML opens the SPEI query.
+    ''' </summary>
+    <Fact>
+    Public Sub Facturar_MasOpciones_AyudaConexionYXml()
+        Preparar()
+        Dim archivo = GetType(frmRfc_FacturaStandard).GetField("strPdf", BindingFlags.Instance Or BindingFlags.NonPublic)
+        Using f As New frmRfc_FacturaStandard
+            Abrir(f)
+            f.AyudaComoVerificarRfcEnSATToolStripMenuItem1.PerformClick()
+            Assert.EndsWith("\Facturación Rfc\Reps\Ins_ConsultarRfcEnSAT.pdf", CStr(archivo.GetValue(f)))
+            f.VerificarConexiónAinternetToolStripMenuItem1.PerformClick()
+            Assert.EndsWith("\Utilerias SIERRA\Utilerias de Base de Datos SQL\SieCxi.exe", CStr(archivo.GetValue(f)))
+            Assert.Equal(2, avisos.Where(Function(a) a.Contains("Cannot find the specified file")).Count)
+            f.VerificarXMLToolStripMenuItem1.PerformClick()
+        End Using
+        Assert.Contains(avisos, Function(a) a.StartsWith("frmRfc_ConsultarSpei"))
+    End Sub
+
+    ''' <summary>
+    ''' Parámetros › Sólo personal autorizado: after its password, the "Cambiar clave" group
+    ''' refuses the same number and then moves client 00003 and its invoice to number 00004;
+    ''' its other button hides the group.
+    ''' </summary>
+    <Fact>
+    Public Sub Parametros_CambiarClave_MueveElClienteYSusFacturas()
+        Preparar()
+        BasesCydaVik.Ejecutar(BasesCydaVik.Rfc, "INSERT INTO RfcClientes (RfcClientes_Cli, RfcClientes_ClaveRfc, RfcClientes_Nombre, RfcClientes_ClaveCiudad) VALUES ('00003', 'AAA010101AAA', 'OTRO CLIENTE', '001')")
+        BasesCydaVik.Ejecutar(BasesCydaVik.Rfc, "INSERT INTO RfcFacturas (RfcFacturas_Factura, RfcFacturas_Rfc, RfcFacturas_Fecha, RfcFacturas_Cli, RfcFacturas_Tip, RfcFacturas_StatusFac) VALUES (950, 'AAA010101AAA', @p0, '00003', 'F', '1')", Today)
+        Dim clave = (Now.Year + Now.Month + Now.Day + 1991).ToString()
+        Using f As New frmRfc_MantParametros
+            Abrir(f)
+            Conduciendo(Function(v)
+                            If v.Text = "Clave de acceso..." Then v.Controls.OfType(Of TextBox)().Single().Text = clave
+                            Return False
+                        End Function, Sub() f.SóloPersonalAutorizadoDeSierraToolStripMenuItem.PerformClick())
+            Assert.True(f.GroupBox17.Visible, String.Join(vbLf, avisos))
+            f.txtCli1.Text = "00003"
+            f.txtCli2.Text = "00003"
+            f.btnAceptar.PerformClick()
+            Assert.Contains("Es el mismo número.", avisos)
+            f.txtCli2.Text = "00004"
+            f.btnAceptar.PerformClick()
+            f.Button1.PerformClick()
+            Assert.False(f.GroupBox17.Visible)
+        End Using
+        Assert.Equal("AAA010101AAA", CStr(Valor("SELECT RfcClientes_ClaveRfc FROM RfcClientes WHERE RfcClientes_Cli = '00004'")).Trim)
+        Assert.Equal(0, CInt(Valor("SELECT COUNT(*) FROM RfcClientes WHERE RfcClientes_Cli = '00003'")))
+        Assert.Equal("00004", CStr(Valor("SELECT RfcFacturas_Cli FROM RfcFacturas WHERE RfcFacturas_Factura = 950")).Trim)
+    End Sub
+
+
+End Class
