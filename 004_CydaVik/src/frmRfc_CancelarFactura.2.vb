@@ -91,6 +91,22 @@ Partial Public Class frmRfc_CancelarFactura
 
     End Sub
 
+    Private Sub CancelarRepToolStripButton1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles CancelarRepToolStripButton1.Click
+        Cursor.Current = Cursors.WaitCursor
+        Dim frmModalPdsAlta As New frmRfc_CanRecElePag
+        frmModalPdsAlta.ShowDialog()
+        frmModalPdsAlta.Dispose()
+        Cursor.Current = Cursors.Default
+    End Sub
+
+    Private Sub AuditoriaToolStripButton1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles AuditoriaToolStripButton1.Click
+        Cursor.Current = Cursors.WaitCursor
+        Dim frmModalPdsAlta As New frmRfc_AuditoriaCanc
+        frmModalPdsAlta.ShowDialog()
+        frmModalPdsAlta.Dispose()
+        Cursor.Current = Cursors.Default
+    End Sub
+
     Private Sub ImprimirToolStripButton_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ImprimirToolStripButton.Click
         modRep = 3
         'Reporte de Factura cancelada

@@ -82,5 +82,67 @@ Partial Public Class TrabajosCydaVikTests
         Assert.Equal("00004", CStr(Valor("SELECT RfcFacturas_Cli FROM RfcFacturas WHERE RfcFacturas_Factura = 950")).Trim)
     End Sub
 
+    ''' <summary>
+    ''' Mantenimiento › Cancelar, button "Cancelar recibo electrónico de pago": its form cancels
+    ''' the stamped receipt at the PAC (the SAT service reports it cancelled), marks it in RfcDocPag
+    ''' and removes the lines of the invoices it paid.
+    ''' </summary>
+    <Fact>
+    Public Sub Cancelar_BotonRecibo_CancelaElReciboTimbrado()
+        Preparar()
+        Dim folio = ReciboDosFacturas()
+        Dim uuid = CStr(Valor("SELECT RfcDocPag_Uuid FROM RfcDocPag WHERE RfcDocPag_Fol = @p0", folio)).Trim
+        Using f As New frmRfc_CancelarFactura
+            Abrir(f)
+            Conduciendo(Function(v)
+                            Dim c = TryCast(v, frmRfc_CanRecElePag)
+                            If c Is Nothing Then Return False
+                            ' Cancelar asks and answers in message boxes, so it is clicked outside this tick.
+                            c.BeginInvoke(Sub()
+                                              Tecla(c, "txtFactura", folio.ToString)
+                                              c.CancelarToolStripButton.PerformClick()
+                                              c.Close()
+                                          End Sub)
+                            Return True
+                        End Function, Sub() f.CancelarRepToolStripButton1.PerformClick())
+        End Using
+        Dim mensajes = String.Join(vbLf, avisos)
+        Assert.True(avisos.Contains("Recibo electrónico de pago cancelado con exito."), mensajes)
+        Dim acuse = New ValidarXml.ConsultaCFDIServiceClient().Consulta("?re=" & RfcEmisor & "&rr=XAXX010101000&tt=0&id=" & uuid)
+        Assert.Equal("Cancelado", acuse.Estado)
+        Assert.Equal("C A N C E L A D A", CStr(Valor("SELECT RfcDocPag_Des FROM RfcDocPag WHERE RfcDocPag_Fol = @p0", folio)).Trim)
+        Assert.Equal(0, CInt(Valor("SELECT COUNT(*) FROM RfcCdxPag WHERE RfcCdxPag_Fol = @p0", folio)))
+    End Sub
+
+    ''' <summary>
+    ''' Mantenimiento › Cancelar, button "Auditoria de Cancelaciones": an invoice stamped at the PAC
+    ''' whose answer was lost (the folio registered "NO TIMBRADA", type Z) and then cancelled by
+    ''' the PAC audit is listed.
+    ''' </summary>
+    <Fact>
+    Public Sub Cancelar_BotonAuditoria_ListaLaCancelacion()
+        Preparar()
+        Dim factura = FacturarDosConceptos()
+        BasesCydaVik.Ejecutar(BasesCydaVik.Rfc, "UPDATE RfcFacturas SET RfcFacturas_Rfc = 'NO TIMBRADA', RfcFacturas_Tip = 'Z', RfcFacturas_Uuid = NULL WHERE RfcFacturas_Factura = @p0", factura)
+        Using a As New frmRfc_AuditoriaFacSat
+            Abrir(a)
+            a.cmbMes.SelectedIndex = Today.Month - 1
+            Privado(a, "btnAudit_Click", a, EventArgs.Empty)
+            Privado(a, "btnCanc_Click", a, EventArgs.Empty)
+        End Using
+        Dim filas As New List(Of String)
+        Using f As New frmRfc_CancelarFactura
+            Abrir(f)
+            Conduciendo(Function(v)
+                            Dim l = TryCast(v, frmRfc_AuditoriaCanc)
+                            If l Is Nothing Then Return False
+                            filas.AddRange(CType(l.dgvCancelaciones.DataSource, DataTable).Rows.Cast(Of DataRow)().Select(Function(r) r("serie_fac").ToString & r("folio_fac").ToString))
+                            l.Close()
+                            Return True
+                        End Function, Sub() f.AuditoriaToolStripButton1.PerformClick())
+        End Using
+        Assert.True(filas.SequenceEqual({"A" & factura}), String.Join(vbLf, filas.Concat(avisos)))
+    End Sub
+
 
 End Class
