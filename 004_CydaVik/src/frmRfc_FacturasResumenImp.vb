@@ -766,6 +766,22 @@ Public Class frmRfc_FacturasResumenImp
         End If
     End Sub
 
+    Private Sub ConsultarEventosToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ConsultarEventosToolStripMenuItem.Click
+        Cursor.Current = Cursors.WaitCursor
+
+        Dim frm As New frmRfc_ConsultarEventos
+        frm.ShowDialog()
+        frm.Dispose()
+
+        If mEve = "" Then
+            txtLoc.Focus()
+        Else
+            txtLoc.Text = mEve
+            strLocEveX = mEve
+        End If
+        Cursor.Current = Cursors.Default
+    End Sub
+
     Public Sub ReadXmlFromFolder()
         ' This is only the dialog's starting folder; the user may pick any folder, and the drive's root is used
         ' when this one does not exist.

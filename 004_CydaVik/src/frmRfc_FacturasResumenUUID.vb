@@ -991,6 +991,22 @@ Public Class frmRfc_FacturasResumenUUID
         Procesa_grid()
     End Sub
 
+    Private Sub ConsultarEventosToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ConsultarEventosToolStripMenuItem.Click
+        Cursor.Current = Cursors.WaitCursor
+
+        Dim frm As New frmRfc_ConsultarEventos
+        frm.ShowDialog()
+        frm.Dispose()
+
+        If mEve = "" Then
+            txtLoc.Focus()
+        Else
+            txtLoc.Text = mEve
+            strLocEveX = mEve
+        End If
+        Cursor.Current = Cursors.Default
+    End Sub
+
     Private Sub ClientesToolStripButton_Click(sender As System.Object, e As System.EventArgs) Handles ClientesToolStripButton.Click
         Proceso_consultaClientes()
     End Sub

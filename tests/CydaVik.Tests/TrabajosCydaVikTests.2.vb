@@ -144,5 +144,33 @@ Partial Public Class TrabajosCydaVikTests
         Assert.True(filas.SequenceEqual({"A" & factura}), String.Join(vbLf, filas.Concat(avisos)))
     End Sub
 
+    ''' <summary>
+    ''' Reportes › Detalle impuestos and › Resumen por UUID: "Consultar Eventos" on the location box
+    ''' puts the event picked in frmRfc_ConsultarEventos there.
+    ''' </summary>
+    <Fact>
+    Public Sub Resumenes_ConsultarEventos_PonenElEventoElegido()
+        Preparar()
+        BasesCydaVik.Ejecutar(BasesCydaVik.Rfc, "DELETE FROM RfcEve; INSERT INTO RfcEve VALUES ('7', @p0, '7', 'BODA')", Today)
+        Dim elegir = Function(f As Form, menu As ToolStripMenuItem, lugar As TextBox) As String
+                         Abrir(f)
+                         Conduciendo(Function(v)
+                                         Dim c = TryCast(v, frmRfc_ConsultarEventos)
+                                         If c Is Nothing Then Return False
+                                         Dim asa = c.grdConceptos.Handle
+                                         c.grdConceptos.CurrentRowIndex = 0
+                                         c.InsertarToolStripButton.PerformClick()
+                                         Return True
+                                     End Function, Sub() menu.PerformClick())
+                         Return lugar.Text
+                     End Function
+        Using f As New frmRfc_FacturasResumenImp
+            Assert.Equal("7", elegir(f, f.ConsultarEventosToolStripMenuItem, f.txtLoc))
+        End Using
+        Using f As New frmRfc_FacturasResumenUUID
+            Assert.Equal("7", elegir(f, f.ConsultarEventosToolStripMenuItem, f.txtLoc))
+        End Using
+    End Sub
+
 
 End Class
