@@ -528,6 +528,9 @@ Public Class frmRfc_ConsultarSpei
         mstrCtaRec = davCdx.Item(grdCdx.CurrentRowIndex).Item("aCtaRec")
         mstrTipCtaRec = davCdx.Item(grdCdx.CurrentRowIndex).Item("aTipCtaRec")
         mstrCon = davCdx.Item(grdCdx.CurrentRowIndex).Item("aCon")
+        mstrCerPag = davCdx.Item(grdCdx.CurrentRowIndex).Item("aCerPag")
+        mstrCadPag = davCdx.Item(grdCdx.CurrentRowIndex).Item("aCadPag")
+        mstrSelPag = davCdx.Item(grdCdx.CurrentRowIndex).Item("aSelPag")
 
     End Sub
 
@@ -836,6 +839,9 @@ Public Class frmRfc_ConsultarSpei
             dr.Item("aTipCtaEmi") = mstrTipCtaEmi
             dr.Item("aTipCtaRec") = mstrTipCtaRec
             dr.Item("aCon") = mstrCon
+            dr.Item("aCerPag") = mstrCerPag
+            dr.Item("aCadPag") = mstrCadPag
+            dr.Item("aSelPag") = mstrSelPag
             dr.EndEdit()
         Catch exc As Exception
             MessageBox.Show(exc.Message.ToString)
@@ -850,7 +856,7 @@ Public Class frmRfc_ConsultarSpei
             cnnBDCnt.Open()
 
             ' The query has no FROM, so it returns exactly one row of '-' values. Its only job is
-            ' to give tabCdx its sixteen string columns. Every column that the grid, the filters
+            ' to give tabCdx its nineteen string columns. Every column that the grid, the filters
             ' and Registrar_EnGrid use must be listed here.
             strCdx = "SELECT '-' AS aSpei, " & _
                     "'-' AS aFec, " & _
@@ -867,7 +873,10 @@ Public Class frmRfc_ConsultarSpei
                     "'-' AS aArc, " & _
                     "'-' AS aTipCtaEmi, " & _
                     "'-' AS aTipCtaRec, " & _
-                    "'-' AS aCon"
+                    "'-' AS aCon, " & _
+                    "'-' AS aCerPag, " & _
+                    "'-' AS aCadPag, " & _
+                    "'-' AS aSelPag"
 
             dapCdx.SelectCommand = New SqlClient.SqlCommand(strCdx, cnnBDCnt)
 

@@ -188,11 +188,11 @@ Partial Public Class frmRfc_RecElePago
                 frmSpei.Dispose()
 
                 ' The lookup results are copied only when the lookup was not cancelled and the
-                ' emitter RFC on screen matches the customer RFC.
+                ' picked emitter RFC matches the customer RFC.
                 If mBolSalir = False Then
-                    If txtRfcBcoEmi.Text <> mCliRfc Then
+                    If mstrRfcEmi <> mCliRfc Then
                         Beep()
-                        MessageBox.Show("El Rfc " & mCliRfc & " es diferente al seleccionado " & txtRfcBcoEmi.Text, "No autorizado...", MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
+                        MessageBox.Show("El Rfc " & mCliRfc & " es diferente al seleccionado " & mstrRfcEmi, "No autorizado...", MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
                         ' Leaving here skips enabling txtFac, so after a mismatch the invoice box
                         ' keeps its previous state.
                         Exit Sub

@@ -172,5 +172,49 @@ Partial Public Class TrabajosCydaVikTests
         End Using
     End Sub
 
+    ''' <summary>
+    ''' Facturar › Recibo, a transfer with its SPEI receipt: the SPEI of another RFC is refused with
+    ''' the code's message, and the client's own fills the receipt's operation and bank data.
+    ''' </summary>
+    <Fact>
+    Public Sub ReciboDePago_Spei_ElDelClienteLlenaElRecibo()
+        Preparar()
+        Dim carpeta = Trabajo & "/SierraDocs/FE/Spei/Cfd/" & BasesCydaVik.Ano
+        Directory.CreateDirectory(carpeta)
+        For Each spei In {({"111", "BBB010101BBB"}), ({"222", "XAXX010101000"})}
+            File.WriteAllText(carpeta & "/CEP" & spei(0) & ".XML",
+                "<SPEI_Tercero FechaOperacion=""" & Today.ToString("yyyy-MM-dd") & """ Hora=""10:15:00"" ClaveSPEI=""" & spei(0) & """ sello=""SELLO"" numeroCertificado=""00001000000400000001"" cadenaCDA=""||1|" & spei(0) & "||"">" &
+                "<Beneficiario BancoReceptor=""BANAMEX"" Nombre=""EMPRESA DE PRUEBA"" TipoCuenta=""40"" Cuenta=""002180000000000001"" RFC=""" & RfcEmisor & """ Concepto=""PAGO FACTURA 900"" IVA=""0.00"" MontoPago=""66.00""/>" &
+                "<Ordenante BancoEmisor=""BBVA MEXICO"" Nombre=""CLIENTE"" TipoCuenta=""40"" Cuenta=""012180000000000002"" RFC=""" & spei(1) & """/></SPEI_Tercero>")
+        Next
+        Using f As New frmRfc_RecElePago
+            Abrir(f)
+            Tecla(f, "txtCli", "00001")
+            f.txtImp.Text = "66.00"
+            f.cmbForPag.SelectedIndex = f.cmbForPag.Items.IndexOf("03 Transferencia electrónica de fondos")
+            For Each clave In {"111", "222"}
+                Conduciendo(Function(v)
+                                Dim c = TryCast(v, frmRfc_ConsultarSpei)
+                                If c Is Nothing Then Return False
+                                c.txtSpei.Text = clave
+                                Dim asa = c.grdCdx.Handle
+                                c.grdCdx.CurrentRowIndex = 0
+                                Privado(c, "grdCdx_Click", c.grdCdx, EventArgs.Empty)
+                                c.InsertarToolStripButton.PerformClick()
+                                Return True
+                            End Function, Sub() f.cmbTipCadPag.SelectedIndex = 1)
+                If clave = "111" Then
+                    Assert.Contains("El Rfc XAXX010101000 es diferente al seleccionado BBB010101BBB", avisos)
+                    Assert.Equal("", f.txtNumOpe.Text)
+                End If
+                f.cmbTipCadPag.SelectedIndex = 0
+            Next
+            Assert.Equal("222", f.txtNumOpe.Text)
+            Assert.Equal("XAXX010101000|BBVA MEXICO|012180000000000002|BANAMEX", String.Join("|", f.txtRfcBcoEmi.Text, f.txtNomBcoEmi.Text, f.txtCtaBcoEmi.Text, f.txtNomBcoRec.Text))
+            Assert.Equal("||1|222||", f.txtCadPag.Text)
+            Assert.Equal(66D, CDec(f.txtImp.Text))
+        End Using
+    End Sub
+
 
 End Class
