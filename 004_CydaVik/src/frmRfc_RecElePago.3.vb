@@ -7,6 +7,12 @@ Partial Public Class frmRfc_RecElePago
 
     Public Sub CreaCFDIComplementoPagos40_XMLWriter()
         Dim blnCFDI40 As Boolean = True
+        If cmbMon.SelectedIndex = 1 Then
+            mTipCam = CDec(Format(CDec(txtTca.Text), "#0.000000").ToString)
+        Else
+            mTipCam = CDec("1")
+        End If
+        decTca = mTipCam
         ' Runs before the writer opens; intFolio is read for the Folio attribute.
         Call Genera_Folio()
 

@@ -216,5 +216,33 @@ Partial Public Class TrabajosCydaVikTests
         End Using
     End Sub
 
+    ''' <summary>
+    ''' Facturar › Recibo in dollars: a receipt of a USD invoice at the rate typed in the receipt
+    ''' (17.255) is stamped with that rate (TipoCambioP) and stored with it.
+    ''' </summary>
+    <Fact>
+    Public Sub ReciboDePago_Dolares_SeTimbraASuTipoDeCambio()
+        Preparar()
+        BasesCydaVik.Ejecutar(BasesCydaVik.Rfc, "INSERT INTO RfcFacturas (RfcFacturas_Factura, RfcFacturas_Rfc, RfcFacturas_Fecha, RfcFacturas_Subtotal, RfcFacturas_Iva, RfcFacturas_Propina, RfcFacturas_RetIva, RfcFacturas_RetIsr, RfcFacturas_StatusFac, RfcFacturas_Tip, RfcFacturas_Cli, RfcFacturas_FeSer, RfcFacturas_IepNet, RfcFacturas_Uuid, RfcFacturas_TipSis, RfcFacturas_FeAdu, RfcFacturas_Mon, RfcFacturas_Tca) VALUES (903, 'XAXX010101000', @p0, 100, 16, 0, 0, 0, '1', 'F', '00001', 'A', 0, 'UUID-903', '0', 'PPD', '1', 17)", Today)
+        Dim folio = CInt(Valor("SELECT RfcParametros_FolPag FROM RfcParametros")) + 1
+        Using f As New frmRfc_RecElePago
+            Abrir(f)
+            Tecla(f, "txtCli", "00001")
+            f.cmbForPag.SelectedIndex = f.cmbForPag.Items.IndexOf("01 Efectivo")
+            f.cmbMon.SelectedIndex = 1
+            f.txtTca.Text = "17.255"
+            Tecla(f, "txtFac", "903")
+            Tecla(f, "txtPago", "116")
+            f.txtImp.Text = "116.00"
+            f.txtNumOpe.Text = "1"
+            f.txtCon.Text = "PAGO EN DOLARES"
+            Privado(f, "ImprimirToolStripButton_Click", f, EventArgs.Empty)
+        End Using
+        Assert.True(folio = CInt(Valor("SELECT RfcParametros_FolPag FROM RfcParametros")), String.Join(vbLf, avisos))
+        Dim xml = File.ReadAllText(Directory.GetFiles(Module1.mPathCfdRe.Replace("\", "/"), "A*.xml").Single())
+        Assert.Contains("TipoCambioP=""17.2550""", xml)
+        Assert.Contains("MonedaP=""USD""", xml)
+        Assert.Equal(17.255D, CDec(Valor("SELECT RfcDocPag_Tca FROM RfcDocPag WHERE RfcDocPag_Fol = @p0", folio)))
+    End Sub
 
 End Class
