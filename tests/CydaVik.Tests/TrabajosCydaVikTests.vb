@@ -506,9 +506,15 @@ Public Class TrabajosCydaVikTests
         Dim anterior = CInt(Valor("SELECT ISNULL(MAX(RfcFacturas_Factura), 0) FROM RfcFacturas WHERE RfcFacturas_Cli = '99999'"))
         Dim cajeros As New List(Of String)
         cerrador.Stop()
+        ' Mono keeps a timer started on a thread without a message queue aside until a window is
+        ' activated, which may not happen: the queue is made first.
+        Application.DoEvents()
         Using conductor As New Timer With {.Interval = 100}
             AddHandler conductor.Tick,
                 Sub()
+                    ' Dialogo starts the closer; this timer answers in its place, or the closer may
+                    ' take the calculation's window for a message box before this timer has it.
+                    cerrador.Stop()
                     Dim c = Application.OpenForms.OfType(Of frmRfc_CalcVtaPdv)().FirstOrDefault()
                     If c IsNot Nothing AndAlso c.Visible AndAlso Not formas.Contains(c) Then
                         formas.Add(c)
