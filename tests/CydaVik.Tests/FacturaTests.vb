@@ -18,7 +18,7 @@ Public Class FacturaTests
     Private Const Buzon As String = "/tmp/cydavik-factura-smtp"
 
     Public Sub New(bases As BasesCydaVik)
-        MyBase.New(Trabajo)
+        MyBase.New(Trabajo, nueva:=True)   ' the job tests before it leave their invoices in /V
     End Sub
 
     ''' <summary>
