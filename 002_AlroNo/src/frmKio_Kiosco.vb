@@ -534,7 +534,7 @@ Partial Public Class frmKio_Kiosco
     ''' created for it.
     ''' </summary>
     Private ctrlMenu() As System.Windows.Forms.MenuItem
-    Private intAA As Integer
+    Private intAA As Integer = 29   ' the option after the menu's 28, as 004's FrmRfc_MenuPrincipal sets it; 0 made Menu_Principal's Mid throw
     Private strUrl As String
     Private strPathFs As String
     Private strPathTrfRfc As String

@@ -81,6 +81,7 @@ Public Class KioscoArranqueTests
         Assert.True(ModuleCedis.RevisaBdRfcClientesCreditoRango())
         Assert.True(ModuleCedis.RevisaBdRfcParametros())
         Module1.modSistema = "41"
+        Assert.Equal("1", Mid(CStr(Valor(k, "strVectorOpciones")), CInt(Valor(k, "intAA")), 1))
         Assert.Equal("", Privado(k, "PruebaConexion_BDRfc", "", "", ""))
         Assert.False(CBool(CType(Valor(k, "ActualizaBDRfc"), dllActualizaBDRfc.claActBDRfc).AutVerRfc(Module1.modstrcnnBDRFC)))
         Module1.strTipo = "E"
