@@ -23,19 +23,11 @@ Partial Public Class TrabajosCydaVikTests
             BasesCydaVik.Ejecutar(BasesCydaVik.Rfc, "UPDATE RfcParametros SET RfcParametros_Sistema = @p0; UPDATE RfcClientes SET RfcClientes_ClaveIva = @p1 WHERE RfcClientes_Cli = '00001'", sistema, iva)
         End Try
         Assert.Equal(62.07D, CDec(Valor("SELECT RfcFacturas_RetIva FROM RfcFacturas WHERE RfcFacturas_Factura = @p0", factura)))
-        Dim pdf = Directory.GetFiles(Module1.mPathPdf.Replace("\", "/"), "*.pdf").Single()
-        File.Delete(pdf)
-        Module1.mSta = "0"
-        Module1.modTip = 0
-        Using f As New frmRfc_FacturasReimprime
-            Abrir(f)
-            Tecla(f, "txtFactura", factura.ToString)
-            Assert.Equal("62.07", f.lblRetIva.Text)
-            Assert.Equal("387.93", f.lblTotal.Text)
-            MenuPrincipalTests.Privado(f, "ImprimirToolStripButton_Click", f, EventArgs.Empty)
-        End Using
-        Assert.True(File.Exists(pdf), String.Join(vbLf, avisos))
-        Assert.Contains("TRESCIENTOS OCHENTA Y SIETE PESOS 93/100", File.ReadAllText(pdf))
+        Dim impreso = Reimprimir(factura, Sub(f)
+                                              Assert.Equal("62.07", f.lblRetIva.Text)
+                                              Assert.Equal("387.93", f.lblTotal.Text)
+                                          End Sub)
+        Assert.Contains("TRESCIENTOS OCHENTA Y SIETE PESOS 93/100", impreso)
     End Sub
 
     ''' <summary>

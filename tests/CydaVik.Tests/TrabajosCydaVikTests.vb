@@ -194,7 +194,12 @@ Public Class TrabajosCydaVikTests
     <Fact>
     Public Sub Reimpresion_Factura_EscribeSuPdf()
         Preparar()
-        Dim factura = FacturarDosConceptos()
+        Assert.Contains("ASESORIA", Reimprimir(FacturarDosConceptos()))
+    End Sub
+
+    ''' <summary>Reprints the invoice (its PDF deleted first) through frmRfc_FacturasReimprime,
+    ''' after revisar reads the invoice it shows; gives the PDF's text.</summary>
+    Private Function Reimprimir(factura As Integer, Optional revisar As Action(Of frmRfc_FacturasReimprime) = Nothing) As String
         Dim pdf = Directory.GetFiles(Module1.mPathPdf.Replace("\", "/"), "*.pdf").Single()
         File.Delete(pdf)
         Module1.mSta = "0"
@@ -202,11 +207,12 @@ Public Class TrabajosCydaVikTests
         Using f As New frmRfc_FacturasReimprime
             Abrir(f)
             Tecla(f, "txtFactura", factura.ToString)
+            revisar?.Invoke(f)
             MenuPrincipalTests.Privado(f, "ImprimirToolStripButton_Click", f, EventArgs.Empty)
         End Using
         Assert.True(File.Exists(pdf), String.Join(vbLf, avisos))
-        Assert.Contains("ASESORIA", File.ReadAllText(pdf))
-    End Sub
+        Return File.ReadAllText(pdf)
+    End Function
 
     ''' <summary>
     ''' Mantenimiento › Informe mensual de comprobantes emitidos: the month's invoice (900) is
