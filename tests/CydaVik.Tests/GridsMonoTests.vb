@@ -120,7 +120,7 @@ Public Class GridsMonoTests
     <Fact>
     Public Sub Reimpresion_FacturaSinConceptos()
         DetrasDeLaLicencia()
-        BasesCydaVik.Ejecutar(BasesCydaVik.Rfc, "INSERT INTO RfcFacturas (RfcFacturas_Factura, RfcFacturas_Rfc, RfcFacturas_Fecha, RfcFacturas_Subtotal, RfcFacturas_Iva, RfcFacturas_Propina, RfcFacturas_RetIva, RfcFacturas_RetIsr, RfcFacturas_StatusFac, RfcFacturas_Tip, RfcFacturas_Cli, RfcFacturas_FeSer, RfcFacturas_IepNet, RfcFacturas_Uuid, RfcFacturas_TipSis, RfcFacturas_FeAdu, RfcFacturas_Mon, RfcFacturas_Tca) VALUES (902, 'XAXX010101000', @p0, 100, 16, 0, 0, 0, '1', 'F', '00001', 'A', 0, 'UUID-902', '0', 'PUE', '0', 1)", Today)
+        BasesCydaVik.Factura(902, Today, 100, 16, "PUE")
         Using f As New frmRfc_FacturasReimprime
             Abrir(f)
             f.txtFactura.Text = "902"
@@ -137,7 +137,7 @@ Public Class GridsMonoTests
     <Fact>
     Public Sub ReciboDePago_BorrarQuitaSoloElRenglonElegido()
         DetrasDeLaLicencia()
-        BasesCydaVik.Ejecutar(BasesCydaVik.Rfc, "INSERT INTO RfcFacturas (RfcFacturas_Factura, RfcFacturas_Rfc, RfcFacturas_Fecha, RfcFacturas_Subtotal, RfcFacturas_Iva, RfcFacturas_Propina, RfcFacturas_RetIva, RfcFacturas_RetIsr, RfcFacturas_StatusFac, RfcFacturas_Tip, RfcFacturas_Cli, RfcFacturas_FeSer, RfcFacturas_IepNet, RfcFacturas_Uuid, RfcFacturas_TipSis, RfcFacturas_FeAdu, RfcFacturas_Mon, RfcFacturas_Tca) VALUES (901, 'XAXX010101000', @p0, 100, 16, 0, 0, 0, '1', 'F', '00001', 'A', 0, 'UUID-901', '0', 'PPD', '0', 1)", Today)
+        BasesCydaVik.Factura(901, Today, 100, 16, "PPD")
         Using f As New frmRfc_RecElePago
             Abrir(f)
             ' The empty grid takes the focus first (as from txtCon).
@@ -247,7 +247,7 @@ Public Class GridsMonoTests
     <Fact>
     Public Sub ExportarPoliza_NuevoTrasFiltroVacio()
         DetrasDeLaLicencia()
-        Ejecutar(BasesCydaVik.Rfc, "INSERT INTO RfcFacturas (RfcFacturas_Factura, RfcFacturas_Rfc, RfcFacturas_Fecha, RfcFacturas_Subtotal, RfcFacturas_Iva, RfcFacturas_Propina, RfcFacturas_RetIva, RfcFacturas_RetIsr, RfcFacturas_StatusFac, RfcFacturas_Tip, RfcFacturas_Cli, RfcFacturas_FeSer, RfcFacturas_IepNet, RfcFacturas_Uuid, RfcFacturas_TipSis, RfcFacturas_FeAdu, RfcFacturas_Mon, RfcFacturas_Tca) VALUES (905, 'XAXX010101000', @p0, 200, 32, 0, 0, 0, '1', 'F', '00001', 'A', 0, 'UUID-905', '0', 'PUE', '0', 1)", Today)
+        BasesCydaVik.Factura(905, Today, 200, 32, "PUE")
         Dim dia = Tabla(BasesCydaVik.Rfc, "SELECT RfcFacturas_Subtotal + RfcFacturas_Iva - RfcFacturas_RetIva - RfcFacturas_RetIsr AS t FROM RfcFacturas WHERE RfcFacturas_Tip = 'F'").Rows.Cast(Of DataRow)()
         Using f As New frmRfc_ManExpFac
             Abrir(f)
@@ -315,7 +315,7 @@ Public Class GridsMonoTests
     Public Sub Reimpresion_LaFacturaElegidaEnLaConsultaSeCarga()
         DetrasDeLaLicencia()
         For Each factura In {903, 904}
-            Ejecutar(BasesCydaVik.Rfc, "INSERT INTO RfcFacturas (RfcFacturas_Factura, RfcFacturas_Rfc, RfcFacturas_Fecha, RfcFacturas_Subtotal, RfcFacturas_Iva, RfcFacturas_Propina, RfcFacturas_RetIva, RfcFacturas_RetIsr, RfcFacturas_StatusFac, RfcFacturas_Tip, RfcFacturas_Cli, RfcFacturas_FeSer, RfcFacturas_IepNet, RfcFacturas_Uuid, RfcFacturas_TipSis, RfcFacturas_FeAdu, RfcFacturas_Mon, RfcFacturas_Tca) VALUES (@p0, 'XAXX010101000', @p1, 100, 16, 0, 0, 0, '1', 'F', '00001', 'A', 0, @p2, '0', 'PUE', '0', 1)", factura, Today, "UUID-" & factura)
+            BasesCydaVik.Factura(factura, Today, 100, 16, "PUE")
         Next
         Dim segunda As String = Nothing
         ' A timer ahead of the message-box closer drives the look-up, as a user clicks.

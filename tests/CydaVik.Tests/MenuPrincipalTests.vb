@@ -40,7 +40,7 @@ Public Class BasesCydaVik
         Ejecutar(Rfc, "INSERT INTO RfcEnv VALUES (@p0, 'M', '00001', 'CLIENTE', 'cliente@example.com', 'Factura', 'Enviada')", Today)
         Ejecutar(Rfc, "INSERT INTO RfcFeFol VALUES (1, 1000, 1000, 'A', '1', '2026', @p0)", Today)
         Ejecutar(Rfc, "INSERT INTO RfcClientes (RfcClientes_Cli, RfcClientes_ClaveRfc, RfcClientes_Nombre, RfcClientes_ClaveCiudad, RfcClientes_Email) VALUES ('00001', 'XAXX010101000', 'CLIENTE', '001', 'cliente@example.com')")
-        Ejecutar(Rfc, "INSERT INTO RfcFacturas (RfcFacturas_Factura, RfcFacturas_Rfc, RfcFacturas_Fecha, RfcFacturas_Subtotal, RfcFacturas_Iva, RfcFacturas_Propina, RfcFacturas_RetIva, RfcFacturas_RetIsr, RfcFacturas_StatusFac, RfcFacturas_Tip, RfcFacturas_Cli, RfcFacturas_FeSer, RfcFacturas_IepNet, RfcFacturas_Uuid, RfcFacturas_TipSis, RfcFacturas_FeAdu, RfcFacturas_Mon, RfcFacturas_Tca) VALUES (900, 'XAXX010101000', @p0, 100, 16, 0, 0, 0, '1', 'F', '00001', 'A', 0, 'UUID-900', '0', 'PPD', '0', 1)", Today)
+        Factura(900, Today, 100, 16, "PPD")
         Ejecutar(Rfc, "INSERT INTO RfcCardex (RfcCardex_Factura, RfcCardex_Rfc, RfcCardex_Fecha, RfcCardex_StatusFac, RfcCardex_ClaveConcepto, RfcCardex_DescripcionConcepto, RfcCardex_Cantidad, RfcCardex_Unitario) VALUES (900, 'XAXX010101000', @p0, '1', '1', 'SERVICIO', 1, 100)", Today)
         ' A payment of 50 already made on invoice 900 (UUID-900).
         Ejecutar(Rfc, "INSERT INTO RfcCdxPag VALUES (1, '900', 'A', 116, '1', 50, '00001', 'UUID-900', 'MXN', 1, 'PPD', 0)")
@@ -52,6 +52,18 @@ Public Class BasesCydaVik
     End Sub
 
     Public Shared ReadOnly Rfc As String = "BDRfc_" & Licencia & "_" & Ano
+
+    ''' <summary>
+    ''' An active invoice (F, series A, UUID-&lt;factura&gt;) of client 00001 in RfcFacturas: its date,
+    ''' amounts, payment method (PUE/PPD), system type and currency.
+    ''' </summary>
+    Public Shared Sub Factura(factura As Integer, fecha As Date, subtotal As Decimal, iva As Decimal, metodo As String,
+                              Optional retIva As Decimal = 0, Optional retIsr As Decimal = 0, Optional tipSis As String = "0",
+                              Optional moneda As String = "0", Optional tipoCambio As Decimal = 1)
+        Ejecutar(Rfc, "INSERT INTO RfcFacturas (RfcFacturas_Factura, RfcFacturas_Rfc, RfcFacturas_Fecha, RfcFacturas_Subtotal, RfcFacturas_Iva, RfcFacturas_Propina, RfcFacturas_RetIva, RfcFacturas_RetIsr, RfcFacturas_StatusFac, RfcFacturas_Tip, RfcFacturas_Cli, RfcFacturas_FeSer, RfcFacturas_IepNet, RfcFacturas_Uuid, RfcFacturas_TipSis, RfcFacturas_FeAdu, RfcFacturas_Mon, RfcFacturas_Tca) " &
+                 "VALUES (@p0, 'XAXX010101000', @p1, @p2, @p3, 0, @p4, @p5, '1', 'F', '00001', 'A', 0, @p6, @p7, @p8, @p9, @p10)",
+                 factura, fecha, subtotal, iva, retIva, retIsr, "UUID-" & factura, tipSis, metodo, moneda, tipoCambio)
+    End Sub
 End Class
 
 ''' <summary>

@@ -17,9 +17,9 @@ Public Class ReportesDelDiaTests
         MyBase.New("/V")
         MenuPrincipalTests.DetrasDeLaLicencia()
         ' Invoice 950 of today at 12:00: fees of 1000, VAT 160, ISR withheld 100, VAT withheld 106.67.
-        BasesCydaVik.Ejecutar(BasesCydaVik.Rfc, "IF NOT EXISTS (SELECT 1 FROM RfcFacturas WHERE RfcFacturas_Factura = 950) " &
-            "INSERT INTO RfcFacturas (RfcFacturas_Factura, RfcFacturas_Rfc, RfcFacturas_Fecha, RfcFacturas_Subtotal, RfcFacturas_Iva, RfcFacturas_Propina, RfcFacturas_RetIva, RfcFacturas_RetIsr, RfcFacturas_StatusFac, RfcFacturas_Tip, RfcFacturas_Cli, RfcFacturas_FeSer, RfcFacturas_IepNet, RfcFacturas_Uuid, RfcFacturas_TipSis, RfcFacturas_FeAdu, RfcFacturas_Mon, RfcFacturas_Tca) " &
-            "VALUES (950, 'XAXX010101000', @p0, 1000, 160, 0, 106.67, 100, '1', 'F', '00001', 'A', 0, 'UUID-950', '1', 'PUE', '0', 1)", Today.AddHours(12))
+        If Tabla(BasesCydaVik.Rfc, "SELECT 1 FROM RfcFacturas WHERE RfcFacturas_Factura = 950").Rows.Count = 0 Then
+            BasesCydaVik.Factura(950, Today.AddHours(12), 1000, 160, "PUE", retIva:=106.67D, retIsr:=100, tipSis:="1")
+        End If
         BasesCydaVik.Ejecutar(BasesCydaVik.Rfc, "IF NOT EXISTS (SELECT 1 FROM RfcCardex WHERE RfcCardex_Factura = 950) " &
             "INSERT INTO RfcCardex (RfcCardex_Factura, RfcCardex_Rfc, RfcCardex_Fecha, RfcCardex_StatusFac, RfcCardex_ClaveConcepto, RfcCardex_DescripcionConcepto, RfcCardex_Cantidad, RfcCardex_Unitario) " &
             "VALUES (950, 'XAXX010101000', @p0, '1', '1', 'SERVICIO', 1, 1000)", Today.AddHours(12))

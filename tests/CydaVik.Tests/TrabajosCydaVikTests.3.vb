@@ -225,7 +225,7 @@ Partial Public Class TrabajosCydaVikTests
     <Fact>
     Public Sub ReciboDePago_Dolares_SeTimbraASuTipoDeCambio()
         Preparar()
-        BasesCydaVik.Ejecutar(BasesCydaVik.Rfc, "INSERT INTO RfcFacturas (RfcFacturas_Factura, RfcFacturas_Rfc, RfcFacturas_Fecha, RfcFacturas_Subtotal, RfcFacturas_Iva, RfcFacturas_Propina, RfcFacturas_RetIva, RfcFacturas_RetIsr, RfcFacturas_StatusFac, RfcFacturas_Tip, RfcFacturas_Cli, RfcFacturas_FeSer, RfcFacturas_IepNet, RfcFacturas_Uuid, RfcFacturas_TipSis, RfcFacturas_FeAdu, RfcFacturas_Mon, RfcFacturas_Tca) VALUES (903, 'XAXX010101000', @p0, 100, 16, 0, 0, 0, '1', 'F', '00001', 'A', 0, 'UUID-903', '0', 'PPD', '1', 17)", Today)
+        BasesCydaVik.Factura(903, Today, 100, 16, "PPD", moneda:="1", tipoCambio:=17)
         Dim folio = CInt(Valor("SELECT RfcParametros_FolPag FROM RfcParametros")) + 1
         Using f As New frmRfc_RecElePago
             Abrir(f)

@@ -244,7 +244,7 @@ Public Class TrabajosCydaVikTests
         BasesCydaVik.Ejecutar(BasesCydaVik.Rfc, "DELETE FROM RfcCdxPag WHERE RfcCdxPag_Fol > 1")
         BasesCydaVik.Ejecutar(BasesCydaVik.Rfc, "DELETE FROM RfcDocPag WHERE RfcDocPag_Fol > 1")
         BasesCydaVik.Ejecutar(BasesCydaVik.Rfc, "DELETE FROM RfcFacturas WHERE RfcFacturas_Factura = 901")
-        BasesCydaVik.Ejecutar(BasesCydaVik.Rfc, "INSERT INTO RfcFacturas (RfcFacturas_Factura, RfcFacturas_Rfc, RfcFacturas_Fecha, RfcFacturas_Subtotal, RfcFacturas_Iva, RfcFacturas_Propina, RfcFacturas_RetIva, RfcFacturas_RetIsr, RfcFacturas_StatusFac, RfcFacturas_Tip, RfcFacturas_Cli, RfcFacturas_FeSer, RfcFacturas_IepNet, RfcFacturas_Uuid, RfcFacturas_TipSis, RfcFacturas_FeAdu, RfcFacturas_Mon, RfcFacturas_Tca) VALUES (901, 'XAXX010101000', @p0, 200, 32, 0, 0, 0, '1', 'F', '00001', 'A', 0, 'UUID-901', '0', 'PPD', '0', 1)", Today)
+        BasesCydaVik.Factura(901, Today, 200, 32, "PPD")
         ' Receipt 1 (the fixture's payment on invoice 900) already exists.
         BasesCydaVik.Ejecutar(BasesCydaVik.Rfc, "UPDATE RfcParametros SET RfcParametros_FolPag = 1")
         Dim folio = CInt(Valor("SELECT RfcParametros_FolPag FROM RfcParametros"))
