@@ -318,7 +318,7 @@ Public Class frmRfc_ConsultarSpei
 
         ' This count becomes the progress bar maximum in Cargar_vista, which scans the same
         ' folder.
-        For Each strDoc In My.Computer.FileSystem.GetFiles(strPathCfd, FileIO.SearchOption.SearchTopLevelOnly, "*.XML")
+        For Each strDoc In My.Computer.FileSystem.GetFiles(strPathCfd, FileIO.SearchOption.SearchTopLevelOnly, "*.XML", "*.xml")
 
             strNom = My.Computer.FileSystem.GetName(strDoc)
             ListBox1.Items.Add(strNom)
@@ -765,7 +765,7 @@ Public Class frmRfc_ConsultarSpei
         Parametros_ProgressBar()
 
         ' Errors are swallowed per file, so one bad file never stops the scan.
-        For Each strDoc As String In My.Computer.FileSystem.GetFiles(strPathCfd, FileIO.SearchOption.SearchTopLevelOnly, "*.XML")
+        For Each strDoc As String In My.Computer.FileSystem.GetFiles(strPathCfd, FileIO.SearchOption.SearchTopLevelOnly, "*.XML", "*.xml")
             PBar1.PerformStep()
 
             Try

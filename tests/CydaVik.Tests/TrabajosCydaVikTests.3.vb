@@ -184,7 +184,7 @@ Partial Public Class TrabajosCydaVikTests
         Dim carpeta = Trabajo & "/SierraDocs/FE/Spei/Cfd/" & BasesCydaVik.Ano
         Directory.CreateDirectory(carpeta)
         For Each spei In {({"111", "BBB010101BBB"}), ({"222", "XAXX010101000"})}
-            File.WriteAllText(carpeta & "/CEP" & spei(0) & ".XML",
+            File.WriteAllText(carpeta & "/CEP" & spei(0) & If(spei(0) = "222", ".xml", ".XML"),
                 "<SPEI_Tercero FechaOperacion=""" & Today.ToString("yyyy-MM-dd") & """ Hora=""10:15:00"" ClaveSPEI=""" & spei(0) & """ sello=""SELLO"" numeroCertificado=""00001000000400000001"" cadenaCDA=""||1|" & spei(0) & "||"">" &
                 "<Beneficiario BancoReceptor=""BANAMEX"" Nombre=""EMPRESA DE PRUEBA"" TipoCuenta=""40"" Cuenta=""002180000000000001"" RFC=""" & RfcEmisor & """ Concepto=""PAGO FACTURA 900"" IVA=""0.00"" MontoPago=""66.00""/>" &
                 "<Ordenante BancoEmisor=""BBVA MEXICO"" Nombre=""CLIENTE"" TipoCuenta=""40"" Cuenta=""012180000000000002"" RFC=""" & spei(1) & """/></SPEI_Tercero>")
