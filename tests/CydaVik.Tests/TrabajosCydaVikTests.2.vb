@@ -61,4 +61,58 @@ Partial Public Class TrabajosCydaVikTests
         Assert.DoesNotContain("TEXTO AGREGADO", pdfs(2))
     End Sub
 
+    ''' <summary>
+    ''' Mantenimiento › Cierre anual on year 2030, whose database's files are in the drive's
+    ''' SierraBD\Rfc: the 2031 database is made from a copy of them, its invoices, lines and
+    ''' receipts emptied and its period January 2031; the 2030 one keeps its invoice, the years'
+    ''' vector names 2031 and the menu closes.
+    ''' </summary>
+    <Fact>
+    Public Sub CierreAnual_AbreElAnoSiguienteSinFacturas()
+        Dim anterior = "BDRfc_" & BasesCydaVik.Licencia & "_2030", nueva = "BDRfc_" & BasesCydaVik.Licencia & "_2031"
+        Dim carpeta = Trabajo & "/SierraBD/Rfc"
+        Dim vector = CStr(Tabla("BDSeg", "SELECT SegAnos_VectorAnos FROM SegAnos").Rows(0)(0))
+        For Each bd In {anterior, nueva}
+            Ejecutar("master", "IF DB_ID('" & bd & "') IS NOT NULL DROP DATABASE " & bd)
+        Next
+        ' The server keeps the year's data files in the drive's SierraBD\Rfc.
+        If Directory.Exists(carpeta) Then Directory.Delete(carpeta, True)
+        Directory.CreateDirectory(carpeta)
+        Ejecutar("master", "CREATE DATABASE " & anterior & " ON (NAME = " & anterior & "_Data, FILENAME = '" & carpeta & "/" & anterior & "_Data.MDF')")
+        Sh("sh stubs/sqlserver/sqlcmd -d " & anterior & " -i db/BDRfc.sql")
+        Ejecutar(anterior, "INSERT INTO RfcFacturas (RfcFacturas_Factura, RfcFacturas_Fecha, RfcFacturas_Subtotal, RfcFacturas_StatusFac) VALUES (1, @p0, 100, '1')", Today)
+        Ejecutar(anterior, "INSERT INTO RfcCardex (RfcCardex_Factura, RfcCardex_Fecha, RfcCardex_StatusFac, RfcCardex_Cantidad, RfcCardex_Unitario) VALUES (1, @p0, '1', 1, 100)", Today)
+        Ejecutar("BDSeg", "UPDATE SegAnos SET SegAnos_VectorAnos = @p0", String.Concat(Enumerable.Repeat("2030", 50)))
+        Dim menu As New FrmRfc_MenuPrincipal
+        Dim errores As New List(Of String)
+        Try
+            MenuPrincipalTests.DetrasDeLaLicencia()
+            MenuPrincipalTests.PreparaMenu(menu, errores)
+            Conduciendo(Function(v)
+                            Dim cierre = TryCast(v, frmRfc_MantCierreAnual)
+                            ' Iniciar runs the close, whose messages are modal, outside this tick; the
+                            ' window closes itself only when the close ends.
+                            If cierre IsNot Nothing Then cierre.BeginInvoke(Sub()
+                                                                                Try
+                                                                                    cierre.IniciarToolStripButton.PerformClick()
+                                                                                Finally
+                                                                                    cierre.Close()
+                                                                                End Try
+                                                                            End Sub)
+                            Return cierre IsNot Nothing
+                        End Function,
+                        Sub() MenuPrincipalTests.Privado(menu, "ManCierreAnualToolStripMenuItem_Click", menu, EventArgs.Empty))
+            Dim mensajes = String.Join(vbLf, errores.Concat(avisos))
+            Assert.True(Module1.mCieAnu = 1, mensajes)
+            Assert.Equal("2031", Mid(CStr(Tabla("BDSeg", "SELECT SegAnos_VectorAnos FROM SegAnos").Rows(0)(0)), 77, 4))
+            Assert.Equal(0, CInt(Tabla(nueva, "SELECT (SELECT COUNT(*) FROM RfcFacturas) + (SELECT COUNT(*) FROM RfcCardex)").Rows(0)(0)))
+            Dim periodo = Tabla(nueva, "SELECT RfcParametros_PeriodoMes, RfcParametros_PeriodoAno FROM RfcParametros").Rows(0)
+            Assert.Equal("01 2031", periodo(0).ToString.Trim & " " & periodo(1).ToString.Trim)
+            Assert.Equal(1, CInt(Tabla(anterior, "SELECT COUNT(*) FROM RfcFacturas").Rows(0)(0)))
+        Finally
+            menu.Dispose()
+            Ejecutar("BDSeg", "UPDATE SegAnos SET SegAnos_VectorAnos = @p0", vector)
+        End Try
+    End Sub
+
 End Class
