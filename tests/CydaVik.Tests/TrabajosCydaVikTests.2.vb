@@ -115,4 +115,112 @@ Partial Public Class TrabajosCydaVikTests
         End Try
     End Sub
 
+    ''' <summary>
+    ''' Mantenimiento › Período: the next month chosen and accepted is stored as the billing month,
+    ''' and the menu shows its name.
+    ''' </summary>
+    <Fact>
+    Public Sub Periodo_GuardaElMesYElMenuLoMuestra()
+        Preparar()
+        Dim mes = Today.Month Mod 12 + 1
+        Dim menu As New FrmRfc_MenuPrincipal
+        Try
+            Conduciendo(Function(v)
+                            Dim periodo = TryCast(v, frmRfc_ManPeriodo)
+                            If periodo IsNot Nothing Then
+                                periodo.cmbMes.SelectedIndex = mes - 1
+                                periodo.BeginInvoke(Sub() periodo.btnAceptar.PerformClick())
+                            End If
+                            Return periodo IsNot Nothing
+                        End Function,
+                        Sub() MenuPrincipalTests.Privado(menu, "ManPeriodoToolStripMenuItem_Click", menu, EventArgs.Empty))
+            Assert.Equal(mes.ToString("00"), CStr(Valor("SELECT RfcParametros_PeriodoMes FROM RfcParametros")).Trim)
+            Assert.Equal(Globalization.CultureInfo.GetCultureInfo("es-MX").DateTimeFormat.GetMonthName(mes), menu.lblNomMes.Text, ignoreCase:=True)
+        Finally
+            menu.Dispose()
+            BasesCydaVik.Ejecutar(BasesCydaVik.Rfc, "UPDATE RfcParametros SET RfcParametros_PeriodoMes = @p0", Today.Month.ToString("00"))
+        End Try
+    End Sub
+
+    ''' <summary>
+    ''' Mantenimiento › Consultar seguridad lists today's entry of the log; Borrar seguridad up to
+    ''' today deletes the log and leaves only the record of that deletion.
+    ''' </summary>
+    <Fact>
+    Public Sub Seguridad_ConsultaLaEntradaYElBorradoDejaSuRegistro()
+        ' The menu's start logs the user's entry.
+        Preparar()
+        Using f As New frmSeg_ConsultarSeguridad
+            Abrir(f)
+            Assert.Contains("Entrada", CType(f.grdSeguridad.DataSource, DataView).Cast(Of DataRowView)().Select(Function(r) r("RfcSeguridad_Actividad").ToString.Trim))
+        End Using
+        Using f As New frmSeg_BorrarSeguridad
+            Abrir(f)
+            f.dtpFechaFin.Value = Today
+            MenuPrincipalTests.Privado(f, "BorrarToolStripButton_Click", f, EventArgs.Empty)
+        End Using
+        Assert.StartsWith("Baja: Seguridad hasta " & Today.ToString("dd/MM/yyyy"), CStr(Valor("SELECT RfcSeguridad_Actividad FROM RfcSeguridad")))
+    End Sub
+
+    ''' <summary>
+    ''' Correo electrónico › Alta de servidor SMTP: the server, port, sender and subject typed are
+    ''' stored in their own parameters, those the invoices' mail is sent with.
+    ''' </summary>
+    <Fact>
+    Public Sub ServidorSmtp_GuardaCadaDatoEnSuParametro()
+        Preparar()
+        Dim consulta = "SELECT RfcParametros_SvrSmtp, RfcParametros_PtoSmtp, RfcParametros_DeEmi, RfcParametros_AsuEmi FROM RfcParametros"
+        Dim anterior = Tabla(BasesCydaVik.Rfc, consulta).Rows(0).ItemArray
+        Try
+            Using f As New frmRfc_ManEmail
+                Abrir(f)
+                f.txtSvrSmtp.Text = "smtp.example.com"
+                f.txtPtoSmtp.Text = "587"
+                f.txtDeEmi.Text = "ventas@example.com"
+                f.txtAsuEmi.Text = "Su factura"
+                MenuPrincipalTests.Privado(f, "GuardarToolStripButton_Click", f, EventArgs.Empty)
+            End Using
+            Assert.Equal("smtp.example.com|587|ventas@example.com|Su factura", String.Join("|", Tabla(BasesCydaVik.Rfc, consulta).Rows(0).ItemArray.Select(Function(v) v.ToString.Trim)))
+        Finally
+            BasesCydaVik.Ejecutar(BasesCydaVik.Rfc, "UPDATE RfcParametros SET RfcParametros_SvrSmtp = @p0, RfcParametros_PtoSmtp = @p1, RfcParametros_DeEmi = @p2, RfcParametros_AsuEmi = @p3", anterior)
+        End Try
+    End Sub
+
+    ''' <summary>
+    ''' Altas › Ciudades, Parámetros › SKU con clave SAT and RFC de bancos SAT: a new city, a new SKU
+    ''' with its SAT keys and the RFC of bank 002, each keyed and saved, stand in their catalogue.
+    ''' </summary>
+    <Fact>
+    Public Sub Catalogos_CiudadSkuYRfcDelBancoSeGuardan()
+        Preparar()
+        BasesCydaVik.Ejecutar(BasesCydaVik.Rfc, "DELETE FROM RfcCiudades WHERE RfcCiudades_ClaveCiudad = '009'; DELETE FROM RfcSku WHERE RfcSku_Cve = '7501'; " &
+            "DELETE FROM RfcSatBan WHERE RfcSatBan_Cve = '002'; INSERT INTO RfcSatBan (RfcSatBan_Cve, RfcSatBan_Nom) VALUES ('002', 'BANAMEX')")
+        Using f As New FrmRfc_AltaCiudades
+            Abrir(f)
+            f.txtClaveCiudad.Text = "009"
+            f.txtNombreCiudad.Text = "SALTILLO"
+            f.txtNombreEstado.Text = "COAHUILA"
+            f.txtNombrePais.Text = "MEXICO"
+            MenuPrincipalTests.Privado(f, "GuardarToolStripButton_Click", f, EventArgs.Empty)
+        End Using
+        Using f As New frmRfc_AltaSkuSat
+            Abrir(f)
+            Tecla(f, "txtSku", "7501")
+            f.txtDes.Text = "REFRESCO"
+            f.txtCveSat.Text = "50202301"
+            f.txtUniSat.Text = "H87"
+            f.txtTabIva.Text = "1"
+            MenuPrincipalTests.Privado(f, "GuardarToolStripButton_Click", f, EventArgs.Empty)
+        End Using
+        Using f As New frmRfc_AltaBcoSat
+            Abrir(f)
+            f.txtCveSat.Text = "002"
+            f.txtRfc.Text = "bnm840515vb1"
+            MenuPrincipalTests.Privado(f, "GuardarToolStripButton_Click", f, EventArgs.Empty)
+        End Using
+        Assert.Equal("SALTILLO|COAHUILA|MEXICO", CStr(Valor("SELECT RfcCiudades_NombreCiudad + '|' + RfcCiudades_NombreEstado + '|' + RfcCiudades_NombrePais FROM RfcCiudades WHERE RfcCiudades_ClaveCiudad = '009'")))
+        Assert.Equal("REFRESCO|50202301|H87|1", CStr(Valor("SELECT RfcSku_Des + '|' + RfcSku_CveSat + '|' + RfcSku_UniSat + '|' + RfcSku_TabIva FROM RfcSku WHERE RfcSku_Cve = '7501'")))
+        Assert.Equal("BNM840515VB1", CStr(Valor("SELECT RfcSatBan_Rfc FROM RfcSatBan WHERE RfcSatBan_Cve = '002'")).Trim)
+    End Sub
+
 End Class
