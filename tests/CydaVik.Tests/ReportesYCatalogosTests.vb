@@ -63,6 +63,26 @@ Public Class ReportesDelDiaTests
         Dim facturas = Module1.modDataView.Cast(Of DataRowView)().Select(Function(r) CInt(r("aFac"))).ToArray()
         Assert.True({900, 950}.SequenceEqual(facturas), String.Join(", ", facturas) & vbLf & String.Join(vbLf, avisos))
     End Sub
+
+    ''' <summary>
+    ''' Reportes › Resumen over its dates and Reportes › Anual calculated up to this month: their
+    ''' totals are the subtotal and count of the clients' invoices (type F) in that period.
+    ''' </summary>
+    <Fact>
+    Public Sub ResumenYAnual_SumanLasFacturasDelPeriodo()
+        Dim suma = Function(condicion As String) String.Join(" ", Tabla(BasesCydaVik.Rfc, "SELECT SUM(RfcFacturas_Subtotal), COUNT(*) FROM RfcFacturas JOIN RfcClientes ON RfcClientes_Cli = RfcFacturas_Cli " &
+                                                                                          "WHERE RfcFacturas_Tip = 'F' AND " & condicion).Rows(0).ItemArray.Select(Function(v, i) If(i = 0, Format(CDec(v), "#,##0.00"), v.ToString)))
+        Using f As New frmRfc_FacturasResumen
+            Abrir(f)
+            Assert.Equal(suma("RfcFacturas_Fecha >= '" & f.dtpFechaIni.Value.ToString("yyyyMMdd") & "' AND RfcFacturas_Fecha < '" & f.dtpFechaFin.Value.AddDays(1).ToString("yyyyMMdd") & "'"),
+                         f.lblSubtotal.Text & " " & f.lblFacturas.Text)
+        End Using
+        Using f As New frmRfc_FacturasAnual
+            Abrir(f)
+            Privado(f, "CalcularToolStripButton1_Click", f, EventArgs.Empty)
+            Assert.Equal(suma("MONTH(RfcFacturas_Fecha) <= " & Today.Month), f.lblTotal.Text & " " & f.lblFacs.Text)
+        End Using
+    End Sub
 End Class
 
 ''' <summary>

@@ -187,13 +187,15 @@ Partial Public Class TrabajosCydaVikTests
     End Sub
 
     ''' <summary>
-    ''' Altas › Ciudades, Parámetros › SKU con clave SAT and RFC de bancos SAT: a new city, a new SKU
-    ''' with its SAT keys and the RFC of bank 002, each keyed and saved, stand in their catalogue.
+    ''' Altas › Ciudades, Conceptos and Ivas, Parámetros › SKU con clave SAT and RFC de bancos SAT: a
+    ''' new city, concept (key 12, padded to 0012), VAT rate, SKU with its SAT keys and the RFC of
+    ''' bank 002, each keyed and saved, stand in their catalogue.
     ''' </summary>
     <Fact>
     Public Sub Catalogos_CiudadSkuYRfcDelBancoSeGuardan()
         Preparar()
         BasesCydaVik.Ejecutar(BasesCydaVik.Rfc, "DELETE FROM RfcCiudades WHERE RfcCiudades_ClaveCiudad = '009'; DELETE FROM RfcSku WHERE RfcSku_Cve = '7501'; " &
+            "DELETE FROM RfcConceptos WHERE RfcConceptos_ClaveConcepto = '0012'; DELETE FROM RfcIvas WHERE RfcIvas_ClaveIva = '3'; " &
             "DELETE FROM RfcSatBan WHERE RfcSatBan_Cve = '002'; INSERT INTO RfcSatBan (RfcSatBan_Cve, RfcSatBan_Nom) VALUES ('002', 'BANAMEX')")
         Using f As New FrmRfc_AltaCiudades
             Abrir(f)
@@ -201,6 +203,22 @@ Partial Public Class TrabajosCydaVikTests
             f.txtNombreCiudad.Text = "SALTILLO"
             f.txtNombreEstado.Text = "COAHUILA"
             f.txtNombrePais.Text = "MEXICO"
+            MenuPrincipalTests.Privado(f, "GuardarToolStripButton_Click", f, EventArgs.Empty)
+        End Using
+        Using f As New FrmRfc_AltaConceptos
+            Abrir(f)
+            Tecla(f, "txtClaveConcepto", "12")
+            f.ctxtDescripcion.Text = "ASESORIA CONTABLE"
+            f.ctxtUnitario.Text = "250"
+            f.txtUni.Text = "SERVICIO"
+            f.txtCveSat.Text = "84111500"
+            f.txtUniSat.Text = "E48"
+            MenuPrincipalTests.Privado(f, "GuardarToolStripButton_Click", f, EventArgs.Empty)
+        End Using
+        Using f As New FrmRfc_AltaIvas
+            Abrir(f)
+            f.txtClaveIva.Text = "3"
+            f.ctxtPorcentaje.Text = "8"
             MenuPrincipalTests.Privado(f, "GuardarToolStripButton_Click", f, EventArgs.Empty)
         End Using
         Using f As New frmRfc_AltaSkuSat
@@ -219,6 +237,8 @@ Partial Public Class TrabajosCydaVikTests
             MenuPrincipalTests.Privado(f, "GuardarToolStripButton_Click", f, EventArgs.Empty)
         End Using
         Assert.Equal("SALTILLO|COAHUILA|MEXICO", CStr(Valor("SELECT RfcCiudades_NombreCiudad + '|' + RfcCiudades_NombreEstado + '|' + RfcCiudades_NombrePais FROM RfcCiudades WHERE RfcCiudades_ClaveCiudad = '009'")))
+        Assert.Equal("ASESORIA CONTABLE|250.000000|SERVICIO|84111500|E48", String.Join("|", Tabla(BasesCydaVik.Rfc, "SELECT RfcConceptos_Descripcion, RfcConceptos_Unitario, RfcConceptos_Unidad, RfcConceptos_CveSat, RfcConceptos_UniSat FROM RfcConceptos WHERE RfcConceptos_ClaveConcepto = '0012'").Rows(0).ItemArray.Select(Function(v) v.ToString.Trim)))
+        Assert.Equal(8D, CDec(Valor("SELECT RfcIvas_Porcentaje FROM RfcIvas WHERE RfcIvas_ClaveIva = '3'")))
         Assert.Equal("REFRESCO|50202301|H87|1", CStr(Valor("SELECT RfcSku_Des + '|' + RfcSku_CveSat + '|' + RfcSku_UniSat + '|' + RfcSku_TabIva FROM RfcSku WHERE RfcSku_Cve = '7501'")))
         Assert.Equal("BNM840515VB1", CStr(Valor("SELECT RfcSatBan_Rfc FROM RfcSatBan WHERE RfcSatBan_Cve = '002'")).Trim)
     End Sub
