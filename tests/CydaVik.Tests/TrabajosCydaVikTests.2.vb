@@ -187,15 +187,17 @@ Partial Public Class TrabajosCydaVikTests
     End Sub
 
     ''' <summary>
-    ''' Altas › Ciudades, Conceptos and Ivas, Parámetros › SKU con clave SAT and RFC de bancos SAT: a
-    ''' new city, concept (key 12, padded to 0012), VAT rate, SKU with its SAT keys and the RFC of
-    ''' bank 002, each keyed and saved, stand in their catalogue.
+    ''' Altas › Ciudades, Conceptos and Ivas, Parámetros › SKU con clave SAT, RFC de bancos SAT,
+    ''' Sucursales and PLU de pago: a new city, concept (key 12, padded to 0012), VAT rate, SKU with
+    ''' its SAT keys, the RFC of bank 002, a web branch and the payment form of PLU 91105, each keyed
+    ''' and saved, stand in their catalogue.
     ''' </summary>
     <Fact>
-    Public Sub Catalogos_CiudadSkuYRfcDelBancoSeGuardan()
+    Public Sub Catalogos_CadaAltaQuedaEnSuTabla()
         Preparar()
         BasesCydaVik.Ejecutar(BasesCydaVik.Rfc, "DELETE FROM RfcCiudades WHERE RfcCiudades_ClaveCiudad = '009'; DELETE FROM RfcSku WHERE RfcSku_Cve = '7501'; " &
             "DELETE FROM RfcConceptos WHERE RfcConceptos_ClaveConcepto = '0012'; DELETE FROM RfcIvas WHERE RfcIvas_ClaveIva = '3'; " &
+            "DELETE FROM RfcSuc WHERE RfcSuc_Cve = '002'; DELETE FROM WebTab WHERE WebTab_Plu = '91105'; " &
             "DELETE FROM RfcSatBan WHERE RfcSatBan_Cve = '002'; INSERT INTO RfcSatBan (RfcSatBan_Cve, RfcSatBan_Nom) VALUES ('002', 'BANAMEX')")
         Using f As New FrmRfc_AltaCiudades
             Abrir(f)
@@ -230,6 +232,19 @@ Partial Public Class TrabajosCydaVikTests
             f.txtTabIva.Text = "1"
             MenuPrincipalTests.Privado(f, "GuardarToolStripButton_Click", f, EventArgs.Empty)
         End Using
+        Using f As New frmRfc_ManAltSuc
+            Abrir(f)
+            f.txtClave.Text = "002"
+            f.txtDes.Text = "SUCURSAL CENTRO"
+            f.txtUrl.Text = "http://127.0.0.1/centro"
+            MenuPrincipalTests.Privado(f, "GuardarToolStripButton_Click", f, EventArgs.Empty)
+        End Using
+        Using f As New frmRfc_AltaPluMp
+            Abrir(f)
+            f.txtPlu.Text = "91105"
+            f.txtMp.Text = "04"
+            MenuPrincipalTests.Privado(f, "GuardarToolStripButton_Click", f, EventArgs.Empty)
+        End Using
         Using f As New frmRfc_AltaBcoSat
             Abrir(f)
             f.txtCveSat.Text = "002"
@@ -240,7 +255,29 @@ Partial Public Class TrabajosCydaVikTests
         Assert.Equal("ASESORIA CONTABLE|250.000000|SERVICIO|84111500|E48", String.Join("|", Tabla(BasesCydaVik.Rfc, "SELECT RfcConceptos_Descripcion, RfcConceptos_Unitario, RfcConceptos_Unidad, RfcConceptos_CveSat, RfcConceptos_UniSat FROM RfcConceptos WHERE RfcConceptos_ClaveConcepto = '0012'").Rows(0).ItemArray.Select(Function(v) v.ToString.Trim)))
         Assert.Equal(8D, CDec(Valor("SELECT RfcIvas_Porcentaje FROM RfcIvas WHERE RfcIvas_ClaveIva = '3'")))
         Assert.Equal("REFRESCO|50202301|H87|1", CStr(Valor("SELECT RfcSku_Des + '|' + RfcSku_CveSat + '|' + RfcSku_UniSat + '|' + RfcSku_TabIva FROM RfcSku WHERE RfcSku_Cve = '7501'")))
+        Assert.Equal("SUCURSAL CENTRO|http://127.0.0.1/centro", CStr(Valor("SELECT RfcSuc_Des + '|' + RfcSuc_Url FROM RfcSuc WHERE RfcSuc_Cve = '002'")))
+        Assert.Equal("04", CStr(Valor("SELECT WebTab_MetPag FROM WebTab WHERE WebTab_Plu = '91105'")))
         Assert.Equal("BNM840515VB1", CStr(Valor("SELECT RfcSatBan_Rfc FROM RfcSatBan WHERE RfcSatBan_Cve = '002'")).Trim)
+    End Sub
+
+    ''' <summary>
+    ''' Parámetros › Alta de eventos: event 8 keyed with its date, location and description is
+    ''' stored in RfcEve, where the event look-ups of the reports read it.
+    ''' </summary>
+    <Fact>
+    Public Sub Eventos_SeGuardaConSuFechaYLocalidad()
+        Preparar()
+        BasesCydaVik.Ejecutar(BasesCydaVik.Rfc, "DELETE FROM RfcEve WHERE RfcEve_Cve = '8'")
+        Using f As New frmRfc_AltaEventos
+            Abrir(f)
+            Tecla(f, "txtCve", "8")
+            f.dtpFecha.Value = Today.AddDays(3)
+            f.cmbLoc.SelectedIndex = 2
+            f.txtDes.Text = "GRADUACION"
+            MenuPrincipalTests.Privado(f, "GuardarToolStripButton_Click", f, EventArgs.Empty)
+        End Using
+        Dim evento = Tabla(BasesCydaVik.Rfc, "SELECT RfcEve_Fec, RfcEve_Loc, RfcEve_Des FROM RfcEve WHERE RfcEve_Cve = '8'").Rows(0)
+        Assert.Equal(Today.AddDays(3) & "|2|GRADUACION", CDate(evento(0)) & "|" & evento(1).ToString.Trim & "|" & evento(2).ToString.Trim)
     End Sub
 
 End Class
