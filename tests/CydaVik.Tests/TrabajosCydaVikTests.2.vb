@@ -280,4 +280,59 @@ Partial Public Class TrabajosCydaVikTests
         Assert.Equal(Today.AddDays(3) & "|2|GRADUACION", CDate(evento(0)) & "|" & evento(1).ToString.Trim & "|" & evento(2).ToString.Trim)
     End Sub
 
+    ''' <summary>
+    ''' Mantenimiento › Exportar póliza: the day's invoices exported as POLIZA write the journal
+    ''' file POLIZA.txt in the drive's SierraDocs\Contabilidad: its header of the day and a line of
+    ''' each invoice with its total (invoice 900: 116.00).
+    ''' </summary>
+    <Fact>
+    Public Sub ExportarPoliza_EscribeElArchivoDelDia()
+        Preparar()
+        Dim archivo = Trabajo & "/SierraDocs/Contabilidad/POLIZA.txt"
+        File.Delete(archivo)
+        Using f As New frmRfc_ManExpFac
+            Abrir(f)
+            f.cmbStaFac.SelectedIndex = 1
+            f.txtArch.Text = "POLIZA"
+            MenuPrincipalTests.Privado(f, "CrearToolStripButton1_Click", f, EventArgs.Empty)
+        End Using
+        Dim lineas = File.ReadAllLines(archivo)
+        Assert.Equal("P " & Today.ToString("ddMMyyyy") & " PF", lineas(0).TrimEnd())
+        Assert.Contains(lineas, Function(l) l.StartsWith("M ") AndAlso l.Contains(" 116.00 ") AndAlso l.Contains("FACTURA/00000900"))
+    End Sub
+
+    ''' <summary>
+    ''' Parámetros › Configurar póliza contable: the cash account (payment form 91), the income
+    ''' account (code 1), the VAT account (code 2) and the entry's descriptions and beneficiary
+    ''' (codes 3 to 5), keyed and saved, stand in RfcCntMp; with invoices posted to accounting
+    ''' (position 76 of the parameters' vector) the next invoice (450 + VAT 72) makes its journal
+    ''' entry in BDCnt with them: cash charged 522, income and VAT credited.
+    ''' </summary>
+    <Fact>
+    Public Sub CuentasContables_LaFacturaSiguienteLasAsienta()
+        Preparar()
+        BasesCydaVik.Ejecutar(BasesCydaVik.Rfc, "DELETE FROM RfcCntMp")
+        Using f As New frmRfc_AltaCtasCnt
+            Abrir(f)
+            f.CmbCtaMetPag.SelectedIndex = 0
+            f.TxtCta.Text = "1101-001"
+            f.TxtCtaNombre.Text = "CAJA"
+            f.TxtIngCta.Text = "4100-001"
+            f.TxtIngNombre.Text = "VENTAS"
+            f.TxtImpCta.Text = "2108-001"
+            f.TxtImpNombre.Text = "IVA TRASLADADO"
+            f.TxtDes.Text = "VENTAS"
+            f.TxtRfc.Text = "XAXX010101000"
+            f.TxtNombre.Text = "PUBLICO EN GENERAL"
+            f.TxtDesPol.Text = "POLIZA DE VENTAS"
+            MenuPrincipalTests.Privado(f, "BtnCtaSave_Click", f, EventArgs.Empty)
+        End Using
+        Dim vector = CStr(Valor("SELECT RfcParametros_VecRfc FROM RfcParametros")).ToCharArray()
+        vector(75) = "1"c
+        BasesCydaVik.Ejecutar(BasesCydaVik.Rfc, "UPDATE RfcParametros SET RfcParametros_VecRfc = @p0", New String(vector))
+        Dim uuid = CStr(Valor("SELECT RfcFacturas_Uuid FROM RfcFacturas WHERE RfcFacturas_Factura = @p0", FacturarDosConceptos())).Trim
+        Dim asiento = Tabla("BDCnt_" & BasesCydaVik.Licencia & "_" & BasesCydaVik.Ano, "SELECT CntCdx_Cta, CntCdx_Deb, CntCdx_Hab FROM CntCdx WHERE CntCdx_Uuid = '" & uuid & "' ORDER BY CntCdx_Cta").Rows.Cast(Of DataRow)()
+        Assert.Equal("1101-001 522.00 0.00|2108-001 0.00 72.00|4100-001 0.00 450.00", String.Join("|", asiento.Select(Function(r) r(0).ToString.Trim & " " & CDec(r(1)).ToString("0.00") & " " & CDec(r(2)).ToString("0.00"))))
+    End Sub
+
 End Class
