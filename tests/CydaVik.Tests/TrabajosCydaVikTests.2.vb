@@ -335,4 +335,33 @@ Partial Public Class TrabajosCydaVikTests
         Assert.Equal("1101-001 522.00 0.00|2108-001 0.00 72.00|4100-001 0.00 450.00", String.Join("|", asiento.Select(Function(r) r(0).ToString.Trim & " " & CDec(r(1)).ToString("0.00") & " " & CDec(r(2)).ToString("0.00"))))
     End Sub
 
+    ''' <summary>
+    ''' Parámetros › Tabla para aplicación contable: location 0 is refused with the form's own
+    ''' message; location 3, first added in its Localizaciones window, then takes the income account
+    ''' of its VAT type 1.
+    ''' </summary>
+    <Fact>
+    Public Sub TablaContable_LaLocalizacionNuevaTomaSuCuenta()
+        Preparar()
+        BasesCydaVik.Ejecutar(BasesCydaVik.Rfc, "DELETE FROM RfcLoc WHERE RfcLoc_Cve = 3; DELETE FROM RfcTabApl WHERE RfcTabApl_Cve = 3")
+        Using f As New frmRfc_AltaLoc
+            Abrir(f)
+            f.txtCve.Text = "3"
+            f.txtDes.Text = "TERRAZA"
+            MenuPrincipalTests.Privado(f, "GuardarToolStripButton_Click", f, EventArgs.Empty)
+        End Using
+        Using f As New frmRfc_AltaTabApl
+            Abrir(f)
+            f.txtCve.Text = "0"
+            Assert.Contains("El número de localización debe ser > 0", avisos)
+            f.txtCve.Text = "3"
+            Assert.Equal("TERRAZA", f.lblLoc.Text)
+            f.cmbTip.SelectedIndex = 1
+            f.txtCtaCnt.Text = "4100-003"
+            f.txtDesc.Text = "VENTAS TERRAZA"
+            MenuPrincipalTests.Privado(f, "GuardarToolStripButton_Click", f, EventArgs.Empty)
+        End Using
+        Assert.Equal("1|4100-003|VENTAS TERRAZA", CStr(Valor("SELECT RfcTabApl_Tip + '|' + RfcTabApl_Cta + '|' + RfcTabApl_Des FROM RfcTabApl WHERE RfcTabApl_Cve = 3")))
+    End Sub
+
 End Class
