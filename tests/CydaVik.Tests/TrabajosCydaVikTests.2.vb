@@ -364,4 +364,61 @@ Partial Public Class TrabajosCydaVikTests
         Assert.Equal("1|4100-003|VENTAS TERRAZA", CStr(Valor("SELECT RfcTabApl_Tip + '|' + RfcTabApl_Cta + '|' + RfcTabApl_Des FROM RfcTabApl WHERE RfcTabApl_Cve = 3")))
     End Sub
 
+    ''' <summary>
+    ''' Parámetros › Estadística: after an invoice at the counter (Altas › Facturar) the counter's
+    ''' count is that of the invoices RfcFacturas holds as issued there (type 0), and the total that
+    ''' of all invoices.
+    ''' </summary>
+    <Fact>
+    Public Sub Estadistica_CuentaLaFacturaDelMostrador()
+        Preparar()
+        FacturarDosConceptos()
+        Dim mostrador = CInt(Valor("SELECT COUNT(*) FROM RfcFacturas WHERE RfcFacturas_TipFac = '0'"))
+        Assert.True(mostrador > 0)
+        Using f As New frmRfc_ManEstFacSit
+            Abrir(f)
+            Assert.Equal(mostrador.ToString("#,##0"), f.lblNumMos.Text)
+            Assert.Equal(CInt(Valor("SELECT COUNT(*) FROM RfcFacturas")).ToString("#,##0"), f.lblNumTot.Text)
+        End Using
+    End Sub
+
+    ''' <summary>
+    ''' Altas › Facturar, INE: an ordinary process of the national executive committee accepted
+    ''' without its accounting Id is refused with the form's message; with Id 123 its text leads the
+    ''' invoice's message, which the invoice's PDF prints.
+    ''' </summary>
+    <Fact>
+    Public Sub Ine_ElComplementoCapturadoSeImprimeEnLaFactura()
+        Preparar()
+        BasesCydaVik.Ejecutar(BasesCydaVik.Rfc, "IF NOT EXISTS (SELECT 1 FROM RfcConceptos WHERE RfcConceptos_ClaveConcepto = '0001') " &
+            "INSERT INTO RfcConceptos (RfcConceptos_ClaveConcepto, RfcConceptos_Descripcion, RfcConceptos_Unitario, RfcConceptos_Unidad, RfcConceptos_CveSat, RfcConceptos_UniSat) VALUES ('0001', 'SERVICIO', 100, 'PZA', '01010101', 'H87')")
+        Using f As New frmRfc_FacturaStandard
+            Abrir(f)
+            Conduciendo(Function(v)
+                            Dim ine = TryCast(v, frmRfc_AltaIne)
+                            If ine IsNot Nothing Then
+                                ine.cmbTipPro.SelectedIndex = 0
+                                ine.cmbCom.SelectedIndex = 0
+                                ' Aceptar's messages are modal, so it is clicked outside this tick.
+                                ine.BeginInvoke(Sub()
+                                                    ine.btnAceptar.PerformClick()
+                                                    ine.txtIdCnt.Text = "123"
+                                                    ine.btnAceptar.PerformClick()
+                                                End Sub)
+                            End If
+                            Return ine IsNot Nothing
+                        End Function,
+                        Sub() MenuPrincipalTests.Privado(f, "btnIne_Click", f, EventArgs.Empty))
+            Tecla(f, "txtCli", "00001")
+            Tecla(f, "txtClaveConcepto", "1")
+            Tecla(f, "txtCantidad", "1")
+            Tecla(f, "txtUnitario", "100")
+            MenuPrincipalTests.Privado(f, "ImprimirToolStripButton_Click", f, EventArgs.Empty)
+        End Using
+        Assert.Contains("Debe indicar el ID Cnt", avisos)
+        ' The PDF's text is Latin-1.
+        Dim impreso = File.ReadAllText(Directory.GetFiles(Module1.mPathPdf.Replace("\", "/"), "*.pdf").Single(), Text.Encoding.GetEncoding("iso-8859-1"))
+        Assert.Contains("Mensaje = INE  Proceso Ordinario  Comité Ejecutivo Nacional  Id 123", impreso)
+    End Sub
+
 End Class
