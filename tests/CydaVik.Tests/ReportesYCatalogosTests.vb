@@ -83,6 +83,26 @@ Public Class ReportesDelDiaTests
             Assert.Equal(suma("MONTH(RfcFacturas_Fecha) <= " & Today.Month), f.lblTotal.Text & " " & f.lblFacs.Text)
         End Using
     End Sub
+
+    ''' <summary>
+    ''' Parámetros › Auditoría de facturación of this month: today's two invoices without a ticket
+    ''' make all the billing, and an invoice cancelled today counts apart.
+    ''' </summary>
+    <Fact>
+    Public Sub AuditoriaDeFacturacion_SeparaLasCanceladas()
+        BasesCydaVik.Factura(951, Today, 300, 48, "PUE")
+        BasesCydaVik.Ejecutar(BasesCydaVik.Rfc, "UPDATE RfcFacturas SET RfcFacturas_StatusFac = '0' WHERE RfcFacturas_Factura = 951")
+        Try
+            Using f As New frmRfc_AudFac
+                Abrir(f)
+                Privado(f, "ProcesarToolStripButton_Click", f, EventArgs.Empty)
+            End Using
+        Finally
+            BasesCydaVik.Ejecutar(BasesCydaVik.Rfc, "DELETE FROM RfcFacturas WHERE RfcFacturas_Factura = 951")
+        End Try
+        Assert.Equal("2 1,100.00 100.00 1 300.00", Module1.mFactSinTkt_Num & " " & Format(Module1.mFactSinTkt_Sub, "#,##0.00") & " " & Format(Module1.mFactSinTkt_Por, "0.00") &
+                     " " & Module1.mFactCanc_Num & " " & Format(Module1.mFactCanc_Sub, "#,##0.00"))
+    End Sub
 End Class
 
 ''' <summary>
