@@ -390,31 +390,21 @@ Partial Public Class TrabajosCydaVikTests
     <Fact>
     Public Sub Ine_ElComplementoCapturadoSeImprimeEnLaFactura()
         Preparar()
-        BasesCydaVik.Ejecutar(BasesCydaVik.Rfc, "IF NOT EXISTS (SELECT 1 FROM RfcConceptos WHERE RfcConceptos_ClaveConcepto = '0001') " &
-            "INSERT INTO RfcConceptos (RfcConceptos_ClaveConcepto, RfcConceptos_Descripcion, RfcConceptos_Unitario, RfcConceptos_Unidad, RfcConceptos_CveSat, RfcConceptos_UniSat) VALUES ('0001', 'SERVICIO', 100, 'PZA', '01010101', 'H87')")
-        Using f As New frmRfc_FacturaStandard
-            Abrir(f)
-            Conduciendo(Function(v)
-                            Dim ine = TryCast(v, frmRfc_AltaIne)
-                            If ine IsNot Nothing Then
-                                ine.cmbTipPro.SelectedIndex = 0
-                                ine.cmbCom.SelectedIndex = 0
-                                ' Aceptar's messages are modal, so it is clicked outside this tick.
-                                ine.BeginInvoke(Sub()
-                                                    ine.btnAceptar.PerformClick()
-                                                    ine.txtIdCnt.Text = "123"
-                                                    ine.btnAceptar.PerformClick()
-                                                End Sub)
-                            End If
-                            Return ine IsNot Nothing
-                        End Function,
-                        Sub() MenuPrincipalTests.Privado(f, "btnIne_Click", f, EventArgs.Empty))
-            Tecla(f, "txtCli", "00001")
-            Tecla(f, "txtClaveConcepto", "1")
-            Tecla(f, "txtCantidad", "1")
-            Tecla(f, "txtUnitario", "100")
-            MenuPrincipalTests.Privado(f, "ImprimirToolStripButton_Click", f, EventArgs.Empty)
-        End Using
+        FacturarDosConceptos(Sub(f) Conduciendo(Function(v)
+                                                    Dim ine = TryCast(v, frmRfc_AltaIne)
+                                                    If ine IsNot Nothing Then
+                                                        ine.cmbTipPro.SelectedIndex = 0
+                                                        ine.cmbCom.SelectedIndex = 0
+                                                        ' Aceptar's messages are modal, so it is clicked outside this tick.
+                                                        ine.BeginInvoke(Sub()
+                                                                            ine.btnAceptar.PerformClick()
+                                                                            ine.txtIdCnt.Text = "123"
+                                                                            ine.btnAceptar.PerformClick()
+                                                                        End Sub)
+                                                    End If
+                                                    Return ine IsNot Nothing
+                                                End Function,
+                                                Sub() MenuPrincipalTests.Privado(f, "btnIne_Click", f, EventArgs.Empty)))
         Assert.Contains("Debe indicar el ID Cnt", avisos)
         ' The PDF's text is Latin-1.
         Dim impreso = File.ReadAllText(Directory.GetFiles(Module1.mPathPdf.Replace("\", "/"), "*.pdf").Single(), Text.Encoding.GetEncoding("iso-8859-1"))

@@ -127,12 +127,13 @@ Public Class TrabajosCydaVikTests
     End Sub
 
     ''' <summary>Invoices concepts 0001 (2 x 100) and 0002 (1 x 250) to client 00001 through
-    ''' frmRfc_FacturaStandard; gives the new folio.</summary>
-    Private Function FacturarDosConceptos() As Integer
+    ''' frmRfc_FacturaStandard, after what antes does on the open form; gives the new folio.</summary>
+    Private Function FacturarDosConceptos(Optional antes As Action(Of frmRfc_FacturaStandard) = Nothing) As Integer
         BasesCydaVik.Ejecutar(BasesCydaVik.Rfc, "DELETE FROM RfcConceptos WHERE RfcConceptos_ClaveConcepto IN ('0001', '0002')")
         BasesCydaVik.Ejecutar(BasesCydaVik.Rfc, "INSERT INTO RfcConceptos (RfcConceptos_ClaveConcepto, RfcConceptos_Descripcion, RfcConceptos_Unitario, RfcConceptos_Unidad, RfcConceptos_CveSat, RfcConceptos_UniSat) VALUES ('0001', 'SERVICIO', 100, 'PZA', '01010101', 'H87'), ('0002', 'ASESORIA', 250, 'PZA', '01010101', 'H87')")
         Using f As New frmRfc_FacturaStandard
             Abrir(f)
+            antes?.Invoke(f)
             Tecla(f, "txtCli", "00001")
             Tecla(f, "txtClaveConcepto", "1")
             Tecla(f, "txtCantidad", "2")
