@@ -217,11 +217,23 @@ Partial Public Class frmKio_AltCli
 
         ' The trailing "*" makes this a prefix match: typing "MON" keeps names starting with MON,
         ' and empty text keeps every named city.
-        strFilNombre = "(RfcCiudades_NombreCiudad LIKE " & PreparaStr(txtNombre.Text & "*") & ")"
+        strFilNombre = "(RfcCiudades_NombreCiudad LIKE " & PreparaStr(EscapaLike(txtNombre.Text) & "*") & ")"
         strFiltro = strFilNombre
         davCiudades.RowFilter = strFiltro
 
     End Sub
+
+    Private Function EscapaLike(ByVal valor As String) As String
+        Dim sb As New System.Text.StringBuilder()
+        For Each c As Char In valor
+            If c = "*"c OrElse c = "%"c OrElse c = "["c OrElse c = "]"c Then
+                sb.Append("[").Append(c).Append("]")
+            Else
+                sb.Append(c)
+            End If
+        Next
+        Return sb.ToString()
+    End Function
 
     Private Sub btnSiguiente_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnSiguiente.Click
 
@@ -234,6 +246,7 @@ Partial Public Class frmKio_AltCli
         End If
 
         Proceso_grabar()
+        If bolError Then Exit Sub
 
         Cursor.Current = Cursors.Default
         Cerrar_Teclado()
