@@ -64,7 +64,10 @@ Module ModuleAnalisisImp
         mAnaImpBaseIeps = 0
         mAnaImpBaseIsrRetm = 0
         mAnaImpBaseIsrTras = 0
+        mAnaImpBaseIepsRet = 0
+        mAnaImpBaseIvaRet = 0
         mAnaImpIvaRet = 0
+        mAnaImpIepsRet = 0
 
         mAnaImpIva16 = 0
         mAnaImpIva8 = 0
@@ -147,7 +150,7 @@ Module ModuleAnalisisImp
                     If (Retencion.Attribute("Impuesto").Value = "001") Then
 
                         If (Retencion.Attributes("Base").Any) Then
-                            mAnaImpIsrRet = Retencion.Attribute("Base").Value
+                            mAnaImpBaseIsrRetm = Retencion.Attribute("Base").Value
                         End If
 
                         If (Retencion.Attributes("Importe").Any) Then
@@ -157,7 +160,7 @@ Module ModuleAnalisisImp
                     ElseIf (Retencion.Attribute("Impuesto").Value = "002") Then
 
                         If (Retencion.Attributes("Base").Any) Then
-                            mAnaImpIvaRet = Retencion.Attribute("Base").Value
+                            mAnaImpBaseIvaRet = Retencion.Attribute("Base").Value
                         End If
 
                         If (Retencion.Attributes("Importe").Any) Then
@@ -184,9 +187,9 @@ Module ModuleAnalisisImp
             ' no branch and is ignored.
             For Each Traslado In el.Elements(ns40 + "Traslados").Elements
 
-            ' VB's And does not short-circuit, so TasaOCuota is read in every condition, including
-            ' for non-IVA entries.
-            If (Traslado.Attributes("Impuesto").Any) Then
+            ' VB's And does not short-circuit and every condition below reads TasaOCuota, so an entry
+            ' without it (an exempt one) is skipped here.
+            If (Traslado.Attributes("Impuesto").Any AndAlso Traslado.Attributes("TasaOCuota").Any) Then
 
                     'Nota: Si esta el atributo TasaOCuota, si o si debe traer el dato, de lo contrario tendremos problemas
                         If (Traslado.Attribute("Impuesto").Value = "002" _
@@ -564,6 +567,9 @@ Module ModuleAnalisisImp
         Catch ex As Exception
 
             If mMet = "0" Then MsgBox("Error al crear tabla RfcAnaImp" & vbNewLine & vbNewLine & ex.Message)
+        Finally
+            If fSQLCom IsNot Nothing Then fSQLCom.Dispose()
+            If cnnVNumero IsNot Nothing Then cnnVNumero.Dispose()
         End Try
 
         Return blnResult
