@@ -534,7 +534,11 @@ Module ModuleCedis
 
             End Using
 
+            resGrabarDatos = True
+
         Catch ex As Exception
+
+            Grabar_Bitacoras("Error en ResetUltimaFacturaCredRango - " & ex.Message, 0)
 
         End Try
 
@@ -596,12 +600,12 @@ Module ModuleCedis
 
             resultRfcSucSer = True
 
-            sqlCnn.Close()
-            sqlCnn.Dispose()
-
         Catch ex As Exception
             If mMet = "0" Then MsgBox("Error al crear tabla RfcSucSer" & vbCrLf & vbCrLf & ex.Message)
             Grabar_Bitacoras("Error al crear tabla RfcSucSer - " & ex.Message, 0)
+        Finally
+            sqlCnn.Close()
+            sqlCnn.Dispose()
         End Try
 
         Return resultRfcSucSer
@@ -679,14 +683,14 @@ Module ModuleCedis
 
             RevisaBdRfcSucSerLocCredCont = True
 
-            sqlCnn.Close()
-            sqlCnn.Dispose()
-
         Catch ex As Exception
             If mMet = "0" Then MsgBox("Error al crear tabla RfcSucSerLocPag" & vbCrLf & vbCrLf & ex.Message)
             Grabar_Bitacoras("Error al crear tabla RfcSucSerLocPag - " & ex.Message, 0)
             RevisaBdRfcSucSerLocCredCont = False
 
+        Finally
+            sqlCnn.Close()
+            sqlCnn.Dispose()
         End Try
 
     End Function
@@ -750,11 +754,11 @@ Module ModuleCedis
 
             resultRfcTkt = True
 
-            sqlCnn.Close()
-            sqlCnn.Dispose()
-
         Catch ex As Exception
             If mMet = "0" Then MsgBox("Error al actualizar tabla RfcTkt" & vbCrLf & vbCrLf & ex.Message)
+        Finally
+            sqlCnn.Close()
+            sqlCnn.Dispose()
         End Try
 
         Return resultRfcTkt
@@ -853,12 +857,12 @@ Module ModuleCedis
 
             RevisaBdRfcClientesCreditoRango = True
 
-            sqlCnn.Close()
-            sqlCnn.Dispose()
-
         Catch ex As Exception
             If mMet = "0" Then MsgBox("Error al crear tabla RfcClientesCredRang" & vbCrLf & vbCrLf & ex.Message)
             Grabar_Bitacoras("Error al crear tabla RfcClientesCredRang - " & ex.Message, 0)
+        Finally
+            sqlCnn.Close()
+            sqlCnn.Dispose()
         End Try
 
     End Function
@@ -910,12 +914,12 @@ Module ModuleCedis
 
             RevisaBdRfc_Cta = True
 
-            sqlCnn.Close()
-            sqlCnn.Dispose()
-
         Catch ex As Exception
             If mMet = "0" Then MsgBox("Error al crear tabla RevisaBdRfcCta" & vbCrLf & vbCrLf & ex.Message)
             Grabar_Bitacoras("Error al crear tabla RevisaBdRfcCta - " & ex.Message, 0)
+        Finally
+            sqlCnn.Close()
+            sqlCnn.Dispose()
         End Try
 
     End Function
@@ -963,12 +967,12 @@ Module ModuleCedis
 
             RevisaBdCxC_Dox = True
 
-            sqlCnn.Close()
-            sqlCnn.Dispose()
-
         Catch ex As Exception
             If mMet = "0" Then MsgBox("Error al crear tabla RevisaBdCxCDox" & vbCrLf & vbCrLf & ex.Message)
             Grabar_Bitacoras("Error al crear tabla RevisaBdCxCDox - " & ex.Message, 0)
+        Finally
+            sqlCnn.Close()
+            sqlCnn.Dispose()
         End Try
 
     End Function
@@ -1034,8 +1038,14 @@ Module ModuleCedis
                 Using cn As New SqlClient.SqlConnection(modstrcnnBDRFC)
                     Using cmd As New SqlClient.SqlCommand(sqlStr, cn)
                         cmd.Parameters.AddWithValue("@ZonHorEm", zonhorInx)
-                        cn.Open()
-                        cmd.ExecuteNonQuery()
+                        Try
+                            cn.Open()
+                            cmd.ExecuteNonQuery()
+                        Catch
+                            sqlCmd.CommandText = "ALTER TABLE [RfcParametros] DROP COLUMN [RfcParametros_ZonHorEm];"
+                            sqlCmd.ExecuteNonQuery()
+                            Throw
+                        End Try
                     End Using
                 End Using
 
@@ -1370,9 +1380,6 @@ Module ModuleCedis
 
             RevisaBdRfc_ParametrosCxC = True
 
-            sqlCnn.Close()
-            sqlCnn.Dispose()
-
         Catch ex As Exception
             If mMet = "0" Then
                 If msg Then
@@ -1380,6 +1387,9 @@ Module ModuleCedis
                 End If
             End If
             Grabar_Bitacoras("Error al crear tabla RfcParametrosCxC - " & ex.Message, 0)
+        Finally
+            sqlCnn.Close()
+            sqlCnn.Dispose()
         End Try
 
     End Function
