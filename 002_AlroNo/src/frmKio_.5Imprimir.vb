@@ -49,12 +49,11 @@ Partial Public Class frmKio_5Imprimir
         ' Rango_Fecha runs before the date is assigned below.
         Rango_Fecha()
         Try
-            ' The first six characters of the short date string are kept and the year comes from
-            ' modAno. With a dd/MM/yyyy culture those six characters are day, slash, month, slash.
-            ' The Catch repeats the same assignment, so a second failure is not caught.
-            dtpFecha.Text = Mid(Today.Date.ToString, 1, 6) + modAno
+            ' Today's day and month are kept and the year comes from modAno.
+            ' If modAno is not a valid year, the Catch falls back to today's date.
+            dtpFecha.Value = DateSerial(CInt(modAno), Today.Month, Today.Day)
         Catch ex As Exception
-            dtpFecha.Text = Mid(Today.Date.ToString, 1, 6) + modAno
+            dtpFecha.Value = Today.Date
         End Try
 
 
@@ -510,10 +509,13 @@ Partial Public Class frmKio_5Imprimir
             End If
 
         Catch ex As Exception
+            lblFactura.Text = ""
+            lblReferencia.Text = ""
+            MessageBox.Show(ex.Message.ToString)
         Finally
             cmdParametros.Dispose()
             dapParametros.Dispose()
-            darParametros.Close()
+            If darParametros IsNot Nothing Then darParametros.Close()
             cnnBDRFC.Close()
             cnnBDRFC.Dispose()
         End Try
@@ -620,7 +622,7 @@ Partial Public Class frmKio_5Imprimir
     ''' <summary>
     ''' Returns False when a type "F" invoice already carries this ticket's note folio, meaning the
     ''' ticket was already invoiced. The X fields then hold that invoice's number, date, name and
-    ''' total. Returns True when no row matches, and also when the query fails.
+    ''' total. Returns True when no row matches, and False when the query fails.
     ''' </summary>
     Private Function Valida_Nota() As Boolean
 
@@ -660,8 +662,9 @@ Partial Public Class frmKio_5Imprimir
                 Return True
             End If
         Catch ex As Exception
+            MessageBox.Show(ex.Message.ToString)
             Finalizar_Rfc()
-            Return True
+            Return False
         End Try
 
     End Function
