@@ -619,7 +619,7 @@ Public Class frmKio_1Rfc
         Finally
             cmdClientes.Dispose()
             dapClientes.Dispose()
-            darClientes.Close()
+            If Not darClientes Is Nothing Then darClientes.Close()
             cnnBDRfc.Close()
             cnnBDRfc.Dispose()
         End Try
@@ -632,6 +632,7 @@ Public Class frmKio_1Rfc
             ' These defaults remain when the city key has no row or the query fails.
             mCliCiuEdo = ""
             mCliCiu = ""
+            mCliEdo = ""
             mCliPai = "MEXICO"
 
             cnnBDRfcCiudades.ConnectionString = modstrcnnBDRFC
@@ -681,7 +682,7 @@ Public Class frmKio_1Rfc
         Finally
             cmdCiudades.Dispose()
             dapCiudades.Dispose()
-            darCiudades.Close()
+            If Not darCiudades Is Nothing Then darCiudades.Close()
             cnnBDRfcCiudades.Close()
             cnnBDRfcCiudades.Dispose()
         End Try
@@ -725,7 +726,7 @@ Public Class frmKio_1Rfc
         Finally
             cmdIvas.Dispose()
             dapIvas.Dispose()
-            darIvas.Close()
+            If Not darIvas Is Nothing Then darIvas.Close()
             cnnBDRfcIvas.Close()
             cnnBDRfcIvas.Dispose()
         End Try
