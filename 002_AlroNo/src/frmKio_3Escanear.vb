@@ -28,6 +28,7 @@ Public Class frmKio_3Escanear
     Dim intFolNotaX As Integer
     Dim datFechX As Date
     Dim decTotaX As Decimal
+    Dim blnErrNota As Boolean
 
     Dim intSum As Integer
     Dim intK As Integer
@@ -66,9 +67,9 @@ Public Class frmKio_3Escanear
 
         ' Flag 39 of mVecRfc turns on the current-month rule in Proceso_Scan.
         If Mid(mVecRfc, 39, 1) = "1" Then
-            lblMsg.Enabled = True
+            lblMsg.Visible = True
         Else
-            lblMsg.Enabled = False
+            lblMsg.Visible = False
         End If
 
         txtNum.Focus()
@@ -226,6 +227,13 @@ Public Class frmKio_3Escanear
 
             If Not Valida_Nota() Then     'si ya fué facturada se muestra una ventana emergente con informaciòn de la factura y no se deja facturar
 
+                If blnErrNota Then
+                    Cursor.Current = Cursors.Default
+                    MessageBox.Show("No fue posible verificar la nota de venta  " & mFolX & ". Intente de nuevo...", "No autorizado a facturar...", MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
+                    txtNum.Text = ""
+                    Exit Sub
+                End If
+
                 MessageBox.Show("Nota ya facturada")
 
                 MessageBox.Show("Esta nota de venta  " & mFolX & ",  ya fué facturada a: " & vbCr _
@@ -252,7 +260,6 @@ Public Class frmKio_3Escanear
 
         Else
             Beep()
-            MessageBox.Show("Número inválido...", "No autorizado...", MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
             MessageBox.Show("Número inválido...", "No autorizado...", MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
             txtNum.Text = ""
             Exit Sub
@@ -282,6 +289,8 @@ Public Class frmKio_3Escanear
         ' digit 3, and a sum of 123 gives 130 and digit 7.
         Select Case Len(strSum)
 
+            Case 1
+                intSup = 10
             Case 2
                 intSup = Val(Mid(strSum, 1, 1)) * 10 + 10
             Case 3
@@ -300,7 +309,8 @@ Public Class frmKio_3Escanear
 
     ''' <summary>
     ''' True means no invoice of type F exists for the folio and the ticket may go on. False means
-    ''' it is already invoiced and the invoice fields are filled.
+    ''' it is already invoiced and the invoice fields are filled, or, with blnErrNota set, that the
+    ''' lookup failed.
     ''' </summary>
     Private Function Valida_Nota() As Boolean
 
@@ -309,6 +319,8 @@ Public Class frmKio_3Escanear
         Catch ex As Exception
             intFolNotaX = 0
         End Try
+
+        blnErrNota = False
 
         Try
             cnnBDRFC.ConnectionString = modstrcnnBDRFC
@@ -379,7 +391,8 @@ Public Class frmKio_3Escanear
 
             Finalizar_Rfc()
 
-            Return True
+            blnErrNota = True
+            Return False
 
         End Try
 
