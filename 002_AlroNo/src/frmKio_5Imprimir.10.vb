@@ -83,6 +83,7 @@ Partial Public Class frmKio_5Imprimir
 
         ' XmlTextWriter given a file name replaces any existing file with that name.
         w = New XmlTextWriter(mPathCfd + strReferencia + ".xml", System.Text.Encoding.UTF8)
+        Try
         w.WriteStartDocument()
         w.Formatting = Formatting.Indented
         w.Indentation = 2
@@ -386,8 +387,8 @@ Partial Public Class frmKio_5Imprimir
         w.WriteValue("IVA")
         w.WriteEndAttribute()
 
-        ' A zero rate is written as 16. The field itself is changed, so a later
-        ' Crear_CadenaOriginalCfdi also prints 16.00, while one run earlier prints ".00".
+        ' A zero rate is written as 16. Crear_CadenaOriginal applies the same rule, so the
+        ' sealed string also prints 16.00.
         If decPiv = 0 Then
             decPiv = 16
         End If
@@ -537,6 +538,11 @@ Partial Public Class frmKio_5Imprimir
 
         w.Flush()
         w.Close()
+        Catch
+            w.Close()
+            System.IO.File.Delete(mPathCfd + strReferencia + ".xml")
+            Throw
+        End Try
 
     End Sub
 
@@ -558,14 +564,16 @@ Partial Public Class frmKio_5Imprimir
             ' "||".
             strLinea = strLinea & "||"
             strLinea = strLinea & "3.0|"
+            If Len(mFeSer) > 0 Then
+                strLinea = strLinea & mFeSer & "|"
+            End If
+            strLinea = strLinea & intFolio.ToString & "|"
             strLinea = strLinea & mFeFecDoc & "|"                             '    Fecha
             strLinea = strLinea & "ingreso|"                                  '    Tipo
             strLinea = strLinea & "PAGO EN UNA SOLA EXHIBICION|"
             strLinea = strLinea & "CONTADO|"
             strLinea = strLinea & Format(decTotSub, "###.00") & "|"           '    SubTotal
-            ' "0.00" keeps the leading zero, so 0.5 becomes "0.50" where "###.00" gives ".50".
-            strLinea = strLinea & Format(decTotSub, "0.00") & "|"
-            strLinea = strLinea & Format(decTotSub, "1.00") & "|"
+            strLinea = strLinea & "1.00|"
             strLinea = strLinea & "MXP|"
             strLinea = strLinea & Format(decTotTot, "###.00") & "|"           '    Total
             strLinea = strLinea & modRfcX & "|"                               '    RfcEmisor
@@ -629,7 +637,9 @@ Partial Public Class frmKio_5Imprimir
                 decExt = davCardex.Item(grdCardex.CurrentRowIndex).Item("aExtension")
                 strTiv = "1"
                 strLinea = strLinea & Format(decCan, "###.00") & "|"
-                strLinea = strLinea & strUni & "|"
+                If Len(strUni) > 0 Then
+                    strLinea = strLinea & strUni & "|"
+                End If
 
                 strLinea = strLinea & strIns & " " & strTxt & "|"
                 strLinea = strLinea & Format(decUni, "###.00") & "|"
@@ -647,6 +657,9 @@ Partial Public Class frmKio_5Imprimir
 
             ' The tax part is IVA|rate|amount|total taxes|. The same decTotIva fills both amounts.
             strLinea = strLinea & "IVA|"
+            If decPiv = 0 Then
+                decPiv = 16
+            End If
             strLinea = strLinea & Format(decPiv, "###.00") & "|"
             strLinea = strLinea & Format(decTotIva, "###.00") & "|"           '    iva
             strLinea = strLinea & Format(decTotIva, "###.00") & "|"
