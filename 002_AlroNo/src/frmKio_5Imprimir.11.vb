@@ -65,6 +65,7 @@ Partial Public Class frmKio_5Imprimir
         ' The file is named after strReferencia under mPathCfd, and an existing file with that
         ' name is overwritten.
         Dim xmlDoc As New XmlTextWriter(Module1.mPathCfd & strReferencia & ".xml", System.Text.Encoding.UTF8)
+        Try
         'Prepara archivo
         xmlDoc.WriteStartDocument()
         ' Formatting settings apply only to output written after them, so they must stay before
@@ -356,6 +357,11 @@ Partial Public Class frmKio_5Imprimir
         xmlDoc.WriteEndDocument()
         'Libera
         xmlDoc.Flush()
+        Catch ex As Exception
+            xmlDoc.Close()
+            System.IO.File.Delete(Module1.mPathCfd & strReferencia & ".xml")
+            Throw
+        End Try
         'Cierra
         xmlDoc.Close()
 
