@@ -381,7 +381,7 @@ Partial Public Class frmKio_5Imprimir
 
         Try
             '------- Receptor ------
-            strLinea = strLinea & mCliRfc.Trim & StrDup(20 - Len(mCliRfc.Trim), " ") & ", "
+            strLinea = strLinea & mCliRfc.Trim & StrDup(Max(0, 20 - Len(mCliRfc.Trim)), " ") & ", "
             strLinea = strLinea & mCliNom.Trim & StrDup(60 - Len(mCliNom.Trim), " ") & ", "
             strLinea = strLinea & strMsg
         Catch ex As Exception
@@ -420,6 +420,7 @@ Partial Public Class frmKio_5Imprimir
 
         Catch ex As Exception
             MessageBox.Show(ex.Message.ToString, "Error", MessageBoxButtons.OK, MessageBoxIcon.Error)
+            davCli = New DataView
         Finally
             ' This runs on success and on failure. Callers still read dasCli and davCli after it
             ' returns.
@@ -579,7 +580,7 @@ Partial Public Class frmKio_5Imprimir
 
         Try
             '------- Receptor ------
-            strLinea = StrDup(5 - Len(strClave.Trim), " ") & strClave.Trim & ", "
+            strLinea = StrDup(Max(0, 5 - Len(strClave.Trim)), " ") & strClave.Trim & ", "
             strLinea = strLinea & mCliNom.Trim & StrDup(60 - Len(mCliNom.Trim), " ") & ", "
             strLinea = strLinea & "Sin correo electrónico."
         Catch ex As Exception
