@@ -68,8 +68,8 @@ Partial Public Class frmKio_5Imprimir
         If strNoSerCert = attributes("noCertificado").Value Then
             lstResult.Items.Add("OK Numero de certificado")
         Else
-            lstResult.Items.Add("NO coincide el numero de certificado {0} {1} " & strNoSerCert & attributes("noCertificado").Value)
-            strMsgTim = "NO coincide el numero de certificado {0} {1} " & strNoSerCert & attributes("noCertificado").Value.ToString
+            lstResult.Items.Add(String.Format("NO coincide el numero de certificado {0} {1}", strNoSerCert, attributes("noCertificado").Value))
+            strMsgTim = String.Format("NO coincide el numero de certificado {0} {1}", strNoSerCert, attributes("noCertificado").Value.ToString)
             bolEsq = False
         End If
 
@@ -257,7 +257,7 @@ Partial Public Class frmKio_5Imprimir
 
     Private Sub btnTeclado_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnTeclado.Click
 
-        If strVerSO >= "6" Then
+        If Val(strVerSO) >= 6 Then
             Process.Start("c:\Windows\System32\Osk.exe")
         Else
             Process.Start("c:\Windows\System32\FreeVK.exe")
@@ -305,7 +305,7 @@ Partial Public Class frmKio_5Imprimir
 
             For Each proProc In ProOsk
 
-                If strVerSO >= "6" Then
+                If Val(strVerSO) >= 6 Then
 
                     If proProc.ProcessName = "osk" Then proProc.Kill()
 
@@ -332,7 +332,7 @@ Partial Public Class frmKio_5Imprimir
 
             For Each proProc In ProOsk
 
-                If strVerSO >= "6" Then
+                If Val(strVerSO) >= 6 Then
 
                     If proProc.ProcessName = "osk" Then proProc.Kill()
 
@@ -408,7 +408,6 @@ Partial Public Class frmKio_5Imprimir
                 FileCopy(strFue, strDes)
             Catch ex As Exception
                 MessageBox.Show(ex.Message)
-                MessageBox.Show(ex.Message.ToString)
                 bolErrTransf = True
             End Try
         Else
@@ -429,6 +428,7 @@ Partial Public Class frmKio_5Imprimir
                 bolErrTransf = True
                 txtSku.Text = ""
                 Me.Close()
+                Exit Sub
             End If
             Try
                 strFue = modPathVenta & "\" & strBKmmddaaaa
@@ -441,7 +441,6 @@ Partial Public Class frmKio_5Imprimir
         End If
         strDes = mstrPathRfc & "\order1.que"
         If Not File.Exists(strDes) Then
-            MessageBox.Show("No localizó la nota de venta  " & mFolX & Chr(13) & Chr(13), "No autorizado a facturar...", MessageBoxButtons.OK, MessageBoxIcon.Information)
             MessageBox.Show("No localizó la nota de venta  " & mFolX & Chr(13) & Chr(13), "No autorizado a facturar...", MessageBoxButtons.OK, MessageBoxIcon.Information)
             bolErrTransf = True
         Else
