@@ -43,6 +43,8 @@ Partial Public Class frmKio_5Imprimir
             FilePut(1, strRegTem)
             FileClose(1)
         Catch exc2
+        Finally
+            FileClose(1)
         End Try
     End Sub
 
