@@ -57,6 +57,7 @@ Private Sub frmRfc_FacturaStandard_Load(ByVal sender As Object, ByVal e As Syste
         If modMesOpe <> Format(dtpFecha.Value.Month, "00").ToString Then
             MessageBox.Show("Mes fuera de período de facturación" & Chr(13) & "El mes actual de facturación es " & modMesOpe & Chr(13) & "No se permite facturar.  Modifique el mes.", "Status", MessageBoxButtons.OK, MessageBoxIcon.Error)
             Cancelar()
+            Exit Sub
         End If
 
         Tool_tips()
@@ -149,9 +150,9 @@ Private Sub frmRfc_FacturaStandard_Load(ByVal sender As Object, ByVal e As Syste
         cnnBDRfcFec.Dispose()
 
 
-        ' Only month numbers are compared, not years. For example, operating month 03 against a
-        ' last invoice in May gives 3 < 5.
-        If CInt(modMesOpe) < CInt(datFecha.Month.ToString) Then
+        ' The operating year and month are compared with those of the last invoice. For example,
+        ' operating month 03 against a last invoice in May of the same year gives 3 < 5.
+        If dtpFecha.Value.Year < datFecha.Year Or (dtpFecha.Value.Year = datFecha.Year And CInt(modMesOpe) < CInt(datFecha.Month.ToString)) Then
             MessageBox.Show("El mes " & modMesOpe & " a facturar, es menor que " & Chr(13) & "el mes " & datFecha.Month.ToString & " en que elaboró la última factura." & Chr(13) & "no se le permitirá facturar...", "No autorizado...", MessageBoxButtons.OK, MessageBoxIcon.Information)
             lblAut.Visible = False
             txtClaveRfc.Focus()
@@ -459,7 +460,7 @@ Private Sub Leer_FechaOrder1()
     If File.Exists(strDes) Then
         intReg = 0
         Try
-            FileOpen(1, mPathRfc & "\" & strOrder1, OpenMode.Input)
+            FileOpen(1, strDes, OpenMode.Input)
             While Not EOF(1)
                 strLinea = LineInput(1)
                 If intReg = 0 Then
