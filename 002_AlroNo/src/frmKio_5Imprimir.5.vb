@@ -45,7 +45,7 @@ Partial Public Class frmKio_5Imprimir
                     Catch ex As Exception
 
                     End Try
-                    If strB40 <> "000000" Then
+                    If strB10 <> "000000" Then
                         strFolio = strB10
                         If strFolio = mFolX Then
                             strPtrUlt = Mid(strLinea, 117, 5)
@@ -59,8 +59,8 @@ Partial Public Class frmKio_5Imprimir
             End If
         End While
         FileClose(1)
-        ' Set to True before checking the result. It is reset to False only when the folio header
-        ' is not found.
+        ' Set to True before checking the result. It is reset to False when the folio header or
+        ' its pointer line is not found.
         bolexisteFolio = True
         If bolExiste Then
             FileOpen(1, strOrder1, OpenMode.Input)
@@ -77,8 +77,8 @@ Partial Public Class frmKio_5Imprimir
                 End If
             End While
             FileClose(1)
-            ' If no line carries the pointer, nothing is loaded, no message is shown and
-            ' bolexisteFolio stays True.
+            ' If no line carries the pointer, nothing is loaded and the folio is reported as not
+            ' found.
             If bolExiste Then
                 FileOpen(1, strOrder1, OpenMode.Input)
                 decTotNotX = 0
@@ -169,7 +169,6 @@ Partial Public Class frmKio_5Imprimir
                                     ' A zero quantity is forced to 1 so the unit-price division
                                     ' below cannot divide by zero.
                                     If decCanX = 0 Then decCanX = 1
-                                    If modDecIva = 0 Then modDecIva = 1
                                     Try
                                         decExtX = CDec(Mid(strLinea, 70, 8))
                                     Catch ex As Exception
@@ -311,14 +310,17 @@ Partial Public Class frmKio_5Imprimir
                     lblIva.Text = Format(decIva, "##0.00").ToString
                     lblTotal.Text = Format(decTotal, "#,##0.00").ToString
                 Else
-                    ' Without included tax, the tax is the matched header's tax field and the
-                    ' adjustments are subtracted here.
-                    decTotal = decSubtotal - decAjuTotX + decTotIvaX
+                    ' Without included tax, the tax is the matched header's tax field. The
+                    ' adjustments are already in the subtotal.
+                    decTotal = decSubtotal + decTotIvaX
                     decIva = decTotIvaX
                     lblSubtotal.Text = Format(decSubtotal, "#,##0.00").ToString
                     lblIva.Text = Format(decIva, "##0.00").ToString
                     lblTotal.Text = Format(decTotal, "#,##0.00").ToString
                 End If
+            Else
+                MessageBox.Show("No existe el Folio " + mFolX + " del " + mFecX + vbCr, "No autorizado a facturar...", MessageBoxButtons.OK, MessageBoxIcon.Information)
+                bolexisteFolio = False
             End If
         Else
             MessageBox.Show("No existe el Folio " + mFolX + " del " + mFecX + vbCr, "No autorizado a facturar...", MessageBoxButtons.OK, MessageBoxIcon.Information)
