@@ -209,7 +209,7 @@ Partial Public Class frmKio_5Imprimir
             'Fe 06/Sep/2011
             Generar_FolioDespuesDeTimbrar()
 
-            If Len(intFolio) > modintDigFac Then
+            If Len(intFolio.ToString) > modintDigFac Then
                 modintDigFac = 8
             End If
             ' Pads the folio with zeros to modintDigFac digits, e.g. 42 with 6 digits gives
@@ -440,9 +440,9 @@ Partial Public Class frmKio_5Imprimir
         Catch ex As Exception
             MessageBox.Show(ex.Message.ToString)
         Finally
-            cmdFolioF.Dispose()
-            dapFolioF.Dispose()
-            darFolioF.Close()
+            If cmdFolioF IsNot Nothing Then cmdFolioF.Dispose()
+            If dapFolioF IsNot Nothing Then dapFolioF.Dispose()
+            If darFolioF IsNot Nothing Then darFolioF.Close()
             cnnBDRFCfolio.Close()
             cnnBDRFCfolio.Dispose()
         End Try
