@@ -57,6 +57,10 @@ Partial Public Class frmKio_5Imprimir
                 Crear_XmlCfdi()
             Else
                 Crear_CadenaOriginal()
+                If mFeCadOri = "" Then
+                    mFeSelDig = ""
+                    Exit Sub
+                End If
                 mFeSelDig = CFD.CryptoCFD.Cifrar(mFeRutSel, New StringBuilder(mFeSelPsw), mFeCadOri)
                 Crear_Xml()
             End If
@@ -164,7 +168,9 @@ Partial Public Class frmKio_5Imprimir
                 decExt = davCardex(grdCardex.CurrentRowIndex)("aExtension")
                 strTiv = "1"
                 strLinea = strLinea + Format(decCan, "###.00") + "|"
-                strLinea = strLinea + strUni + "|"
+                If Len(strUni) > 0 Then
+                    strLinea = strLinea + strUni + "|"
+                End If
                 strLinea = strLinea + strIns + " " + strTxt + "|"
                 strLinea = strLinea + Format(decUni, "###.00") + "|"
                 strLinea = strLinea + Format(decExt, "###.00") + "|"
@@ -181,15 +187,19 @@ Partial Public Class frmKio_5Imprimir
                 End If
             Next intJ
             strLinea = strLinea + "IVA|"
+            ' A zero rate is written as 16, as Crear_Xml writes it.
+            If decPiv = 0 Then
+                decPiv = 16
+            End If
             strLinea = strLinea + Format(decPiv, "###.00") + "|"
             strLinea = strLinea + Format(decTotIva, "###.00") + "|"
             ' decTotIva is written twice in a row.
             strLinea = strLinea + Format(decTotIva, "###.00") + "|"
             strLinea = strLinea + "|"
         Catch ex As Exception
-            ' After an exception, strLinea keeps whatever had been appended so far, and that
-            ' partial chain is still stored in mFeCadOri.
+            ' After an exception, the partial chain is discarded and mFeCadOri is left empty.
             MessageBox.Show(ex.Message.ToString)
+            strLinea = ""
         End Try
         mFeCadOri = strLinea
     End Sub
