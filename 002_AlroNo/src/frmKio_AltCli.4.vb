@@ -14,6 +14,7 @@ Partial Public Class frmKio_AltCli
 
     Private Sub Proceso_grabar()
 
+        bolError = False
         'grabar registro
         If chkRfc.Checked = False AndAlso Mid$(Module1.mVecRfc, 18, 1) <> "1" Then
             If Not Validar_Rfc() Then
@@ -166,6 +167,8 @@ Partial Public Class frmKio_AltCli
 
         Catch exc As Exception
             MessageBox.Show("Error al grabar cliente: " & CStr(Err.Number) & " " & Err.Description, "Error", MessageBoxButtons.OK, MessageBoxIcon.Error)
+            bolError = True
+            Exit Sub
         Finally
             dapClientes.Dispose()
         End Try
@@ -268,7 +271,7 @@ Partial Public Class frmKio_AltCli
 
             'Leer cliente
             strClientes = "SELECT * FROM RfcClientes" & _
-                " WHERE RfcClientes_Cli = " & PreparaStr(txtRfc.Text)
+                " WHERE RfcClientes_ClaveRfc = " & PreparaStr(txtRfc.Text)
 
             cmdClientes = New SqlCommand(strClientes, cnnBDRfc)
             dapClientes.SelectCommand = New SqlCommand(strClientes, cnnBDRfc)
@@ -409,7 +412,7 @@ Partial Public Class frmKio_AltCli
         Finally
             cmdClientes.Dispose()
             dapClientes.Dispose()
-            darClientes.Close()
+            If darClientes IsNot Nothing Then darClientes.Close()
             cnnBDRfc.Close()
             cnnBDRfc.Dispose()
         End Try
@@ -426,6 +429,7 @@ Partial Public Class frmKio_AltCli
 
         Catch exc As Exception
             MessageBox.Show("Error al actualizar datos:" & CStr(Err.Number) & " " & Err.Description, "Error", MessageBoxButtons.OK, MessageBoxIcon.Error)
+            Throw
         Finally
             cmdDatos.Dispose()
             cnnBDRfc.Close()
