@@ -101,6 +101,8 @@ Partial Public Class frmKio_AltCli
         Try
             lblCiudad.Text = ""
             strCiu = ""
+            strEdo = ""
+            strPai = ""
             cnnBDRfcCiudades.ConnectionString = modstrcnnBDRFC
             cnnBDRfcCiudades.Open()
             strCiudades = "SELECT * FROM RfcCiudades WHERE RfcCiudades_ClaveCiudad = @ClaveCiudad"
@@ -136,9 +138,9 @@ Partial Public Class frmKio_AltCli
         Catch ex As Exception
             MessageBox.Show(ex.Message.ToString)
         Finally
-            cmdCiudades.Dispose()
+            If cmdCiudades IsNot Nothing Then cmdCiudades.Dispose()
             dapCiudades.Dispose()
-            darCiudades.Close()
+            If darCiudades IsNot Nothing Then darCiudades.Close()
             cnnBDRfcCiudades.Close()
             cnnBDRfcCiudades.Dispose()
         End Try
@@ -150,8 +152,6 @@ Partial Public Class frmKio_AltCli
     Private Sub Leer_Ciudad2()
         Try
             bolExisteCiudad = False
-            lblCiudad.Text = ""
-            strCiu = ""
             cnnBDRfcCiudades.ConnectionString = modstrcnnBDRFC
             cnnBDRfcCiudades.Open()
             strCiudades = "SELECT * FROM RfcCiudades WHERE RfcCiudades_ClaveCiudad = @ClaveCiudad"
@@ -170,7 +170,7 @@ Partial Public Class frmKio_AltCli
         Finally
             cmdCiudades.Dispose()
             dapCiudades.Dispose()
-            darCiudades.Close()
+            If darCiudades IsNot Nothing Then darCiudades.Close()
             cnnBDRfcCiudades.Close()
             cnnBDRfcCiudades.Dispose()
         End Try
@@ -218,9 +218,9 @@ Partial Public Class frmKio_AltCli
         Catch ex As Exception
             MessageBox.Show(ex.Message.ToString)
         Finally
-            cmdIvas.Dispose()
+            If cmdIvas IsNot Nothing Then cmdIvas.Dispose()
             dapIvas.Dispose()
-            darIvas.Close()
+            If darIvas IsNot Nothing Then darIvas.Close()
             cnnBDRfcIvas.Close()
             cnnBDRfcIvas.Dispose()
         End Try
@@ -367,9 +367,9 @@ Partial Public Class frmKio_AltCli
         Catch ex As Exception
             MessageBox.Show(ex.Message.ToString)
         Finally
-            cmdFolioF.Dispose()
+            If cmdFolioF IsNot Nothing Then cmdFolioF.Dispose()
             dapFolioF.Dispose()
-            darFolioF.Close()
+            If darFolioF IsNot Nothing Then darFolioF.Close()
             cnnBDRfcFolio.Close()
             cnnBDRfcFolio.Dispose()
         End Try
