@@ -130,6 +130,8 @@ Partial Public Class frmKio_AltaClientes
                     Cerrar_Teclado()
                     Me.Close()
                 Catch Ex As Exception
+                    Cursor.Current = [Default]
+                    MessageBox.Show(Ex.Message.ToString)
                 End Try
             Case 17
                 'Cancelar
@@ -156,6 +158,7 @@ Partial Public Class frmKio_AltaClientes
                     Try
                         Proceso_borrar()
                     Catch Ex As Exception
+                        MessageBox.Show(Ex.Message.ToString)
                     End Try
                 End If
             Case 21
@@ -192,8 +195,12 @@ Partial Public Class frmKio_AltaClientes
                 End If
             End If
             modClaveRfc = txtRfc.Text
-            Leer_Rfc2()
             bolError = False
+            Leer_Rfc2()
+            If bolError = True Then
+                txtRfc.Focus()
+                Exit Sub
+            End If
             Dim mRecuento As Integer
             mRecuento = davClientes.Count
             If mRecuento = 0 Then
@@ -351,15 +358,21 @@ Partial Public Class frmKio_AltaClientes
         'catalogo
         cnnBDRfcCli.ConnectionString = modstrcnnBDRFC
         ' One connection stays open for the whole search. Existe_Cli runs on it and does not open
-        ' or close it itself. Both exits below close and dispose it.
+        ' or close it itself. Every exit below closes and disposes it.
         cnnBDRfcCli.Open()
 
         ' Tries codes 1 to 99999 in order and takes the first one not in RfcClientes. Codes are
         ' zero-padded to five characters (42 gives "00042"), so gaps left by deleted customers are
         ' reused before higher numbers.
+        bolError = False
         For intI = 1 To 99999
             strClave = StrDup(5 - Len(intI.ToString.Trim), "0") & intI.ToString.Trim
             Existe_Cli()
+            If bolError = True Then
+                cnnBDRfcCli.Close()
+                cnnBDRfcCli.Dispose()
+                Exit Sub
+            End If
             If bolExisteCli = False Then
                 txtCliente.Text = strClave
                 txtCliente.Focus()
@@ -530,7 +543,7 @@ Partial Public Class frmKio_AltaClientes
         Finally
             cmdClientes.Dispose()
             dapClientes.Dispose()
-            darClientes.Close()
+            If darClientes IsNot Nothing Then darClientes.Close()
             cnnBDRfc.Close() : cnnBDRfc.Dispose()
         End Try
     End Sub
@@ -556,6 +569,7 @@ Partial Public Class frmKio_AltaClientes
             End If
 
         Catch Ex As Exception
+            bolError = True
             MessageBox.Show(Ex.Message.ToString)
         Finally
             dapClientes.Dispose() : dasClientes.Dispose()
@@ -624,11 +638,13 @@ Partial Public Class frmKio_AltaClientes
             End If
 
         Catch Ex As Exception
+            bolExisteCli = True
+            bolError = True
             MessageBox.Show(Ex.Message.ToString)
         Finally
             cmdCli.Dispose()
             dapCli.Dispose()
-            darCli.Close()
+            If darCli IsNot Nothing Then darCli.Close()
         End Try
     End Sub
 
