@@ -205,7 +205,7 @@ Partial Public Class frmKio_AltaClientes
             cnnBDRfc.ConnectionString = Module1.modstrcnnBDRFC
             cnnBDRfc.Open()
 
-            strClientes = "SELECT * FROM RfcClientes WHERE RfcClientes_Cli = " & PreparaStr(TxtRfc.Text)
+            strClientes = "SELECT * FROM RfcClientes WHERE RfcClientes_ClaveRfc = " & PreparaStr(TxtRfc.Text)
 
             cmdClientes = New SqlCommand(strClientes, cnnBDRfc)
             dapClientes.SelectCommand = New SqlCommand(strClientes, cnnBDRfc)
@@ -348,7 +348,7 @@ Partial Public Class frmKio_AltaClientes
         Finally
             cmdClientes.Dispose()
             dapClientes.Dispose()
-            darClientes.Close()
+            If darClientes IsNot Nothing Then darClientes.Close()
             cnnBDRfc.Close()
             cnnBDRfc.Dispose()
         End Try
@@ -366,6 +366,7 @@ Partial Public Class frmKio_AltaClientes
 
         Catch ex As Exception
             MessageBox.Show("Error al actualizar datos:" & Err.Number & " " & Err.Description, "Error", MessageBoxButtons.OK, MessageBoxIcon.Error)
+            Throw
         Finally
             cmdDatos.Dispose()
             cnnBDRfc.Close()
