@@ -8,6 +8,8 @@ Partial Public Class frmKio_AltaClientes
         Try
             lblCiudad.Text = ""
             strCiu = ""
+            strEdo = ""
+            strPai = ""
             cnnBDRfcCiudades.ConnectionString = modstrcnnBDRFC
             cnnBDRfcCiudades.Open()
             strCiudades = "SELECT * FROM RfcCiudades WHERE RfcCiudades_ClaveCiudad = @ClaveCiudad"
@@ -44,7 +46,7 @@ Partial Public Class frmKio_AltaClientes
         Finally
             cmdCiudades.Dispose()
             dapCiudades.Dispose()
-            darCiudades.Close()
+            If darCiudades IsNot Nothing Then darCiudades.Close()
             cnnBDRfcCiudades.Close()
             cnnBDRfcCiudades.Dispose()
         End Try
@@ -73,7 +75,7 @@ Partial Public Class frmKio_AltaClientes
         Finally
             cmdCiudades.Dispose()
             dapCiudades.Dispose()
-            darCiudades.Close()
+            If darCiudades IsNot Nothing Then darCiudades.Close()
             cnnBDRfcCiudades.Close()
             cnnBDRfcCiudades.Dispose()
         End Try
@@ -128,7 +130,7 @@ Partial Public Class frmKio_AltaClientes
         Finally
             cmdIvas.Dispose()
             dapIvas.Dispose()
-            darIvas.Close()
+            If darIvas IsNot Nothing Then darIvas.Close()
             cnnBDRfcIvas.Close()
             cnnBDRfcIvas.Dispose()
         End Try
@@ -322,7 +324,7 @@ Partial Public Class frmKio_AltaClientes
         Finally
             cmdFolioF.Dispose()
             dapFolioF.Dispose()
-            darFolioF.Close()
+            If darFolioF IsNot Nothing Then darFolioF.Close()
             cnnBDRfcFolio.Close()
             cnnBDRfcFolio.Dispose()
         End Try
