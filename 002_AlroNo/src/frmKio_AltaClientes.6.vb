@@ -57,9 +57,9 @@ Partial Public Class frmKio_AltaClientes
 
         Finally
             'liberamos los objetos
-            cmdIva.Dispose()
+            If cmdIva IsNot Nothing Then cmdIva.Dispose()
             dapIva.Dispose()
-            darIva.Close()
+            If darIva IsNot Nothing Then darIva.Close()
             cnnBDRFCIva.Close()
             cnnBDRFCIva.Dispose()
         End Try
@@ -147,10 +147,22 @@ Partial Public Class frmKio_AltaClientes
 
     Private Sub Ejecuta_Proceso()
         ' The trailing * makes this a starts-with match, e.g. typing Ma matches Madrid.
-        strFilNombre = "(RfcCiudades_NombreCiudad LIKE " & PreparaStr(txtNombre.Text + "*") & ")"
+        strFilNombre = "(RfcCiudades_NombreCiudad LIKE " & PreparaStr(EscapaLike(txtNombre.Text) + "*") & ")"
 
         strFiltro = strFilNombre
         davCiudades.RowFilter = strFiltro
     End Sub
+
+    Private Function EscapaLike(ByVal valor As String) As String
+        Dim sb As New System.Text.StringBuilder()
+        For Each c As Char In valor
+            If c = "*"c OrElse c = "%"c OrElse c = "["c OrElse c = "]"c Then
+                sb.Append("[").Append(c).Append("]")
+            Else
+                sb.Append(c)
+            End If
+        Next
+        Return sb.ToString()
+    End Function
 
 End Class
