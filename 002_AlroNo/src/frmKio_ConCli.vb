@@ -81,6 +81,9 @@ Public Class frmKio_ConCli
 
                 Catch ex As Exception
 
+                    'Mostrar mensaje de error
+                    MessageBox.Show("" & "Error al insertar: " & ex.Message, "Error", MessageBoxButtons.OK, MessageBoxIcon.Error)
+
                 End Try
             Case 3 'Impresión
                 Try
@@ -268,11 +271,11 @@ Public Class frmKio_ConCli
     Private Sub Ejecuta_Proceso()
 
         'Filtro 
-        strFilNombre = "(" & "RfcClientes_Nombre" & " LIKE " & PreparaStr(txtNombre.Text & "*") & ")"
+        strFilNombre = "(" & "RfcClientes_Nombre" & " LIKE " & PreparaStr(EscapaLike(txtNombre.Text) & "*") & ")"
         ' The typed text gets "*" appended before quoting, so an empty box gives LIKE '*' and the
         ' value passed to PreparaStr is never blank. Both filters are joined with AND, e.g. "O'Ha"
         ' gives (RfcClientes_Nombre LIKE 'O''Ha*').
-        strFilRfc = "(" & "RfcClientes_ClaveRfc" & " LIKE " & PreparaStr(txtRfc.Text & "*") & ")"
+        strFilRfc = "(" & "RfcClientes_ClaveRfc" & " LIKE " & PreparaStr(EscapaLike(txtRfc.Text) & "*") & ")"
 
         'General
         strFiltro = strFilNombre & " AND " & strFilRfc
@@ -284,6 +287,21 @@ Public Class frmKio_ConCli
         modStrFiltro = strFiltro
 
     End Sub
+
+    Private Function EscapaLike(ByVal strValor As String) As String
+
+        'Encierra en corchetes los comodines y corchetes del texto
+        Dim sbValor As New System.Text.StringBuilder
+        For Each chrValor As Char In strValor
+            If chrValor = "["c OrElse chrValor = "]"c OrElse chrValor = "*"c OrElse chrValor = "%"c Then
+                sbValor.Append("[").Append(chrValor).Append("]")
+            Else
+                sbValor.Append(chrValor)
+            End If
+        Next
+        Return sbValor.ToString
+
+    End Function
 
     ''' <summary>
     ''' Builds a quoted literal for a DataView filter expression; single quotes are doubled so the
@@ -331,6 +349,8 @@ Public Class frmKio_ConCli
     Private Sub btnSiguiente_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnSiguiente.Click
         ' mPan is 1 here and in btnNvaDir and 0 in Cancelar, which tells the exits of this screen
         ' apart.
+        If grdClientes.CurrentRowIndex = -1 Then Exit Sub
+
         Cursor.Current = Cursors.WaitCursor
 
         'Asigna campos
@@ -359,6 +379,7 @@ Public Class frmKio_ConCli
 
         'Alta de nueva dirección
         frmKio_AltCli.ShowDialog()
+        frmKio_AltCli.Dispose()
 
         Cursor.Current = Cursors.Default
 
