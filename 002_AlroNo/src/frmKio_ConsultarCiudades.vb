@@ -57,7 +57,8 @@ Public Class frmKio_ConsultarCiudades
     ''' </summary>
     Private Sub grdCiudades_DoubleClick(ByVal sender As Object, ByVal e As System.EventArgs) Handles grdCiudades.DoubleClick, grdCiudades.Click
 
-        If grdCiudades.CurrentRowIndex <> -1 Then
+        Dim htiCiudades As DataGrid.HitTestInfo = grdCiudades.HitTest(grdCiudades.PointToClient(Control.MousePosition))
+        If grdCiudades.CurrentRowIndex <> -1 AndAlso htiCiudades.Type <> DataGrid.HitTestType.ColumnHeader Then
             Call Asigna_campos()
             Me.Close()
         End If
@@ -161,7 +162,7 @@ Public Class frmKio_ConsultarCiudades
         ' Builds a contains match. For example, typing MON gives (RfcCiudades_NombreCiudad LIKE
         ' '*MON*'). The asterisks make the value non-blank, so empty text matches every row and
         ' PreparaStr never returns NULL here.
-        strFilNombre = "(RfcCiudades_NombreCiudad LIKE " & PreparaStr("*" + txtNum.Text + "*") & ")"
+        strFilNombre = "(RfcCiudades_NombreCiudad LIKE " & PreparaStr("*" + System.Text.RegularExpressions.Regex.Replace(txtNum.Text, "[*%\[\]]", "[$0]") + "*") & ")"
 
         strFiltro = strFilNombre
         davCiudades.RowFilter = strFiltro
