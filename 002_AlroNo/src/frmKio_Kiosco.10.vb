@@ -27,6 +27,10 @@ Partial Public Class frmKio_Kiosco
             strLinea = strLinea + "||"
             '
             strLinea = strLinea + "3.0|"
+            If Len(mFeSer) > 0 Then
+                strLinea = strLinea + mFeSer + "|"
+            End If
+            strLinea = strLinea + intFolio.ToString + "|"
             strLinea = strLinea + mFeFecDoc + "|"
             '
             strLinea = strLinea + "ingreso|"
@@ -36,8 +40,7 @@ Partial Public Class frmKio_Kiosco
             strLinea = strLinea + "CONTADO|"
             '
             strLinea = strLinea + Format(decTotSub, "###.00") + "|"
-            strLinea = strLinea + Format(decTotSub, "0.00") + "|"
-            strLinea = strLinea + Format(decTotSub, "1.00") + "|"
+            strLinea = strLinea + "1.00|"
             strLinea = strLinea + "MXP|"
             '
             strLinea = strLinea + Format(decTotTot, "###.00") + "|"
@@ -110,7 +113,9 @@ Partial Public Class frmKio_Kiosco
                 '
                 strLinea = strLinea + Format(decCan, "###.00") + "|"
                 '
-                strLinea = strLinea + strUni + "|"
+                If Len(strUni) > 0 Then
+                    strLinea = strLinea + strUni + "|"
+                End If
                 '
                 strLinea = strLinea + strIns + " " + strTxt + "|"
                 '
@@ -180,6 +185,7 @@ Partial Public Class frmKio_Kiosco
         End If
         '
         Dim writer As New XmlTextWriter(mPathCfd + strReferencia + ".xml", System.Text.Encoding.UTF8)
+        Try
         'Here we create our Xml declaration.
         writer.WriteStartDocument()
 
@@ -503,7 +509,9 @@ Partial Public Class frmKio_Kiosco
         writer.WriteEndDocument()
         ' Write the XML to file and close the writer.
         writer.Flush()
-        writer.Close()
+        Finally
+            writer.Close()
+        End Try
 
 
     End Sub
