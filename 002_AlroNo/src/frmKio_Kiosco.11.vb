@@ -175,9 +175,10 @@ Partial Public Class frmKio_Kiosco
             Exit Sub
         End If
 
+        davCli = Nothing
         Leer_Clientes()
 
-        If davCli.Count <= 0 Then
+        If davCli Is Nothing OrElse davCli.Count <= 0 Then
             Exit Sub
         End If
 
@@ -435,9 +436,8 @@ Partial Public Class frmKio_Kiosco
         End If
 
         Try
-            ' StrDup fails on a negative count. A tax ID longer than 20 characters therefore ends
-            ' in the catch, and the line is written without it.
-            strLinea = strLinea & mCliRfc.Trim & StrDup(20 - Len(mCliRfc.Trim), " ") & ", "
+            ' PadRight keeps a tax ID longer than 20 characters whole, with no padding.
+            strLinea = strLinea & mCliRfc.Trim.PadRight(20) & ", "
             strLinea = strLinea & mCliNom.Trim & StrDup(60 - Len(mCliNom.Trim), " ") & ", "
             strLinea = strLinea & strMsg
         Catch exc As Exception
@@ -478,6 +478,7 @@ Partial Public Class frmKio_Kiosco
 
         Catch exc As Exception
             MessageBox.Show(exc.Message.ToString, "Error", MessageBoxButtons.OK, MessageBoxIcon.Error)
+            davCli = New DataView
         Finally
             dapCli.Dispose()
             dasCli.Dispose()
