@@ -105,9 +105,8 @@ Partial Public Class frmKio_Kiosco
     Private Sub Crear_ArchivoEmail()
         strLinea = "" : If Len(mCliNom.Trim) > 60 Then mCliNom = Mid(mCliNom, 1, 60)
         Try
-            ' A key longer than 5 characters makes StrDup's count negative and throws. The line
-            ' then stays empty and only a blank line is written.
-            strLinea = StrDup((5 - Len(strClave.Trim)), " ") & strClave.Trim & ", "
+            ' A key longer than 5 characters is written in full, without padding.
+            strLinea = strClave.Trim.PadLeft(5) & ", "
             strLinea = strLinea & mCliNom.Trim & StrDup((60 - Len(mCliNom.Trim)), " ") & ", "
             strLinea = strLinea & "Sin correo electrónico."
 
