@@ -498,6 +498,7 @@ Partial Public Class frmKio_Kiosco
                         mPaiExe = modPai
                     Catch ex As Exception
                         strCveCiu = ""
+                        mCiuExe = ""
                         mEdoExe = ""
                         mPaiExe = ""
                     End Try
