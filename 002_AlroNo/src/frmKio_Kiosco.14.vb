@@ -354,7 +354,7 @@ Partial Public Class frmKio_Kiosco
         Finally
             cmdParametros.Dispose()
             dapParametros.Dispose()
-            darParametros.Close()
+            If darParametros IsNot Nothing Then darParametros.Close()
             cnnBDRFC.Close()
             cnnBDRFC.Dispose()
         End Try
@@ -463,6 +463,7 @@ Partial Public Class frmKio_Kiosco
                 End If
             End If
         Catch ex As Exception
+            strMsgTim = ex.Message.ToString
         End Try
 
     End Sub
