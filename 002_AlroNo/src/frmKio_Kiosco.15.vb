@@ -29,9 +29,10 @@ Partial Public Class frmKio_Kiosco
 
         Try
             ' False overwrites an existing file instead of appending.
-            Dim myfi As New System.IO.StreamWriter(strDocXml, False)
-            myfi.Write(dllxml)
-            myfi.Close()
+            Using myfi As New System.IO.StreamWriter(strDocXml, False)
+                myfi.Write(dllxml)
+                myfi.Close()
+            End Using
 
             bolErrorTimbrar = False
 
@@ -700,10 +701,10 @@ Partial Public Class frmKio_Kiosco
         If RFCEnUso = cfdiatrCol.Item("noCertificado").Value Then
             lstResult.Items.Add("OK Numero de certificado")
         Else
-            lstResult.Items.Add("NO coincide el numero de certificado {0} {1} " &
-                            RFCEnUso & cfdiatrCol.Item("noCertificado").Value)
-            strMsgTim = "NO coincide el numero de certificado {0} {1} " &
-                            RFCEnUso & cfdiatrCol.Item("noCertificado").Value.ToString
+            lstResult.Items.Add(String.Format("NO coincide el numero de certificado {0} {1}",
+                            RFCEnUso, cfdiatrCol.Item("noCertificado").Value))
+            strMsgTim = String.Format("NO coincide el numero de certificado {0} {1}",
+                            RFCEnUso, cfdiatrCol.Item("noCertificado").Value.ToString)
             Valida = False
         End If
         '
