@@ -152,7 +152,7 @@ Partial Public Class frmKio_Kiosco
 
         ' The close handlers kill the process named after the keyboard chosen here. The two names
         ' must stay in step.
-        Select Case strVerSO >= "6"
+        Select Case Val(strVerSO) >= 6
 
             Case True
                 Process.Start("c:\Windows\System32\Osk.exe")
@@ -230,7 +230,7 @@ Partial Public Class frmKio_Kiosco
 
             For Each proProc In ProOsk
 
-                Select Case strVerSO >= "6"
+                Select Case Val(strVerSO) >= 6
 
                     Case True
 
@@ -261,7 +261,7 @@ Partial Public Class frmKio_Kiosco
 
             For Each proProc In ProOsk
 
-                Select Case strVerSO >= "6"
+                Select Case Val(strVerSO) >= 6
 
                     Case True
 
@@ -374,7 +374,6 @@ Partial Public Class frmKio_Kiosco
 
                 Catch ex As Exception
                     MessageBox.Show(ex.Message)
-                    MessageBox.Show(ex.Message.ToString)
                     bolErrTransf = True
 
                 End Try
@@ -408,11 +407,10 @@ Partial Public Class frmKio_Kiosco
                 If Not System.IO.File.Exists(strDes) Then
 
                     MessageBox.Show("No localizó la nota de venta  " & mFolX & vbCr & vbCr, "No autorizado a facturar...", MessageBoxButtons.OK, MessageBoxIcon.Information)
-                    MessageBox.Show("No localizó la nota de venta  " & mFolX & vbCr & vbCr, "No autorizado a facturar...", MessageBoxButtons.OK, MessageBoxIcon.Information)
                     Cursor.Current = Cursors.Default
                     bolErrTransf = True
                     txtSku.Text = ""
-                    bolErrTransf = False
+                    bolErrTransf = True
                     Exit Sub
 
                 End If
@@ -443,7 +441,6 @@ Partial Public Class frmKio_Kiosco
         ' test.
         If Not System.IO.File.Exists(strDes) Then
 
-            MessageBox.Show("No localizó la nota de venta  " & mFolX & vbCr & vbCr, "No autorizado a facturar...", MessageBoxButtons.OK, MessageBoxIcon.Information)
             MessageBox.Show("No localizó la nota de venta  " & mFolX & vbCr & vbCr, "No autorizado a facturar...", MessageBoxButtons.OK, MessageBoxIcon.Information)
             bolErrTransf = True
 
