@@ -366,7 +366,9 @@ Partial Public Class frmKio_Kiosco
             If System.IO.File.Exists(strPath) = False Then
                 Beep()
                 MessageBox.Show("El Sistema de Facturación Electrónica," & Chr(13) & "Requiere del archivo diCrPKI.dll." & Chr(13) & Chr(13) & "Se cerrará la aplicación.", "No autorizado...", MessageBoxButtons.OK, MessageBoxIcon.Information)
+                modAccesoAutorizado = False
                 Me.Close()
+                Exit Sub
             End If
         End If
         '-----------
