@@ -39,8 +39,8 @@ Partial Public Class frmKio_Kiosco
         Catch eLeer As Exception
             MessageBox.Show(eLeer.Message.ToString, "Error", MessageBoxButtons.OK, MessageBoxIcon.Error)
         Finally
-            cmdDatos.Dispose()
-            darTemp.Close()
+            If cmdDatos IsNot Nothing Then cmdDatos.Dispose()
+            If darTemp IsNot Nothing Then darTemp.Close()
             cnnBDSEG.Close()
             cnnBDSEG.Dispose()
         End Try
@@ -105,7 +105,7 @@ Partial Public Class frmKio_Kiosco
                             "Error", MessageBoxButtons.OK, MessageBoxIcon.Error)
         Finally
             cmdDatos.Dispose()
-            darTemp.Close()
+            If darTemp IsNot Nothing Then darTemp.Close()
             cnnBDSEG.Close()
             cnnBDSEG.Dispose()
         End Try
@@ -150,9 +150,9 @@ Partial Public Class frmKio_Kiosco
 
     Private Sub btnAltCi_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnAltCli.Click
         Cursor.Current = Cursors.WaitCursor
-        ' strVerSO is compared as text, not as a number, so the leading characters decide which
+        ' strVerSO is compared by its leading numeric value, so the major version decides which
         ' keyboard is used.
-        If strVerSO >= "6" Then
+        If Val(strVerSO) >= 6 Then
             ' Only the first matching process is handled. CloseMainWindow asks it to close, and
             ' Kill is used if it has not exited by the time of the check.
             Dim darOsk() As Process = Process.GetProcessesByName("Osk")
@@ -176,7 +176,7 @@ Partial Public Class frmKio_Kiosco
         ' The keyboard is closed while the dialog is open and is started again afterwards,
         ' whatever the dialog returned.
         frmAltaClientes.ShowDialog()
-        If strVerSO >= "6" Then
+        If Val(strVerSO) >= 6 Then
             Process.Start("c:\Windows\System32\Osk.exe")
         Else
             Process.Start(strPF & "\Sistemas SIERRA\Facturación Rfc\FreeVK.exe")
