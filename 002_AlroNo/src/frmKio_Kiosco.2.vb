@@ -187,10 +187,10 @@ Partial Public Class frmKio_Kiosco
         cnnBDRfcFec.Close()
         cnnBDRfcFec.Dispose()
 
-        ' Only month numbers are compared, so the year is ignored. For example, operating month
-        ' "01" after a last invoice in December gives 1 < 12, and the warning shows. Invoicing is
+        ' The picker year and the operating month are compared with the year and month of the
+        ' last invoice. Invoicing is
         ' not blocked here, and lblAut is hidden either way.
-        If CInt(modMesOpe) < CInt(datFecha.Month.ToString) Then
+        If dtpFecha.Value.Year < datFecha.Year OrElse (dtpFecha.Value.Year = datFecha.Year AndAlso CInt(modMesOpe) < datFecha.Month) Then
             Select Case mMet
                 Case 0
                     MessageBox.Show("El mes " & modMesOpe & " a facturar, es menor que " & Chr(13) & _
@@ -294,7 +294,7 @@ Partial Public Class frmKio_Kiosco
             Case 17
                 Proceso_cancelar()
             Case 20  'Remitente
-                txtMensaje.Visible = False
+                txtMensaje.Visible = True
                 txtMensaje.Focus()
             Case 22 ' Mensaje
                 txtMensaje.Visible = False
@@ -431,10 +431,10 @@ Partial Public Class frmKio_Kiosco
                         End If
                     End If
                     Cursor.Current = Cursors.Default
-                End If
-                If intErr = 0 Then
-                    MessageBox.Show("Todos los registro son válidos", "Autorizado a facturar...", _
-                        MessageBoxButtons.OK, MessageBoxIcon.Information)
+                    If intErr = 0 Then
+                        MessageBox.Show("Todos los registro son válidos", "Autorizado a facturar...", _
+                            MessageBoxButtons.OK, MessageBoxIcon.Information)
+                    End If
                 End If
             Case 28 ' Validar Correo Electronico
                 Cursor.Current = Cursors.WaitCursor
