@@ -35,7 +35,13 @@ Partial Public Class frmKio_Kiosco
         End Select
 
         mSuc = Mid(strSku, 1, 3)
-        mintSuc = CInt(mSuc)
+        Try
+            mintSuc = CInt(mSuc)
+        Catch ex As Exception
+            Beep()
+            MessageBox.Show("Número inválido...", "No autorizado...", MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
+            Exit Sub
+        End Try
 
         Try
             mFolX = Mid(strSku, 4, 6)
@@ -173,7 +179,7 @@ Salir:
 
             intReg = 0
             Try
-                FileOpen(1, mPathRfc & "\" & strOrder1, OpenMode.Input)
+                FileOpen(1, strDes, OpenMode.Input)
                 Do While Not EOF(1)
 
                     strLinea = LineInput(1)
@@ -234,7 +240,7 @@ Salir:
                     End Try
                     strB40 = Mid(strLinea, 95, 4)
                     Convertir_Base40_a_Base10()
-                    If strB40 <> "000000" Then
+                    If strB10 <> "000000" Then
                         strFolio = strB10
                         If strFolio = mFolX Then
                             strPtrUlt = Mid(strLinea, 117, 5)
@@ -345,7 +351,6 @@ Salir:
                                     ' A zero quantity is read as 1 so the unit price below never
                                     ' divides by zero.
                                     If decCanX = 0 Then decCanX = 1
-                                    If modDecIva = 0 Then modDecIva = 1
                                     Try
                                         decExtX = Mid(strLinea, 70, 8)
                                     Catch ex As Exception
@@ -463,19 +468,27 @@ Salir:
                 ' With tax included, the tax is whatever the total holds beyond the subtotal.
                 ' Otherwise the tax comes from the header line read in pass one.
                 If modIvaIncluido = "1" Then    '' Caso en el que se considera descuento, ajuste a la nota de venta
-                    decTotal = decTotNotX - decAjuTotX
+                    If Mid(mVecRfc, 13, 1) = "1" Then
+                        decTotal = decTotNotX
+                    Else
+                        decTotal = decTotNotX - decAjuTotX
+                    End If
                     decIva = decTotal - decSubtotal
                     lblSubtotal.Text = Format(decSubtotal, "#,##0.00").ToString
                     lblIva.Text = Format(decIva, "##0.00").ToString
                     lblTotal.Text = Format(decTotal, "#,##0.00").ToString
                 Else                           '' Caso en el que se omiten estos cargos
-                    decTotal = decSubtotal - decAjuTotX + decTotIvaX
+                    ' The adjustments are already in the subtotal.
+                    decTotal = decSubtotal + decTotIvaX
                     decIva = decTotIvaX
                     lblSubtotal.Text = Format(decSubtotal, "#,##0.00").ToString
                     lblIva.Text = Format(decIva, "##0.00").ToString
                     lblTotal.Text = Format(decTotal, "#,##0.00").ToString
                 End If
 
+            Else
+                MessageBox.Show("No existe el Folio " & mFolX & " del " & mFecX & Chr(13), "No autorizado a facturar...", MessageBoxButtons.OK, MessageBoxIcon.Information)
+                bolexisteFolio = False
             End If
         Else
             MessageBox.Show("No existe el Folio " & mFolX & " del " & mFecX & Chr(13), "No autorizado a facturar...", MessageBoxButtons.OK, MessageBoxIcon.Information)
