@@ -269,6 +269,12 @@ Partial Public Class frmKio_Kiosco
                         ' throws, and the catch leaves 0, so an empty day counts as nothing
                         ' invoiced.
                         decSubF = cmdSum.ExecuteScalar
+                    Catch ex As SqlException
+                        MessageBox.Show(ex.Message.ToString)
+                        cnnBDRFC.Close()
+                        cnnBDRFC.Dispose()
+                        Cursor.Current = Cursors.Default
+                        Exit Sub
                     Catch ex As Exception
                         decSubF = Nothing
                     End Try
@@ -277,6 +283,12 @@ Partial Public Class frmKio_Kiosco
                     cmdSum = New SqlCommand(strSum, cnnBDRFC)
                     Try
                         decIvaF = cmdSum.ExecuteScalar
+                    Catch ex As SqlException
+                        MessageBox.Show(ex.Message.ToString)
+                        cnnBDRFC.Close()
+                        cnnBDRFC.Dispose()
+                        Cursor.Current = Cursors.Default
+                        Exit Sub
                     Catch ex As Exception
                         decIvaF = Nothing
                     End Try
@@ -285,6 +297,12 @@ Partial Public Class frmKio_Kiosco
                     cmdSum = New SqlCommand(strSum, cnnBDRFC)
                     Try
                         decFacGloF = cmdSum.ExecuteScalar
+                    Catch ex As SqlException
+                        MessageBox.Show(ex.Message.ToString)
+                        cnnBDRFC.Close()
+                        cnnBDRFC.Dispose()
+                        Cursor.Current = Cursors.Default
+                        Exit Sub
                     Catch ex As Exception
                         decFacGloF = Nothing
                     End Try
@@ -293,6 +311,12 @@ Partial Public Class frmKio_Kiosco
                     cmdSum = New SqlCommand(strSum, cnnBDRFC)
                     Try
                         decFacGloIvaF = cmdSum.ExecuteScalar
+                    Catch ex As SqlException
+                        MessageBox.Show(ex.Message.ToString)
+                        cnnBDRFC.Close()
+                        cnnBDRFC.Dispose()
+                        Cursor.Current = Cursors.Default
+                        Exit Sub
                     Catch ex As Exception
                         decFacGloIvaF = Nothing
                     End Try
@@ -322,7 +346,7 @@ Partial Public Class frmKio_Kiosco
                         End If
                     End If
                     '
-                    If decUnit = 0 Then
+                    If decUnit <= 0 Then
                         Beep()
                         MessageBox.Show("La Venta del dia " & modFecha.Value.ToShortDateString & ", ya fué Facturada.", "Venta del Dia Facturada...", MessageBoxButtons.OK, MessageBoxIcon.Information)
                         txtClaveConcepto.Enabled = True
@@ -592,6 +616,8 @@ Partial Public Class frmKio_Kiosco
         ' The next multiple of 10 is built from the leading digits. A sum of 47 gives 4*10+10 = 50
         ' and a digit of 3. A sum of 123 gives 100+20+10 = 130 and a digit of 7.
         Select Case Len(strSum)
+            Case 1
+                intSup = 10  'Se obtiene el múltiplo mayor de 10
             Case 2
                 intSup = (Val(Mid(strSum, 1, 1))) * 10 + 10  'Se obtiene el múltiplo mayor de 10
             Case 3
