@@ -439,12 +439,10 @@ Partial Public Class frmKio_Kiosco
         Rango_Fecha()
 
         Try
-            ' Keeps the first six characters of the current culture's date string, such as
-            ' "dd/MM/", and appends modAno as the year. This assumes the day and month come first
-            ' in that string.
-            dtpFecha.Text = Mid(Today.Date.ToString(), 1, 6) & modAno
+            ' Today's day and month are kept and the year comes from modAno.
+            dtpFecha.Value = DateSerial(CInt(modAno), Today.Month, Today.Day)
         Catch ex As Exception
-            dtpFecha.Text = Mid(Today.Date.ToString(), 1, 6) & modAno
+            dtpFecha.Value = Today.Date
         End Try
 
         Try
