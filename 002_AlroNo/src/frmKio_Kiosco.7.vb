@@ -88,9 +88,9 @@ Partial Public Class frmKio_Kiosco
         Catch exc As Exception
             MessageBox.Show(exc.Message.ToString)
         Finally
-            cmdCiudades.Dispose()
-            dapCiudades.Dispose()
-            darCiudades.Close()
+            If Not cmdCiudades Is Nothing Then cmdCiudades.Dispose()
+            If Not dapCiudades Is Nothing Then dapCiudades.Dispose()
+            If Not darCiudades Is Nothing Then darCiudades.Close()
             cnnBDRfcCiu.Close()
             cnnBDRfcCiu.Dispose()
         End Try
@@ -132,7 +132,7 @@ Partial Public Class frmKio_Kiosco
         Finally
             cmdCiudades.Dispose()
             dapCiudades.Dispose()
-            darCiudades.Close()
+            If Not darCiudades Is Nothing Then darCiudades.Close()
             cnnBDRfcCiu.Close()
             cnnBDRfcCiu.Dispose()
         End Try
@@ -187,7 +187,7 @@ Partial Public Class frmKio_Kiosco
         Finally
             cmdCiudades.Dispose()
             dapCiudades.Dispose()
-            darCiudades.Close()
+            If Not darCiudades Is Nothing Then darCiudades.Close()
             cnnBDRFCciudad.Close()
             cnnBDRFCciudad.Dispose()
         End Try
@@ -229,7 +229,7 @@ Partial Public Class frmKio_Kiosco
         Finally
             cmdIvas.Dispose()
             dapIvas.Dispose()
-            darIvas.Close()
+            If Not darIvas Is Nothing Then darIvas.Close()
             cnnBDRFCiva.Close()
             cnnBDRFCiva.Dispose()
         End Try
@@ -295,7 +295,7 @@ Partial Public Class frmKio_Kiosco
         Finally
             cmdParametros.Dispose()
             dapParametros.Dispose()
-            darParametros.Close()
+            If Not darParametros Is Nothing Then darParametros.Close()
             cnnBDRFC.Close()
             cnnBDRFC.Dispose()
         End Try
@@ -451,9 +451,10 @@ Partial Public Class frmKio_Kiosco
                 Return True
             End If
         Catch exc As Exception
-            ' A failed query is treated the same as no matching invoice, so the note is accepted.
+            ' A failed query is reported and the note is not accepted.
+            MessageBox.Show(exc.Message.ToString)
             Finalizar_Rfc()
-            Return True
+            Return False
         End Try
     End Function
     ''' <summary>
@@ -462,7 +463,7 @@ Partial Public Class frmKio_Kiosco
     Private Sub Finalizar_Rfc()
         cmdCdx.Dispose()
         dapCdx.Dispose()
-        darCdx.Close()
+        If Not darCdx Is Nothing Then darCdx.Close()
         cnnBDRFC.Close()
         cnnBDRFC.Dispose()
     End Sub
