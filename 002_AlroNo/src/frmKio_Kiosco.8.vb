@@ -39,6 +39,8 @@ Partial Public Class frmKio_Kiosco
             Try
                 Rename(strDocXmlAnt, strDocXml)
             Catch ex As Exception
+                strDocXml = strDocXmlAnt
+                MessageBox.Show(ex.Message.ToString)
             End Try
             modFactura = intFolio
             lblSubtotal.Text = "0"
@@ -204,7 +206,7 @@ Partial Public Class frmKio_Kiosco
         Finally
             cmdFolioF.Dispose()
             dapFolioF.Dispose()
-            darFolioF.Close()
+            If darFolioF IsNot Nothing Then darFolioF.Close()
             cnnBDRFCfolio.Close()
             cnnBDRFCfolio.Dispose()
         End Try
@@ -274,6 +276,7 @@ Partial Public Class frmKio_Kiosco
                 Return False
             End If
         Catch ex As Exception
+            MessageBox.Show(ex.Message.ToString)
             cmdFolFe.Dispose()
             dapFolFe.Dispose()
             darFolFe.Close()
@@ -345,6 +348,10 @@ Partial Public Class frmKio_Kiosco
                 Crear_XmlCfdi()
             Else
                 Crear_CadenaOriginal()
+                If mFeCadOri = "" Then
+                    mFeSelDig = ""
+                    Exit Sub
+                End If
                 mFeSelDig = CFD.CryptoCFD.Cifrar(mFeRutSel, New StringBuilder(mFeSelPsw), mFeCadOri)
                 Crear_Xml()
             End If
