@@ -26,7 +26,7 @@ Partial Public Class frmKio_Kiosco
             ' An optional field is dropped together with its separator when it is empty, so an
             ' absent value leaves no "||" gap. Mandatory fields are always appended, even when
             ' empty.
-            If Len(mFeSer) > 0 Then strLinea = strLinea & Trim(mFeSer) & "|"
+            If Len(Trim(mFeSer)) > 0 Then strLinea = strLinea & Trim(mFeSer) & "|"
             strLinea = strLinea & mFeFol & "|"
             strLinea = strLinea & mFeFecDoc & "|"
             strLinea = strLinea & mFeNumApr & "|"
@@ -91,7 +91,7 @@ Partial Public Class frmKio_Kiosco
                 decExt = davCardex.Item(grdCardex.CurrentRowIndex).Item("aExtension")
                 strTiv = "1"
                 strLinea = strLinea & Format(decCan, "###.00") & "|"
-                strLinea = strLinea & strUni & "|"
+                If Len(strUni) > 0 Then strLinea = strLinea & strUni & "|"
                 strLinea = strLinea & strIns & " " & strTxt & "|"
                 strLinea = strLinea & Format(decUni, "###.00") & "|"
                 strLinea = strLinea & Format(decExt, "###.00") & "|"
@@ -117,9 +117,10 @@ Partial Public Class frmKio_Kiosco
             ' it starts; e.g. "||2.2|A|...|IVA|16.00|160.00|160.00||".
             strLinea = strLinea & "|"
         Catch ex As Exception
-            ' After an exception the message is shown, and whatever was built so far is still
-            ' stored in mFeCadOri below.
+            ' After an exception the message is shown, the partial string is discarded and
+            ' mFeCadOri is left empty.
             MessageBox.Show(ex.Message.ToString)
+            strLinea = ""
         End Try
         mFeCadOri = strLinea
 
@@ -188,6 +189,7 @@ Partial Public Class frmKio_Kiosco
         ' The writer creates or overwrites the file. With Encoding.UTF8 it writes a byte order
         ' mark first.
         Dim oXmlTextWriter As New System.Xml.XmlTextWriter(mPathCfd & strReferencia & ".xml", System.Text.Encoding.UTF8)
+        Try
         oXmlTextWriter.WriteStartDocument()
         ' Formatting only affects output written after it, so it must be set before the first
         ' element.
@@ -211,7 +213,7 @@ Partial Public Class frmKio_Kiosco
         ' serie is left out entirely when mFeSer is blank, as in the original string.
         If Len(mFeSer.Trim) > 0 Then
             oXmlTextWriter.WriteStartAttribute("serie")
-            oXmlTextWriter.WriteValue(mFeSer)
+            oXmlTextWriter.WriteValue(mFeSer.Trim)
             oXmlTextWriter.WriteEndAttribute()
         End If
         oXmlTextWriter.WriteStartAttribute("folio")
@@ -257,7 +259,7 @@ Partial Public Class frmKio_Kiosco
         oXmlTextWriter.WriteValue("ingreso")
         oXmlTextWriter.WriteEndAttribute()
         oXmlTextWriter.WriteStartAttribute("metodoDePago")
-        oXmlTextWriter.WriteValue(mMetPagDes)
+        oXmlTextWriter.WriteValue(mMetPag)
         oXmlTextWriter.WriteEndAttribute()
 
         oXmlTextWriter.WriteStartAttribute("LugarExpedicion")
@@ -581,6 +583,11 @@ Partial Public Class frmKio_Kiosco
         ' the file, so the file on disk is incomplete until this point.
         oXmlTextWriter.Flush()
         oXmlTextWriter.Close()
+        Catch ex As Exception
+            oXmlTextWriter.Close()
+            System.IO.File.Delete(mPathCfd & strReferencia & ".xml")
+            Throw
+        End Try
 
     End Sub
 
