@@ -331,6 +331,8 @@ Partial Public Class frmKio_Web
                 Else
                     If chkPdf.Checked = True Then
                         Enviar_EmailPdf()
+                    Else
+                        Enviar_Email()
                     End If
                 End If
                 If bolInter = False Then
