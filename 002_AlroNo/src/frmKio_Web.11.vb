@@ -231,7 +231,7 @@ Partial Public Class frmKio_Web
         Finally
             cmdClientes.Dispose()
             dapClientes.Dispose()
-            darClientes.Close()
+            If darClientes IsNot Nothing Then darClientes.Close()
             cnnBDRFC.Close()
             cnnBDRFC.Dispose()
         End Try
@@ -429,7 +429,7 @@ Partial Public Class frmKio_Web
         Finally
             cmdClientes.Dispose()
             dapClientes.Dispose()
-            darClientes.Close()
+            If darClientes IsNot Nothing Then darClientes.Close()
             cnnBDRFC.Close()
             cnnBDRFC.Dispose()
         End Try
@@ -512,15 +512,14 @@ Partial Public Class frmKio_Web
         End If
         Rango_Fecha()
         Try
-            ' Takes the first six characters of the current culture's date string, for example
-            ' two-digit day, separator, two-digit month, separator, and appends modAno as the
-            ' year. Another culture's date format changes what is parsed here.
-            Me.dtpFecha.Text = Mid(Today.Date.ToString, 1, 6) & modAno
+            ' Builds the date from today's day and month, with modAno as the year, independently
+            ' of the current culture's date format.
+            Me.dtpFecha.Value = DateSerial(CInt(modAno), Today.Month, Today.Day)
         Catch ex As Exception
-            Me.dtpFecha.Text = Mid(Today.Date.ToString, 1, 6) & modAno
+            Me.dtpFecha.Value = Today.Date
         End Try
-        ' Read back from the picker after its text is set, so strFechaG follows the date actually
-        ' parsed. The format yyyyMMdd gives eight digits.
+        ' Read back from the picker after its value is set, so strFechaG follows the date actually
+        ' set. The format yyyyMMdd gives eight digits.
         datFecVta = dtpFecha.Value.Date
         strFechaG = Format(datFecVta, "yyyyMMdd").ToString
         lblConsumoAnual.Text = ""
