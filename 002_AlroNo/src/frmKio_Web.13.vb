@@ -103,9 +103,7 @@ Partial public Class frmKio_Web
             strMsgLog = "Valida_Nota - " & exx.Message
             Grabar_ErrLog()
             Finalizar_Rfc()
-            ' A failed lookup is logged and reported as not invoiced, so the ticket is not
-            ' blocked.
-            Return True
+            Return False
         End Try
     End Function
     ''' <summary>
@@ -114,7 +112,7 @@ Partial public Class frmKio_Web
     Private Sub Finalizar_Rfc()
         cmdCdx.Dispose()
         dapCdx.Dispose()
-        darCdx.Close()
+        If darCdx IsNot Nothing Then darCdx.Close()
         cnnBDRFC.Close()
         cnnBDRFC.Dispose()
     End Sub
@@ -215,6 +213,7 @@ Partial public Class frmKio_Web
             End If
 
         Catch ex As Exception
+            davCdx = New DataView(New DataTable)
             ' The message box is suppressed when mMet is 1, but the error is always logged.
             If mMet <> 1 Then
                 MessageBox.Show(ex.Message.ToString)
