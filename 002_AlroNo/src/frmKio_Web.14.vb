@@ -26,12 +26,12 @@ Partial Public Class frmKio_Web
         If Len(ctxtFolio.Text) = 0 Then
             ctxtFolio.Text = "0"
         End If
+        Dim blnFacGrabada As Boolean = False
         Try
             strFacAnt = mFac
             Generar_FolioDespuesDeTimbrar()
-            ' Len applied to an Integer does not count its digits, so this test does not compare
-            ' the folio's digit count with modintDigFac.
-            If Len(intFolio) > modintDigFac Then
+            ' Compares the folio's digit count with modintDigFac.
+            If Len(intFolio.ToString) > modintDigFac Then
                 modintDigFac = 8
             End If
             ' Left-pads the folio to modintDigFac digits, e.g. with 8 digits, 1234 becomes
@@ -202,6 +202,7 @@ Partial Public Class frmKio_Web
             dapFacturas.InsertCommand = New SqlCommand(strFacturas, cnnBDRFC)
             strDatos = strFacturas
             Actualiza_Datos()
+            blnFacGrabada = True
 
             ' These values are set only when the insert call above returns without throwing.
             facSemFol = intFolio
@@ -437,9 +438,9 @@ Partial Public Class frmKio_Web
             ' This disposal runs on every call, including after an error.
             dapFacturas.Dispose()
         End Try
-        ' This block sits outside the Try, so receivables are updated even when saving the invoice
-        ' threw an exception.
-        If mMet = 1 Or Mid(strNomTim, 2, 1) = "1" Or strCreCon = "1" Then
+        ' This block sits outside the Try, so receivables are updated only when the invoice insert
+        ' completed.
+        If blnFacGrabada And (mMet = 1 Or Mid(strNomTim, 2, 1) = "1" Or strCreCon = "1") Then
             If mCnxCxc = 1 Then
                 If mMet = 1 Then
                     ' For mMet = 1, each cardex row with a folio gets its own receivable update.
