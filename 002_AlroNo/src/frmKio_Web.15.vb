@@ -56,6 +56,7 @@ Partial Public Class frmKio_Web
     ''' remaining lines.
     ''' </summary>
     Private Sub Grabar_cardex()
+        Try
         cnnBDRFC.ConnectionString = modstrcnnBDRFC
         cnnBDRFC.Open()
         intFac = intFolio
@@ -101,8 +102,10 @@ Partial Public Class frmKio_Web
             End If
             Grabar_Cardex2()
         Next intI
+        Finally
         cnnBDRFC.Close()
         cnnBDRFC.Dispose()
+        End Try
         Me.txtRfc.Focus()
     End Sub
 
@@ -123,7 +126,7 @@ Partial Public Class frmKio_Web
         "," & PreparaStr(decDscNet) &
         "," & PreparaStr(decBasnet) &
         "," & PreparaStr(decIvaNet) &
-        "," & PreparaStr(decIepNet) &
+        "," & PreparaStr(decIeps) &
         "," & PreparaStr(strTabIeps) &
         "," & PreparaStr(decPorcIva) &
         "," & PreparaStr(decPorcIeps) &
