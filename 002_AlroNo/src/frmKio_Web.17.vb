@@ -53,6 +53,7 @@ Partial Public Class frmKio_Web
         Dim excLeer_Clientes As Exception
 
         Try
+            davCli = New DataView(New DataTable)
             cnnBDRFCcli.ConnectionString = modstrcnnBDRFC
             cnnBDRFCcli.Open()
             strCli = "SELECT * FROM vwRfcClientes ORDER BY aCli"
@@ -385,9 +386,9 @@ Partial Public Class frmKio_Web
             strMsgLog = "Leer_Parametros - " & excLeer_Parametros.Message
             Grabar_ErrLog()
         Finally
-            cmdParametros.Dispose()
+            If cmdParametros IsNot Nothing Then cmdParametros.Dispose()
             dapParametros.Dispose()
-            darParametros.Close()
+            If darParametros IsNot Nothing Then darParametros.Close()
             cnnBDRFC.Close()
             cnnBDRFC.Dispose()
         End Try
