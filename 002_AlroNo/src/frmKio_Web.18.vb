@@ -183,7 +183,7 @@ Partial Public Class frmKio_Web
         Finally
             cmdDatos.Dispose()
             dapDatos.Dispose()
-            DarDatos.Close()
+            If DarDatos IsNot Nothing Then DarDatos.Close()
         End Try
 
     End Sub
@@ -234,6 +234,7 @@ Partial Public Class frmKio_Web
             End If
             ' strCarX takes strCar only when position 43 of mVecRfc is not "1" and the line's tax
             ' table equals intTabIva.
+            strCarX = ""
             If Mid(mVecRfc, 43, 1) <> "1" Then
                 If strTabIva = intTabIva.ToString Then
                     strCarX = strCar
@@ -309,7 +310,7 @@ Partial Public Class frmKio_Web
         Finally
             cmdDatos.Dispose()
             dapDatos.Dispose()
-            DarDatos.Close()
+            If DarDatos IsNot Nothing Then DarDatos.Close()
         End Try
 
     End Sub
@@ -338,7 +339,7 @@ Partial Public Class frmKio_Web
                     Try
                         datFec = DarDatos.GetDateTime(2)
                     Catch exc As Exception
-                        datFec = CDate("")
+                        datFec = Nothing
                     End Try
                     bolExisteFol = True
 
@@ -351,7 +352,7 @@ Partial Public Class frmKio_Web
         Finally
             cmdDatos.Dispose()
             dapDatos.Dispose()
-            DarDatos.Close()
+            If DarDatos IsNot Nothing Then DarDatos.Close()
         End Try
 
     End Sub
