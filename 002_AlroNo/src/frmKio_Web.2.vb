@@ -200,9 +200,9 @@ Partial Public Class frmKio_Web
         cnnBDRfcFec.Close()
         cnnBDRfcFec.Dispose()
 
-        ' Only month numbers are compared. For example, operation month 03 against a last invoice
-        ' in month 05 triggers the message.
-        If CInt(modMesOpe) < CInt(datFecha.Month.ToString) Then
+        ' The operating year and month are compared with those of the last invoice. For example,
+        ' operation month 03 against a last invoice in month 05 of the same year triggers the message.
+        If dtpFecha.Value.Year < datFecha.Year Or (dtpFecha.Value.Year = datFecha.Year And CInt(modMesOpe) < CInt(datFecha.Month.ToString)) Then
             Select Case mMet
                 Case 0
                     MessageBox.Show("El mes " & modMesOpe & " a facturar, es menor que " & Chr(13) & _
@@ -556,7 +556,7 @@ Partial Public Class frmKio_Web
             End Select
 
 
-            If intOpc = 1 Then
+            If intOpc = 0 Or intOpc = 1 Then
                 cnnBDRFC2.ConnectionString = modstrcnnBDRFC
                 cnnBDRFC2.Open()
 
