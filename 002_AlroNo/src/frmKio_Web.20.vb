@@ -68,6 +68,7 @@ Partial Public Class frmKio_Web
                 Dim mOtroMensaje As String
                 Dim strUsoCfdi As String
                 Dim Attr As XmlAttributeCollection
+                Dim decDscVta As Decimal
 
                 Dim writer As XmlWriter = XmlWriter.Create(sw, xmlconfg)
                 ' The declaration must be the first node written. Because the output is a
@@ -269,8 +270,10 @@ Partial Public Class frmKio_Web
                 decBasNetT = 0
                 decIvaNetT = 0
                 decIepsNetT = 0
+                decDscVta = decDsc
 
                 For intJ = 0 To davCardex.Count - 1
+                    decDsc = decDscVta
                     ' The reads below index davCardex through grdCardex.CurrentRowIndex, while the
                     ' writes use intJ. The grid must be bound to davCardex in the same order so
                     ' both point at the same row.
@@ -426,7 +429,7 @@ Partial Public Class frmKio_Web
                             ' 116 at 16% gives 100, times 0.90 gives 90, and VAT is 14.40.
                             If decDsc > 0 Then
                                 If Mid(mVecRfc, 13, 1) = "1" Then
-                                    decUni = decExt / (1 + (decPorcIva / 100))
+                                    decUni = decUni / (1 + (decPorcIva / 100))
                                     decUni = decUni * (1 - decPorDscX)
                                     decExt = decExt / (1 + (decPorcIva / 100))
                                     decExt = decExt * (1 - decPorDscX)
@@ -482,8 +485,8 @@ Partial Public Class frmKio_Web
                                 End Try
                                 Try
                                     ' decDsc is overwritten here with this row's per-unit
-                                    ' discount, so the decDsc > 0 tests on later rows and after
-                                    ' the loop see this value rather than the sale-level discount.
+                                    ' discount. Each row starts again from the sale-level
+                                    ' discount, and the tests after the loop see the last value.
                                     decDsc = CDec(decDscNet / decCan)
                                 Catch ex As Exception
                                     decDsc = 0
@@ -979,11 +982,11 @@ Partial Public Class frmKio_Web
                     Else
                         decTotal = decTotSub - decTotDsc + decTotImpX
                     End If
-                    ' This requires the Descuento attribute written before the loop. The lookup is
-                    ' by local name in the CFDI 4 namespace and takes the first match.
+                    ' The Descuento attribute is updated, or added if it was not written before the
+                    ' loop. The lookup is by local name in the CFDI 4 namespace and takes the first
+                    ' match.
                     If decTotDsc > 0 Then
-                        Attr = CFDICompleto.GetElementsByTagName("Comprobante", "http://www.sat.gob.mx/cfd/4")(0).Attributes
-                        Attr("Descuento").Value = decTotDsc.ToString("##0.00")
+                        CType(CFDICompleto.GetElementsByTagName("Comprobante", "http://www.sat.gob.mx/cfd/4")(0), XmlElement).SetAttribute("Descuento", decTotDsc.ToString("##0.00"))
                         mdecDsc = Math.Round(decTotDsc, 2)
                         decDsc = Math.Round(decTotDsc, 2)
                     End If
@@ -996,6 +999,9 @@ Partial Public Class frmKio_Web
             Catch ex As Exception
                 strMsgLog = "CreaCFDI40_XMLWriter - " & ex.Message
                 Grabar_ErrLog()
+                cnnBDRFCiva.Close()
+                cnnBDCveSat.Close()
+                cnnBDUniSat.Close()
             End Try
             ' mPathCfd is joined directly to the file name, so it must end with a path separator.
             CFDICompleto.Save(mPathCfd & "CFDINoTimbrado.xml")
