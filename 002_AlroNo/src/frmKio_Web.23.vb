@@ -433,8 +433,8 @@ Partial Public Class frmKio_Web
 
                     Else
                         decSubSiva = 0
-                        decTotal = decSubtotal
-                        ' Here decSubtotal is treated as a VAT-inclusive amount and split at the
+                        decTotal = decSubtotal - decAjuTotX
+                        ' Here decSubtotal less the adjustment is treated as a VAT-inclusive amount and split at the
                         ' configured rate: 1160 becomes 1000 plus 160 IVA.
                         decSubtotal = decTotal / (1 + (decPorcIva / 100))
                         decSubtotal = Math.Round(decSubtotal, 6)
@@ -528,7 +528,8 @@ Partial Public Class frmKio_Web
             End If
 
         Catch ex As Exception
-            ' On failure davCdx keeps whatever it held before, and the caller loops over that.
+            ' On failure davCdx is left empty, so the caller finds no lines.
+            davCdx = New DataView(New DataTable)
             strMsgLog = "Leer_Cdx2 - " + ex.Message
             Grabar_ErrLog()
         Finally
@@ -575,9 +576,9 @@ Partial Public Class frmKio_Web
             strMsgLog = "Leer_Cli2 - " + ex.Message
             Grabar_ErrLog()
         Finally
-            cmdClientes.Dispose()
+            If cmdClientes IsNot Nothing Then cmdClientes.Dispose()
             dapClientes.Dispose()
-            darClientes.Close()
+            If darClientes IsNot Nothing Then darClientes.Close()
             cnnBDRFCcli.Close()
             cnnBDRFCcli.Dispose()
         End Try
