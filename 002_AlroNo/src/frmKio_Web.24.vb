@@ -158,7 +158,7 @@ Partial Public Class frmKio_Web
             strTxt = Mid(CurDir(), 1, 2) & "\SierraDocs\InstPdv.txt"
             Try
                 ' A failed open is not reported here; LineInput then fails and the instance is
-                ' left empty.
+                ' "(Local)".
                 FileOpen(1, strTxt, OpenMode.Input)
             Catch ex As Exception
             End Try
@@ -168,7 +168,7 @@ Partial Public Class frmKio_Web
                 strLinea = ""
             End Try
             strInstPdv = strLinea
-            If strInstPdv = "" Then strInstLoc = "(Local)"
+            If strInstPdv = "" Then strInstPdv = "(Local)"
             mInstPdv = strInstPdv
             FileClose(1)
 
@@ -316,7 +316,7 @@ Partial Public Class frmKio_Web
         If bolUseBdPdvVentas Then
             Try
                 bolExisteRegistro = False
-                decPorIva = 0
+                decPorcIva = 0
                 strIva = "SELECT * FROM PdvCdx WHERE PdvCdx_Cve = " & PreparaStr(CStr(intCve)) & " AND PdvCdx_FechaVenta = " & PreparaStr(datFechaVenta.ToString("yyyy-MM-dd")) & " ORDER BY PdvCdx_Cve ASC;"
                 cmdIva = New SqlCommand(strIva, cnnBDIva)
                 dapIva.SelectCommand = New SqlCommand(strIva, cnnBDIva)
@@ -326,7 +326,7 @@ Partial Public Class frmKio_Web
                         Try
                             decPorcIva = CDec(darIva.Item("pdvcdx_skutabivaporc"))
                         Catch ex As Exception
-                            decPorIva = 0
+                            decPorcIva = 0
                         End Try
                         bolExisteRegistro = True
                     End If
@@ -338,12 +338,12 @@ Partial Public Class frmKio_Web
             Finally
                 cmdIva.Dispose()
                 dapIva.Dispose()
-                darIva.Close()
+                If darIva IsNot Nothing Then darIva.Close()
             End Try
         Else
             Try
                 bolExisteRegistro = False
-                decPorIva = 0
+                decPorcIva = 0
                 ' This path looks up the rate by strTabIva, so Leer_TabIesp must run first for the
                 ' same product.
                 strIva = "SELECT * FROM PdvIva WHERE PdvIva_Cve = " & PreparaStr(strTabIva)
@@ -356,7 +356,7 @@ Partial Public Class frmKio_Web
                             ' The rate is the second column of PdvIva.
                             decPorcIva = darIva.GetDecimal(1)
                         Catch ex As Exception
-                            decPorIva = 0
+                            decPorcIva = 0
                         End Try
                         bolExisteRegistro = True
                     End If
@@ -368,7 +368,7 @@ Partial Public Class frmKio_Web
             Finally
                 cmdIva.Dispose()
                 dapIva.Dispose()
-                darIva.Close()
+                If darIva IsNot Nothing Then darIva.Close()
             End Try
         End If
     End Sub
