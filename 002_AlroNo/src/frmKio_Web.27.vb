@@ -15,6 +15,7 @@ Partial Public Class frmKio_Web
     ''' closed connections on entry.
     ''' </summary>
     Private Sub Registrar_Cta(ByVal cli As String)
+        Try
         cnnBDRFCiva.ConnectionString = modstrcnnBDRFC
         cnnBDRFCiva.Open()
 
@@ -138,6 +139,7 @@ Partial Public Class frmKio_Web
                 Registra_EnGrid(True, cli, ctaX, fecX, locX, folX)
             End If
         Next m
+        Finally
         cnnBDIva.Close()
         cnnBDIva.Dispose()
 
@@ -146,6 +148,7 @@ Partial Public Class frmKio_Web
 
         cnnBDRFCiva.Close()
         cnnBDRFCiva.Dispose()
+        End Try
     End Sub
     Sub Carga_DatosClientes()
         Try
@@ -370,6 +373,7 @@ Partial Public Class frmKio_Web
             End Using
         Catch ex As Exception
             strMsgLog = "Error en bulkInsert Tkt - " & ex.Message
+            lstFacSemMsg.Add(strMsgLog)
             Grabar_ErrLog()
         End Try
     End Sub
