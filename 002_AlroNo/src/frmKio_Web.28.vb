@@ -12,6 +12,7 @@ Partial Public Class frmKio_Web
         Dim dtClientesSem As DataTable 'Inicializado para almacenar la informacion de los clientes nota semanal en Bdfc.
         Dim i As Integer 'Variable que recorrera el ciclo de facturacion de notas semanal
         Dim intMetTmp As Integer
+        Dim bolSpanIni As Boolean = False
         ' mMet is forced to 1 for the whole run, and the caller's value is restored on both the
         ' early exit and the normal end.
         intMetTmp = mMet
@@ -43,6 +44,7 @@ Partial Public Class frmKio_Web
                 Grabar_ErrLog()
                 txtSku.Text = ""
                 mMet = intMetTmp
+                bolUseBdPdvVentas = False
                 Exit Sub
             End If
         End If
@@ -239,7 +241,8 @@ Partial Public Class frmKio_Web
                     'Continuar con el proximo registro
                     Continue For
             End Select
-            If i = 0 Then
+            If Not bolSpanIni Then
+                bolSpanIni = True
                 dateSemIni = fechaIniClienteSem
                 dateSemFin = fechaFinClienteSem
             End If
@@ -495,6 +498,7 @@ Partial Public Class frmKio_Web
                         'Abrimos la conexion con la base de datos de facturacion
                         cnnBDRFC2.ConnectionString = modstrcnnBDRFC
                         cnnBDRFC2.Open()
+                        Try
                         strCveCli = strCveCliSem
                         If idxCli.TryGetValue(strCveCliSem, drDataRow) Then
                             strRfc = drDataRow(1)
@@ -572,6 +576,9 @@ Partial Public Class frmKio_Web
                             Me.strMsgLog = strMsgFac
                             Grabar_ErrLog()
                         End If
+                        Finally
+                            cnnBDRFC2.Close()
+                        End Try
 
                     End If
                 Next ifolSuc
