@@ -63,10 +63,12 @@ Partial Public Class frmKio_Web
                 davPdv = dasPdv.Tables("tabPdv").DefaultView
             End If
         Catch ex As Exception
+            strMsgLog = "Leer_TicketsCredito - " & ex.Message
+            Grabar_ErrLog()
 
         Finally
             dapPdv.Dispose()
-            dasPdv.Dispose()
+            If dasPdv IsNot Nothing Then dasPdv.Dispose()
             cnnBDPdv.Close()
             cnnBDPdv.Dispose()
         End Try
