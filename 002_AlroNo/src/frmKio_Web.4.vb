@@ -1,5 +1,6 @@
 Imports System.Data.SqlClient
 Imports System.IO
+Imports System.Globalization
 Imports CrystalDecisions.CrystalReports.Engine
 Imports CrystalDecisions.Shared
 Imports System.Drawing.Printing
@@ -249,10 +250,10 @@ Partial Public Class frmKio_Web
                 modPathVentaStd2 = "/SierraBDBak/Pdv"
                 modPathVentaRes = Mid(CurDir, 1, 2) & "\BDrive\ZBack2\ZBack"
                 modPathVentaRes2 = "/BDrive/ZBack2/ZBack"
-                ' From here on, mFecX holds DD/MM/20YY instead of the code's MMDDYY. TryParse
-                ' follows the current culture's date order and leaves Date.MinValue when it fails.
+                ' From here on, mFecX holds DD/MM/20YY instead of the code's MMDDYY. TryParseExact
+                ' reads it as day/month/year and leaves Date.MinValue when it fails.
                 mFecX = Mid(mFecX, 3, 2) & "/" & Mid(mFecX, 1, 2) & "/20" & Mid(mFecX, 5, 2)
-                Date.TryParse(mFecX, datFecTkt)
+                Date.TryParseExact(mFecX, "dd/MM/yyyy", CultureInfo.InvariantCulture, DateTimeStyles.None, datFecTkt)
                 ' strFechaBk is yyyyMMdd, for example 20240315. It names the restored database,
                 ' BDPdv20240315.
                 strFechaBk = datFecTkt.Year & Format(datFecTkt.Month, "00") & Format(datFecTkt.Day, "00")
@@ -468,7 +469,7 @@ salta:
                 Select Case mMet
                     Case 0
                         Dim datFecMsg As Date
-                        Date.TryParse(mFecX, datFecMsg)
+                        Date.TryParseExact(mFecX, New String() {"MMddyy", "dd/MM/yyyy"}, CultureInfo.InvariantCulture, DateTimeStyles.None, datFecMsg)
                         MessageBox.Show("No existe el Folio " & mFolX & " del " & datFecMsg.ToString("dd/MM/yyyy") & vbCr, "No autorizado a facturar...", MessageBoxButtons.OK, MessageBoxIcon.Information)
                     Case 1
                         strMsgLog = "No existe el ticket " & mFolX
