@@ -39,6 +39,7 @@ Partial Public Class frmKio_Web
                 dapFolioF.SelectCommand.Parameters.AddWithValue("@Suc", If(mStrRfcSuc, ""))
             End If
             darFolioF = cmdFolioF.ExecuteReader
+            Dim intOrd As Integer = If(mBolCedisRfc = True, 1, 0)
             ' Only the first matching row is used; any further rows for the same ticket are
             ' ignored.
             If darFolioF.Read() Then
@@ -47,7 +48,7 @@ Partial Public Class frmKio_Web
                     ' Each field has its own Try, so a NULL or mistyped column falls back to a
                     ' default instead of abandoning the whole lookup.
                     Try
-                        intFac = darFolioF.GetInt32(6)
+                        intFac = darFolioF.GetInt32(6 + intOrd)
                     Catch ex As Exception
                         intFac = 0
 
@@ -58,7 +59,7 @@ Partial Public Class frmKio_Web
 
 
                     Try
-                        datFecF = darFolioF.GetDateTime(2)
+                        datFecF = darFolioF.GetDateTime(2 + intOrd)
                     Catch ex As Exception
                         datFecF = Now
 
@@ -66,26 +67,26 @@ Partial Public Class frmKio_Web
                     strFecF = datFecF.ToShortDateString
 
                     Try
-                        strRfcF = darFolioF.GetString(3).Trim
+                        strRfcF = darFolioF.GetString(3 + intOrd).Trim
                     Catch ex As Exception
                         strRfcF = ""
 
                     End Try
                     Try
-                        strCliF = darFolioF.GetString(4).Trim
+                        strCliF = darFolioF.GetString(4 + intOrd).Trim
                     Catch ex As Exception
                         strCliF = ""
 
                     End Try
                     Try
-                        strNomF = darFolioF.GetString(5).Trim
+                        strNomF = darFolioF.GetString(5 + intOrd).Trim
                     Catch ex As Exception
                         strNomF = ""
 
                     End Try
 
                     Try
-                        strUuid = darFolioF.GetString(7).Trim
+                        strUuid = darFolioF.GetString(7 + intOrd).Trim
                     Catch ex As Exception
                         strUuid = ""
 
@@ -109,9 +110,9 @@ Partial Public Class frmKio_Web
 
             End Select
         Finally
-            cmdFolioF.Dispose()
-            dapFolioF.Dispose()
-            darFolioF.Close()
+            If cmdFolioF IsNot Nothing Then cmdFolioF.Dispose()
+            If dapFolioF IsNot Nothing Then dapFolioF.Dispose()
+            If darFolioF IsNot Nothing Then darFolioF.Close()
             cnnBDRFCfolio.Close()
             cnnBDRFCfolio.Dispose()
 
@@ -132,6 +133,7 @@ Partial Public Class frmKio_Web
 
             ' All seven connections are opened before the reads and closed only after
             ' Actualizar_Tablas.
+            Try
             cnnBDRFC.ConnectionString = modstrcnnBDRFC
             cnnBDRFC.Open()
             cnnBDCta.ConnectionString = modstrcnnBDRFC
@@ -159,7 +161,7 @@ Partial Public Class frmKio_Web
 
             Actualizar_Tablas()
 
-
+            Finally
             cnnBDRFC.Close()
             cnnBDRFC.Dispose()
             cnnBDCta.Close()
@@ -174,6 +176,7 @@ Partial Public Class frmKio_Web
             cnnBDPro.Dispose()
             cnnBDMpa.Close()
             cnnBDMpa.Dispose()
+            End Try
             txtRfc.Focus()
 
         Else
@@ -205,6 +208,8 @@ Partial Public Class frmKio_Web
         ' digit 3, and 123 gives 130 and digit 7. An exact multiple such as 130 gives 140, so the
         ' difference is 10, which becomes 0 below.
         Select Case Len(strSum)
+            Case 1
+                intSup = 10
             Case 2
                 intSup = (Val(Mid(strSum, 1, 1)) * 10) + 10
 
@@ -243,6 +248,8 @@ Partial Public Class frmKio_Web
 
         strSuma = intSum.ToString.Trim
         Select Case Len(strSuma)
+            Case 1
+                intSup = 10
             Case 2
                 intSup = (Val(Mid(strSuma, 1, 1)) * 10) + 10
 
