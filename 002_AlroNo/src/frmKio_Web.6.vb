@@ -161,8 +161,8 @@ Partial Public Class frmKio_Web
         '----------------------------------------
         '--Ver si Existe
         Try
-            ' The flag is cleared before the query, so when the query throws, the key is treated
-            ' as unused and may be handed out.
+            ' The flag is cleared before the query. When the query throws, the key is treated
+            ' as taken and is not handed out.
             bolExisteCli = False
             Me.strCli = "SELECT * FROM " & _
                 "RfcClientes WHERE RfcClientes_Cli = @Cli"
@@ -177,13 +177,14 @@ Partial Public Class frmKio_Web
         Catch ex As Exception
             strMsgLog = "Existe_Cli - " & ex.Message()
             Grabar_ErrLog()
+            bolExisteCli = True
         Finally
             cmdCli.Dispose()
             dapCli.Dispose()
             ' Closing the reader in Finally lets the next probe in the key loop run another
             ' command on the same connection, which by default allows only one open reader at a
             ' time.
-            darCli.Close()
+            If darCli IsNot Nothing Then darCli.Close()
         End Try
     End Sub
 
@@ -221,7 +222,7 @@ Partial Public Class frmKio_Web
             ErrorProv.SetError(txtNum, "")
         End If
         '--Validar Col
-        If Len(txtCol.Text) = 0 Then
+        If Len(txtCol.Text.Trim) = 0 Then
             mBolErr = True
             ErrorProv.SetError(txtCol, "Debe asignar una colonia")
             txtCol.Focus()
@@ -229,7 +230,7 @@ Partial Public Class frmKio_Web
             ErrorProv.SetError(txtCol, "")
         End If
         '--Validar Cd
-        If Len(txtCiu.Text) = 0 Then
+        If Len(txtCiu.Text.Trim) = 0 Then
             mBolErr = True
             ErrorProv.SetError(txtCiu, "Debe asignar una ciudad")
             txtCiu.Focus()
@@ -237,7 +238,7 @@ Partial Public Class frmKio_Web
             ErrorProv.SetError(txtCiu, "")
         End If
         '--Validar Cp
-        If Len(txtCodPos.Text) = 0 Then
+        If Len(txtCodPos.Text.Trim) = 0 Then
             mBolErr = True
             ErrorProv.SetError(txtCodPos, "Debe asignar un código postal")
             txtCodPos.Focus()
@@ -245,7 +246,7 @@ Partial Public Class frmKio_Web
             ErrorProv.SetError(txtCodPos, "")
         End If
         '--Validar Edo
-        If Len(txtEdo.Text) = 0 Then
+        If Len(txtEdo.Text.Trim) = 0 Then
             mBolErr = True
             ErrorProv.SetError(txtEdo, "Debe asignar un estado")
             txtEdo.Focus()
@@ -253,7 +254,7 @@ Partial Public Class frmKio_Web
             ErrorProv.SetError(txtEdo, "")
         End If
         '--Validar Mun
-        If Len(txtMun.Text) = 0 Then
+        If Len(txtMun.Text.Trim) = 0 Then
             mBolErr = True
             ErrorProv.SetError(txtMun, "Debe asignar un municipio")
             txtMun.Focus()
@@ -261,7 +262,7 @@ Partial Public Class frmKio_Web
             ErrorProv.SetError(txtMun, "")
         End If
         '--Validar Pai
-        If Len(txtPai.Text) = 0 Then
+        If Len(txtPai.Text.Trim) = 0 Then
             mBolErr = True
             ErrorProv.SetError(txtPai, "Debe asignar un país")
             txtPai.Focus()
@@ -269,7 +270,7 @@ Partial Public Class frmKio_Web
             ErrorProv.SetError(txtPai, "")
         End If
         '--Validar txtEma
-        If Len(txtEma.Text) = 0 Then
+        If Len(txtEma.Text.Trim) = 0 Then
             mBolErr = True
             ErrorProv.SetError(txtEma, "Debe asignar un correo electrónico")
             txtEma.Focus()
@@ -393,7 +394,7 @@ Partial Public Class frmKio_Web
         If File.Exists(strDes) Then
             intReg = 0
             Try
-                FileOpen(1, mPathRfc & "\" & strOrder1, OpenMode.Input)
+                FileOpen(1, strDes, OpenMode.Input)
                 Do Until EOF(1)
                     strLinea = LineInput(1)
                     If intReg = 0 Then
