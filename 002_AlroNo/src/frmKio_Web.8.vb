@@ -89,42 +89,52 @@ Partial Public Class frmKio_Web
                     ' text form.
                     strFechaG = Format(modFecha.Value.Date, "yyyyMMdd").ToString
                     strSfg = "1"
+                    Dim objSum As Object
+                    Dim bolFallaSum As Boolean = False
                     cnnBDRFC.ConnectionString = modstrcnnBDRFC
                     cnnBDRFC.Open()
 
                     strSum = "SELECT SUM(aSubtotal) FROM vwRfcFacturas WHERE aFecha = " & PreparaStr(strFechaG) & " AND aTipo = " & PreparaStr("F")
                     cmdSum = New SqlClient.SqlCommand(strSum, cnnBDRFC)
                     Try
-                        ' SUM over no matching rows returns DBNull, which cannot convert to
-                        ' Decimal, so the Catch sets 0 on a day with no invoices. The same holds
+                        ' SUM over no matching rows returns DBNull, which is taken as 0 on a day
+                        ' with no invoices. A failed query marks bolFallaSum. The same holds
                         ' for the three sums below.
-                        decSubF = cmdSum.ExecuteScalar()
+                        objSum = cmdSum.ExecuteScalar()
+                        decSubF = If(IsDBNull(objSum), 0D, objSum)
                     Catch ex As Exception
                         decSubF = 0
+                        bolFallaSum = True
                     End Try
 
                     strSum = "SELECT SUM(aIva) FROM vwRfcFacturas WHERE aFecha = " & PreparaStr(strFechaG) & " AND aTipo = " & PreparaStr("F")
                     cmdSum = New SqlClient.SqlCommand(strSum, cnnBDRFC)
                     Try
-                        decIvaF = cmdSum.ExecuteScalar()
+                        objSum = cmdSum.ExecuteScalar()
+                        decIvaF = If(IsDBNull(objSum), 0D, objSum)
                     Catch ex As Exception
                         decIvaF = 0
+                        bolFallaSum = True
                     End Try
 
                     strSum = "SELECT SUM(aSubtotal) FROM vwRfcFacturas WHERE aFecha = " & PreparaStr(strFechaG) & " AND aSfg = " & PreparaStr("1")
                     cmdSum = New SqlClient.SqlCommand(strSum, cnnBDRFC)
                     Try
-                        decFacGloF = cmdSum.ExecuteScalar()
+                        objSum = cmdSum.ExecuteScalar()
+                        decFacGloF = If(IsDBNull(objSum), 0D, objSum)
                     Catch ex As Exception
                         decFacGloF = 0
+                        bolFallaSum = True
                     End Try
 
                     strSum = "SELECT SUM(aIva) FROM vwRfcFacturas WHERE aFecha = " & PreparaStr(strFechaG) & " AND aSfg = " & PreparaStr("1")
                     cmdSum = New SqlClient.SqlCommand(strSum, cnnBDRFC)
                     Try
-                        decFacGloIvaF = cmdSum.ExecuteScalar()
+                        objSum = cmdSum.ExecuteScalar()
+                        decFacGloIvaF = If(IsDBNull(objSum), 0D, objSum)
                     Catch ex As Exception
                         decFacGloIvaF = 0
+                        bolFallaSum = True
                     End Try
 
                     ' Totals are derived here, not queried, so each total always equals its
@@ -136,6 +146,21 @@ Partial Public Class frmKio_Web
                     ' while the operator reads.
                     cnnBDRFC.Close()
                     cnnBDRFC.Dispose()
+
+                    If bolFallaSum Then
+                        Cursor.Current = Cursors.Default
+                        Select Case mMet
+                            Case 0
+                                MessageBox.Show("No se pudo consultar lo facturado del dia " & modFecha.Value.ToShortDateString & ". Intente de nuevo.", "Status", MessageBoxButtons.OK, MessageBoxIcon.Error)
+                            Case 1
+                                strMsgLog = "No se pudo consultar lo facturado del dia " & modFecha.Value.ToShortDateString
+                                Grabar_ErrLog()
+                        End Select
+                        txtClaveConcepto.Text = ""
+                        lblDescripcionConcepto.Text = ""
+                        txtClaveConcepto.Focus()
+                        Return
+                    End If
 
                     ' The ninth character of mVecRfc decides whether global invoices (aSfg = 1)
                     ' are also subtracted from the day's sale.
