@@ -256,9 +256,9 @@ Partial Public Class frmKio_Web
                     Grabar_ErrLog()
             End Select
         Finally
-            cmdPlu.Dispose()
-            dapPlu.Dispose()
-            darPlu.Close()
+            If Not cmdPlu Is Nothing Then cmdPlu.Dispose()
+            If Not dapPlu Is Nothing Then dapPlu.Dispose()
+            If Not darPlu Is Nothing Then darPlu.Close()
             cnnBDPlu.Close()
             cnnBDPlu.Dispose()
         End Try
@@ -381,9 +381,9 @@ Partial Public Class frmKio_Web
                     strClaveIva = "0"
                 End Try
                 Leer_Iva()
-                If intI = 1 Then decPorcIvaAnt = decPorIva
+                If intI = 1 Then decPorcIvaAnt = decPorcIva
                 decIva += (decImp * (decPorcIva / 100))
-                If decPorcIvaAnt = decPorcIva Then
+                If decPorcIvaAnt <> decPorcIva Then
                     bolIvasDif = True
                 End If
             End If
