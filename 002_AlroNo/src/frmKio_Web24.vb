@@ -41,9 +41,6 @@ Partial Public Class frmKio_Web
             'A través de un XmlTextWriter transformaremos el XML en un Stream
             Dim xwXml As New XmlTextWriter(srXml, UTF8withoutBOM)
 
-            'Save(StreamWriter); este Writer que se pasa como parámetro puede ser también cualquier tipo de flujo, desde un MemoryStream
-            doc.Save(xwXml)
-
             'Toda la información requerida para firmar la rescatamos de un certificado x509 (archivo .cer)
             Dim certificado As New X509Certificate2(certificadoSello, claveCertSello)
 
@@ -70,6 +67,12 @@ Partial Public Class frmKio_Web
                 'si es el segundo carácter (segundo bit) , en adelante, de numeros impares (.... 7 , 9 , 11 ....)
                 If (i Mod 2) = 1 Then result = result + serial(i)
             Next
+
+            'El numero de certificado forma parte de la cadena original, se asigna antes de serializar
+            doc.GetElementsByTagName("Comprobante", "http://www.sat.gob.mx/cfd/4").Item(0).Attributes("noCertificado").Value = result
+
+            'Save(StreamWriter); este Writer que se pasa como parámetro puede ser también cualquier tipo de flujo, desde un MemoryStream
+            doc.Save(xwXml)
 
             'result trae el numero de serie del certificado, con el cual se va a sellar posteriormente
 
@@ -98,7 +101,7 @@ Partial Public Class frmKio_Web
             xsltTransform.Transform(xpathDoc, sw)
 
             'Calculamos el string de la cadena original y recordamos que ya está en formato UTF8.
-            Dim cadena = New SHA1CryptoServiceProvider
+            Dim cadena = New SHA256CryptoServiceProvider
 
             'Originalmente sólamente se utiliza el Hashing para asegurar la integridad de los datos.
             'Para CFDi debería utilizarse RSA como se recomienda en el Anexo 20.
@@ -226,8 +229,8 @@ Partial Public Class frmKio_Web
         If (result = xmlAttributeCollection("noCertificado").Value) Then
             lstResult.Items.Add("OK Numero de certificado")
         Else
-            lstResult.Items.Add("NO coincide el numero de certificado {0} {1} " + result + xmlAttributeCollection("noCertificado").Value)
-            strMsgTim = "NO coincide el numero de certificado {0} {1} " + result + xmlAttributeCollection("noCertificado").Value.ToString
+            lstResult.Items.Add(String.Format("NO coincide el numero de certificado {0} {1}", result, xmlAttributeCollection("noCertificado").Value))
+            strMsgTim = String.Format("NO coincide el numero de certificado {0} {1}", result, xmlAttributeCollection("noCertificado").Value.ToString)
             Valido = False
         End If
 
@@ -253,7 +256,7 @@ Partial Public Class frmKio_Web
 
         ' This must be the same hash algorithm that Firma passes to SignData, or VerifyData fails
         ' on every seal.
-        Dim cadena = New SHA1CryptoServiceProvider
+        Dim cadena = New SHA256CryptoServiceProvider
 
         'situamos el puntero de lectura al inicio del flujo(cadena original)
         cadenaOriginal.Position = 0
@@ -450,9 +453,9 @@ Partial Public Class frmKio_Web
         Finally
             ' cnnBDRFC and dapCiudades are closed and disposed here on every path, so callers must
             ' not expect them open afterwards.
-            cmdCiudades.Dispose()
+            If cmdCiudades IsNot Nothing Then cmdCiudades.Dispose()
             dapCiudades.Dispose()
-            darCiudades.Close()
+            If darCiudades IsNot Nothing Then darCiudades.Close()
             cnnBDRFC.Close()
             cnnBDRFC.Dispose()
         End Try
@@ -502,9 +505,10 @@ Partial Public Class frmKio_Web
     End Sub
 
     Private Sub Registrar_Cuenta()
-        ' File number 1 is fixed and must not already be open. FileClose is reached only when the
-        ' loop ends normally, so an exception inside the loop leaves the file open.
+        ' File number 1 is fixed and must not already be open. FileClose runs in the Finally, so
+        ' the file is closed even when an exception occurs inside the loop.
         FileOpen(1, strOrder1, OpenMode.Input)
+        Try
         intI = 0
         strPtrCtaX = ""
         Do While Not EOF(1)
@@ -571,9 +575,10 @@ Partial Public Class frmKio_Web
                                     decCam = 0
                                 End Try
 
-                                ' Stops at the first header whose folio equals mFolX. When none
-                                ' matches, strPtrCtaX stays empty and Grabar_Cta is not called.
-                                If strFol = mFolX Then
+                                ' Stops at the first header whose folio equals mFolX and with no
+                                ' "p" in column 122. When none matches, strPtrCtaX stays empty and
+                                ' Grabar_Cta is not called.
+                                If strFol = mFolX And Mid(strLinea, 122, 1) <> "p" Then
                                     strPtrCtaX = strPtrCta
                                     Grabar_Cta()
                                     strFolCta = strFol
@@ -586,7 +591,9 @@ Partial Public Class frmKio_Web
                 End Select
             End If
         Loop
-        FileClose(1)
+        Finally
+            FileClose(1)
+        End Try
 
     End Sub
 
