@@ -133,6 +133,7 @@ Partial Public Class frmKio_AltCli
                         Exit Sub
                     End If
                     Proceso_grabar()
+                    If bolError Then Exit Sub
                     System.Windows.Forms.Cursor.Current = System.Windows.Forms.Cursors.Default
 
                     Cerrar_Teclado()
@@ -224,6 +225,7 @@ Partial Public Class frmKio_AltCli
                 txtRfc.Focus()
                 Cerrar_Teclado()
                 Me.Close()
+                Exit Sub
             End If
         End If
 
@@ -237,6 +239,7 @@ Partial Public Class frmKio_AltCli
         ' A count of 0 means the RFC is not registered yet. Any other count means it already
         ' exists; it still receives a fresh client number from Asignar_Cliente, and the name is
         ' cleared for re-entry.
+        If davClientes Is Nothing Then Exit Sub
         IntRregs = davClientes.Count
 
         If IntRregs = 0 Then
@@ -550,7 +553,7 @@ Partial Public Class frmKio_AltCli
         Finally
             cmdClientes.Dispose()
             dapClientes.Dispose()
-            darClientes.Close()
+            If darClientes IsNot Nothing Then darClientes.Close()
 
             cnnBDRfc.Close()
             cnnBDRfc.Dispose()
@@ -577,6 +580,7 @@ Partial Public Class frmKio_AltCli
 
         Catch foo As Exception
             MessageBox.Show(foo.Message.ToString)
+            davClientes = Nothing
         Finally
             dapClientes.Dispose()
             dasClientes.Dispose()
@@ -640,7 +644,7 @@ Partial Public Class frmKio_AltCli
             dapCli.Dispose()
             ' The reader must be closed before the next candidate is checked. Without Multiple
             ' Active Result Sets, a SqlConnection allows only one open reader at a time.
-            darCli.Close()
+            If darCli IsNot Nothing Then darCli.Close()
 
         End Try
     End Sub
