@@ -162,6 +162,7 @@ Partial Public Class claActBDRfc
         ' Cargar_Clientes opens and closes cnnBDRFC itself, so it must run before the connection
         ' is opened again below.
         Cargar_Clientes()
+        If davClientes Is Nothing Then Throw New System.InvalidOperationException("tabClientes")
         cnnBDRFC.ConnectionString = modstrcnnBDRfc
         cnnBDRFC.Open()
         ' The second connection serves Leer_Ciu. cnnBDRFC stays open for the updates run through
@@ -231,8 +232,8 @@ Partial Public Class claActBDRfc
     End Sub
 
     ''' <summary>
-    ''' davClientes stays Nothing if Fill fails, and then Actualizar_Clientes throws when it reads
-    ''' Count.
+    ''' davClientes is left Nothing if Fill fails, and then Actualizar_Clientes throws before it
+    ''' opens its connections.
     ''' </summary>
     Private Sub Cargar_Clientes()
         Try
@@ -241,6 +242,7 @@ Partial Public Class claActBDRfc
             strClientes = "SELECT * FROM vwRfcClientes "
             dapClientes = New SqlDataAdapter(strClientes, cnnBDRFC)
             dasClientes = New DataSet
+            davClientes = Nothing
             dapClientes.Fill(dasClientes, "tabClientes")
             If Not dasClientes Is Nothing Then
                 davClientes = dasClientes.Tables("tabClientes").DefaultView
@@ -533,10 +535,11 @@ Partial Public Class claActBDRfc
                     Actualiza_datos2()
                 End If
             Loop
-            FileClose(1)
             cnnBDRFC.Close()
             cmdDatos.Dispose()
         Catch ex As Exception
+        Finally
+            FileClose(1)
         End Try
     End Sub
 
@@ -597,10 +600,11 @@ Partial Public Class claActBDRfc
                     Actualiza_datos2()
                 End If
             Loop
-            FileClose(1)
             cnnBDRFC.Close()
             cmdDatos.Dispose()
         Catch ex As Exception
+        Finally
+            FileClose(1)
         End Try
     End Sub
 
@@ -663,8 +667,9 @@ Partial Public Class claActBDRfc
                 ")"
                 Actualiza_datosRfc()
             Loop
-            FileClose(1)
         Catch ex As Exception
+        Finally
+            FileClose(1)
         End Try
         cnnBDRFC.Close()
         cmdDatos.Dispose()
