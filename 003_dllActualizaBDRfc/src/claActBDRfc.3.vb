@@ -8,10 +8,10 @@ Partial Public Class claActBDRfc
     ''' </summary>
     Public Function RevisaBdRfcParametros() As Boolean
         Dim bRegreso As Boolean = False
-        Try
-            Dim cmd As SqlCommand
+        Dim cmd As SqlCommand = Nothing
 
-            Dim cnn As SqlConnection
+        Dim cnn As SqlConnection = Nothing
+        Try
             cnn = New SqlConnection
             cmd = New SqlCommand
             cnn = New SqlConnection With {
@@ -84,8 +84,14 @@ Partial Public Class claActBDRfc
                     Using cmdActual As New SqlCommand(instruccionSQL_Actual, cnnActual)
                         cmdActual.Parameters.AddWithValue("@ZonHorEm", zonaHorariaActual)
 
-                        cnnActual.Open()
-                        cmdActual.ExecuteNonQuery()
+                        Try
+                            cnnActual.Open()
+                            cmdActual.ExecuteNonQuery()
+                        Catch
+                            cmd.CommandText = "ALTER TABLE [RfcParametros] DROP COLUMN [RfcParametros_ZonHorEm];"
+                            cmd.ExecuteNonQuery()
+                            Throw
+                        End Try
                     End Using
                 End Using
 
@@ -102,6 +108,9 @@ Partial Public Class claActBDRfc
 
         Catch ex As Exception
 
+        Finally
+            If cmd IsNot Nothing Then cmd.Dispose()
+            If cnn IsNot Nothing Then cnn.Dispose()
         End Try
 
         Return bRegreso
