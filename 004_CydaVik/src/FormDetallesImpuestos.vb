@@ -10,6 +10,7 @@ Public Class FormDetallesImpuestos
 
     Public Sub New(ByVal ConsultaResultado As DataTable)
         InitializeComponent()
+        Me.KeyPreview = True
 
         Me.lblVersion.Text = "CydaVik v. " + Application.ProductVersion.ToString
 
