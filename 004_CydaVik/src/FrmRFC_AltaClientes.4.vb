@@ -23,9 +23,10 @@ Partial Public Class FrmRfc_AltaClientes
                 dapClientes.DeleteCommand = New SqlCommand(strClientes, cnnBDRfc)
 
                 strDatos = strClientes
-                ' Actualiza_datos catches its own errors and does not rethrow, so the steps below
-                ' run whatever the outcome. bolGrabarOk holds the result.
+                ' Actualiza_datos catches its own errors and does not rethrow. bolGrabarOk holds the
+                ' result, and the steps below run only when it is True.
                 Actualiza_datos()
+                If Not bolGrabarOk Then Exit Try
 
                 dapClientes.Dispose()
 
@@ -306,6 +307,7 @@ Partial Public Class FrmRfc_AltaClientes
 
                     'Proceso Ciudad, Edo, Pai
                     If ctxtClaveCiudad.Text <> "WEB" Then
+                        strCiudadX = ctxtClaveCiudad.Text
                         Leer_Ciudad() 'Leer la ciudad correspondiente
                     Else
                         lblCiudad.Text = strCiuX + ", " + strEdoX
