@@ -136,7 +136,7 @@ Partial Public Class frmRfc_CalcVtaPdv
             dapDsc.Dispose()
             ' The reader must be closed before the next command runs on cnnBDDsc, because a
             ' SqlConnection allows only one open reader unless MARS is enabled.
-            darDsc.Close()
+            If darDsc IsNot Nothing Then darDsc.Close()
         End Try
     End Sub
 
@@ -158,6 +158,7 @@ Partial Public Class frmRfc_CalcVtaPdv
             End If
         Catch ex As Exception
             bolError = True
+            davCtaP = New DataView(New DataTable("tabCtaP"))
         Finally
             ' Fill has already loaded the rows into memory, so davCtaP stays readable after the
             ' dataset and connection are disposed.
