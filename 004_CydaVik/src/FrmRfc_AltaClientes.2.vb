@@ -768,7 +768,7 @@ Partial Public Class FrmRfc_AltaClientes
         '
         'TxbDiasF
         '
-        Me.TxbDiasF.ContextMenuStrip = Me.cmnuConPaiSat
+        Me.TxbDiasF.ContextMenuStrip = Nothing
         Me.TxbDiasF.Location = New System.Drawing.Point(232, 524)
         Me.TxbDiasF.MaxLength = 3
         Me.TxbDiasF.Name = "TxbDiasF"
