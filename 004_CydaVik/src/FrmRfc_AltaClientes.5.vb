@@ -225,9 +225,9 @@ Partial Public Class FrmRfc_AltaClientes
         Catch ex As Exception
             MessageBox.Show(ex.Message.ToString)
         Finally
-            cmdFolioF.Dispose()
+            If cmdFolioF IsNot Nothing Then cmdFolioF.Dispose()
             dapFolioF.Dispose()
-            darFolioF.Close()
+            If darFolioF IsNot Nothing Then darFolioF.Close()
             cnnBDRfcFolio.Close()
             cnnBDRfcFolio.Dispose()
         End Try
@@ -439,6 +439,7 @@ Partial Public Class FrmRfc_AltaClientes
         Try
             mRfcBcoEmi = ""
             mNomBcoEmi = ""
+            lblCveSat.Text = ""
             bolExisteBanSat = False
             cnnBDRfcSat.ConnectionString = modstrcnnBDRFC
             cnnBDRfcSat.Open()
@@ -470,9 +471,9 @@ Partial Public Class FrmRfc_AltaClientes
         Catch ex As Exception
             MessageBox.Show(ex.Message.ToString)
         Finally
-            cmdBanSat.Dispose()
+            If cmdBanSat IsNot Nothing Then cmdBanSat.Dispose()
             dapBanSat.Dispose()
-            darBanSat.Close()
+            If darBanSat IsNot Nothing Then darBanSat.Close()
             cnnBDRfcSat.Close()
             cnnBDRfcSat.Dispose()
         End Try
@@ -557,9 +558,9 @@ Partial Public Class FrmRfc_AltaClientes
         Catch ex As Exception
             MessageBox.Show(ex.Message.ToString)
         Finally
-            cmdBanSat.Dispose()
+            If cmdBanSat IsNot Nothing Then cmdBanSat.Dispose()
             dapBanSat.Dispose()
-            darBanSat.Close()
+            If darBanSat IsNot Nothing Then darBanSat.Close()
             cnnBDRfcSat.Close()
             cnnBDRfcSat.Dispose()
         End Try
