@@ -31,6 +31,8 @@ Partial Public Class FrmRfc_AltaClientes
 
             Cursor.Current = Cursors.Default
         Catch ex As Exception
+            Cursor.Current = Cursors.Default
+            MessageBox.Show(ex.Message.ToString())
 
         End Try
 
@@ -58,6 +60,7 @@ Partial Public Class FrmRfc_AltaClientes
             txtCli.Focus()
 
         Catch ex As Exception
+            MessageBox.Show(ex.Message.ToString())
 
         End Try
 
@@ -72,6 +75,8 @@ Partial Public Class FrmRfc_AltaClientes
 
             Cursor.Current = Cursors.Default
         Catch ex As Exception
+            Cursor.Current = Cursors.Default
+            MessageBox.Show(ex.Message.ToString())
 
         End Try
 
