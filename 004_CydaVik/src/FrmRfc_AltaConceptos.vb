@@ -145,9 +145,10 @@ Public Class FrmRfc_AltaConceptos
                 dapConceptos.UpdateCommand = New SqlCommand(strConceptos, cnnBDRFC)
 
                 strDatos = strConceptos
-                ' Actualiza_datos shows its own errors and does not rethrow, so the audit entry,
-                ' beep and reset below still run when the statement fails.
+                ' Actualiza_datos shows its own errors and does not rethrow. It sets bolError, so
+                ' the audit entry, beep and reset below are skipped when the statement fails.
                 Actualiza_datos()
+                If bolError Then Exit Sub
                 modClaveConcepto = txtClaveConcepto.Text
                 ' Audit codes: "M" for modification, "A" for insert, "B" for delete.
                 strTipo = "M"
@@ -164,6 +165,7 @@ Public Class FrmRfc_AltaConceptos
                 PreparaStr(txtCtaPredial.Text) + "," + PreparaStr(strCveSatDes) + "," + PreparaStr(strUniSatDes) + ")"
                 strDatos = strConceptos
                 Actualiza_datos()
+                If bolError Then Exit Sub
                 strTipo = "A"
                 strActividad = "Alta: Concepto, " + txtClaveConcepto.Text + ", " + ctxtDescripcion.Text
                 Registra_seguridad()
@@ -188,7 +190,7 @@ Public Class FrmRfc_AltaConceptos
     End Sub
 
     ''' <summary>
-    ''' Deletes only when the user answers Yes. The form is cleared either way.
+    ''' Deletes only when the user answers Yes. The form is cleared either way, unless the delete fails.
     ''' </summary>
     Private Sub Proceso_borrar()
         intMensaje = 1
@@ -199,6 +201,7 @@ Public Class FrmRfc_AltaConceptos
                 dapConceptos.DeleteCommand = New SqlCommand(strConceptos, cnnBDRFC)
                 strDatos = strConceptos
                 Actualiza_datos()
+                If bolError Then Exit Sub
                 strTipo = "B"
                 strActividad = "Baja: Concepto, " + txtClaveConcepto.Text + ", " + ctxtDescripcion.Text
                 Registra_seguridad()
@@ -279,9 +282,9 @@ Public Class FrmRfc_AltaConceptos
                     Catch ex As Exception
                         decPre = 0
                     End Try
-                    ' The display uses 2 decimals, while a cleared form shows 4. For example,
-                    ' 1234.5 is shown as "1,234.50".
-                    ctxtUnitario.Text = Format(decPre, "#,##0.00")
+                    ' The display uses 4 decimals, like a cleared form. For example,
+                    ' 1234.5 is shown as "1,234.5000".
+                    ctxtUnitario.Text = Format(decPre, "#,##0.0000")
                     Try
                         strUnid = darConceptos.GetString(3).Trim
                     Catch ex As Exception
@@ -324,7 +327,7 @@ Public Class FrmRfc_AltaConceptos
         Finally
             cmdConceptos.Dispose()
             dapConceptos.Dispose()
-            darConceptos.Close()
+            If darConceptos IsNot Nothing Then darConceptos.Close()
             cnnBDRFC.Close()
             cnnBDRFC.Dispose()
         End Try
@@ -358,7 +361,7 @@ Public Class FrmRfc_AltaConceptos
         Finally
             cmdConceptos.Dispose()
             dapConceptos.Dispose()
-            darConceptos.Close()
+            If darConceptos IsNot Nothing Then darConceptos.Close()
             cnnBDRFC.Close()
             cnnBDRFC.Dispose()
         End Try
@@ -369,12 +372,14 @@ Public Class FrmRfc_AltaConceptos
 
 #Region "Actualizar datos"
     Private Sub Actualiza_datos()
+        bolError = False
         Try
             cnnBDRFC.ConnectionString = modstrcnnBDRFC
             cnnBDRFC.Open()
             cmdDatos = New SqlCommand(strDatos, cnnBDRFC)
             cmdDatos.ExecuteNonQuery()
         Catch ex As Exception
+            bolError = True
             MessageBox.Show(ex.Message.ToString, "Error", MessageBoxButtons.OK, MessageBoxIcon.Error)
         Finally
             cmdDatos.Dispose()
@@ -555,7 +560,7 @@ Public Class FrmRfc_AltaConceptos
         Finally
             cmdTrans.Dispose()
             dapTrans.Dispose()
-            darTrans.Close()
+            If darTrans IsNot Nothing Then darTrans.Close()
             cnnBDRFCTrans.Close()
             cnnBDRFCTrans.Dispose()
         End Try
