@@ -80,7 +80,7 @@ Public Class FrmRfc_AltaIvas
     Private Sub txtClaveIva_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles txtClaveIva.KeyDown
         If e.KeyCode = Keys.Down Or e.KeyCode = Keys.Enter Then
             Proceso_claveIva()
-            txtClaveIva.Enabled = False
+            If ctxtPorcentaje.Enabled Then txtClaveIva.Enabled = False
         End If
     End Sub
 
@@ -97,7 +97,7 @@ Public Class FrmRfc_AltaIvas
         If e.KeyCode = Keys.Down Or e.KeyCode = Keys.Enter Then
             ' Normalises the text to six decimals, e.g. 16 becomes 16.000000. MaxLength limits
             ' only typing, so this longer text is still accepted.
-            ctxtPorcentaje.Text = Format(CDbl(ctxtPorcentaje.Text), "##0.000000")
+            If IsNumeric(ctxtPorcentaje.Text) Then ctxtPorcentaje.Text = Format(CDbl(ctxtPorcentaje.Text), "##0.000000")
         End If
     End Sub
 
@@ -115,6 +115,7 @@ Public Class FrmRfc_AltaIvas
                 dapIvas.UpdateCommand = New SqlCommand(strIvas, cnnBDRFC)
                 strDatos = strIvas
                 Actualiza_datos()
+                If bolError Then Exit Try
 
                 modClaveIva = txtClaveIva.Text
                 ' The audit types used in this form are A for alta, M for modificación and B for
@@ -132,6 +133,7 @@ Public Class FrmRfc_AltaIvas
                 dapIvas.InsertCommand = New SqlCommand(strIvas, cnnBDRFC)
                 strDatos = strIvas
                 Actualiza_datos()
+                If bolError Then Exit Try
 
 
                 strTipo = "A"
@@ -173,6 +175,7 @@ Public Class FrmRfc_AltaIvas
                 dapIvas.DeleteCommand = New SqlCommand(strIvas, cnnBDRFC)
                 strDatos = strIvas
                 Actualiza_datos()
+                If bolError Then Exit Try
 
                 strTipo = "B"
                 strActividad = "Baja: Iva, " & txtClaveIva.Text & ", " & ctxtPorcentaje.Text
@@ -248,19 +251,21 @@ Public Class FrmRfc_AltaIvas
         Finally
             cmdIvas.Dispose()
             dapIvas.Dispose()
-            darIvas.Close()
+            If darIvas IsNot Nothing Then darIvas.Close()
             cnnBDRFC.Close()
             cnnBDRFC.Dispose()
         End Try
     End Sub
 
     Private Sub Actualiza_datos()
+        bolError = False
         Try
             cnnBDRFC.ConnectionString = modstrcnnBDRFC
             cnnBDRFC.Open()
             cmdDatos = New SqlCommand(strDatos, cnnBDRFC)
             cmdDatos.ExecuteNonQuery()
         Catch ex As Exception
+            bolError = True
             MessageBox.Show("Error al actualizar datos:" & Err.Number & " " & Err.Description, "Error", MessageBoxButtons.OK, MessageBoxIcon.Error)
         Finally
             cmdDatos.Dispose()
@@ -382,6 +387,7 @@ Public Class FrmRfc_AltaIvas
 
     Private Sub Leer_Trans()
         bolExiste = False
+        bolError = False
         Try
             cnnBDRFCTrans.ConnectionString = modstrcnnBDRFC
             cnnBDRFCTrans.Open()
@@ -395,11 +401,12 @@ Public Class FrmRfc_AltaIvas
                 bolExiste = True
             End If
         Catch ex As Exception
+            bolError = True
             MessageBox.Show(ex.Message.ToString)
         Finally
             cmdTrans.Dispose()
             dapTrans.Dispose()
-            darTrans.Close()
+            If darTrans IsNot Nothing Then darTrans.Close()
             cnnBDRFCTrans.Close()
             cnnBDRFCTrans.Dispose()
         End Try
@@ -424,6 +431,7 @@ Public Class FrmRfc_AltaIvas
         ' rfcClientes row with this key blocks the delete, because HasRows is tested without
         ' reading the row.
         Leer_Trans()
+        If bolError Then Exit Sub
         If bolExiste = True Then
             MessageBox.Show("No se permite la baja de este registro " & vbCr & _
                             txtClaveIva.Text & " " & ctxtPorcentaje.Text & vbCr & _
