@@ -39,7 +39,7 @@ Public Class frmRfc_CalcularTca
 
     Private Sub txtPes_KeyDown(ByVal sender As System.Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles txtPes.KeyDown
         If e.KeyCode = Keys.Down Or e.KeyCode = Keys.Enter Then
-            txtPes.Text = Format(CDec(txtPes.Text), "#,##0.00").ToString
+            If IsNumeric(txtPes.Text) Then txtPes.Text = Format(CDec(txtPes.Text), "#,##0.00").ToString
             txtPes.Enabled = True
             Calcular_Tca()
             txtDls.Focus()
@@ -61,7 +61,7 @@ Public Class frmRfc_CalcularTca
 
     Private Sub txtDls_KeyDown(ByVal sender As System.Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles txtDls.KeyDown
         If e.KeyCode = Keys.Down Or e.KeyCode = Keys.Enter Then
-            txtDls.Text = Format(CDec(txtDls.Text), "#,##0.00").ToString
+            If IsNumeric(txtDls.Text) Then txtDls.Text = Format(CDec(txtDls.Text), "#,##0.00").ToString
             txtDls.Enabled = True
             Calcular_Tca()
             txtDls.Focus()
