@@ -50,7 +50,7 @@ Partial Public Class frmRfc_FacturaStandard
             dapCli.SelectCommand = New SqlClient.SqlCommand(strCli, cnnBDRFCcli)
             dasCli = New DataSet
             dapCli.Fill(dasCli, "tblCli")
-            datCli = dasCli.Tables("blCli")
+            datCli = dasCli.Tables("tblCli")
             If dasCli IsNot Nothing Then
                 davCli = New DataView
                 davCli = dasCli.Tables("tblCli").DefaultView
