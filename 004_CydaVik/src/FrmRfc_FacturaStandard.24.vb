@@ -147,6 +147,7 @@ Partial Public Class frmRfc_FacturaStandard
         ' seven use a 5-second connect timeout. Leer_Cdx2, Leer_Cdx5 and Leer_CdxFG use
         ' connections not opened here.
         If bolExisteFolio = True Then
+            Try
             cnnBDRFC.ConnectionString = modstrcnnBDRFC & ";Connect Timeout=5"
             cnnBDRFC.Open()
             cnnBDCta.ConnectionString = modstrcnnBDRFC & ";Connect Timeout=5"
@@ -176,6 +177,7 @@ Partial Public Class frmRfc_FacturaStandard
             Registrar_Cuenta()
             Registrar_Transacciones()
 
+            Finally
             cnnBDRFC.Close()
             cnnBDRFC.Dispose()
             cnnBDCta.Close()
@@ -190,6 +192,7 @@ Partial Public Class frmRfc_FacturaStandard
             cnnBDPro.Dispose()
             cnnBDMpa.Close()
             cnnBDMpa.Dispose()
+            End Try
         End If
     End Sub
 
@@ -236,7 +239,7 @@ Partial Public Class frmRfc_FacturaStandard
                             Convertir_Base40_a_Base10()
                         Catch ex As Exception
                         End Try
-                        If strB40 <> "000000" Then
+                        If strB10 <> "000000" Then
                             strFolio = strB10
                             ' The comparison is numeric, so leading zeros do not matter. "00123"
                             ' matches "123".
@@ -275,12 +278,15 @@ Partial Public Class frmRfc_FacturaStandard
 
     Private Sub Leer_Fecha()
         FileOpen(1, strOrder1, OpenMode.Input)
+        Try
         strLinea = LineInput(1)
         ' The header line holds the operation date as MMDDYY in columns 41–46. The year gets a
         ' "20" prefix, so only years 2000–2099 can be read. A non-numeric field throws here.
         datFecO = DateSerial(CInt("20" & Mid(strLinea, 45, 2)), CInt(Mid(strLinea, 41, 2)), CInt(Mid(strLinea, 43, 2)))
         strFecOG = datFecO.ToShortDateString
+        Finally
         FileClose(1)
+        End Try
     End Sub
 
     Private Sub Leer_Cta()
@@ -431,6 +437,7 @@ Partial Public Class frmRfc_FacturaStandard
 
     Private Sub Registrar_Cuenta()
         FileOpen(1, strOrder1, OpenMode.Input)
+        Try
         intI = 0
         strPtrCtaX = ""
         Do Until EOF(1)
@@ -487,10 +494,10 @@ Partial Public Class frmRfc_FacturaStandard
                                 Catch ex As Exception
                                     decCam = 0
                                 End Try
-                                ' The first positive-amount line with the folio is recorded,
-                                ' whatever column 122 holds. Only one account is written per
-                                ' ticket.
-                                If Val(strFol) = Val(mFolX) Then
+                                ' The first positive-amount line with the folio and no "p" in
+                                ' column 122 is recorded, as in Leer_Order. Only one account is
+                                ' written per ticket.
+                                If Val(strFol) = Val(mFolX) And Mid(strLinea, 122, 1) <> "p" Then
                                     strPtrCtaX = strRcd
                                     Grabar_Cta()
                                     strFolCta = strFol
@@ -501,7 +508,9 @@ Partial Public Class frmRfc_FacturaStandard
                 End Select
             End If
         Loop
+        Finally
         FileClose(1)
+        End Try
     End Sub
 
 End Class
