@@ -195,8 +195,8 @@ Public Class FrmRfc_MantParametrosCxC
             TxbCaDes.Text = mCxCTipDes
             cmbTipCA.SelectedValue = mCxCTip
 
-            ' Snapshot of the values as loaded. Grabar_Parametros compares against it to log only
-            ' the settings that changed.
+            ' Snapshot of the values as loaded or last saved. Grabar_Parametros compares against it
+            ' to log only the settings that changed.
             strVecSeg = mVecRfc
             cxCTip = mCxCTip
             cxCTipDes = mCxCTipDes
@@ -303,6 +303,10 @@ Public Class FrmRfc_MantParametrosCxC
                 strActividad = Mid(strActividad, 1, 200)
             End If
             Call Registra_seguridad()
+            strVecSeg = mVecRfc
+            cxCTip = mCxCTip
+            cxCTipDes = mCxCTipDes
+            cxCTipNat = mCxCTipNat
         End If
     End Sub
 
@@ -338,7 +342,7 @@ Public Class FrmRfc_MantParametrosCxC
     Private Sub BtnActAgeCxc_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles BtnActAgeCxc.Click
         With BGWCxcDox
             ' Checked before anything else so that a second click while the job runs does nothing.
-            If .IsBusy = True Then
+            If .IsBusy = True OrElse BGWCxcDocRef.IsBusy Then
                 Exit Sub
             End If
         End With
@@ -672,7 +676,11 @@ Public Class FrmRfc_MantParametrosCxC
         If frmCalculando IsNot Nothing AndAlso (Not frmCalculando.IsDisposed) Then
             frmCalculando.Hide()
         End If
-        MsgBox("Se actualizaron " & countDocs.ToString("N0") & " documentos en Cxc")
+        If e.Error IsNot Nothing Then
+            MsgBox(e.Error.Message)
+        Else
+            MsgBox("Se actualizaron " & countDocs.ToString("N0") & " documentos en Cxc")
+        End If
         PBar1.Visible = False
         PBar1.SendToBack()
 
@@ -682,7 +690,7 @@ Public Class FrmRfc_MantParametrosCxC
         With BGWCxcDocRef
             ' The busy check comes before bolCxcCliNom is set. Both buttons share this worker, and
             ' this way a running job keeps the mode it was started with.
-            If .IsBusy = True Then
+            If .IsBusy = True OrElse BGWCxcDox.IsBusy Then
                 Exit Sub
             End If
         End With
@@ -720,8 +728,8 @@ Public Class FrmRfc_MantParametrosCxC
 
         tbFacturas = Leer_Folios_Facturas()
 
-        ' An empty table also results when Leer_Folios_Facturas failed, because that function
-        ' returns an empty table on any error.
+        ' An error in Leer_Folios_Facturas is passed on to the caller, so an empty table means
+        ' there are no invoiced tickets.
         If tbFacturas.Rows.Count > 0 Then
             facIndex = BuildIndex(tbFacturas, 0)
         Else
@@ -1102,8 +1110,8 @@ Public Class FrmRfc_MantParametrosCxC
 
 
     ''' <summary>
-    ''' Returns ticket number (column 0) and invoice number (column 1) for active invoices. On any
-    ''' error it returns an empty table.
+    ''' Returns ticket number (column 0) and invoice number (column 1) for active invoices. Any
+    ''' error is passed on to the caller.
     ''' </summary>
     Public Function Leer_Folios_Facturas() As DataTable
         Dim tabla As New DataTable
@@ -1129,7 +1137,7 @@ Public Class FrmRfc_MantParametrosCxC
             End Using
 
         Catch ex As Exception
-
+            Throw
         End Try
 
         Return tabla
@@ -1164,7 +1172,11 @@ Public Class FrmRfc_MantParametrosCxC
         If frmCalculando IsNot Nothing AndAlso (Not frmCalculando.IsDisposed) Then
             frmCalculando.Hide()
         End If
-        MsgBox("Se actualizaron " & countDocsCxCRef & " documentos en Cxc")
+        If e.Error IsNot Nothing Then
+            MsgBox(e.Error.Message)
+        Else
+            MsgBox("Se actualizaron " & countDocsCxCRef & " documentos en Cxc")
+        End If
         PBar1.Visible = False
         PBar1.SendToBack()
     End Sub
@@ -1220,7 +1232,7 @@ Public Class FrmRfc_MantParametrosCxC
 
     Private Sub BtnCxcCliNom_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles BtnCxcCliNom.Click
         With BGWCxcDocRef
-            If .IsBusy = True Then
+            If .IsBusy = True OrElse BGWCxcDox.IsBusy Then
                 Exit Sub
             End If
         End With
