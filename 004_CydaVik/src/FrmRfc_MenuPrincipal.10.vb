@@ -162,11 +162,12 @@ Partial Public Class FrmRfc_MenuPrincipal
         ' and folder.
         modManualSis = "Man_FacturacionRfc.pdf"
         modPathMan = "/SierraDocumentacion/Sierra/Manuales/Software/Ventas/"
-        ' Any error while opening the manual is ignored, and the cursor is still restored
+        ' Any error while opening the manual is shown to the user, and the cursor is still restored
         ' afterwards.
         Try
             claManUsu.Proc_ManualUsuario()
         Catch ex As Exception
+            MessageBox.Show(ex.Message.ToString, "Error", MessageBoxButtons.OK, MessageBoxIcon.Error)
         End Try
         System.Windows.Forms.Cursor.Current = Cursors.Default
     End Sub
@@ -177,6 +178,7 @@ Partial Public Class FrmRfc_MenuPrincipal
         Try
             claManUsu.Proc_ManualUsuario()
         Catch ex As Exception
+            MessageBox.Show(ex.Message.ToString, "Error", MessageBoxButtons.OK, MessageBoxIcon.Error)
         End Try
         System.Windows.Forms.Cursor.Current = Cursors.Default
     End Sub
