@@ -319,7 +319,7 @@ Partial Public Class FrmRfc_MenuPrincipal
                                 modstrBDRFC & ";POOLING=FALSE"
 
             If File.Exists(Mid(CurDir(), 1, 2) & "\SierraDocs\l.txt") Then
-                MsgBox(modstrcnnBDRFC)
+                MsgBox("Data Source=" & modSvrSql & ";Initial Catalog=" & modstrBDRFC)
             End If
 
             If Not RevisaBdRfcSucSer() Then
@@ -607,6 +607,7 @@ Partial Public Class FrmRfc_MenuPrincipal
                 "Requiere del archivo diCrPKI.dll." & vbCr & vbCr & _
                 "Se cerrará la aplicación.", "No autorizado...", MessageBoxButtons.OK, MessageBoxIcon.Information)
                 Me.Close()
+                Exit Sub
             End If
         End If
 
