@@ -252,8 +252,8 @@ Partial Public Class FrmRfc_MenuPrincipal
         Finally
             ' The connection is disposed after every read. Leer_Opciones sets the connection
             ' string and opens the same cnnBDSEG object again.
-            cmdDatos.Dispose()
-            darTemp.Close()
+            If cmdDatos IsNot Nothing Then cmdDatos.Dispose()
+            If darTemp IsNot Nothing Then darTemp.Close()
             cnnBDSEG.Close()
             cnnBDSEG.Dispose()
         End Try
@@ -389,8 +389,8 @@ Partial Public Class FrmRfc_MenuPrincipal
         Catch excep As System.Exception
             MessageBox.Show(excep.Message.ToString(), "Error", MessageBoxButtons.OK, MessageBoxIcon.Error)
         Finally
-            cmdDatos.Dispose()
-            darTemp.Close()
+            If cmdDatos IsNot Nothing Then cmdDatos.Dispose()
+            If darTemp IsNot Nothing Then darTemp.Close()
             cnnBDSEG.Close()
             cnnBDSEG.Dispose()
         End Try
