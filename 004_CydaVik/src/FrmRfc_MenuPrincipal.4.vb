@@ -171,6 +171,7 @@ Partial Public Class FrmRfc_MenuPrincipal
                         mPaiExe = modPai
                     Catch
                         strCveCiu = ""
+                        mCiuExe = ""
                         mEdoExe = ""
                         mPaiExe = ""
                     End Try
