@@ -194,9 +194,9 @@ Partial Public Class FrmRfc_MenuPrincipal
         Catch ex As Exception
             MessageBox.Show(ex.Message.ToString)
         Finally
-            cmdCiudades.Dispose()
+            If cmdCiudades IsNot Nothing Then cmdCiudades.Dispose()
             dapCiudades.Dispose()
-            darCiudades.Close()
+            If darCiudades IsNot Nothing Then darCiudades.Close()
             cnnBDRfcCiu.Close()
             cnnBDRfcCiu.Dispose()
         End Try
@@ -338,8 +338,12 @@ Partial Public Class FrmRfc_MenuPrincipal
         ' order P0, P1, P2.
         ReDim Preserve pts(2)
         gr.DrawImage(bit, pts)
+        gr.Dispose()
+        bit.Dispose()
 
+        Dim oldImg As Image = Me.PicLogo.Image
         Me.PicLogo.Image = bit2
+        If oldImg IsNot Nothing Then oldImg.Dispose()
 
         ' One full turn takes 360 ticks. Timer1 then stops until Timer2 enables it again.
         If intIr > 360 Then
@@ -512,9 +516,9 @@ Partial Public Class FrmRfc_MenuPrincipal
             strParametros = "EXEC sp_password " & PreparaStr(modPswSql) &
                 ", " & PreparaStr(modPswSqlNew) & ", " & PreparaStr(modSa)
 
-            cmdParametros = New SqlCommand(strParametros, cnnBDSEG)
+            cmdParametros = New SqlCommand(strParametros, cnnBDRFC)
 
-            dapParametros.UpdateCommand = New SqlCommand(strParametros, cnnBDSEG)
+            dapParametros.UpdateCommand = New SqlCommand(strParametros, cnnBDRFC)
             cmdParametros.ExecuteNonQuery()
 
         Catch ex As Exception
