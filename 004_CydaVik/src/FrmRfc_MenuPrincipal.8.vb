@@ -77,9 +77,9 @@ Partial Public Class FrmRfc_MenuPrincipal
         Catch ex As Exception
             MessageBox.Show(ex.Message.ToString)
         Finally
-            cmdBanSat.Dispose()
+            If cmdBanSat IsNot Nothing Then cmdBanSat.Dispose()
             dapBanSat.Dispose()
-            darBanSat.Close()
+            If darBanSat IsNot Nothing Then darBanSat.Close()
             cnnBDRFCSat.Close()
             cnnBDRFCSat.Dispose()
         End Try
@@ -113,7 +113,7 @@ Partial Public Class FrmRfc_MenuPrincipal
                 MessageBoxButtons.OK, MessageBoxIcon.Error)
             Finally
                 cnnBDRFC.Close()
-                cmdRfc.Dispose()
+                If cmdRfc IsNot Nothing Then cmdRfc.Dispose()
             End Try
 
             ' Beeps only when mMet is 0, which Leer_mMet sets when no arguments are given.
@@ -154,7 +154,7 @@ Partial Public Class FrmRfc_MenuPrincipal
             bolError = True
         Finally
             dapVersion.Dispose()
-            cmdVersion.Dispose()
+            If cmdVersion IsNot Nothing Then cmdVersion.Dispose()
             cnnBDRFC.Close()
             cnnBDRFC.Dispose()
 
@@ -241,7 +241,7 @@ Partial Public Class FrmRfc_MenuPrincipal
             End Try
             strInstPdv = strLinea
             If strInstPdv = "" Then
-                strInstLoc = "(Local)"
+                strInstPdv = "(Local)"
             End If
 
             mInstPdv = strInstPdv
@@ -252,6 +252,7 @@ Partial Public Class FrmRfc_MenuPrincipal
                 strLinea = objStreamReader.ReadLine
                 objStreamReader.Close()
             Catch exTxt As Exception
+                strLinea = ""
             End Try
             strInstLoc = strLinea
             ' ReadLine returns Nothing on an empty file, and VB treats Nothing = "" as True, so an
@@ -392,7 +393,7 @@ Partial Public Class FrmRfc_MenuPrincipal
 
                     strInstPdv = strLinea
                     If strInstPdv = "" Then
-                        strInstLoc = "(Local)"
+                        strInstPdv = "(Local)"
                     End If
 
                     mInstPdv = strInstPdv
