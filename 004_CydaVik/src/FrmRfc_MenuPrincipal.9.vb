@@ -127,7 +127,7 @@ Partial Public Class FrmRfc_MenuPrincipal
             ' Failures from this method are logged under the text "Leer_InstanciaCxc".
             Grabar_Bitacoras("Error en Leer_InstanciaCxc - " & ex.Message, 0)
         Finally
-            cmdPdv.Dispose()
+            If cmdPdv IsNot Nothing Then cmdPdv.Dispose()
             dapPdv.Dispose()
             cnnBDPdv.Close()
             cnnBDPdv.Dispose()
@@ -432,7 +432,7 @@ Partial Public Class FrmRfc_MenuPrincipal
             objStreamWriter.WriteLine(strLinea)
             objStreamWriter.Close()
         Catch ex2 As Exception
-            objStreamWriter.Close()
+            If objStreamWriter IsNot Nothing Then objStreamWriter.Close()
         End Try
     End Sub
 
@@ -594,18 +594,21 @@ Partial Public Class FrmRfc_MenuPrincipal
         Dim frmRfcFacturasResumenImp As New frmRfc_FacturasResumenImp
 
         frmRfcFacturasResumenImp.ShowDialog()
+        frmRfcFacturasResumenImp.Dispose()
     End Sub
 
     Private Sub RepResumenPorUuidToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles RepResumenPorUuidToolStripMenuItem.Click
         Dim frmRfcFacturasResumenUUID As New frmRfc_FacturasResumenUUID
 
         frmRfcFacturasResumenUUID.ShowDialog()
+        frmRfcFacturasResumenUUID.Dispose()
     End Sub
 
     Private Sub RepReimprimeRepsToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles RepReimprimeRepsToolStripMenuItem.Click
         Dim frmRfcFacturasReimprimeRep As New frmRfc_FacturasReimprimeRep
 
         frmRfcFacturasReimprimeRep.ShowDialog()
+        frmRfcFacturasReimprimeRep.Dispose()
     End Sub
 
 
