@@ -13,7 +13,7 @@ Public Class Logger
         Grabar_Bitacoras(strMensaje, 0)
         ' Only modes 0 and 4 prompt; other modes return DialogResult.None, never a user answer.
         If mMet = 0 Or mMet = 4 Then
-            Return MessageBox.Show(message, caption, buttons)
+            Return MessageBox.Show(message, caption, buttons, icons)
         Else
             Return DialogResult.None
         End If
