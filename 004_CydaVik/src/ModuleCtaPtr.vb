@@ -78,6 +78,8 @@ Module ModuleCtaPtr
             ' The message box appears only when mMet is "0". The error is logged in every case.
             If mMet = "0" Then MsgBox("Error al revisar las columnas de Ptr" & vbNewLine & vbNewLine & ex.Message)
             Grabar_Bitacoras("Error al revisar las columnas de Ptr - " & ex.Message, 0)
+        Finally
+            If cnrev IsNot Nothing Then cnrev.Dispose()
         End Try
         Return ResFun
     End Function
