@@ -11,8 +11,8 @@ Module ModulePdfSolFac
     Public Sub GetPDFFromSolFac(uuid As String, mDoc As String)
         ' Sends the request body without waiting for an HTTP 100-Continue reply.
         System.Net.ServicePointManager.Expect100Continue = False
+        Dim client As UtileriasPortTypeClient = Nothing
         Try
-            Dim client As UtileriasPortTypeClient = Nothing
             ' Character 11 of mVecRfc (1-based) chooses between the two endpoint configurations.
             If Mid(mVecRfc, 11, 1) = "1" Then
                 client = New UtileriasPortTypeClient("UtileriasHttpSoap11Endpoint")
@@ -56,6 +56,14 @@ Module ModulePdfSolFac
             End If
         Catch ex As Exception
 
+        Finally
+            If client IsNot Nothing Then
+                Try
+                    client.Close()
+                Catch
+                    client.Abort()
+                End Try
+            End If
         End Try
     End Sub
 End Module
