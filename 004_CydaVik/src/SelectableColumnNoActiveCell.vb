@@ -5,6 +5,8 @@ Imports System.Data
 Public Class SelectableColumnNoActiveCell
     Inherits DataGridTextBoxColumnNoActiveCell
 
+    Private Shared ReadOnly selBackBrush As New SolidBrush(Color.FromArgb(0, 120, 215))
+
     Protected Overrides Sub Paint(g As Graphics,
                                   bounds As Rectangle,
                                   source As CurrencyManager,
@@ -27,8 +29,8 @@ Public Class SelectableColumnNoActiveCell
                 End If
                 'Si seleccionada color a la fila seleccionada
                 If seleccionada Then
-                    backBrush = New SolidBrush(Color.FromArgb(0, 120, 215))
-                    foreBrush = New SolidBrush(Color.White)
+                    backBrush = selBackBrush
+                    foreBrush = Brushes.White
                 End If
             End If
         Catch
