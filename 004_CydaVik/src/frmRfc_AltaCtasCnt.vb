@@ -175,6 +175,11 @@ Public Class frmRfc_AltaCtasCnt
             Exit Sub
         End If
 
+        ' The payment-method boxes were not stored and Fill_Data clears them, so they are left
+        ' out of the audit text.
+        TxtCta.Text = origTxtCta
+        TxtCtaNombre.Text = origTxtCtaNombre
+
         'Registrar seguridad
         strTipo = "M"
         Dim strDiff As String = GetDiff()
@@ -374,9 +379,9 @@ Public Class frmRfc_AltaCtasCnt
                     If column.HeaderText.ToLower = "cta" Then column.HeaderText = "Cuenta"
                     If column.HeaderText.ToLower = "nom" Then column.HeaderText = "Nombre"
 
-                    If column.HeaderText.ToLower = "pag" Then column.DefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleRight
-                    If column.HeaderText.ToLower = "cta" Then column.DefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleLeft
-                    If column.HeaderText.ToLower = "nom" Then column.DefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleLeft
+                    If column.HeaderText.ToLower = "pago" Then column.DefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleRight
+                    If column.HeaderText.ToLower = "cuenta" Then column.DefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleLeft
+                    If column.HeaderText.ToLower = "nombre" Then column.DefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleLeft
                 Next
                 .ClearSelection()
                 .Refresh()
