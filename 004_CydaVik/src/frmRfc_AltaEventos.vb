@@ -141,8 +141,10 @@ Public Class frmRfc_AltaEventos
                 ' end.
                 strActividad = "Modificación: Evento " & txtCve.Text & " " & dtpFecha.Value.ToShortDateString & " L:" & cmbLoc.SelectedItem.ToString & " D:" & txtDes.Text
 
-                Registra_seguridad()
-                Beep()
+                If Not bolError Then
+                    Registra_seguridad()
+                    Beep()
+                End If
             Else
 
                 bolExiste = True
@@ -160,8 +162,10 @@ Public Class frmRfc_AltaEventos
                 strTipo = "A"
                 strActividad = "Alta: Evento " & txtCve.Text & " " & dtpFecha.Value.ToShortDateString & " L:" & cmbLoc.SelectedItem.ToString & " D:" & txtDes.Text
 
-                Registra_seguridad()
-                Beep()
+                If Not bolError Then
+                    Registra_seguridad()
+                    Beep()
+                End If
             End If
 
         Catch ex As Exception
@@ -190,14 +194,17 @@ Public Class frmRfc_AltaEventos
             strTipo = "B"
             strActividad = "Borrar: Evento " & txtCve.Text & " " & dtpFecha.Value.ToShortDateString & " L:" & cmbLoc.SelectedItem.ToString & " D:" & txtDes.Text
 
-            Registra_seguridad()
-            Beep()
+            If Not bolError Then
+                Registra_seguridad()
+                Beep()
+            End If
         End If
         Inicializar_Campos()
     End Sub
 
     Private Sub Actualiza_datos()
         Try
+            bolError = False
             ' Disposing a SqlConnection clears its ConnectionString. It is set again before every
             ' Open because each routine disposes the connection when done.
             cnnBDWeb.ConnectionString = modstrcnnBDRFC
@@ -207,6 +214,7 @@ Public Class frmRfc_AltaEventos
             cmdDatos.Parameters.AddRange(lstParametros.ToArray)
             cmdDatos.ExecuteNonQuery()
         Catch ex As Exception
+            bolError = True
             MessageBox.Show(ex.Message.ToString, "Error", MessageBoxButtons.OK, MessageBoxIcon.Error)
         Finally
             ' Clearing here restarts parameter numbering at @p0 for the next statement, including
@@ -395,7 +403,7 @@ Public Class frmRfc_AltaEventos
             lstParametros.Clear()
             cmdCdx.Dispose()
             dapCdx.Dispose()
-            darCdx.Close()
+            If darCdx IsNot Nothing Then darCdx.Close()
             cnnBDWeb.Close()
             cnnBDWeb.Dispose()
         End Try
