@@ -105,6 +105,7 @@ Public Class frmRfc_AltaIne
     ''' </summary>
     Private Sub Habilitar_Campos()
 
+        bolNvoCdx = True
         Select Case cmbTipPro.SelectedIndex
             Case 0
                 cmbCom.Enabled = True
@@ -174,11 +175,12 @@ Public Class frmRfc_AltaIne
 
     Private Sub btnAceptar_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnAceptar.Click
 
-        ' mIne = 1 tells the caller the data was accepted. It is set before validation, so it
-        ' stays 1 even if validation fails and the form stays open.
-        mIne = 1
+        ' mIne = 1 tells the caller the data was accepted. It is set only after validation
+        ' passes, so it stays 0 if validation fails and the form stays open.
+        mIne = 0
         Validar_Info()
         If bolErr = False Then
+            mIne = 1
 
             intI = davCdx.Count
             ' mDavCdx receives the same DataView object, not a copy.
