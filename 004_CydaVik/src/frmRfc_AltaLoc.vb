@@ -29,6 +29,7 @@ Public Class frmRfc_AltaLoc
     '
     Dim strDatos As String
     Dim cmdDatos As New SqlClient.SqlCommand
+    Dim bolErrDatos As Boolean
     '
     Dim Respuesta
     Dim bolExiste As Boolean
@@ -257,7 +258,7 @@ Public Class frmRfc_AltaLoc
         Finally
             cmdPdv.Dispose()
             dapPdv.Dispose()
-            darPdv.Close()
+            If darPdv IsNot Nothing Then darPdv.Close()
             cnnBDCxp.Close()
             cnnBDCxp.Dispose()
         End Try
@@ -286,6 +287,7 @@ Public Class frmRfc_AltaLoc
                 ' call.
                 strDatos = strMot
                 Actualiza_datos()
+                If bolErrDatos Then Exit Try
                 ''
                 strMsg = intLoc.ToString & " " & txtDes.Text
                 strTipo = "M"
@@ -301,6 +303,7 @@ Public Class frmRfc_AltaLoc
                 dapMot.InsertCommand = New SqlClient.SqlCommand(strMot, cnnBDCxp)
                 strDatos = strMot
                 Actualiza_datos()
+                If bolErrDatos Then Exit Try
                 ''
                 strMsg = intLoc.ToString & " " & txtDes.Text
                 strTipo = "A"
@@ -328,6 +331,7 @@ Public Class frmRfc_AltaLoc
             dapMot.DeleteCommand = New SqlClient.SqlCommand(strMot, cnnBDMot)
             strDatos = strMot
             Actualiza_datos()
+            If Not bolErrDatos Then
             ''
             strMot = "DELETE RfcTabApl WHERE RfcTabApl_Cve = " & PreparaStr(intLoc)
             dapMot.DeleteCommand = New SqlClient.SqlCommand(strMot, cnnBDMot)
@@ -340,10 +344,12 @@ Public Class frmRfc_AltaLoc
             Registra_seguridad()
             ''
             Beep()
+            End If
         End If
         Inicializar_Campos()
     End Sub
     Private Sub Actualiza_datos()
+        bolErrDatos = False
         Try
             cnnBDMot.ConnectionString = modstrcnnBDRFC
             cnnBDMot.Open()
@@ -353,6 +359,7 @@ Public Class frmRfc_AltaLoc
             cmdDatos.Parameters.AddWithValue("@Des", If(strDes, ""))
             cmdDatos.ExecuteNonQuery()
         Catch ex As Exception
+            bolErrDatos = True
             MessageBox.Show(ex.Message.ToString, "Error", MessageBoxButtons.OK, MessageBoxIcon.Error)
         Finally
             cmdDatos.Dispose()
