@@ -116,8 +116,9 @@ Public Class frmRfc_AltaMetPag
 
     Private Sub chk06_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles chk06.CheckedChanged
         If bLoad = True Then Exit Sub
+        If bolBorrar = True Then Exit Sub
         strNum = "06"
-        With chk01
+        With chk06
             If .Checked = False Then
                 Beep()
                 MessageBox.Show("Metodo de Pago ya esta asignado", "No autorizado...", MessageBoxButtons.OK)
@@ -207,6 +208,7 @@ Public Class frmRfc_AltaMetPag
                 chk03.Enabled = False
             Case "29"
                 chk29.Checked = True
+                chk29.Enabled = False
             Case "99"
                 chk99.Checked = True
                 chk99.Enabled = False
