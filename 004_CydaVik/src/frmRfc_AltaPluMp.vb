@@ -445,7 +445,7 @@ Public Class frmRfc_AltaPluMp
         Finally
             cmdCdx.Dispose()
             dapCdx.Dispose()
-            darCdx.Close()
+            If darCdx IsNot Nothing Then darCdx.Close()
             cnnBDWeb.Close()
             cnnBDWeb.Dispose()
         End Try
