@@ -40,6 +40,7 @@ Public Class frmRfc_AltaTabApl
 
     Dim Respuesta
     Dim bolExiste As Boolean
+    Dim bolActualizo As Boolean
     Dim intI As Integer
     Dim intK As Integer
     Dim intSum As Integer
@@ -193,7 +194,7 @@ Public Class frmRfc_AltaTabApl
             ' with the stored values: index 0 is sales at 0%, 1 at 8%, 2 at 16%. Reordering the
             ' items would remap every existing row.
             cmbTip.SelectedIndex = davTabApl.Item(grdTabApl.CurrentRowIndex).Item("aTip")
-            strCtaCnt = davTabApl.Item(grdTabApl.CurrentRowIndex).Item("aCta")
+            strCtaCnt = davTabApl.Item(grdTabApl.CurrentRowIndex).Item("aCta").ToString
             txtCtaCnt.Text = strCtaCnt
             Try
                 ' A description stored as NULL reaches here as DBNull and fails the string
@@ -276,7 +277,7 @@ Public Class frmRfc_AltaTabApl
         Finally
             cmdRfc.Dispose()
             dapRfc.Dispose()
-            darRfc.Close()
+            If darRfc IsNot Nothing Then darRfc.Close()
             cnnBDRfc.Close()
             cnnBDRfc.Dispose()
         End Try
@@ -310,7 +311,7 @@ Public Class frmRfc_AltaTabApl
                 strMsg = intLoc.ToString & ":" & lblLoc.Text & "   T:" & cmbTip.SelectedIndex.ToString & "  Cta:" & strCtaCnt
                 strTipo = "M"
                 strActividad = "Modificación tabla:  " & strMsg
-                Registra_seguridad()
+                If bolActualizo Then Registra_seguridad()
                 Beep()
             Else
                 bolExiste = True
@@ -323,7 +324,7 @@ Public Class frmRfc_AltaTabApl
                 strMsg = intLoc.ToString & ":" & lblLoc.Text & "   T:" & cmbTip.SelectedIndex.ToString & "  Cta:" & strCtaCnt
                 strTipo = "A"
                 strActividad = "Alta tabla:  " & strMsg
-                Registra_seguridad()
+                If bolActualizo Then Registra_seguridad()
                 Beep()
             End If
         Catch myerror As Exception
@@ -356,7 +357,7 @@ Public Class frmRfc_AltaTabApl
         Finally
             cmdRfc.Dispose()
             dapRfc.Dispose()
-            darRfc.Close()
+            If darRfc IsNot Nothing Then darRfc.Close()
             cnnBDRfc.Close()
             cnnBDRfc.Dispose()
         End Try
@@ -377,7 +378,7 @@ Public Class frmRfc_AltaTabApl
             strMsg = intLoc.ToString & ":" & lblLoc.Text & "   T:" & cmbTip.SelectedIndex.ToString & "  Cta:" & strCtaCnt
             strTipo = "B"
             strActividad = "Borra registro:  " & strMsg
-            Registra_seguridad()
+            If bolActualizo Then Registra_seguridad()
             Beep()
         End If
 
@@ -385,11 +386,13 @@ Public Class frmRfc_AltaTabApl
     End Sub
 
     Private Sub Actualiza_datos()
+        bolActualizo = False
         Try
             cnnBDTabApl.ConnectionString = modstrcnnBDRFC
             cnnBDTabApl.Open()
             cmdDatos = New SqlCommand(strDatos, cnnBDTabApl)
             cmdDatos.ExecuteNonQuery()
+            bolActualizo = True
         Catch myerror As Exception
             MessageBox.Show(myerror.Message.ToString, "Error", MessageBoxButtons.OK, MessageBoxIcon.Error)
         Finally
