@@ -43,6 +43,7 @@ Public Class frmRfc_AuditoriaCanc
                 End Using
             End Using
         Catch ex As Exception
+            MessageBox.Show("No se pudieron cargar las cancelaciones: " & ex.Message, Me.Text, MessageBoxButtons.OK, MessageBoxIcon.Error)
         End Try
         ' Clearing the source first makes the grid rebuild its columns from the new table.
         dgvCancelaciones.DataSource = Nothing
