@@ -304,6 +304,7 @@ ObtieneResponse:
                             strFechaTimbrado = NewFechaEmision.ToString("yyyy-MM-ddTHH:mm:ss")
 
                             If datos(j).cancelado = True Then
+                                sumCance = sumCance + datos(j).total
                                 strFechaCancelacion = datos(j).fechaCancelacion
                                 'TIME ZONE
                                 NewFechaEmision = TimeZoneInfo.ConvertTimeFromUtc(strFechaCancelacion, TimeZoneInfo.FindSystemTimeZoneById("Central Standard Time (Mexico)"))
@@ -332,20 +333,22 @@ ObtieneResponse:
                             j = j + 1 'Aumentamos contador
 
                         Next
-                        i = i + 1 'Aumentamos las rondas de llamadas al servicio
                     Catch ex As Exception
+                        MessageBox.Show(ex.Message.ToString)
                     End Try
+                    i = i + 1 'Aumentamos las rondas de llamadas al servicio
                 End If
 FinObtieneResponse:
                 ' A full page means more rows may follow, and a shorter one ends the paging. With
                 ' 120 invoices and a limit of 50, the pages are 50, 50 and 20.
-                If datos.Length > intLimite - 1 Then
+                If Not IsNothing(datos) AndAlso datos.Length > intLimite - 1 Then
                     GoTo ObtieneResponse
                 End If
             End If
             '################################  Fin webservie ###############################################################
 
         Catch ex As Exception
+            Logger.Show(ex.Message.ToString)
         End Try
 
         Return dtFolios
@@ -540,7 +543,7 @@ FinObtieneResponse:
 
             strFolio = CStr(dgvList.SelectedCells(0).Value)
             strSerie = CStr(dgvList.SelectedCells(1).Value)
-            strUUID = CStr(dgvList.SelectedCells(6).Value)
+            strUUID = CStr(dgvList.Rows(e.RowIndex).Cells("Uuid").Value)
             lblUUID.Text = strFolio + " - " + strSerie + " - " + strUUID
         End If
     End Sub
@@ -641,8 +644,7 @@ FinObtieneResponse:
         ' DialogResult.Yes and MsgBoxResult.Yes share the value 6, so this comparison holds for
         ' the Yes button.
         If Respuesta = MsgBoxResult.Yes Then
-            ' Rows keep accumulating in davCdx. Only Leer_Grid, called from Inicializar, empties
-            ' it.
+            ' Auditar_Facturas empties davCdx before reading the service again.
             Auditar_Facturas()
 
             If davCdx.Count > 0 Then
@@ -663,6 +665,7 @@ FinObtieneResponse:
     ''' </summary>
     Private Sub Auditar_Facturas()
 
+        dasCdx.Clear()
         Proceso_LeerFolios()
         If davCdx.Count > 0 Then
             bolExiste = True
