@@ -202,7 +202,7 @@ Public Class frmRfc_CalcVta
 
         ' With eight "1" digits, each supercategory 1-8 maps to decTip(2).
         modVecSup = "11111111"
-        dtpFecha.Value = Today.Date
+        If Today.Date <= dtpFecha.MaxDate Then dtpFecha.Value = Today.Date
         Select Case mStaTit
             Case 0
                 Me.Text = "Factura Global de Venta Diaria"
@@ -276,7 +276,11 @@ Public Class frmRfc_CalcVta
         mIva = 0
         mTotal = 0
         If Valida_archivosTransf() = True Then
-            Calcular_venta()
+            Try
+                Calcular_venta()
+            Catch ex As Exception
+                Logger.Show(ex.Message, "Mensaje", MessageBoxButtons.OK, MessageBoxIcon.Information)
+            End Try
             ' Slot 54 is split into net and tax. With PluI(54) = 116 and a 16 % rate, slot 54 gets
             ' 100 and slot 55 gets 16.
             For intI = 36 To 55 ''guarda en modImpIntVta los IP de la venta de contabilidad anterior
@@ -347,9 +351,9 @@ Public Class frmRfc_CalcVta
             ' previous day's files.
             Restaura_ventaAnterior()
         End If
-        ' This is called from the worker thread; it works only because
-        ' CheckForIllegalCrossThreadCalls is off.
-        Me.Close()
+        ' This runs on the worker thread, so the close is passed to the UI thread that owns the
+        ' form.
+        If Me.IsHandleCreated Then Me.BeginInvoke(New MethodInvoker(AddressOf Me.Close))
 
 
     End Sub
@@ -476,6 +480,7 @@ Public Class frmRfc_CalcVta
             ''-
             intErr = 0
             intKont = 0
+            intLinea = 0
             ' Leer_Fac opens a new connection on every check with the current modstrcnnBDRFC, so
             ' during the loop it searches the selected year's database. Leer_Facaa then tries the
             ' operating-year one kept in strcnnBDRFCt. The string is put back after the loop.
@@ -726,7 +731,7 @@ Public Class frmRfc_CalcVta
                                     intSup = Val(Mid(modVecSup, Val(Mid(strLinea, 31, 1)), 1)) + 1
                                     decTip(intSup) = decTip(intSup) + decSubtotal
                                     ''----
-                                    intLoc = Mid(strLinea, 111, 1)
+                                    intLoc = Val(Mid(strLinea, 111, 1))
                                     intHor = Mid(strLinea, 5, 2)
                                     If intLoc < 1 Or intLoc > 9 Then
                                         intLoc = 1
@@ -914,7 +919,7 @@ Sig_Registro:  '''agregado 09/nov/2009
         Finally
             cmdSum.Dispose()
             dapSum.Dispose()
-            darSum.Close()
+            If darSum IsNot Nothing Then darSum.Close()
         End Try
     End Sub
     ''' <summary>
@@ -1998,7 +2003,7 @@ Sig_Registro:  '''agregado 09/nov/2009
         Finally
             cmdFolioF.Dispose()
             dapFolioF.Dispose()
-            darFolioF.Close()
+            If darFolioF IsNot Nothing Then darFolioF.Close()
 
             cnnBDRFCfolio.Close()
             cnnBDRFCfolio.Dispose()
@@ -2043,7 +2048,7 @@ Sig_Registro:  '''agregado 09/nov/2009
         Finally
             cmdFolioF.Dispose()
             dapFolioF.Dispose()
-            darFolioF.Close()
+            If darFolioF IsNot Nothing Then darFolioF.Close()
 
             cnnBDRFCfolio.Close()
             cnnBDRFCfolio.Dispose()
@@ -2861,6 +2866,7 @@ Sig_Registro:  '''agregado 09/nov/2009
         lblKont.Text = ""
 
 
+        IniciarToolStripButton.Enabled = False
         Dim frmThreadTraerVentaRfc As Thread
         ' The handler returns at once. Traer_venta2 closes the form itself when it ends.
         frmThreadTraerVentaRfc = New Thread(AddressOf Traer_venta2)
