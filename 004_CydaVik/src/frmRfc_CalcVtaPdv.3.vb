@@ -223,6 +223,9 @@ Partial Public Class frmRfc_CalcVtaPdv
                 End If
                 cnnBDRFC.Close()
                 cnnBDRFC.Dispose()
+                If bolAnoDif Then
+                    modstrcnnBDRFC = strcnnBDRFCt
+                End If
                 If mbol5000 Then
                     If decFacGloF > 0 Then
                         If mMet = 0 Then
@@ -244,12 +247,9 @@ Partial Public Class frmRfc_CalcVtaPdv
         ' example, month 3, day 5 gives 31*2+5 = 67.
         intVec = (31 * (CInt(dtpFecha.Value.Month.ToString()) - 1)) + CInt(dtpFecha.Value.Day.ToString())
         Inicializar_variables()
-        Dim tReadB As System.Threading.Thread
-        tReadB = New System.Threading.Thread(New System.Threading.ThreadStart(AddressOf Traer_venta2))
-        tReadB.Start()
-        ' Join blocks until Traer_venta2 finishes, so the button is re-enabled only after the
+        ' Traer_venta2 runs on this thread, so the button is re-enabled only after the
         ' whole calculation is done.
-        tReadB.Join()
+        Traer_venta2()
         IniciarToolStripButton.Enabled = True
     End Sub
     Private Sub Traer_venta2()
@@ -269,6 +269,7 @@ Partial Public Class frmRfc_CalcVtaPdv
         End Select
 
         strFechaBk = dtpFecha.Value.Year() & Format(dtpFecha.Value.Month, "00") & Format(dtpFecha.Value.Day, "00")
+        Dim strAnoAnt As String = modAno
         modAno = dtpFecha.Value.Year
         strBKaaaammdd = "BK" & strFechaBk & ".zip"
         strBKmmddaaaa = strBKaaaammdd
@@ -391,6 +392,7 @@ Partial Public Class frmRfc_CalcVtaPdv
         ' Temporary files and the restored database are removed whether or not the calculation
         ' succeeded.
         Borrar_archivosPdv()
+        modAno = strAnoAnt
         Cursor.Current = Cursors.Default
         If mBolCerrar Then
             Me.Close()
@@ -535,6 +537,7 @@ Partial Public Class frmRfc_CalcVtaPdv
             cmdDatos.ExecuteNonQuery()
         Catch ex As Exception
             Logger.Show("Error al adjuntar la Base de Datos: " & vbCr & ex.Message.ToString(), strSistema, MessageBoxButtons.OK, MessageBoxIcon.Error)
+            mbolErrTransf = True
         Finally
             cmdDatos.Dispose()
         End Try
