@@ -101,9 +101,9 @@ Partial Public Class frmRfc_CalcVtaPdv
                 "FROM     PdvCta  " & _
                 "LEFT OUTER JOIN PdvTpo ON PdvCta.PdvCta_Tip = PdvTpo.PdvTpo_Cve " & _
                 "LEFT OUTER JOIN PdvEmp ON PdvCta.PdvCta_Abr = PdvEmp.PdvEmp_Cve " & _
-                "WHERE   (dbo.PdvCta.PdvCta_StaAbi = '1') AND (NOT (dbo.PdvCta.PdvCta_FolTxt = 'EntEfe')) OR " & _
-                "(NOT (dbo.PdvCta.PdvCta_FolTxt = 'SalEfe')) OR (NOT (dbo.PdvCta.PdvCta_FolTxt = 'Antici')) OR " & _
-                "(NOT (dbo.PdvCta.PdvCta_FolTxt = 'Certif')) OR (NOT (dbo.PdvCta.PdvCta_FolTxt = 'Cancel'))"
+                "WHERE   (dbo.PdvCta.PdvCta_StaAbi = '1') AND (NOT (dbo.PdvCta.PdvCta_FolTxt = 'EntEfe')) AND " & _
+                "(NOT (dbo.PdvCta.PdvCta_FolTxt = 'SalEfe')) AND (NOT (dbo.PdvCta.PdvCta_FolTxt = 'Antici')) AND " & _
+                "(NOT (dbo.PdvCta.PdvCta_FolTxt = 'Certif')) AND (NOT (dbo.PdvCta.PdvCta_FolTxt = 'Cancel'))"
 
 
             Exhibe_CtaP()
@@ -136,9 +136,9 @@ Partial Public Class frmRfc_CalcVtaPdv
                 "FROM     PdvCta  " & _
                 "LEFT OUTER JOIN PdvTpo ON PdvCta.PdvCta_Tip = PdvTpo.PdvTpo_Cve " & _
                 "LEFT OUTER JOIN PdvEmp ON PdvCta.PdvCta_Abr = PdvEmp.PdvEmp_Cve " & _
-                "WHERE   (dbo.PdvCta.PdvCta_StaAbi = '1') AND (NOT (dbo.PdvCta.PdvCta_FolTxt = 'EntEfe')) OR " & _
-                "(NOT (dbo.PdvCta.PdvCta_FolTxt = 'SalEfe')) OR (NOT (dbo.PdvCta.PdvCta_FolTxt = 'Antici')) OR " & _
-                "(NOT (dbo.PdvCta.PdvCta_FolTxt = 'Certif')) OR (NOT (dbo.PdvCta.PdvCta_FolTxt = 'Cancel'))"
+                "WHERE   (dbo.PdvCta.PdvCta_StaAbi = '1') AND (NOT (dbo.PdvCta.PdvCta_FolTxt = 'EntEfe')) AND " & _
+                "(NOT (dbo.PdvCta.PdvCta_FolTxt = 'SalEfe')) AND (NOT (dbo.PdvCta.PdvCta_FolTxt = 'Antici')) AND " & _
+                "(NOT (dbo.PdvCta.PdvCta_FolTxt = 'Certif')) AND (NOT (dbo.PdvCta.PdvCta_FolTxt = 'Cancel'))"
 
                 Exhibe_CtaP()
 
@@ -287,14 +287,17 @@ Partial Public Class frmRfc_CalcVtaPdv
                     strFolio = ""
                 End Try
 
+                Dim bolFolEsp As Boolean = False
+
                 Select Case strFolio
                     Case "EntEfe", "SalEfe", "Antici", "Certif", "Cancel"
                         strFolio = ""
+                        bolFolEsp = True
                 End Select
 
                 ' From here on, strFolio holds the numeric folio as text, and the range and the
-                ' check further down use it. The comparisons are textual, so "100" sorts before
-                ' "99".
+                ' check further down use it. The comparisons use its numeric value, so "99" sorts
+                ' before "100".
                 Try
                     strFolio = davCtaP.Item(intI).Item("aFol").ToString
                 Catch ex As Exception
@@ -310,11 +313,11 @@ Partial Public Class frmRfc_CalcVtaPdv
                     strFolioSt = "2"
                 End If
 
-                If strFolio < strFolioDe Then
+                If Val(strFolio) < Val(strFolioDe) Then
                     strFolioDe = strFolio
                 End If
 
-                If strFolio > strFolioA Then
+                If Val(strFolio) > Val(strFolioA) Then
                     strFolioA = strFolio
                 End If
 
@@ -529,7 +532,7 @@ Partial Public Class frmRfc_CalcVtaPdv
                 End Try
                 strHco = Replace(strHco, ":", "")
 
-                If strFolio <> "" Then
+                If strFolio <> "" AndAlso Not bolFolEsp Then
 
                     Try
                         intFac = Val(strFol)
@@ -700,6 +703,12 @@ Partial Public Class frmRfc_CalcVtaPdv
         Catch ex As Exception
 
             Logger.Show(ex.Message, "Mensaje", MessageBoxButtons.OK, MessageBoxIcon.Asterisk)
+
+            cnnBDIva.Close()
+            cnnBDIeps.Close()
+            cnnBDCtaP.Close()
+            cnnBDRFCfolio.Close()
+            cnnBDRFCfolio2.Close()
 
         Finally
 
