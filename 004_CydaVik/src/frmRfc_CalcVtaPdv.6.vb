@@ -264,6 +264,8 @@ Partial Public Class frmRfc_CalcVtaPdv
             End If
 
         Catch exc As Exception
+            Logger.Show(exc.Message, "Mensaje", MessageBoxButtons.OK, MessageBoxIcon.Information)
+            davCdx2 = New DataView()
         Finally
             dapCdx2.Dispose()
             dasCdx2.Dispose()
@@ -279,6 +281,7 @@ Partial Public Class frmRfc_CalcVtaPdv
             '******************************************************
             bolExisteRegistro = False
             strTabIeps = "00"
+            strTabIva = "0"
             ' Preset to 100 zeros so later Mid calls on the vector always return a key.
             strVecSku = StrDup(100, "0")
             strIepsX = "SELECT * FROM PdvSku WHERE PdvSku_Cve = " & PreparaStr(strSkuX)
@@ -311,14 +314,14 @@ Partial Public Class frmRfc_CalcVtaPdv
             dapIeps.Dispose()
             ' The reader is closed in Finally so the next query on the same connection can open
             ' its own reader.
-            darIeps.Close()
+            If darIeps IsNot Nothing Then darIeps.Close()
         End Try
     End Sub
 
     Private Sub Leer_PorcIvaPdv()
         Try
             bolExisteRegistro = False
-            decPorIva = 0
+            decPorcIva = 0
             strIva = "SELECT * FROM PdvIva WHERE PdvIva_Cve = " & PreparaStr(strTabIva)
             cmdIva = New SqlClient.SqlCommand(strIva, cnnBDIva)
             dapIva.SelectCommand = New SqlClient.SqlCommand(strIva, cnnBDIva)
@@ -328,7 +331,7 @@ Partial Public Class frmRfc_CalcVtaPdv
                     Try
                         decPorcIva = darIva.GetDecimal(1)
                     Catch ex As Exception
-                        decPorIva = 0
+                        decPorcIva = 0
                     End Try
                     bolExisteRegistro = True
                 End If
@@ -339,7 +342,7 @@ Partial Public Class frmRfc_CalcVtaPdv
         Finally
             cmdIva.Dispose()
             dapIva.Dispose()
-            darIva.Close()
+            If darIva IsNot Nothing Then darIva.Close()
         End Try
     End Sub
 
@@ -367,7 +370,7 @@ Partial Public Class frmRfc_CalcVtaPdv
         Finally
             cmdIeps.Dispose()
             dapIeps.Dispose()
-            darIeps.Close()
+            If darIeps IsNot Nothing Then darIeps.Close()
         End Try
     End Sub
 
@@ -394,7 +397,7 @@ Partial Public Class frmRfc_CalcVtaPdv
         Finally
             cmdIva.Dispose()
             dapIva.Dispose()
-            darIva.Close()
+            If darIva IsNot Nothing Then darIva.Close()
         End Try
     End Sub
 
@@ -466,7 +469,7 @@ Partial Public Class frmRfc_CalcVtaPdv
         Finally
             cmdSum.Dispose()
             dapSum.Dispose()
-            darSum.Close()
+            If darSum IsNot Nothing Then darSum.Close()
         End Try
     End Sub
 
