@@ -312,7 +312,7 @@ Partial Public Class frmRfc_CalcVtaPdv
         Finally
             cmdFolioF.Dispose()
             dapFolioF.Dispose()
-            darFolioF.Close()
+            If darFolioF IsNot Nothing Then darFolioF.Close()
         End Try
 
     End Sub
@@ -361,7 +361,7 @@ Partial Public Class frmRfc_CalcVtaPdv
         Finally
             cmdFolioF.Dispose()
             dapFolioF.Dispose()
-            darFolioF.Close()
+            If darFolioF IsNot Nothing Then darFolioF.Close()
         End Try
 
     End Sub
@@ -403,6 +403,8 @@ Partial Public Class frmRfc_CalcVtaPdv
             End If
 
         Catch ex As Exception
+            Logger.Show(ex.Message.ToString(), "Error", MessageBoxButtons.OK, MessageBoxIcon.Hand)
+            Exit Sub
         Finally
             dapCdx.Dispose()
             dasCdx.Dispose()
@@ -528,6 +530,8 @@ Partial Public Class frmRfc_CalcVtaPdv
             End If
 
         Catch ex As Exception
+            Logger.Show(ex.Message.ToString(), "Error", MessageBoxButtons.OK, MessageBoxIcon.Hand)
+            Exit Sub
         Finally
             dapCdx.Dispose()
             dasCdx.Dispose()
