@@ -284,8 +284,13 @@ Public Class frmRfc_CanRecElePag
             Exit Sub
         End If
 
-        ' Non-numeric text makes CType throw here; only the empty string is guarded above.
-        modFactura = CType(modStrFactura, Integer)
+        ' Non-numeric text makes CType throw here; like the empty string, it stops the lookup.
+        Try
+            modFactura = CType(modStrFactura, Integer)
+        Catch ex As Exception
+            txtFactura.Focus()
+            Exit Sub
+        End Try
         txtFactura.Text = modStrFactura
         txtFactura.Enabled = False
 
@@ -442,7 +447,7 @@ Public Class frmRfc_CanRecElePag
         Finally
             cmdFacturas.Dispose()
             dapFacturas.Dispose()
-            darFacturas.Close()
+            If darFacturas IsNot Nothing Then darFacturas.Close()
             cnnBDRFC.Close()
             cnnBDRFC.Dispose()
         End Try
@@ -753,14 +758,14 @@ Public Class frmRfc_CanRecElePag
                 End If
             End If
 
-            ' A receipt number longer than the configured width switches padding to 8 digits.
-            ' txtFactura's MaxLength of 8 keeps the StrDup count below non-negative. Example:
-            ' modintDigFac 6 and "42" give "000042".
+            ' A receipt number longer than the configured width is padded to 8 digits, as the
+            ' receipt's PDF was named, without changing the setting. txtFactura's MaxLength of 8
+            ' keeps the StrDup count non-negative. Example: modintDigFac 6 and "42" give "000042".
             If Len(txtFactura.Text.Trim) > modintDigFac Then
-                modintDigFac = 8
+                mFac = StrDup(8 - Len(txtFactura.Text.Trim), "0") & txtFactura.Text.Trim
+            Else
+                mFac = StrDup(modintDigFac - Len(txtFactura.Text.Trim), "0") & txtFactura.Text.Trim
             End If
-
-            mFac = StrDup(modintDigFac - Len(txtFactura.Text.Trim), "0") & txtFactura.Text.Trim
             strFechaG = Format(datFecha.Date, "yyyyMMdd").ToString
 
             strfechaG4 = Format(Today.Date, "yyyyMMdd").ToString
@@ -827,15 +832,17 @@ Public Class frmRfc_CanRecElePag
                 strPdf2 = strPathPdf & mFeSer & mFac & "C " & mFec & " " & mCli & ".pdf"
 
                 strMarcaAgua = strPF & strDirSie & "\Facturación Rfc\Logos\Cancelado.png"
+                Dim bolMarcaOk As Boolean = False
                 Try
                     AddWatermarkImage(strPdf1, strPdf2, strMarcaAgua)
+                    bolMarcaOk = True
                 Catch ex As Exception
 
                 End Try
                 Try
                     ' The source PDF is deleted only after AddWatermarkImage returns, because the
                     ' stamper reads it until it is closed.
-                    Kill(strPdf1)
+                    If bolMarcaOk Then Kill(strPdf1)
                 Catch ex As Exception
 
                 End Try
@@ -900,11 +907,13 @@ Public Class frmRfc_CanRecElePag
         Dim rectW As iTextSharp.text.Rectangle = Nothing
         Dim numberOfPages As Integer = 0
         Dim xPos, yPos As Single
+        Dim fsSalida As System.IO.FileStream = Nothing
 
         Try
             reader = New iTextSharp.text.pdf.PdfReader(sourceFile)
             rect = reader.GetPageSizeWithRotation(1)      ' size of first page
-            stamper = New iTextSharp.text.pdf.PdfStamper(reader, New System.IO.FileStream(outputFile, System.IO.FileMode.Create))     'remember to close
+            fsSalida = New System.IO.FileStream(outputFile, System.IO.FileMode.Create)
+            stamper = New iTextSharp.text.pdf.PdfStamper(reader, fsSalida)     'remember to close
 
             'set watermark properties
             img = iTextSharp.text.Image.GetInstance(watermarkImage)
@@ -936,6 +945,12 @@ Public Class frmRfc_CanRecElePag
             stamper.Close()
             reader.Close()
         Catch ex As Exception
+            Try
+                If stamper IsNot Nothing Then stamper.Close()
+            Catch
+            End Try
+            If reader IsNot Nothing Then reader.Close()
+            If fsSalida IsNot Nothing Then fsSalida.Close()
             Throw ex
         End Try
     End Sub
@@ -989,7 +1004,7 @@ Public Class frmRfc_CanRecElePag
         Catch ex As Exception
         End Try
         mFac = lblFeSer.Text.Trim & txtFactura.Text.Trim & " " & mFec
-        strAsunto = mFac & " " & mFec & "CANCELADA"
+        strAsunto = mFac & " CANCELADA"
         ' There is no column list, so values must follow RfcEnv's column order: date, "0", client
         ' key, name, first email, subject, message.
         strFacturas = "INSERT INTO RfcEnv VALUES (" & PreparaStr(strFechaG) & "," & PreparaStr("0") & "," & PreparaStr(mCliCve) & "," & _
@@ -1114,15 +1129,21 @@ Public Class frmRfc_CanRecElePag
         modTipoSistemaAnt = modTipoSistema
         mFeSer = lblFeSer.Text.Trim
         mFac = txtFactura.Text.Trim
-        ' Needs a loaded receipt: with lblFecha empty, CDate throws before anything else runs.
+        ' Needs a loaded receipt: with lblFecha empty, the click does nothing.
+        If lblFecha.Text.Trim = "" Then
+            txtFactura.Focus()
+            Exit Sub
+        End If
         datFecha = CDate(lblFecha.Text)
         mFec = Format(datFecha.Date, "dd-MM-yyyy").ToString
         Try
 
             ' Pads the folio to modintDigFac digits so the name matches the PDF file; a longer
-            ' folio is left as it is.
+            ' folio is padded to 8, as frmRfc_RecElePago names it.
             If modintDigFac > Len(mFac.ToString.Trim) Then
                 mFac = StrDup(modintDigFac - Len(mFac.ToString.Trim), "0") & mFac.ToString.Trim
+            ElseIf Len(mFac.ToString.Trim) > modintDigFac Then
+                mFac = StrDup(8 - Len(mFac.ToString.Trim), "0") & mFac.ToString.Trim
             End If
         Catch ex As Exception
 
@@ -1163,15 +1184,16 @@ Public Class frmRfc_CanRecElePag
         ' the count non-negative.
         strFactura = lblFeSer.Text.Trim & StrDup(8 - Len(txtFactura.Text.Trim), "0") & txtFactura.Text.Trim
 
+        bolTimbrar = False
         Proceso_Cancelar_Recibo()
-        ' Logged only when bolTimbrar is True. With position 8 off it keeps the value it last had.
+        ' Logged only when bolTimbrar is True. With position 8 off it stays False.
         If bolTimbrar Then
             strTipo = "B"
             If Not bolInter Then
-                strActividad = "Baja: Cancelación recibo " & strFactura & " " & Format(decTotal, "#,##0.00").ToString & "  " & CDate(lblFecha.Text.Trim).ToShortDateString & " " &
+                strActividad = "Baja: Cancelación recibo " & strFactura & " " & Format(decTot, "#,##0.00").ToString & "  " & CDate(lblFecha.Text.Trim).ToShortDateString & " " &
                    txtCli.Text.Trim & " " & lblRfc.Text.Trim & " " & lblNombre.Text.Trim & ",  -  Problemas con internet."
             Else
-                strActividad = "Baja: Cancelación recibo " & strFactura & " " & Format(decTotal, "#,##0.00").ToString & "  " & CDate(lblFecha.Text.Trim).ToShortDateString & " " &
+                strActividad = "Baja: Cancelación recibo " & strFactura & " " & Format(decTot, "#,##0.00").ToString & "  " & CDate(lblFecha.Text.Trim).ToShortDateString & " " &
                    txtCli.Text.Trim & " " & lblRfc.Text.Trim & " " & lblNombre.Text.Trim & ",  -  Notificado por E-mail a " & strEmail1
             End If
             ' Keeps the first 200 characters, so a long name can drop the email or network note at
