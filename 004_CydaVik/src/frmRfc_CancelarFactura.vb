@@ -108,6 +108,7 @@ Partial Public Class frmRfc_CancelarFactura
         Dim reader As PdfReader = Nothing
         Dim viewRect As iTextSharp.text.Rectangle
         Dim stamper As PdfStamper = Nothing
+        Dim fs As IO.FileStream = Nothing
         Dim img As iTextSharp.text.Image = Nothing
         Dim cb As PdfContentByte = Nothing
         Dim i As Integer = 0
@@ -117,7 +118,8 @@ Partial Public Class frmRfc_CancelarFactura
 
             viewRect = reader.GetPageSizeWithRotation(1)
 
-            stamper = New PdfStamper(reader, New IO.FileStream(outputFile, IO.FileMode.Create))
+            fs = New IO.FileStream(outputFile, IO.FileMode.Create)
+            stamper = New PdfStamper(reader, fs)
 
             img = iTextSharp.text.Image.GetInstance(watermarkImage)
 
@@ -150,6 +152,8 @@ Partial Public Class frmRfc_CancelarFactura
             stamper.Close()
             reader.Close()
         Catch ex As Exception
+            If fs IsNot Nothing Then fs.Close()
+            If reader IsNot Nothing Then reader.Close()
             Throw ex
         End Try
 
@@ -207,9 +211,9 @@ Partial Public Class frmRfc_CancelarFactura
         Catch ex As Exception
             MessageBox.Show(ex.Message.ToString, "Error", MessageBoxButtons.OK, MessageBoxIcon.Error)
         Finally
-            cmdDatos.Dispose()
+            If cmdDatos IsNot Nothing Then cmdDatos.Dispose()
             cnnBDRFC.Close()
-            cmdDatos.Dispose()
+            If cmdDatos IsNot Nothing Then cmdDatos.Dispose()
         End Try
     End Sub
 
@@ -229,7 +233,7 @@ Partial Public Class frmRfc_CancelarFactura
 
 
         ' Graba e-mail
-        strAsunto = mFac + " " + mFec + "CANCELADA"
+        strAsunto = mFac + " CANCELADA"
         ' Values are positional with no column list, so they must match the column order of RfcEnv
         ' exactly.
         strFacturas = "INSERT INTO RfcEnv VALUES (" + _
@@ -492,9 +496,9 @@ Partial Public Class frmRfc_CancelarFactura
         Catch ex As Exception
             MessageBox.Show(ex.Message.ToString)
         Finally
-            cmdFactura.Dispose()
+            If cmdFactura IsNot Nothing Then cmdFactura.Dispose()
             dapFactura.Dispose()
-            darFactura.Close()
+            If darFactura IsNot Nothing Then darFactura.Close()
             cnnBDRFCfactura.Close()
             cnnBDRFCfactura.Dispose()
         End Try
