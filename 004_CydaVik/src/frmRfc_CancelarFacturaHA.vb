@@ -171,7 +171,7 @@ Public Class frmRfc_CancelarFacturaHA
             tbaPrincipal.Buttons(8).Enabled = True
             Call Leer_Factura()
             Call Leer_Descripcion()
-            If strStatusFac = "1" Then  '= Activas
+            If strStatusFac = "1" Or Not bolExisteRegistro Then  '= Activas
                 If bolExisteRegistro Then
                     Call Exhibe_grid()
                     Call calcula_total()
@@ -226,7 +226,7 @@ Public Class frmRfc_CancelarFacturaHA
         Finally
             cmdFacturas.Dispose()
             dapFacturas.Dispose()
-            darFacturas.Close()
+            If darFacturas IsNot Nothing Then darFacturas.Close()
             cnnBDRFC.Close()
             cnnBDRFC.Dispose()
         End Try
@@ -313,7 +313,7 @@ Public Class frmRfc_CancelarFacturaHA
         Finally
             cmdCdx.Dispose()
             dapCdx.Dispose()
-            darCdx.Close()
+            If darCdx IsNot Nothing Then darCdx.Close()
             cnnBDRFCcdx.Close()
             cnnBDRFCcdx.Dispose()
         End Try
@@ -425,6 +425,7 @@ Public Class frmRfc_CancelarFacturaHA
             dapCdx.Dispose()
         Catch ex As Exception
             MessageBox.Show(ex.Message.ToString, "Error", MessageBoxButtons.OK, MessageBoxIcon.Error)
+            Throw
         Finally
             dapCdx.Dispose()
         End Try
@@ -450,6 +451,7 @@ Public Class frmRfc_CancelarFacturaHA
             cmdDatos.ExecuteNonQuery()
         Catch ex As Exception
             MessageBox.Show(ex.Message.ToString, "Error", MessageBoxButtons.OK, MessageBoxIcon.Error)
+            Throw
         Finally
             cmdDatos.Dispose()
             cnnBDRFC.Close()
