@@ -175,7 +175,13 @@ Public Class frmRfc_CancelarFacturaHM
         Else
             ' CInt raises an exception for text that is not numeric. The text box allows up to 8
             ' characters.
-            modFactura = CInt(modStrFactura)
+            Try
+                modFactura = CInt(modStrFactura)
+            Catch excepcion As Exception
+                MessageBox.Show("La factura debe ser numérica", "Status", MessageBoxButtons.OK, MessageBoxIcon.Error)
+                txtFactura.Focus()
+                Exit Sub
+            End Try
             txtFactura.Text = modStrFactura
             txtFactura.Enabled = False
             tbaPrincipal.Buttons(4).Enabled = True
@@ -238,7 +244,9 @@ Public Class frmRfc_CancelarFacturaHM
         Finally
             cmdFacturas.Dispose()
             dapFacturas.Dispose()
-            darFacturas.Close()
+            If darFacturas IsNot Nothing Then
+                darFacturas.Close()
+            End If
             cnnBDRFC.Close()
             cnnBDRFC.Dispose()
         End Try
@@ -474,6 +482,7 @@ Public Class frmRfc_CancelarFacturaHM
             dapCdx.Dispose()
         Catch excepcion As Exception
             MessageBox.Show(excepcion.Message.ToString(), "Error", MessageBoxButtons.OK, MessageBoxIcon.Error)
+            Throw
         Finally
             dapCdx.Dispose()
         End Try
@@ -505,6 +514,7 @@ Public Class frmRfc_CancelarFacturaHM
             cmdDatos.ExecuteNonQuery()
         Catch excepcion As Exception
             MessageBox.Show(excepcion.Message.ToString(), "Error", MessageBoxButtons.OK, MessageBoxIcon.Error)
+            Throw
         Finally
             cmdDatos.Dispose()
             cnnBDRFC.Close()
