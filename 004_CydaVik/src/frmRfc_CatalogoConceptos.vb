@@ -172,12 +172,13 @@ Public Class frmRfc_CatalogoConceptos
             frmConf.Dispose()
 
             ' These are set only after the report dialog closes; if anything above throws, the
-            ' error is swallowed and no security entry is logged.
+            ' error is shown and no security entry is logged.
             strTipo = "R"
             strActividad = "Reporte: Catálogo de conceptos"
             Registra_seguridad()
 
         Catch ex As Exception
+            MessageBox.Show("Error al imprimir reporte:" & Err.Number & " " & Err.Description, "Error", MessageBoxButtons.OK, MessageBoxIcon.Error)
         End Try
 
     End Sub
