@@ -234,6 +234,8 @@ Public Class frmRfc_CatalogoSucLocSer
         ' Left unbound so a new branch starts with no locations shown.
         dgvLoc.DataSource = Nothing
         TxtSuc.Focus()
+        sucursal = String.Empty
+        BtnSucDel.Enabled = False
         loadDgv = True
     End Sub
 
@@ -331,12 +333,12 @@ Public Class frmRfc_CatalogoSucLocSer
             sucursal = String.Empty
         Else
             Try
-                TxtSuc.Text = dgvSuc.SelectedRows.Item(0).Cells(0).Value
-                TxtSucDes.Text = dgvSuc.SelectedRows.Item(0).Cells(1).Value
-                TxtSucPdv.Text = dgvSuc.SelectedRows.Item(0).Cells(2).Value
+                TxtSuc.Text = Convert.ToString(dgvSuc.SelectedRows.Item(0).Cells(0).Value)
+                TxtSucDes.Text = Convert.ToString(dgvSuc.SelectedRows.Item(0).Cells(1).Value)
+                TxtSucPdv.Text = Convert.ToString(dgvSuc.SelectedRows.Item(0).Cells(2).Value)
                 sucursal = TxtSuc.Text.Trim()
                 BtnSucDel.Enabled = True
-                ' Any error here, such as a null cell, is swallowed. The fields can then stay
+                ' Any error here is swallowed. The fields can then stay
                 ' partly filled.
                 CargaLocalizaciones(TxtSuc.Text)
             Catch ex As Exception
@@ -366,12 +368,13 @@ Public Class frmRfc_CatalogoSucLocSer
             Dim desc As String = TxbLocDes.Text.Trim()
             Dim response As Boolean = False
 
-            ' Index 0 is "0 - Todas", so the same serie is written to locations 1 through 9. Only
-            ' the result of the last write, for location 9, decides whether the audit entry is
-            ' made and the grid reloads.
+            ' Index 0 is "0 - Todas", so the same serie is written to locations 1 through 9. The
+            ' audit entry is made and the grid reloads only if every one of those writes
+            ' succeeds.
             If (loc = 0) Then
+                response = True
                 For x As Integer = 1 To 9
-                    response = GrabaActualizaSucLocPagSerie(ser, suc, x, tipPago, desc)
+                    If Not GrabaActualizaSucLocPagSerie(ser, suc, x, tipPago, desc) Then response = False
                 Next
             Else
                 response = GrabaActualizaSucLocPagSerie(ser, suc, loc, tipPago, desc)
@@ -390,9 +393,9 @@ Public Class frmRfc_CatalogoSucLocSer
     End Sub
 
     Private Sub BtnLocDel_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles BtnLocDel.Click
-        ' The guard checks sucursal, but the key deleted is taken from TxtSuc.
+        ' The guard and the key deleted both use sucursal.
         If IsNumeric(sucursal) Then
-            Dim suc As String = TxtSuc.Text.Trim()
+            Dim suc As String = sucursal
             Dim loc As Integer = CboLoc.SelectedIndex
             Dim tipPago As Integer = CboTip.SelectedIndex
             Dim ser As String = TxbLocSerie.Text.Trim()
@@ -457,6 +460,8 @@ Public Class frmRfc_CatalogoSucLocSer
         CargaLocalizaciones()
         CboLoc.Focus()
         BtnLocDel.Enabled = False
+        sucursal = String.Empty
+        BtnSucDel.Enabled = False
         loadDgv = True
     End Sub
 
