@@ -310,7 +310,7 @@ Partial Public Class frmRfc_ConsultarFolFis2
                     strNomImp = ""
                 End Try
 
-                If strNomImp = "IVA" Then
+                If strNomImp = "IVA" Or strNomImp = "002" Then
                     Try
                         strIvaRet = Format(CDec(oXMLDoc.GetElementsByTagName("cfdi:Retencion")(0).Attributes.GetNamedItem("Importe").Value), "#,##0.00").ToString
                     Catch ex As Exception
@@ -377,10 +377,10 @@ Partial Public Class frmRfc_ConsultarFolFis2
                                 decDscIns = 0
                             End Try
 
-                            ' The item's Descuento is subtracted from the unit value as it stands.
-                            ' For example, ValorUnitario 100 with Descuento 20 gives 80, and a
-                            ' missing Descuento counts as 0.
-                            decUni = decUni - decDscIns
+                            ' The item's Descuento covers the whole line, so its share per unit is
+                            ' subtracted from the unit value. For example, Cantidad 2, ValorUnitario
+                            ' 100 with Descuento 20 gives 90, and a missing Descuento counts as 0.
+                            If decDscIns <> 0 Then decUni = decUni - decDscIns / decCan
 
                             strDes = node2.Attributes("Descripcion").Value
                             ' This is cleared for every item, so an item with no match gets an
@@ -515,7 +515,7 @@ Partial Public Class frmRfc_ConsultarFolFis2
                 Dim node As XmlNode
 
                 For Each node In nodeList
-                    If node.Attributes("Impuesto").Value = "002" Then
+                    If node.Attributes("Impuesto").Value = "002" AndAlso node.Attributes("Importe") IsNot Nothing Then
                         dec_IVA += CDec(node.Attributes("Importe").Value)
                     End If
                 Next
@@ -540,7 +540,7 @@ Partial Public Class frmRfc_ConsultarFolFis2
                     strNomImp = ""
                 End Try
 
-                If strNomImp = "IVA" Then
+                If strNomImp = "IVA" Or strNomImp = "002" Then
                     Try
                         strIvaRet = Format(CDec(oXMLDoc.GetElementsByTagName("cfdi:Retencion")(0).Attributes.GetNamedItem("Importe").Value), "#,##0.00").ToString
                     Catch ex As Exception
