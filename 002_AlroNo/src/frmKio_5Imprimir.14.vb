@@ -53,6 +53,7 @@ Partial Public Class frmKio_5Imprimir
                 End If
             End If
         Catch ex As Exception
+            strMsgTim = ex.Message.ToString
         End Try
     End Sub
     Public Sub graba_xlmSolFac()
