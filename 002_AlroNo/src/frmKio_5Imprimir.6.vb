@@ -20,43 +20,61 @@ Partial Public Class frmKio_5Imprimir
                     ' The date is kept as yyyyMMdd text to match aFecha in the queries below.
                     strFechaG = Format(modFecha.Value.Date, "yyyyMMdd").ToString
                     strSfg = "1"
+                    Dim objSum As Object
+                    Dim bolFallaSum As Boolean = False
                     cnnBDRFC.ConnectionString = modstrcnnBDRFC
                     cnnBDRFC.Open()
                     strSum = "SELECT SUM(aSubtotal) FROM vwRfcFacturas WHERE aFecha = " & PreparaStr(strFechaG) & " AND aTipo = " & PreparaStr("F")
                     cmdSum = New SqlClient.SqlCommand(strSum, cnnBDRFC)
                     Try
-                        ' SUM over no matching rows returns NULL, which ExecuteScalar hands back
-                        ' as DBNull. Converting that to Decimal throws, so the catch turns
-                        ' "nothing invoiced" into 0. The same holds for the three sums below.
-                        decSubF = cmdSum.ExecuteScalar()
+                        ' SUM over no matching rows returns DBNull, which is taken as 0 on a day
+                        ' with no invoices. A failed query marks bolFallaSum. The same holds for
+                        ' the three sums below.
+                        objSum = cmdSum.ExecuteScalar()
+                        decSubF = If(IsDBNull(objSum), 0D, objSum)
                     Catch ex As Exception
                         decSubF = 0
+                        bolFallaSum = True
                     End Try
                     strSum = "SELECT SUM(aIva) FROM vwRfcFacturas WHERE aFecha = " & PreparaStr(strFechaG) & " AND aTipo = " & PreparaStr("F")
                     cmdSum = New SqlClient.SqlCommand(strSum, cnnBDRFC)
                     Try
-                        decIvaF = cmdSum.ExecuteScalar()
+                        objSum = cmdSum.ExecuteScalar()
+                        decIvaF = If(IsDBNull(objSum), 0D, objSum)
                     Catch ex As Exception
                         decIvaF = 0
+                        bolFallaSum = True
                     End Try
                     strSum = "SELECT SUM(aSubtotal) FROM vwRfcFacturas WHERE aFecha = " & PreparaStr(strFechaG) & " AND aSfg = " & PreparaStr("1")
                     cmdSum = New SqlClient.SqlCommand(strSum, cnnBDRFC)
                     Try
-                        decFacGloF = cmdSum.ExecuteScalar()
+                        objSum = cmdSum.ExecuteScalar()
+                        decFacGloF = If(IsDBNull(objSum), 0D, objSum)
                     Catch ex As Exception
                         decFacGloF = 0
+                        bolFallaSum = True
                     End Try
                     strSum = "SELECT SUM(aIva) FROM vwRfcFacturas WHERE aFecha = " & PreparaStr(strFechaG) & " AND aSfg = " & PreparaStr("1")
                     cmdSum = New SqlClient.SqlCommand(strSum, cnnBDRFC)
                     Try
-                        decFacGloIvaF = cmdSum.ExecuteScalar()
+                        objSum = cmdSum.ExecuteScalar()
+                        decFacGloIvaF = If(IsDBNull(objSum), 0D, objSum)
                     Catch ex As Exception
                         decFacGloIvaF = 0
+                        bolFallaSum = True
                     End Try
                     decTotF = decSubF + decIvaF
                     decFacGloTotF = decFacGloF + decFacGloIvaF
                     cnnBDRFC.Close()
                     cnnBDRFC.Dispose()
+                    If bolFallaSum Then
+                        System.Windows.Forms.Cursor.Current = System.Windows.Forms.Cursors.Default
+                        MessageBox.Show("No se pudo consultar lo facturado del dia " & modFecha.Value.ToShortDateString & ". Intente de nuevo.", "Status", MessageBoxButtons.OK, MessageBoxIcon.Error)
+                        txtClaveConcepto.Text = ""
+                        lblDescripcionConcepto.Text = ""
+                        txtClaveConcepto.Focus()
+                        Exit Sub
+                    End If
                     ' When the ninth character of mVecRfc is "1", global-invoice amounts are
                     ' subtracted too. With tax included, for example, mTotal 1,160.00 minus
                     ' decTotF 580.00 minus decFacGloTotF 232.00 leaves 348.00 to invoice.
