@@ -162,6 +162,8 @@ Partial Public Class frmKio_5Imprimir
                     Enviar_Email()
                 ElseIf chkPdf.Checked Then
                     Enviar_EmailPdf()
+                Else
+                    Enviar_Email()
                 End If
                 If bolInter = False Then
                     Beep()
