@@ -481,6 +481,8 @@ Partial Public Class frmKio_Kiosco
                 Else
                     If chkPdf.Checked = True Then
                         Enviar_EmailPdf()
+                    Else
+                        Enviar_Email()
                     End If
                 End If
 
