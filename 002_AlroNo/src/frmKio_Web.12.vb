@@ -638,7 +638,7 @@ Partial Public Class frmKio_Web
         Finally
             cmdParametros.Dispose()
             dapParametros.Dispose()
-            darParametros.Close()
+            If darParametros IsNot Nothing Then darParametros.Close()
             cnnBDRFC.Close()
             cnnBDRFC.Dispose()
         End Try
