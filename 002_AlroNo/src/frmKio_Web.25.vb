@@ -108,7 +108,7 @@ Partial Public Class frmKio_Web
         Finally
             cmdClientes.Dispose()
             dapClientes.Dispose()
-            darClientes.Close()
+            If darClientes IsNot Nothing Then darClientes.Close()
         End Try
     End Sub
 
