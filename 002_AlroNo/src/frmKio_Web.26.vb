@@ -461,6 +461,8 @@ Partial Public Class frmKio_Web
                             Grabar_ErrLog()
                         End If
 
+                    Else
+                        cnnBDRFC2.Close()
                     End If
                 End If
             Next
