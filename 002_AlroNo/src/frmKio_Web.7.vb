@@ -58,7 +58,7 @@ Partial Public Class frmKio_Web
                     Catch ex As Exception
                     End Try
                     ' Valida si el numero de folio es mayor a cero
-                    If strB40 <> "000000" Then
+                    If strB10 <> "000000" Then
                         'Obtiene el numero de folio 
                         strFolio = strB10
                         ' Compara el folio buscado con la transaccion y valida que no sea una propina
