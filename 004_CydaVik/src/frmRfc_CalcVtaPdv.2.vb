@@ -373,7 +373,7 @@ Partial Public Class frmRfc_CalcVtaPdv
         End If
         strPathWget = strPF & "\Utilerias SIERRA\Utilerias de Base de Datos SQL\wget.exe"
         modVecSup = "11111111"
-        dtpFecha.Value = Today.Date
+        If Today.Date <= dtpFecha.MaxDate Then dtpFecha.Value = Today.Date
 
         Select Case mStaTit
             Case 0
