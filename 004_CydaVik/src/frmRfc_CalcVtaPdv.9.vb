@@ -194,7 +194,7 @@ Partial Public Class frmRfc_CalcVtaPdv
 
         Finally
             cmdDatos.Dispose()
-            darDatos.Close()
+            If darDatos IsNot Nothing Then darDatos.Close()
         End Try
 
         Try
