@@ -484,18 +484,19 @@ Partial Public Class frmRfc_CancelarFactura
         strPdf2 = mPathPdf + mFeSer + mFac + "C " + mFec + " " + mCli + ".pdf"
         ' ************ we will add the watermark in this variable
         strMarcaAgua = strPF + strDirSie + "\Facturación Rfc\Logos\Cancelado.png"
+        Dim bolMarcaOk As Boolean = False
         Try
-            ' The watermarked copy is written to strPdf2, the "C" name, and errors here are
-            ' ignored.
+            ' The watermarked copy is written to strPdf2, the "C" name; bolMarcaOk tells whether
+            ' it was written.
             AddWatermarkImage(strPdf1, strPdf2, strMarcaAgua)
+            bolMarcaOk = True
         Catch ex As Exception
 
         End Try
         ' *************** Proceso para carpetas con permiso restringido
         Try
-            ' Kill still runs when AddWatermarkImage failed, because that Catch swallows the
-            ' error.
-            Kill(strPdf1)
+            ' The original PDF is deleted only when the watermarked copy was written.
+            If bolMarcaOk Then Kill(strPdf1)
         Catch ex As Exception
 
         End Try
