@@ -224,12 +224,12 @@ Public Class frmRfc_CatalogoClientes
     Private Sub Ejecuta_Proceso()
 
         ' An empty box gives LIKE '**', so the name filter then matches any name.
-        strFilNombre = "(RfcClientes_Nombre LIKE '*" & txtNombre.Text.Replace("'", "''") & "*')"
+        strFilNombre = "(RfcClientes_Nombre LIKE '*" & EscapaLike(txtNombre.Text.Replace("'", "''")) & "*')"
         strFilRfc = "(RfcClientes_ClaveRfc LIKE " & PreparaStr(txtRfc.Text & "*") & ")"
         ' Both ends get wildcards, so the tax ID matches anywhere in the value, and doubled
         ' apostrophes keep the filter expression valid. Example: "AB'C" gives
         ' (RfcClientes_ClaveRfc LIKE '*AB''C*').
-        strFilRfc = "(RfcClientes_ClaveRfc LIKE '*" & txtRfc.Text.Replace("'", "''") & "*')"
+        strFilRfc = "(RfcClientes_ClaveRfc LIKE '*" & EscapaLike(txtRfc.Text.Replace("'", "''")) & "*')"
 
         Try
             ' strCre is only ever "0" or "1", so PreparaStr returns a quoted value here. Example:
@@ -275,6 +275,19 @@ Public Class frmRfc_CatalogoClientes
 
         End If
 
+    End Function
+
+    Private Function EscapaLike(ByVal strValor As String) As String
+        ' Wildcard and bracket characters are enclosed in brackets so they match literally.
+        Dim sb As New System.Text.StringBuilder
+        For Each c As Char In strValor & ""
+            If c = "*"c OrElse c = "%"c OrElse c = "["c OrElse c = "]"c Then
+                sb.Append("[").Append(c).Append("]")
+            Else
+                sb.Append(c)
+            End If
+        Next
+        Return sb.ToString
     End Function
 
     Private Sub chkFacSem_CheckedChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles chkFacSem.CheckedChanged
