@@ -337,6 +337,7 @@ Public Class frmRfc_ConsultarRecPag
             Registra_seguridad()
 
         Catch ex As Exception
+            MessageBox.Show("Error al imprimir reporte:" & Err.Number & " " & Err.Description, "Error", MessageBoxButtons.OK, MessageBoxIcon.Error)
         End Try
     End Sub
 End Class
