@@ -922,9 +922,9 @@ Public Class frmRfc_ConsultarSpei
         ' Each box adds a LIKE with '*' on both sides, and non-empty boxes are joined with AND.
         ' For example, "400" in txtSpei and "EMP" in txtNom give "(aSpei LIKE '*400*') AND
         ' (aNomEmi LIKE '*EMP*')". With all boxes empty the filter is empty and every row shows.
-        strFilFol = "(aSpei LIKE '*" & txtSpei.Text & "*')"
-        strFilRfc = "(aRfcEmi LIKE '*" & txtRfc.Text & "*')"
-        strFilNom = "(aNomEmi LIKE '*" & txtNom.Text & "*')"
+        strFilFol = "(aSpei LIKE '*" & EscapaLike(txtSpei.Text) & "*')"
+        strFilRfc = "(aRfcEmi LIKE '*" & EscapaLike(txtRfc.Text) & "*')"
+        strFilNom = "(aNomEmi LIKE '*" & EscapaLike(txtNom.Text) & "*')"
 
 
         strFiltro = ""
@@ -1011,6 +1011,19 @@ Public Class frmRfc_ConsultarSpei
 
         Return "'" & Trim(strValor) & "'"
 
+    End Function
+
+    Private Function EscapaLike(ByVal strValor As String) As String
+        ' Wildcard and bracket characters are enclosed in brackets so they match literally.
+        Dim sb As New System.Text.StringBuilder
+        For Each c As Char In strValor & ""
+            If c = "*"c OrElse c = "%"c OrElse c = "["c OrElse c = "]"c Then
+                sb.Append("[").Append(c).Append("]")
+            Else
+                sb.Append(c)
+            End If
+        Next
+        Return sb.ToString
     End Function
 
     Private Sub Parametros_ProgressBar()
