@@ -614,7 +614,7 @@ Public Class frmRfc_FacMul
                             Convertir_Base40_a_Base10()
                         Catch ex As Exception
                         End Try
-                        If strB40 <> "000000" Then
+                        If strB10 <> "000000" Then
                             strFolio = strB10
                             ' Folios are compared by numeric value, so "000042" from the file
                             ' matches the typed key.
@@ -656,13 +656,16 @@ Public Class frmRfc_FacMul
 
     Private Sub Leer_Fecha()
         FileOpen(1, strOrder1, OpenMode.Input)
+        Try
         strLinea = LineInput(1)
         ' The first line of order1.que carries the sales date as month, day and two-digit year at
         ' columns 41 to 46. The year is prefixed with "20", so it reads as 2000 to 2099. strFecOG
         ' is the date stamped on every account, sale and payment row.
         datFecO = DateSerial(CInt("20" & Mid(strLinea, 45, 2)), CInt(Mid(strLinea, 41, 2)), CInt(Mid(strLinea, 43, 2)))
         strFecOG = datFecO.ToShortDateString
+        Finally
         FileClose(1)
+        End Try
     End Sub
 
     Private Sub Leer_Cta()
@@ -784,6 +787,7 @@ Public Class frmRfc_FacMul
     ''' </summary>
     Private Sub Registrar_Cuenta()
         FileOpen(1, strOrder1, OpenMode.Input)
+        Try
         intI = 0
         strPtrCtaX = ""
         Do While Not EOF(1)
@@ -832,12 +836,13 @@ Public Class frmRfc_FacMul
                                 Catch ex As Exception
                                     decCam = 0
                                 End Try
-                                If Val(strFol) = Val(mFolX) Then
+                                If Val(strFol) = Val(mFolX) And Mid(strLinea, 122, 1) <> "p" Then
                                     strPtrCtaX = strRcd
                                     Grabar_Cta()
                                     strFolCta = strFol
-                                    ' Stops at the first positive account with the wanted folio,
-                                    ' so only one account row is registered.
+                                    ' Stops at the first positive account with the wanted folio
+                                    ' and no "p" in column 122, as in Leer_Order, so only one
+                                    ' account row is registered.
                                     Exit Do
                                 End If
                             End If
@@ -845,7 +850,9 @@ Public Class frmRfc_FacMul
                 End Select
             End If
         Loop
+        Finally
         FileClose(1)
+        End Try
     End Sub
 
     ''' <summary>
