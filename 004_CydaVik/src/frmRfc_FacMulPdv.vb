@@ -1368,8 +1368,8 @@ Public Class frmRfc_FacMulPdv
             cnnBDRfcFolio.Open()
             strFolioF = "SELECT * FROM vwTkt WHERE aTkt = " & PreparaStr(intTkt)
             ' With mBolCedisRfc, the lookup joins RfcTkt to its invoice and client and is limited
-            ' to branch mStrRfcSuc. Fields below are read by ordinal, so either query must return
-            ' its columns in those positions.
+            ' to branch mStrRfcSuc. Fields below are read by ordinal; this query adds aSuc at
+            ' position 2, so intOrd shifts the later ordinals by one.
             If mBolCedisRfc Then
                 strFolioF = "SELECT   RfcTkt.RfcTkt_Tkt AS aTkt,   RfcTkt.RfcTkt_Loc AS aLoc,   RfcTkt.RfcTkt_Suc AS aSuc," _
                             & "   RfcFacturas.RfcFacturas_Fecha AS aFec,   RfcClientes.RfcClientes_ClaveRfc AS aRfc," _
@@ -1383,42 +1383,43 @@ Public Class frmRfc_FacMulPdv
             cmdFolioF = New SqlCommand(strFolioF, cnnBDRfcFolio)
             dapFolioF.SelectCommand = New SqlCommand(strFolioF, cnnBDRfcFolio)
             darFolioF = cmdFolioF.ExecuteReader
+            Dim intOrd As Integer = If(mBolCedisRfc = True, 1, 0)
             If darFolioF.Read Then
                 If darFolioF.HasRows Then
                     Try
-                        intFac = darFolioF.GetInt32(7)
+                        intFac = darFolioF.GetInt32(6 + intOrd)
                     Catch ex As Exception
                         intFac = 0
                     End Try
                     strFacF = StrDup(8 - Len(intFac.ToString), "0") & intFac.ToString
                     '
                     Try
-                        datFecF = darFolioF.GetDateTime(2)
+                        datFecF = darFolioF.GetDateTime(2 + intOrd)
                     Catch ex As Exception
                         datFecF = Now
                     End Try
                     strFecF = datFecF.ToShortDateString
                     '
                     Try
-                        strRfcF = darFolioF.GetString(3).Trim
+                        strRfcF = darFolioF.GetString(3 + intOrd).Trim
                     Catch ex As Exception
                         strRfcF = ""
                     End Try
                     '
                     Try
-                        strCliF = darFolioF.GetString(4).Trim
+                        strCliF = darFolioF.GetString(4 + intOrd).Trim
                     Catch ex As Exception
                         strCliF = ""
                     End Try
                     '
                     Try
-                        strNomF = darFolioF.GetString(5).Trim
+                        strNomF = darFolioF.GetString(5 + intOrd).Trim
                     Catch ex As Exception
                         strNomF = ""
                     End Try
                     '
                     Try
-                        strUuid = darFolioF.GetString(7).Trim
+                        strUuid = darFolioF.GetString(7 + intOrd).Trim
                     Catch ex As Exception
                         strUuid = ""
                     End Try
