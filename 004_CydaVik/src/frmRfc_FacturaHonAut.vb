@@ -173,10 +173,8 @@ Partial Public Class frmRfc_FacturaHonAut
             Me.Close()
         Else
 
-            ' Keeps the first six characters of today's date string and appends modAno. This
-            ' relies on a short date format where day, month and separators take exactly six
-            ' characters.
-            dtpFecha.Text = Mid(Today.Date.ToString, 1, 6) + modAno
+            ' Today's day and month with modAno as the year.
+            dtpFecha.Value = DateSerial(CInt(modAno), Today.Month, Today.Day)
             ' The picker is limited to the year in modAno.
             dtpFecha.MinDate = New Date(modAno, 1, 1)
             dtpFecha.MaxDate = New Date(modAno, 12, 31)
@@ -667,7 +665,7 @@ Partial Public Class frmRfc_FacturaHonAut
         lblDireccion.Text = ""
         lblColonia.Text = ""
         lblCiudad.Text = ""
-        dtpFecha.Text = Mid(Today.Date.ToString, 1, 6) + modAno
+        dtpFecha.Value = DateSerial(CInt(modAno), Today.Month, Today.Day)
         lblConsumoAnual.Text = ""
         lblSubtotal.Text = ""
         lblIsrRet.Text = ""
