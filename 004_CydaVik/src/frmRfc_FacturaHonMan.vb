@@ -166,10 +166,8 @@ Partial Public Class frmRfc_FacturaHonMan
             Exit Sub
         End If
 
-        ' This keeps the first six characters of today's date string and replaces the year with
-        ' modAno, which requires a short date format whose year follows six characters, such as
-        ' 05/03/.
-        dtpFecha.Text = Mid(CDate(Today.Date).ToString, 1, 6) & modAno
+        ' Today's day and month with modAno as the year.
+        dtpFecha.Value = DateSerial(CInt(modAno), Today.Month, Today.Day)
         ' The picker is limited to the year modAno.
         dtpFecha.MinDate = New Date(modAno, 1, 1)
         dtpFecha.MaxDate = New Date(modAno, 12, 31)
@@ -663,7 +661,7 @@ Partial Public Class frmRfc_FacturaHonMan
         lblDireccion.Text = ""
         lblColonia.Text = ""
         lblCiudad.Text = ""
-        dtpFecha.Text = Mid(CDate(Today.Date).ToString, 1, 6) & modAno
+        dtpFecha.Value = DateSerial(CInt(modAno), Today.Month, Today.Day)
         lblConsumoAnual.Text = ""
         lblSubtotal.Text = ""
         lblIsrRet.Text = ""
