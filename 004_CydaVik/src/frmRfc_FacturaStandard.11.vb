@@ -205,12 +205,10 @@ Partial Public Class frmRfc_FacturaStandard
 
         Rango_Fecha()
         Try
-            ' This takes the first six characters of the culture-formatted date and appends
-            ' modAno. It relies on a two-digit day, a two-digit month and their separators coming
-            ' first in that string.
-            dtpFecha.Text = Mid(Today.Date.ToString(), 1, 6) & modAno
+            ' Today's day and month with modAno as the year; if that fails, today's date.
+            dtpFecha.Value = DateSerial(CInt(modAno), Today.Month, Today.Day)
         Catch ex As Exception
-            dtpFecha.Text = Mid(Today.Date.ToString(), 1, 6) & modAno
+            dtpFecha.Value = Today.Date
         End Try
 
         ' strFechaG is always eight digits in yyyyMMdd form.
