@@ -145,7 +145,7 @@ Partial Public Class frmRfc_FacturaStandard
                         ' column (ordinal 2) of RfcParametros, so that column must stay an integer
                         ' in that position.
                         intFolio = CInt(darParametros.GetInt32(2) + 1)
-                        If Len(intFolio) > modintDigFac Then
+                        If Len(intFolio.ToString) > modintDigFac Then
                             modintDigFac = 8
                         End If
                         ' Left-pads the folio with zeros to modintDigFac digits: a stored 41 with
