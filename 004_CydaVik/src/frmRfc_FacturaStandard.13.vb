@@ -46,7 +46,7 @@ Partial Public Class frmRfc_FacturaStandard
 
             Generar_FolioDespuesDeTimbrar()
 
-            If Len(intFolio) > modintDigFac Then modintDigFac = 8
+            If Len(intFolio.ToString) > modintDigFac Then modintDigFac = 8
             strFolio = StrDup(modintDigFac - Len(intFolio.ToString), "0") & _
             intFolio.ToString
 
