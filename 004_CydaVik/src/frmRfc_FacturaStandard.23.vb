@@ -259,7 +259,7 @@ Continua:
 
     Private Sub Grabar_ErrLog()
         Try
-            strFolio = StrDup(8 - Len(intFolio), "0") & intFolio.ToString
+            strFolio = StrDup(8 - Len(intFolio.ToString), "0") & intFolio.ToString
             Dim log As StreamWriter
             ' Appends to a fixed file. If c:\SierraDocs does not exist, the open throws and
             ' nothing is logged.
@@ -282,7 +282,7 @@ Continua:
     ''' </summary>
     Private Sub Grabar_ErrLogMsg()
         Try
-            strFolio = StrDup(8 - Len(intFolio), "0") & intFolio.ToString
+            strFolio = StrDup(8 - Len(intFolio.ToString), "0") & intFolio.ToString
             Dim log As StreamWriter
             log = My.Computer.FileSystem.OpenTextFileWriter(Mid(CurDir, 1, 2) & "\SierraDocs\" & "ErrorTimbrado.Msg", True)
 
