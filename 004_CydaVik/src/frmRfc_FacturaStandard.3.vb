@@ -207,7 +207,7 @@ Partial Public Class frmRfc_FacturaStandard
         lblAut.Visible = False
         If dtpFecha.Enabled = False Then
             ' Control de último mes facturado
-            If CInt(modMesOpe) < CInt(datFecha.Month.ToString) Then
+            If dtpFecha.Value.Year < datFecha.Year Or (dtpFecha.Value.Year = datFecha.Year And CInt(modMesOpe) < CInt(datFecha.Month.ToString)) Then
                 Logger.Show("El mes " & modMesOpe & " a facturar, es menor que " & vbCr & _
                                "el mes " & datFecha.Month.ToString & " en que elaborá la última factura." & vbCr & _
                                "no se le permitirá facturar...", "No autorizado...", MessageBoxButtons.OK, MessageBoxIcon.Information)
