@@ -43,10 +43,11 @@ Partial Public Class frmRfc_FacturaStandard
             dapFolioF.SelectCommand = New SqlClient.SqlCommand(strFolioF, cnnBDRFCfolio)
             ' Only the first row is used; any further rows for the same ticket are ignored.
             darFolioF = cmdFolioF.ExecuteReader()
+            Dim intOrd As Integer = If(mBolCedisRfc = True, 1, 0)
             If darFolioF.Read Then
                 If darFolioF.HasRows Then
                     Try
-                        intFac = darFolioF.GetInt32(6)
+                        intFac = darFolioF.GetInt32(6 + intOrd)
                     Catch ex As Exception
                         intFac = 0
                     End Try
@@ -54,7 +55,7 @@ Partial Public Class frmRfc_FacturaStandard
                     ' "00001234".
                     strFacF = StrDup(8 - Len(intFac.ToString), "0") & intFac.ToString
                     Try
-                        datFecF = darFolioF.GetDateTime(2)
+                        datFecF = darFolioF.GetDateTime(2 + intOrd)
                     Catch ex As Exception
                         datFecF = Now
                     End Try
@@ -62,22 +63,22 @@ Partial Public Class frmRfc_FacturaStandard
                     ' display only.
                     strFecF = datFecF.ToShortDateString
                     Try
-                        strRfcF = darFolioF.GetString(3).Trim
+                        strRfcF = darFolioF.GetString(3 + intOrd).Trim
                     Catch ex As Exception
                         strRfcF = ""
                     End Try
                     Try
-                        strCliF = darFolioF.GetString(4).Trim
+                        strCliF = darFolioF.GetString(4 + intOrd).Trim
                     Catch ex As Exception
                         strCliF = ""
                     End Try
                     Try
-                        strNomF = darFolioF.GetString(5).Trim
+                        strNomF = darFolioF.GetString(5 + intOrd).Trim
                     Catch ex As Exception
                         strNomF = ""
                     End Try
                     Try
-                        strUuid = darFolioF.GetString(7).Trim
+                        strUuid = darFolioF.GetString(7 + intOrd).Trim
                     Catch ex As Exception
                         strUuid = ""
                     End Try
