@@ -243,6 +243,8 @@ Partial Public Class frmRfc_FacturaStandard
                                 Exit Sub
                             End If
                             strSfg = "1"
+                            Dim objSum As Object
+                            Dim bolFallaSum As Boolean = False
                             cnnBDRFC.ConnectionString = modstrcnnBDRFC & ";Connect Timeout=5"
                             cnnBDRFC.Open()
                             ' These four sums cover the selected day. The first two take tickets
@@ -250,38 +252,57 @@ Partial Public Class frmRfc_FacturaStandard
                             strSum = "SELECT SUM(aSubtotal) FROM vwRfcFacturas WHERE aFecha = " & PreparaStr(strFechaG) & " AND aFecTkt = " & PreparaStr(strFechaG) & " AND aTip = " & PreparaStr("F")
                             cmdSum = New SqlCommand(strSum, cnnBDRFC)
                             Try
-                                ' SUM over no matching rows returns NULL, which arrives as DBNull;
-                                ' assigning it to a decimal throws, and the Catch turns that into
-                                ' 0.
-                                decSubF = cmdSum.ExecuteScalar
+                                ' SUM over no matching rows returns NULL, which arrives as DBNull
+                                ' and is taken as 0. A failed query marks bolFallaSum.
+                                objSum = cmdSum.ExecuteScalar
+                                decSubF = If(IsDBNull(objSum), 0D, objSum)
                             Catch ex As Exception
                                 decSubF = 0
+                                bolFallaSum = True
                             End Try
                             strSum = "SELECT SUM(aIva) FROM vwRfcFacturas WHERE aFecha = " & PreparaStr(strFechaG) & " AND aFecTkt = " & PreparaStr(strFechaG) & " AND aTip = " & PreparaStr("F")
                             cmdSum = New SqlCommand(strSum, cnnBDRFC)
                             Try
-                                decIvaF = cmdSum.ExecuteScalar
+                                objSum = cmdSum.ExecuteScalar
+                                decIvaF = If(IsDBNull(objSum), 0D, objSum)
                             Catch ex As Exception
                                 decIvaF = 0
+                                bolFallaSum = True
                             End Try
                             strSum = "SELECT SUM(aSubtotal) FROM vwRfcFacturas WHERE aFecha = " & PreparaStr(strFechaG) & " AND aSfg = " & PreparaStr("1")
                             cmdSum = New SqlCommand(strSum, cnnBDRFC)
                             Try
-                                mFacGloDiaAnt = cmdSum.ExecuteScalar
+                                objSum = cmdSum.ExecuteScalar
+                                mFacGloDiaAnt = If(IsDBNull(objSum), 0D, objSum)
                             Catch ex As Exception
                                 mFacGloDiaAnt = 0
+                                bolFallaSum = True
                             End Try
                             strSum = "SELECT SUM(aIva) FROM vwRfcFacturas WHERE aFecha = " & PreparaStr(strFechaG) & " AND aSfg = " & PreparaStr("1")
                             cmdSum = New SqlCommand(strSum, cnnBDRFC)
                             Try
-                                decFacGloIvaF = cmdSum.ExecuteScalar
+                                objSum = cmdSum.ExecuteScalar
+                                decFacGloIvaF = If(IsDBNull(objSum), 0D, objSum)
                             Catch ex As Exception
                                 decFacGloIvaF = 0
+                                bolFallaSum = True
                             End Try
                             decTotF = decSubF + decIvaF
                             decFacGloTotF = mFacGloDiaAnt + decFacGloIvaF
                             cnnBDRFC.Close()
                             cnnBDRFC.Dispose()
+                            If bolFallaSum Then
+                                Logger.Show("No se pudo consultar lo facturado del dia " + modFecha.Value.ToShortDateString + ". Intente de nuevo.", "Status", _
+                                                            MessageBoxButtons.OK, MessageBoxIcon.Error)
+                                Me.txtClaveConcepto.Enabled = True
+                                txtClaveConcepto.Text = ""
+                                txtDescripcionConcepto.Text = ""
+                                lblUnidad.Text = ""
+                                txtCantidad.Text = ""
+                                txtUnitario.Text = ""
+                                Me.txtClaveConcepto.Focus()
+                                Exit Sub
+                            End If
 
                             ' Character 9 of mVecRfc adds back what was already covered by a
                             ' global invoice. Example with IVA included: mTotal 1000, decTotF 300,
