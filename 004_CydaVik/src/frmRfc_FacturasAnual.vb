@@ -293,8 +293,8 @@ Public Class frmRfc_FacturasAnual
         ' DataView filter syntax uses * as the LIKE wildcard, so this matches the text anywhere in
         ' the RFC. Single quotes are doubled so that a quote in the text does not end the filter
         ' literal.
-        strFilRfc = "(aRfc LIKE '*" & Replace(Me.txtRfc.Text, "'", "''") & "*')"
-        strFilCiudad = "(aCiudad LIKE '*" & Replace(txtCiudad.Text, "'", "''") & "*')"
+        strFilRfc = "(aRfc LIKE '*" & EscapaLike(Replace(Me.txtRfc.Text, "'", "''")) & "*')"
+        strFilCiudad = "(aCiudad LIKE '*" & EscapaLike(Replace(txtCiudad.Text, "'", "''")) & "*')"
         If Len(txtImpIni.Text) = 0 Then
             ' An empty lower bound becomes 0, so every non-negative total passes.
             strImpIni = "0"
@@ -490,6 +490,19 @@ Public Class frmRfc_FacturasAnual
         ' Quotes are doubled before wrapping, and the value is trimmed.
         PreparaStr = "'" & strValor.Trim() & "'"
     End Function
+
+    Private Function EscapaLike(ByVal strValor As String) As String
+        ' Wildcard and bracket characters are enclosed in brackets so they match literally.
+        Dim sb As New System.Text.StringBuilder
+        For Each c As Char In strValor & ""
+            If c = "*"c OrElse c = "%"c OrElse c = "["c OrElse c = "]"c Then
+                sb.Append("[").Append(c).Append("]")
+            Else
+                sb.Append(c)
+            End If
+        Next
+        Return sb.ToString
+    End Function
     Private Sub Parametros_ProgressBar()
         Me.PBar1.Visible = True
         Me.PBar1.Minimum = 0
@@ -540,6 +553,7 @@ Public Class frmRfc_FacturasAnual
             Registra_seguridad()
             '________________________________
         Catch ex As Exception
+            MessageBox.Show("Error al imprimir reporte:" & Err.Number & " " & Err.Description, "Error", MessageBoxButtons.OK, MessageBoxIcon.Error)
         End Try
         Cursor.Current = Cursors.Default
     End Sub
