@@ -423,8 +423,8 @@ Partial Public Class frmRfc_FacturasDetalle
             cNot = "NOT"
         End If
         ' LIKE with * on both sides matches the text anywhere in the field.
-        strFilRfc = "(aRfc LIKE '*" & txtRfc.Text & "*')"
-        strFilCiudad = "(aCiudad LIKE '*" & txtCiudad.Text & "*')"
+        strFilRfc = "(aRfc LIKE '*" & EscapaLike(txtRfc.Text) & "*')"
+        strFilCiudad = "(aCiudad LIKE '*" & EscapaLike(txtCiudad.Text) & "*')"
         ' The payment method code is the first two characters of the selected item's text. Index 0
         ' means all methods and adds no filter.
         strFilMetPag = "(aMetPag = " & PreparaStr(Mid(CStr(cmbForPag.SelectedItem), 1, 2)) & ")"
