@@ -18,8 +18,8 @@ Partial Public Class frmRfc_FacturasDetalle
         End If
         ' The trailing "*" makes a prefix match, so "ABC" becomes (aRfc LIKE 'ABC*'), or (aRfc NOT
         ' LIKE 'ABC*') when ChkNot is checked.
-        strFilRfc = "(" & "aRfc " & strNot & " LIKE " & PreparaStr(txtRfc.Text & "*") & ")"
-        strFilCiudad = "(" & "aCiudad LIKE " & PreparaStr(txtCiudad.Text & "*") & ")"
+        strFilRfc = "(" & "aRfc " & strNot & " LIKE " & PreparaStr(EscapaLike(txtRfc.Text) & "*") & ")"
+        strFilCiudad = "(" & "aCiudad LIKE " & PreparaStr(EscapaLike(txtCiudad.Text) & "*") & ")"
         strFilMetPag = "(" & "aMetPag = " & PreparaStr(Mid(cmbForPag.SelectedItem, 1, 2)) & ")"
         strFilConCre = "(" & "aCreCon = " & PreparaStr(cmbForPag.SelectedIndex) & ")"
         strFilLoc = "(" & "aLocPdv = " & PreparaStr(txtLoc.Text) & ")"
@@ -401,6 +401,19 @@ Partial Public Class frmRfc_FacturasDetalle
             strValor = Replace(strValor, "'", "''")
             Return "'" + strValor.Trim + "'"
         End If
+    End Function
+
+    Private Function EscapaLike(ByVal strValor As String) As String
+        ' Wildcard and bracket characters are enclosed in brackets so they match literally.
+        Dim sb As New System.Text.StringBuilder
+        For Each c As Char In strValor & ""
+            If c = "*"c OrElse c = "%"c OrElse c = "["c OrElse c = "]"c Then
+                sb.Append("[").Append(c).Append("]")
+            Else
+                sb.Append(c)
+            End If
+        Next
+        Return sb.ToString
     End Function
 
     ''' <summary>
