@@ -214,8 +214,8 @@ Public Class frmRfc_FacturasDetalleHon
     Private Sub Ejecuta_Proceso()
         ' The asterisks on both sides match the typed text anywhere in the field. Single quotes
         ' are doubled so the text stays inside the filter literal.
-        strFilRfc = "(aRfc LIKE '*" & Replace(txtRfc.Text, "'", "''") & "*')"
-        strFilCiudad = "(aCveCiudad LIKE '*" & Replace(txtCiudad.Text, "'", "''") & "*')"
+        strFilRfc = "(aRfc LIKE '*" & EscapaLike(Replace(txtRfc.Text, "'", "''")) & "*')"
+        strFilCiudad = "(aCveCiudad LIKE '*" & EscapaLike(Replace(txtCiudad.Text, "'", "''")) & "*')"
         ' The status value is the combo index as text: 0 Canceladas, 1 Activas, 2 Todas.
         ' Reordering the combo items changes which aStatusFac value is matched.
         strFilStatus = "(aStatusFac = " & PreparaStr(cmbStaFac.SelectedIndex.ToString) & ")"
@@ -473,6 +473,19 @@ Public Class frmRfc_FacturasDetalleHon
 
     End Function
 
+    Private Function EscapaLike(ByVal strValor As String) As String
+        ' Wildcard and bracket characters are enclosed in brackets so they match literally.
+        Dim sb As New System.Text.StringBuilder
+        For Each c As Char In strValor & ""
+            If c = "*"c OrElse c = "%"c OrElse c = "["c OrElse c = "]"c Then
+                sb.Append("[").Append(c).Append("]")
+            Else
+                sb.Append(c)
+            End If
+        Next
+        Return sb.ToString
+    End Function
+
     Private Sub Limite_Fechas()
 
         Try
@@ -562,6 +575,7 @@ Public Class frmRfc_FacturasDetalleHon
             strActividad = "Reporte: Facturas detalle"
             Registra_seguridad()
         Catch ex As Exception
+            MessageBox.Show("Error al imprimir reporte:" & Err.Number & " " & Err.Description, "Error", MessageBoxButtons.OK, MessageBoxIcon.Error)
         End Try
     End Sub
 
