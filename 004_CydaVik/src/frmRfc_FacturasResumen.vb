@@ -195,8 +195,8 @@ Public Class frmRfc_FacturasResumen
 
     Private Sub Ejecuta_Proceso()
         ' Historial del filtro para el reporte.
-        strFilRfc = "(aRfc LIKE '*" & Replace(txtRfc.Text, "'", "''") & "*')"
-        strFilCiudad = "(aCiudad LIKE '*" & Replace(txtCiudad.Text, "'", "''") & "*')"
+        strFilRfc = "(aRfc LIKE '*" & EscapaLike(Replace(txtRfc.Text, "'", "''")) & "*')"
+        strFilCiudad = "(aCiudad LIKE '*" & EscapaLike(Replace(txtCiudad.Text, "'", "''")) & "*')"
 
         '   Preparar los importes inicial y final.
         If Len(txtImpIni.Text) = 0 Then
@@ -405,6 +405,19 @@ Public Class frmRfc_FacturasResumen
         PreparaStr = "'" & strValor.Trim & "'"
     End Function
 
+    Private Function EscapaLike(ByVal strValor As String) As String
+        ' Wildcard and bracket characters are enclosed in brackets so they match literally.
+        Dim sb As New System.Text.StringBuilder
+        For Each c As Char In strValor & ""
+            If c = "*"c OrElse c = "%"c OrElse c = "["c OrElse c = "]"c Then
+                sb.Append("[").Append(c).Append("]")
+            Else
+                sb.Append(c)
+            End If
+        Next
+        Return sb.ToString
+    End Function
+
     Private Sub Limite_Fechas()
         Try
 
@@ -494,9 +507,10 @@ Public Class frmRfc_FacturasResumen
             '   Registro de la transacción de seguridad
             strTipo = "R"
             strActividad = "Reporte: Facturas resumen"
-            ' The report is logged after the dialog closes; any error here is ignored.
+            ' The report is logged after the dialog closes; any error here is shown.
             Registra_seguridad()
         Catch ex As Exception
+            MessageBox.Show("Error al imprimir reporte:" & Err.Number & " " & Err.Description, "Error", MessageBoxButtons.OK, MessageBoxIcon.Error)
         End Try
     End Sub
 
