@@ -184,8 +184,8 @@ Public Class frmRfc_FacturasResumenHM
     Private Sub Ejecuta_Proceso()
         ' LIKE with '*' on both sides matches the text anywhere in the field. Quotes are doubled
         ' so the typed text stays inside the filter's string literal.
-        strFilRfc = "(aRfc LIKE '*" & Replace(txtRfc.Text, "'", "''") & "*')"
-        strFilCiudad = "(aCveCiudad LIKE '*" & Replace(txtCiudad.Text, "'", "''") & "*')"
+        strFilRfc = "(aRfc LIKE '*" & EscapaLike(Replace(txtRfc.Text, "'", "''")) & "*')"
+        strFilCiudad = "(aCveCiudad LIKE '*" & EscapaLike(Replace(txtCiudad.Text, "'", "''")) & "*')"
         ' An empty lower bound becomes 0, so no minimum applies.
         If Len(txtImpIni.Text) = 0 Then
             strImpIni = "0"
@@ -342,6 +342,19 @@ Public Class frmRfc_FacturasResumenHM
         End If
     End Function
 
+    Private Function EscapaLike(ByVal strValor As String) As String
+        ' Wildcard and bracket characters are enclosed in brackets so they match literally.
+        Dim sb As New System.Text.StringBuilder
+        For Each c As Char In strValor & ""
+            If c = "*"c OrElse c = "%"c OrElse c = "["c OrElse c = "]"c Then
+                sb.Append("[").Append(c).Append("]")
+            Else
+                sb.Append(c)
+            End If
+        Next
+        Return sb.ToString
+    End Function
+
     Private Sub Limite_Fechas()
         Try
             cnnBDRFCFec.ConnectionString = modstrcnnBDRFC
@@ -413,6 +426,7 @@ Public Class frmRfc_FacturasResumenHM
             strActividad = "Reporte: Facturas resumen"
             Registra_seguridad()
         Catch ex As Exception
+            MessageBox.Show("Error al imprimir reporte:" & Err.Number & " " & Err.Description, "Error", MessageBoxButtons.OK, MessageBoxIcon.Error)
         End Try
     End Sub
 
