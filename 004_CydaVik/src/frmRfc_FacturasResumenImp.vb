@@ -324,9 +324,9 @@ Public Class frmRfc_FacturasResumenImp
 
         ' RFC matches anywhere in the value (wildcards on both sides). Serie matches only as a
         ' prefix.
-        strFilRfc = "(Rfc LIKE " & PreparaStr("*" & txtRfc.Text & "*") & ")"
+        strFilRfc = "(Rfc LIKE " & PreparaStr("*" & EscapaLike(txtRfc.Text) & "*") & ")"
         strFilLoc = "(Loc = " & PreparaStr(txtLoc.Text) & ")"
-        strFilSerie = "(Serie LIKE " & PreparaStr(txtSer.Text & "*") & ")"
+        strFilSerie = "(Serie LIKE " & PreparaStr(EscapaLike(txtSer.Text) & "*") & ")"
 
         ' The cmbCc indexes follow the designer items: 0 Contado gives CredCont '0', 1 Crédito
         ' gives '1', and 2 Todas adds no clause, as checked again below.
@@ -671,6 +671,19 @@ Public Class frmRfc_FacturasResumenImp
             strValor = Replace(strValor, "'", "''")
             PreparaStr = "'" & strValor.Trim & "'"
         End If
+    End Function
+
+    Private Function EscapaLike(ByVal strValor As String) As String
+        ' Wildcard and bracket characters are enclosed in brackets so they match literally.
+        Dim sb As New System.Text.StringBuilder
+        For Each c As Char In strValor & ""
+            If c = "*"c OrElse c = "%"c OrElse c = "["c OrElse c = "]"c Then
+                sb.Append("[").Append(c).Append("]")
+            Else
+                sb.Append(c)
+            End If
+        Next
+        Return sb.ToString
     End Function
 
     Private Sub Limite_Fechas()
