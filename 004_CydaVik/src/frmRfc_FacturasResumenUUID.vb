@@ -356,10 +356,10 @@ Public Class frmRfc_FacturasResumenUUID
         ' This is DataView RowFilter syntax, not SQL: * is the wildcard, so the RFC matches
         ' anywhere in the value. Quotes are doubled here directly because PreparaStr would turn
         ' blank input into NULL.
-        strFilRfc = "(Rfc LIKE '*" & Replace(txtRfc.Text, "'", "''") & "*')"
+        strFilRfc = "(Rfc LIKE '*" & EscapaLike(Replace(txtRfc.Text, "'", "''")) & "*')"
         strFilLoc = "(Loc = " & PreparaStr(txtLoc.Text) & ")"
         ' The series is matched as a prefix. The * is appended before PreparaStr adds the quotes.
-        strFilSerie = "(Serie LIKE " & PreparaStr(txtSer.Text + "*") & ")"
+        strFilSerie = "(Serie LIKE " & PreparaStr(EscapaLike(txtSer.Text) + "*") & ")"
 
         ' Index 0 Contado filters Credito = 0, 1 Crédito filters Credito = 1, and 2 Todas adds no
         ' condition (see the check below).
@@ -680,6 +680,19 @@ Public Class frmRfc_FacturasResumenUUID
             strValor = Replace(strValor, "'", "''")
             Return "'" & strValor.Trim & "'"
         End If
+    End Function
+
+    Private Function EscapaLike(ByVal strValor As String) As String
+        ' Wildcard and bracket characters are enclosed in brackets so they match literally.
+        Dim sb As New System.Text.StringBuilder
+        For Each c As Char In strValor & ""
+            If c = "*"c OrElse c = "%"c OrElse c = "["c OrElse c = "]"c Then
+                sb.Append("[").Append(c).Append("]")
+            Else
+                sb.Append(c)
+            End If
+        Next
+        Return sb.ToString
     End Function
 
     Private Sub Limite_Fechas()
