@@ -258,6 +258,14 @@ Partial Public Class TrabajosCydaVikTests
         Assert.Equal("SUCURSAL CENTRO|http://127.0.0.1/centro", CStr(Valor("SELECT RfcSuc_Des + '|' + RfcSuc_Url FROM RfcSuc WHERE RfcSuc_Cve = '002'")))
         Assert.Equal("04", CStr(Valor("SELECT WebTab_MetPag FROM WebTab WHERE WebTab_Plu = '91105'")))
         Assert.Equal("BNM840515VB1", CStr(Valor("SELECT RfcSatBan_Rfc FROM RfcSatBan WHERE RfcSatBan_Cve = '002'")).Trim)
+        ' A price of four decimals is shown with them, so saving the concept again keeps it.
+        BasesCydaVik.Ejecutar(BasesCydaVik.Rfc, "UPDATE RfcConceptos SET RfcConceptos_Unitario = 12.3456 WHERE RfcConceptos_ClaveConcepto = '0012'")
+        Using f As New FrmRfc_AltaConceptos
+            Abrir(f)
+            Tecla(f, "txtClaveConcepto", "12")
+            MenuPrincipalTests.Privado(f, "GuardarToolStripButton_Click", f, EventArgs.Empty)
+        End Using
+        Assert.Equal(12.3456D, CDec(Valor("SELECT RfcConceptos_Unitario FROM RfcConceptos WHERE RfcConceptos_ClaveConcepto = '0012'")))
     End Sub
 
     ''' <summary>

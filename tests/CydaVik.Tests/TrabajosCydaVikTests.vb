@@ -337,6 +337,8 @@ Public Class TrabajosCydaVikTests
         Using f As New frmRfc_AuditoriaFacSat
             Abrir(f)
             f.cmbMes.SelectedIndex = Today.Month - 1
+            ' Leer lists the month first; the audit after it must not count the orphan twice.
+            MenuPrincipalTests.Privado(f, "btnLeerFolios_Click", f, EventArgs.Empty)
             MenuPrincipalTests.Privado(f, "btnAudit_Click", f, EventArgs.Empty)
             Assert.True(f.lblFolSat.Text = "1", String.Join(vbLf, avisos))
             MenuPrincipalTests.Privado(f, "btnCanc_Click", f, EventArgs.Empty)
