@@ -223,18 +223,6 @@ Partial Public Class frmKio_AltCli
 
     End Sub
 
-    Private Function EscapaLike(ByVal valor As String) As String
-        Dim sb As New System.Text.StringBuilder()
-        For Each c As Char In valor
-            If c = "*"c OrElse c = "%"c OrElse c = "["c OrElse c = "]"c Then
-                sb.Append("[").Append(c).Append("]")
-            Else
-                sb.Append(c)
-            End If
-        Next
-        Return sb.ToString()
-    End Function
-
     Private Sub btnSiguiente_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnSiguiente.Click
 
         Cursor.Current = Cursors.WaitCursor

@@ -1580,6 +1580,20 @@ Module ModuleCedis
 
     End Function
 
+    Friend Function EscapaLike(ByVal strValor As String) As String
+        ' The LIKE wildcards and brackets of a typed filter text are enclosed in brackets so they
+        ' match literally. Nothing (VB's Replace of "" gives it) counts as "".
+        Dim sb As New System.Text.StringBuilder
+        For Each c As Char In strValor & ""
+            If c = "*"c OrElse c = "%"c OrElse c = "["c OrElse c = "]"c Then
+                sb.Append("[").Append(c).Append("]")
+            Else
+                sb.Append(c)
+            End If
+        Next
+        Return sb.ToString
+    End Function
+
     Private Function PreparaStr(ByVal strValor As String) As String
         ' A blank or all-space value becomes the unquoted literal NULL. Otherwise the value is
         ' trimmed, its quotes are doubled and it is wrapped, so " ab'c " becomes 'ab''c'. A

@@ -153,16 +153,4 @@ Partial Public Class frmKio_AltaClientes
         davCiudades.RowFilter = strFiltro
     End Sub
 
-    Private Function EscapaLike(ByVal valor As String) As String
-        Dim sb As New System.Text.StringBuilder()
-        For Each c As Char In valor
-            If c = "*"c OrElse c = "%"c OrElse c = "["c OrElse c = "]"c Then
-                sb.Append("[").Append(c).Append("]")
-            Else
-                sb.Append(c)
-            End If
-        Next
-        Return sb.ToString()
-    End Function
-
 End Class

@@ -288,21 +288,6 @@ Public Class frmKio_ConCli
 
     End Sub
 
-    Private Function EscapaLike(ByVal strValor As String) As String
-
-        'Encierra en corchetes los comodines y corchetes del texto
-        Dim sbValor As New System.Text.StringBuilder
-        For Each chrValor As Char In strValor
-            If chrValor = "["c OrElse chrValor = "]"c OrElse chrValor = "*"c OrElse chrValor = "%"c Then
-                sbValor.Append("[").Append(chrValor).Append("]")
-            Else
-                sbValor.Append(chrValor)
-            End If
-        Next
-        Return sbValor.ToString
-
-    End Function
-
     ''' <summary>
     ''' Builds a quoted literal for a DataView filter expression; single quotes are doubled so the
     ''' text cannot end the literal early.

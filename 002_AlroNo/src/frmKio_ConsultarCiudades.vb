@@ -162,7 +162,7 @@ Public Class frmKio_ConsultarCiudades
         ' Builds a contains match. For example, typing MON gives (RfcCiudades_NombreCiudad LIKE
         ' '*MON*'). The asterisks make the value non-blank, so empty text matches every row and
         ' PreparaStr never returns NULL here.
-        strFilNombre = "(RfcCiudades_NombreCiudad LIKE " & PreparaStr("*" + System.Text.RegularExpressions.Regex.Replace(txtNum.Text, "[*%\[\]]", "[$0]") + "*") & ")"
+        strFilNombre = "(RfcCiudades_NombreCiudad LIKE " & PreparaStr("*" + EscapaLike(txtNum.Text) + "*") & ")"
 
         strFiltro = strFilNombre
         davCiudades.RowFilter = strFiltro

@@ -277,19 +277,6 @@ Public Class frmRfc_CatalogoClientes
 
     End Function
 
-    Private Function EscapaLike(ByVal strValor As String) As String
-        ' Wildcard and bracket characters are enclosed in brackets so they match literally.
-        Dim sb As New System.Text.StringBuilder
-        For Each c As Char In strValor & ""
-            If c = "*"c OrElse c = "%"c OrElse c = "["c OrElse c = "]"c Then
-                sb.Append("[").Append(c).Append("]")
-            Else
-                sb.Append(c)
-            End If
-        Next
-        Return sb.ToString
-    End Function
-
     Private Sub chkFacSem_CheckedChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles chkFacSem.CheckedChanged
         ' ********************************************************************
         ' Filtra clientes con crédito semanal

@@ -211,7 +211,7 @@ Public Class frmRfc_ConEnv
         ' DataView LIKE uses * as its wildcard. Quotes are doubled so a name with an apostrophe
         ' does not break the filter expression. Empty text leaves the filter empty, which shows
         ' every row.
-        strFilNombre = "(aNom LIKE '*" & EscapaLike(Me.txtNombre.Text) & "*')"
+        strFilNombre = "(aNom LIKE '*" & EscapaLike(Me.txtNombre.Text.Replace("'", "''")) & "*')"
         strFiltro = ""
         If txtNombre.Text <> "" Then
             strFiltro = strFilNombre
@@ -220,21 +220,6 @@ Public Class frmRfc_ConEnv
         davPrv.RowFilter = strFiltro
         modStrFiltro = strFiltro
     End Sub
-
-    Private Function EscapaLike(ByVal strValor As String) As String
-        ' Wildcard and bracket characters are enclosed in brackets so they match literally.
-        Dim sb As New System.Text.StringBuilder
-        For Each c As Char In strValor
-            If c = "*"c OrElse c = "%"c OrElse c = "["c OrElse c = "]"c Then
-                sb.Append("[").Append(c).Append("]")
-            ElseIf c = "'"c Then
-                sb.Append("''")
-            Else
-                sb.Append(c)
-            End If
-        Next
-        Return sb.ToString
-    End Function
 
     Private Sub Exhibe_grid()
         Try

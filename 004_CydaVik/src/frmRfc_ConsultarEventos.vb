@@ -128,18 +128,6 @@ Public Class frmRfc_ConsultarEventos
         davConceptos.RowFilter = strFiltro
         modStrFiltro = strFiltro
     End Sub
-    Private Function EscapaLike(ByVal strValor As String) As String
-        ' Encierra entre corchetes los caracteres especiales de LIKE para tratarlos como texto.
-        Dim sb As New System.Text.StringBuilder
-        For Each c As Char In strValor
-            If c = "*"c OrElse c = "%"c OrElse c = "["c OrElse c = "]"c Then
-                sb.Append("[").Append(c).Append("]")
-            Else
-                sb.Append(c)
-            End If
-        Next
-        Return sb.ToString
-    End Function
     Private Function PreparaStr(ByVal strValor As String) As String
         If strValor.Trim = "" Then
             Return "NULL"

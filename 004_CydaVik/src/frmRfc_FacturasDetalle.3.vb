@@ -403,19 +403,6 @@ Partial Public Class frmRfc_FacturasDetalle
         End If
     End Function
 
-    Private Function EscapaLike(ByVal strValor As String) As String
-        ' Wildcard and bracket characters are enclosed in brackets so they match literally.
-        Dim sb As New System.Text.StringBuilder
-        For Each c As Char In strValor & ""
-            If c = "*"c OrElse c = "%"c OrElse c = "["c OrElse c = "]"c Then
-                sb.Append("[").Append(c).Append("]")
-            Else
-                sb.Append(c)
-            End If
-        Next
-        Return sb.ToString
-    End Function
-
     ''' <summary>
     ''' Limits both pickers to the range of RfcCardex_Fecha. If either query fails, that bound
     ''' becomes Today.

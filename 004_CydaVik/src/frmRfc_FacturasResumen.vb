@@ -405,19 +405,6 @@ Public Class frmRfc_FacturasResumen
         PreparaStr = "'" & strValor.Trim & "'"
     End Function
 
-    Private Function EscapaLike(ByVal strValor As String) As String
-        ' Wildcard and bracket characters are enclosed in brackets so they match literally.
-        Dim sb As New System.Text.StringBuilder
-        For Each c As Char In strValor & ""
-            If c = "*"c OrElse c = "%"c OrElse c = "["c OrElse c = "]"c Then
-                sb.Append("[").Append(c).Append("]")
-            Else
-                sb.Append(c)
-            End If
-        Next
-        Return sb.ToString
-    End Function
-
     Private Sub Limite_Fechas()
         Try
 
