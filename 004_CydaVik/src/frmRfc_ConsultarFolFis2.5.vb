@@ -241,8 +241,8 @@ Partial Public Class frmRfc_ConsultarFolFis2
 
         Loop While intI <= 19
 
-        ' When no entry matches, the loop ends on index 19, so the last regime ("626 …") is taken.
-        mRegFisEmpNom = cmbRegFis.SelectedItem
+        ' When no entry matches, the loop ends on index 19 and the issuer's regime is left empty.
+        If Mid(cmbRegFis.SelectedItem, 1, 3) <> strRegFis Then mRegFisEmpNom = ""
 
         Try
 
@@ -493,9 +493,9 @@ Partial Public Class frmRfc_ConsultarFolFis2
 
         Finally
 
-            cmdBan.Dispose()
+            If cmdBan IsNot Nothing Then cmdBan.Dispose()
             dapBan.Dispose()
-            darBan.Close()
+            If darBan IsNot Nothing Then darBan.Close()
             cnnBDBan.Close()
             cnnBDBan.Dispose()
 
@@ -549,9 +549,9 @@ Partial Public Class frmRfc_ConsultarFolFis2
 
         Finally
 
-            cmdClientes.Dispose()
+            If cmdClientes IsNot Nothing Then cmdClientes.Dispose()
             dapClientes.Dispose()
-            darClientes.Close()
+            If darClientes IsNot Nothing Then darClientes.Close()
             cnnBDRFC.Close()
             cnnBDRFC.Dispose()
 
@@ -610,9 +610,9 @@ Partial Public Class frmRfc_ConsultarFolFis2
 
         Finally
 
-            cmdIvas.Dispose()
+            If cmdIvas IsNot Nothing Then cmdIvas.Dispose()
             dapIvas.Dispose()
-            darIvas.Close()
+            If darIvas IsNot Nothing Then darIvas.Close()
             cnnBDRFCIva.Close()
             cnnBDRFCIva.Dispose()
 
@@ -643,11 +643,13 @@ Partial Public Class frmRfc_ConsultarFolFis2
         Try
 
             ' The form closes only when Asigna_campos completes. On an exception it stays open
-            ' with no message.
+            ' and the error is shown.
             Asigna_campos()
             Me.Close()
 
         Catch ex As Exception
+
+            MessageBox.Show(ex.Message.ToString)
 
         End Try
 
