@@ -143,7 +143,7 @@ Partial Class frmRfc_ConsultarRecPag
         Me.Fec.FormatInfo = Nothing
         Me.Fec.HeaderText = "Fecha"
         Me.Fec.MappingName = "aFec"
-        Me.Fec.NullText = "50"
+        Me.Fec.NullText = ""
         Me.Fec.ReadOnly = True
         Me.Fec.Width = 68
         '
