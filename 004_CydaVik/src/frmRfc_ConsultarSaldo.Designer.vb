@@ -150,7 +150,7 @@ Partial Class frmRfc_ConsultarSaldo
         Me.Fec.FormatInfo = Nothing
         Me.Fec.HeaderText = "Fecha"
         Me.Fec.MappingName = "aFecha"
-        Me.Fec.NullText = "50"
+        Me.Fec.NullText = ""
         Me.Fec.ReadOnly = True
         Me.Fec.Width = 68
         '
