@@ -280,8 +280,8 @@ Partial Public Class frmRfc_ConsultarSaldo
 
         ' The upper bound is the day after the chosen end date, so invoices stamped with a time
         ' during the end date still pass the filter. For example, an end date of 15/03 gives
-        ' aFecha <= 16/03.
-        strFilFecha = "(aFecha >= " & PreparaStr(dtpFecIni.Value.ToShortDateString) & " AND aFecha <= " & PreparaStr(dtpFecFin2.Value.ToShortDateString) & ")"
+        ' aFecha < 16/03.
+        strFilFecha = "(aFecha >= " & PreparaStr(dtpFecIni.Value.ToShortDateString) & " AND aFecha < " & PreparaStr(dtpFecFin2.Value.ToShortDateString) & ")"
 
         ' In a RowFilter, LIKE with a trailing * is a prefix match. This clause is added only when
         ' a client number has been typed.
@@ -519,7 +519,7 @@ Partial Public Class frmRfc_ConsultarSaldo
         Finally
             cmdCli.Dispose()
             dapCli.Dispose()
-            darCli.Close()
+            If darCli IsNot Nothing Then darCli.Close()
             cnnBDRFC.Close()
             cnnBDRFC.Dispose()
         End Try
