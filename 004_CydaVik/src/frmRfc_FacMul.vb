@@ -336,6 +336,7 @@ Public Class frmRfc_FacMul
                 ErrorProv.SetError(txtEve, "No existe el evento...")
                 txtEve.Enabled = True
                 txtEve.Focus()
+                Exit Sub
             End If
         End If
         Cursor.Current = Cursors.WaitCursor
@@ -366,7 +367,7 @@ Public Class frmRfc_FacMul
             If Mid(mVecRfc, 49, 1) = "1" Then 'Localización por eventos 
                 strFechaG = Format(datFecEve.Date, "yyyyMMdd")
                 ' In event mode the ticket's location must equal the event's location.
-                If mLoc <> strLocEve Then
+                If strLoc <> strLocEve Then
                     Beep()
                     MessageBox.Show("El ticket " & txtTkt.Text & " localización " & strLoc & ", no pertenece a este evento ...", "No autorizado...", MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
                     btnReg.Enabled = False
@@ -399,6 +400,7 @@ Public Class frmRfc_FacMul
     ''' </summary>
     Private Sub Verificar_Ticket()
         strBKmmddaaaa = "BK" & Format(dtpFec.Value.Date, "MMddyyyy") & ".zip"
+        bolExisteFolio = False
         ' Looks for the ticket in up to three places, in this order: the till's live order.que
         ' (only when the chosen date is today), the backup zip for the chosen date, and the backup
         ' zip for the day before. Each step returns as soon as the folio is found.
@@ -924,7 +926,7 @@ Public Class frmRfc_FacMul
                                             End Try
                                             strNol = Mid(strLinea, 37, 8).Trim
                                             If decDsc > 0 Then
-                                                decDscX = mdecDsc + decDsc
+                                                decDscX += decDsc
                                             End If
                                         Else 'No devuelven
                                             Try
@@ -991,8 +993,7 @@ Public Class frmRfc_FacMul
                         strPorcIva = "0"
                     End Try
                     decPorcIva = strPorcIva
-                    ' modDecPorIva keeps the last rate read. Registrar_EnGrid uses it after the
-                    ' whole file has been read.
+                    ' modDecPorIva keeps the last rate read.
                     modDecPorIva = decPorcIva
                     bolExisteRegistro = True
                 End If
@@ -1002,7 +1003,7 @@ Public Class frmRfc_FacMul
         Finally
             cmdIvas.Dispose()
             dapIvas.Dispose()
-            darIvas.Close()
+            If darIvas IsNot Nothing Then darIvas.Close()
         End Try
     End Sub
 
@@ -1123,7 +1124,7 @@ Public Class frmRfc_FacMul
         Finally
             cmdDatos.Dispose()
             dapDatos.Dispose()
-            DarDatos.Close()
+            If DarDatos IsNot Nothing Then DarDatos.Close()
         End Try
     End Sub
 
@@ -1230,10 +1231,10 @@ Public Class frmRfc_FacMul
                             decDsc = Math.Round(decDsc, 4)
                             decTotalA(intI) -= decDsc
                             If decTotIvaXa(intI) > 0 Then
-                                ' Tax is recomputed only for groups that had tax. It uses
-                                ' modDecPorIva, which holds the rate of the last sale line read by
-                                ' Leer_Iva, so every group gets that one rate.
-                                decTotIvaXa(intI) = decTotalA(intI) * modDecPorIva / 100
+                                ' Tax is recomputed only for groups that had tax. Each group's
+                                ' tax is reduced in the same proportion as its subtotal, so it
+                                ' keeps its own rate.
+                                decTotIvaXa(intI) = decTotIvaXa(intI) * decTotalA(intI) / (decTotalA(intI) + decDsc)
                             End If
                         End If
                         Try
@@ -1316,7 +1317,7 @@ Public Class frmRfc_FacMul
         bolExisteFac = False
         strRfcF = ""
         strFecF = ""
-        strUuid = "'"
+        strUuid = ""
         Try
             cnnBDRfcFolio.ConnectionString = modstrcnnBDRFC
             cnnBDRfcFolio.Open()
@@ -1370,7 +1371,7 @@ Public Class frmRfc_FacMul
         Finally
             cmdFolioF.Dispose()
             dapFolioF.Dispose()
-            darFolioF.Close()
+            If darFolioF IsNot Nothing Then darFolioF.Close()
             cnnBDRfcFolio.Close()
             cnnBDRfcFolio.Dispose()
         End Try
@@ -1380,7 +1381,7 @@ Public Class frmRfc_FacMul
         bolExisteFac = False
         strRfcF = ""
         strFecF = ""
-        strUuid = "'"
+        strUuid = ""
         Try
             cnnBDRfcFolio.ConnectionString = modstrcnnBDRFC
             cnnBDRfcFolio.Open()
@@ -1432,7 +1433,7 @@ Public Class frmRfc_FacMul
         Finally
             cmdFolioF.Dispose()
             dapFolioF.Dispose()
-            darFolioF.Close()
+            If darFolioF IsNot Nothing Then darFolioF.Close()
             cnnBDRfcFolio.Close()
             cnnBDRfcFolio.Dispose()
         End Try
@@ -1509,7 +1510,7 @@ Public Class frmRfc_FacMul
                         strLocEve = ""
                     End Try
                     lblLoc.Text = strLocEve
-                    mLoc = strLoc
+                    mLoc = strLocEve
                     bolExiste = True
                 End If
             End If
@@ -1518,7 +1519,7 @@ Public Class frmRfc_FacMul
         Finally
             cmdEve.Dispose()
             dapEve.Dispose()
-            darEve.Close()
+            If darEve IsNot Nothing Then darEve.Close()
             cnnBDRFCEve.Close()
             cnnBDRFCEve.Dispose()
         End Try
@@ -1607,7 +1608,7 @@ Public Class frmRfc_FacMul
         Finally
             cmdConceptos.Dispose()
             dapConceptos.Dispose()
-            darConceptos.Close()
+            If darConceptos IsNot Nothing Then darConceptos.Close()
             cnnBDRFC.Close()
             cnnBDRFC.Dispose()
         End Try
@@ -1652,7 +1653,8 @@ Public Class frmRfc_FacMul
 
     ''' <summary>
     ''' Loads every account, sale, payment and discount in the sales file, then adds to the grid
-    ''' each account paid with the PLU in mForPag, less its discount.
+    ''' each account paid with the PLU in mForPag that is not already listed or invoiced, less its
+    ''' discount.
     ''' </summary>
     Private Sub Buscar_Cuentas()
         cnnBDRFC.ConnectionString = modstrcnnBDRFC
@@ -1727,7 +1729,22 @@ Public Class frmRfc_FacMul
                     ' A matching payment ends the loop, so an account paid twice with that PLU is
                     ' added once.
                     If mForPag = davPag(intJ).Item("aPlu") Then
-                        Registrar_EnGrid2()
+                        mFolX = strCveTkt
+                        Verificar_TicketRegistrado()
+                        If Not bolTktError Then
+                            Try
+                                intTkt = strCveTkt
+                            Catch ex As Exception
+                                intTkt = 0
+                            End Try
+                            Leer_TktFac()
+                            If Not bolExisteFac Then
+                                Leer_TktMul()
+                            End If
+                            If Not bolExisteFac Then
+                                Registrar_EnGrid2()
+                            End If
+                        End If
                         Exit For
                     End If
                 End If
@@ -1963,7 +1980,6 @@ Public Class frmRfc_FacMul
                                         End Try
                                         strNol = Mid(strLinea, 37, 8).Trim
                                         If decDsc > 0 Then
-                                            decDscX = mdecDsc + decDsc
                                             decDscX += decDsc
                                             Grabar_Dsc()
                                         End If
@@ -2056,7 +2072,7 @@ Public Class frmRfc_FacMul
                     Catch ex As Exception
                         decTotIvaX = 0
                     End Try
-                    If decTotal > 0 Then
+                    If decTotal > 0 AndAlso CStr(davCdx(intI).Item("aPtr")) = strPtr Then
                         decTotalA(intTabIva) += decTotal
                         decTotIvaXa(intTabIva) += decTotIvaX
                     End If
@@ -2072,7 +2088,7 @@ Public Class frmRfc_FacMul
                             decDsc = Math.Round(decDsc, 4)
                             decTotalA(intI) -= decDsc
                             If decTotIvaXa(intI) > 0 Then
-                                decTotIvaXa(intI) = decTotalA(intI) * modDecPorIva / 100
+                                decTotIvaXa(intI) = decTotIvaXa(intI) * decTotalA(intI) / (decTotalA(intI) + decDsc)
                             End If
                         End If
                         Try
