@@ -507,6 +507,7 @@ Public Class frmRfc_FacMulPdv
                     End Try
                     '
                     decTotal = decSubTot + decTotIva
+                    decTotIvaX = decTotIva
 
                     Try
                         decDscX = DarFacPdv.GetDecimal(28 + cor)
@@ -546,16 +547,16 @@ Public Class frmRfc_FacMulPdv
         Finally
             cmdFacPdv.Dispose()
             dapFacPdv.Dispose()
-            DarFacPdv.Close()
+            If DarFacPdv IsNot Nothing Then DarFacPdv.Close()
             cnnBDFacPdv.Close()
             cnnBDFacPdv.Dispose()
         End Try
     End Sub
     '
     Private Sub Instalar_VentaPdv()
-        strFechaBk = Year(dtpFec.Value) & Format(dtpFec.Value.Month, "00") & Format(dtpFec.Value.Day, "00")
+        strFechaBk = Year(datFecTkt) & Format(datFecTkt.Month, "00") & Format(datFecTkt.Day, "00")
         strBKaaaammdd = "BK" & strFechaBk & ".zip"
-        strFechaG = Format(dtpFec.Value.Date, "yyyyMMdd")
+        strFechaG = Format(datFecTkt.Date, "yyyyMMdd")
         ' Cleanup runs first, dropping any database of the same name and removing old files, so
         ' the attach does not meet a leftover copy.
         Borrar_archivosPdv()
@@ -1012,7 +1013,7 @@ Public Class frmRfc_FacMulPdv
         Finally
             cmdIvas.Dispose()
             dapIvas.Dispose()
-            darIvas.Close()
+            If darIvas IsNot Nothing Then darIvas.Close()
         End Try
     End Sub
     '
@@ -1102,7 +1103,7 @@ Public Class frmRfc_FacMulPdv
         Finally
             cmdDatos.Dispose()
             dapDatos.Dispose()
-            DarDatos.Close()
+            If DarDatos IsNot Nothing Then DarDatos.Close()
         End Try
     End Sub
     '
@@ -1278,7 +1279,7 @@ Public Class frmRfc_FacMulPdv
         bolExisteFac = False
         strRfcF = ""
         strFecF = ""
-        strUuid = "'"
+        strUuid = ""
         Try
             cnnBDRfcFolio.ConnectionString = modstrcnnBDRFC
             cnnBDRfcFolio.Open()
@@ -1352,7 +1353,7 @@ Public Class frmRfc_FacMulPdv
         Finally
             cmdFolioF.Dispose()
             dapFolioF.Dispose()
-            darFolioF.Close()
+            If darFolioF IsNot Nothing Then darFolioF.Close()
             cnnBDRfcFolio.Close()
             cnnBDRfcFolio.Dispose()
         End Try
@@ -1362,7 +1363,7 @@ Public Class frmRfc_FacMulPdv
         bolExisteFac = False
         strRfcF = ""
         strFecF = ""
-        strUuid = "'"
+        strUuid = ""
         Try
             cnnBDRfcFolio.ConnectionString = modstrcnnBDRFC
             cnnBDRfcFolio.Open()
@@ -1432,7 +1433,7 @@ Public Class frmRfc_FacMulPdv
         Finally
             cmdFolioF.Dispose()
             dapFolioF.Dispose()
-            darFolioF.Close()
+            If darFolioF IsNot Nothing Then darFolioF.Close()
             cnnBDRfcFolio.Close()
             cnnBDRfcFolio.Dispose()
         End Try
@@ -1515,7 +1516,7 @@ Public Class frmRfc_FacMulPdv
                         strLocEve = ""
                     End Try
                     lblLoc.Text = strLocEve
-                    mLoc = strLoc
+                    mLoc = strLocEve
                     bolExiste = True
                 End If
             End If
@@ -1524,7 +1525,7 @@ Public Class frmRfc_FacMulPdv
         Finally
             cmdEve.Dispose()
             dapEve.Dispose()
-            darEve.Close()
+            If darEve IsNot Nothing Then darEve.Close()
             cnnBDRFCEve.Close()
             cnnBDRFCEve.Dispose()
         End Try
@@ -1606,7 +1607,7 @@ Public Class frmRfc_FacMulPdv
         Finally
             cmdConceptos.Dispose()
             dapConceptos.Dispose()
-            darConceptos.Close()
+            If darConceptos IsNot Nothing Then darConceptos.Close()
             cnnBDRFC.Close()
             cnnBDRFC.Dispose()
         End Try
