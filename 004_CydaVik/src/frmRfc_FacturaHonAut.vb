@@ -564,6 +564,9 @@ Partial Public Class frmRfc_FacturaHonAut
         ' Grabar_factura assigns intFolio, intRef and strFechaG, and Grabar_cardex reuses all of
         ' them, so this call must come first.
         Grabar_factura()
+        If bolError Then
+            Exit Sub
+        End If
         Grabar_cardex()
         modStrFactura = intFolio.ToString
         Leer_Factura2()
@@ -579,8 +582,6 @@ Partial Public Class frmRfc_FacturaHonAut
     ''' decUnitario set here are the values Grabar_cardex saves.
     ''' </summary>
     Private Function Valida_Importes() As Boolean
-        decCantidad = CDec(txtCantidad.Text)
-        decUnitario = CDec(txtUnitario.Text)
         If Len(txtDescripcion.Text) = 0 Then
             Beep()
             ErrorProv.SetError(txtDescripcion, MsgErr(0))
@@ -603,6 +604,8 @@ Partial Public Class frmRfc_FacturaHonAut
             Return False
         End If
         ErrorProv.SetError(txtUnitario, "")
+        decCantidad = CDec(txtCantidad.Text)
+        decUnitario = CDec(txtUnitario.Text)
         Return True
     End Function
     Private Sub Proceso_cancelar()
@@ -652,7 +655,7 @@ Partial Public Class frmRfc_FacturaHonAut
         Finally
             cmdClientes.Dispose()
             dapClientes.Dispose()
-            darClientes.Close()
+            If darClientes IsNot Nothing Then darClientes.Close()
             cnnBDRFC.Close()
             cnnBDRFC.Dispose()
         End Try
@@ -694,6 +697,16 @@ Partial Public Class frmRfc_FacturaHonAut
         End If
         Leer_Rfc()
         ActivarInactivar_Cancelar(True)
+        If bolExisteRegistro = False Then
+            Beep()
+            ErrorProv.SetError(txtClaveRfc, MsgErr(5))
+            Exit Sub
+        End If
+        ActivarInactivar_camposFactura(True)
+        ActivarInactivar_camposCliente(False)
+        Calcula_ConsumoAnual()
+        bolNuevaFactura = True
+        bolNuevoCardex = True
         txtClaveConcepto.Focus()
     End Sub
     Private Sub Leer_Concepto()
@@ -738,7 +751,7 @@ Partial Public Class frmRfc_FacturaHonAut
         Finally
             cmdConceptos.Dispose()
             dapConceptos.Dispose()
-            darConceptos.Close()
+            If darConceptos IsNot Nothing Then darConceptos.Close()
             cnnBDRFC.Close()
             cnnBDRFC.Dispose()
         End Try
@@ -746,6 +759,7 @@ Partial Public Class frmRfc_FacturaHonAut
     End Sub
     Private Sub Actualiza_Datos()
 
+        bolError = False
         Try
             cnnBDRFC.ConnectionString = modstrcnnBDRFC
             cnnBDRFC.Open()
@@ -754,6 +768,7 @@ Partial Public Class frmRfc_FacturaHonAut
             cmdDatos.ExecuteNonQuery()
 
         Catch ex As Exception
+            bolError = True
             MessageBox.Show("Error al actualizar datos: " & ex.Message, "Error", MessageBoxButtons.OK, MessageBoxIcon.Error)
         Finally
             cmdDatos.Dispose()
@@ -850,7 +865,7 @@ Partial Public Class frmRfc_FacturaHonAut
         Finally
             cmdCiudades.Dispose()
             dapCiudades.Dispose()
-            darCiudades.Close()
+            If darCiudades IsNot Nothing Then darCiudades.Close()
             cnnBDRFCciudad.Close()
             cnnBDRFCciudad.Dispose()
         End Try
@@ -886,7 +901,7 @@ Partial Public Class frmRfc_FacturaHonAut
         Finally
             cmdIvas.Dispose()
             dapIvas.Dispose()
-            darIvas.Close()
+            If darIvas IsNot Nothing Then darIvas.Close()
             cnnBDRFCiva.Close()
             cnnBDRFCiva.Dispose()
         End Try
@@ -930,7 +945,7 @@ Partial Public Class frmRfc_FacturaHonAut
         Finally
             cmdParametros.Dispose()
             dapParametros.Dispose()
-            darParametros.Close()
+            If darParametros IsNot Nothing Then darParametros.Close()
             cnnBDRFC.Close()
             cnnBDRFC.Dispose()
         End Try
@@ -1153,7 +1168,11 @@ Partial Public Class frmRfc_FacturaHonAut
 
         Try
 
+            bolError = False
             Genera_folio()
+            If bolError Then
+                Exit Sub
+            End If
             ' The invoice number is taken before the reference; both are also kept in modFactura
             ' and modReferencia.
             modFactura = intFolio
@@ -1179,17 +1198,21 @@ Partial Public Class frmRfc_FacturaHonAut
             ' Runs through Actualiza_Datos, which opens cnnBDRFC itself.
             strDatos = strFacturas
             Actualiza_Datos()
+            If bolError Then
+                Exit Sub
+            End If
 
             strTipo = "A"
             strActividad = "Alta: Factura " + intFolio.ToString + "  " + Microsoft.VisualBasic.Format(decTotal, "#,##0.00").ToString + _
                             ",  " + txtClaveRfc.Text.Trim + " " + lblNombre.Text.Trim
-            ' Actualiza_Datos shows and absorbs its own exceptions, so this log entry is written
-            ' even when the insert did not succeed.
+            ' Actualiza_Datos shows its own exceptions and sets bolError, so this log entry is
+            ' written only when the insert succeeded.
             Registra_seguridad()
 
             Beep() ' suena
 
         Catch ex As Exception
+            bolError = True
             MessageBox.Show(ex.Message.ToString)
         Finally
             dapFacturas.Dispose()
@@ -1236,6 +1259,7 @@ Partial Public Class frmRfc_FacturaHonAut
             intFolio = cmdFolio.ExecuteScalar()
 
         Catch ex As Exception
+            bolError = True
             MessageBox.Show(ex.Message.ToString)
         Finally
             cmdFolio.Dispose()
