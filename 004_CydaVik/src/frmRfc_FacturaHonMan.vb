@@ -159,8 +159,8 @@ Partial Public Class frmRfc_FacturaHonMan
         ' form before the date and numbering are set up.
         If strMes <> modMesOpe Then
             MessageBox.Show("Mes fuera de período de facturación" & Chr(13) & _
-            "El mes actual de facturación es ", modMesOpe & "," & Chr(13) & _
-            "No se permite facturar", _
+            "El mes actual de facturación es " & modMesOpe & "," & Chr(13) & _
+            "No se permite facturar", "Aviso!", _
             MessageBoxButtons.OK, MessageBoxIcon.Asterisk)
             Me.Close()
             Exit Sub
@@ -587,6 +587,7 @@ Partial Public Class frmRfc_FacturaHonMan
         ' The invoice header must be saved first, because Grabar_factura obtains intFolio, and
         ' Grabar_cardex writes that folio into every line.
         Grabar_factura() ' Actualiza encabezado de factura
+        If bolError Then Exit Sub
         Grabar_cardex()  ' Actualiza los conceptos facturados
         ' Grabar_cardex has already reset the form and cleared the grid, so the printout is read
         ' back from the database by folio rather than from the screen.
@@ -649,7 +650,7 @@ Partial Public Class frmRfc_FacturaHonMan
         Finally
             cmdClientes.Dispose()
             dapClientes.Dispose()
-            darClientes.Close()
+            If darClientes IsNot Nothing Then darClientes.Close()
             cnnBDRFC.Close()
             cnnBDRFC.Dispose()
         End Try
@@ -687,6 +688,16 @@ Partial Public Class frmRfc_FacturaHonMan
         End If
         Leer_Rfc()
         ActivarInactivar_Cancelar(True)
+        If bolExisteRegistro = False Then
+            Beep()
+            ErrorProv.SetError(txtClaveRfc, MsgErr(5))
+            Exit Sub
+        End If
+        ActivarInactivar_camposFactura(True)
+        ActivarInactivar_camposCliente(False)
+        Calcula_ConsumoAnual()
+        bolNuevaFactura = True
+        bolNuevoCardex = True
         txtClaveConcepto.Focus()
     End Sub
 
@@ -727,7 +738,7 @@ Partial Public Class frmRfc_FacturaHonMan
         Finally
             cmdConceptos.Dispose()
             dapConceptos.Dispose()
-            darConceptos.Close()
+            If darConceptos IsNot Nothing Then darConceptos.Close()
             cnnBDRFC.Close()
             cnnBDRFC.Dispose()
         End Try
@@ -744,6 +755,7 @@ Partial Public Class frmRfc_FacturaHonMan
             cmdDatos.ExecuteNonQuery()
         Catch ex As Exception
             MessageBox.Show("Error al actualizar datos: " & ex.Message, "Error", MessageBoxButtons.OK, MessageBoxIcon.Error)
+            bolError = True
         Finally
             cmdDatos.Dispose()
             cnnBDRFC.Close()
@@ -834,7 +846,7 @@ Partial Public Class frmRfc_FacturaHonMan
         Finally
             cmdCiudades.Dispose()
             dapCiudades.Dispose()
-            darCiudades.Close()
+            If darCiudades IsNot Nothing Then darCiudades.Close()
             cnnBDRFCciudad.Close()
             cnnBDRFCciudad.Dispose()
         End Try
@@ -864,7 +876,7 @@ Partial Public Class frmRfc_FacturaHonMan
         Finally
             cmdIvas.Dispose()
             dapIvas.Dispose()
-            darIvas.Close()
+            If darIvas IsNot Nothing Then darIvas.Close()
             cnnBDRFCiva.Close()
             cnnBDRFCiva.Dispose()
         End Try
@@ -902,7 +914,7 @@ Partial Public Class frmRfc_FacturaHonMan
         Finally
             cmdParametros.Dispose()
             dapParametros.Dispose()
-            darParametros.Close()
+            If darParametros IsNot Nothing Then darParametros.Close()
             cnnBDRFC.Close()
             cnnBDRFC.Dispose()
 
@@ -1108,7 +1120,9 @@ Partial Public Class frmRfc_FacturaHonMan
             ' The folio and the reference come from the stored procedures in strIncFolio and
             ' strIncRef and are taken only when the invoice is saved. The numbers shown on screen
             ' are only a preview.
+            bolError = False
             Genera_folio()
+            If bolError Then Exit Sub
             ' Asigna el folio al modulo
             modFactura = CInt(intFolio)
             Genera_referencia()
@@ -1134,9 +1148,10 @@ Partial Public Class frmRfc_FacturaHonMan
 
             dapFacturas.InsertCommand = New SqlCommand(strFacturas, cnnBDRFC)
             strDatos = strFacturas
-            ' Actualiza_Datos shows its own error and does not rethrow, so the lines below run
-            ' whether or not the insert succeeded.
+            ' Actualiza_Datos shows its own error and does not rethrow; it sets bolError, so the
+            ' lines below are skipped when the insert fails.
             Actualiza_Datos()
+            If bolError Then Exit Sub
             ' The activity record is tagged "A" and holds the folio, total, tax ID and client
             ' name.
             strTipo = "A" : strActividad = "Alta: Factura " & intFolio.ToString & "  " & Format(decTotal, "#,##0.00").ToString & ",  " & txtClaveRfc.Text.Trim & " " & lblNombre.Text.Trim : Registra_seguridad()
@@ -1192,6 +1207,7 @@ Partial Public Class frmRfc_FacturaHonMan
             intFolio = cmdFolio.ExecuteScalar
         Catch ex As Exception
             MessageBox.Show(ex.Message.ToString())
+            bolError = True
         Finally
             cmdFolio.Dispose()
             cnnBDRFCfolio.Close()
