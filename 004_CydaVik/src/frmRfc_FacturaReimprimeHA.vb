@@ -125,7 +125,7 @@ Public Class frmRfc_FacturaReimprimeHA
             ' when the invoice is missing or cancelled.
             tbaPrincipal.Buttons(4).Enabled = True : tbaPrincipal.Buttons(6).Enabled = True
             Call Leer_Factura() : Call Leer_Descripcion()
-            If strStatusFac = "1" Then
+            If strStatusFac = "1" OrElse bolExisteRegistro = False Then
                 If bolExisteRegistro = True Then
                     ' Calcula_total uses the amounts read by Leer_Factura. Leer_Factura2 fills the
                     ' view used for printing.
@@ -159,6 +159,7 @@ Public Class frmRfc_FacturaReimprimeHA
             End With
         Catch ex As Exception
             MessageBox.Show(ex.Message.ToString)
+            tbaPrincipal.Buttons(4).Enabled = False
         Finally
             dapFactura.Dispose() : dasFactura.Dispose()
             cnnBDRFCfactura.Close() : cnnBDRFCfactura.Dispose()
@@ -202,7 +203,7 @@ Public Class frmRfc_FacturaReimprimeHA
         Catch ex As Exception
             MessageBox.Show(ex.Message.ToString)
         Finally
-            cmdFacturas.Dispose() : dapFacturas.Dispose() : darFacturas.Close()
+            cmdFacturas.Dispose() : dapFacturas.Dispose() : If darFacturas IsNot Nothing Then darFacturas.Close()
             cnnBDRFC.Close() : cnnBDRFC.Dispose()
         End Try
     End Sub
@@ -249,7 +250,7 @@ Public Class frmRfc_FacturaReimprimeHA
         Catch ex As Exception
             MessageBox.Show(ex.Message.ToString)
         Finally
-            cmdClientes.Dispose() : dapClientes.Dispose() : darClientes.Close()
+            cmdClientes.Dispose() : dapClientes.Dispose() : If darClientes IsNot Nothing Then darClientes.Close()
             cnnBDRFCrfc.Close() : cnnBDRFCrfc.Dispose()
         End Try
     End Sub
@@ -273,7 +274,7 @@ Public Class frmRfc_FacturaReimprimeHA
         Catch ex As Exception
             MessageBox.Show(ex.Message.ToString)
         Finally
-            cmdCdx.Dispose() : dapCdx.Dispose() : darCdx.Close()
+            cmdCdx.Dispose() : dapCdx.Dispose() : If darCdx IsNot Nothing Then darCdx.Close()
             cnnBDRFCcdx.Close() : cnnBDRFCcdx.Dispose()
         End Try
     End Sub
@@ -295,7 +296,7 @@ Public Class frmRfc_FacturaReimprimeHA
         Catch ex As Exception
             MessageBox.Show(ex.Message.ToString)
         Finally
-            cmdCiudades.Dispose() : dapCiudades.Dispose() : darClientes.Close()
+            cmdCiudades.Dispose() : dapCiudades.Dispose() : If darCiudades IsNot Nothing Then darCiudades.Close()
             cnnBDRFCciudad.Close() : cnnBDRFCciudad.Dispose()
         End Try
     End Sub
