@@ -427,7 +427,9 @@ Partial Public Class frmRfc_FacturaStandard
             Logger.Show(ex.Message.ToString, "Mensaje", MessageBoxButtons.OK, MessageBoxIcon.Information)
         Finally
             ' Runs whether or not a row was found, so the connection is closed on every path.
-            cmdClientes.Dispose() : dapClientes.Dispose() : darClientes.Close()
+            If cmdClientes IsNot Nothing Then cmdClientes.Dispose()
+            dapClientes.Dispose()
+            If darClientes IsNot Nothing Then darClientes.Close()
             cnnBDRFC.Close() : cnnBDRFC.Dispose()
         End Try
         If strAddenda = "" Then
