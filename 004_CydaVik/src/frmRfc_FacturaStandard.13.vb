@@ -23,6 +23,7 @@ Partial Public Class frmRfc_FacturaStandard
             ctxtFolio.Text = "0"
         End If
 
+        strTipo = ""
         Try
 
             Leer_Factura()
@@ -87,6 +88,9 @@ Partial Public Class frmRfc_FacturaStandard
 
 
             Catch ex As Exception
+                strMsgTim = ex.Message & " - " & strDocXml
+                Grabar_ErrLog()
+                Logger.Show(ex.Message, "Mensaje", MessageBoxButtons.OK, MessageBoxIcon.Information)
             End Try
 
             modFactura = intFolio
@@ -514,6 +518,9 @@ Partial Public Class frmRfc_FacturaStandard
                     Grabar_ErrLog()
                     Logger.Show(ex.Message, "Mensaje", MessageBoxButtons.OK, MessageBoxIcon.Information)
             End Select
+            ' Before the invoice row was written (strTipo is set to "A" right after it), the
+            ' receivable folios are not marked as invoiced.
+            If strTipo <> "A" Then Exit Sub
         Finally
             dapFacturas.Dispose()
         End Try
