@@ -46,6 +46,7 @@ Partial Public Class frmRfc_FacturaStandard
         ' The connection stays open for the whole loop, because each insert command in
         ' Grabar_Cardex2 is built on cnnBDRFC.
         cnnBDRFC.Open()
+        Try
         'Almacena valores en las columnas del cardex
         intFac = intFolio
         strRfc = txtClaveRfc.Text.Trim
@@ -53,13 +54,6 @@ Partial Public Class frmRfc_FacturaStandard
         strFecha = Format(Now, "yyyyMMdd HH:mm:ss").ToString
         strStatusFactura = strStatusFactura
 
-        Try
-            ' This row is read once, at whatever intI holds before the loop, so every line written
-            ' below gets the same strTabIva; if the read fails it is empty.
-            strTabIva = davCardex.Item(intI).Item("aTabIva")
-        Catch exp As Exception
-            strTabIva = ""
-        End Try
         ' With no rows in davCardex nothing is inserted, but the connection is still opened and
         ' closed.
         For intI = 0 To davCardex.Count - 1
@@ -67,6 +61,12 @@ Partial Public Class frmRfc_FacturaStandard
             ' an exception.
             strClave = davCardex.Item(intI).Item("aClave")
             strDes = davCardex.Item(intI).Item("aDescripcion")
+            Try
+                ' Each line takes its own rate; if the read fails it is empty.
+                strTabIva = davCardex.Item(intI).Item("aTabIva")
+            Catch exp As Exception
+                strTabIva = ""
+            End Try
             Try
                 ' Numeric columns fall back to 0 when they are NULL or cannot be converted.
                 decCan = davCardex.Item(intI).Item("aCantidad")
@@ -109,8 +109,10 @@ Partial Public Class frmRfc_FacturaStandard
 
         Next intI
 
-        cnnBDRFC.Close()
-        cnnBDRFC.Dispose()
+        Finally
+            cnnBDRFC.Close()
+            cnnBDRFC.Dispose()
+        End Try
         txtClaveRfc.Focus()
 
     End Sub
@@ -388,7 +390,7 @@ Partial Public Class frmRfc_FacturaStandard
             'Libera los objetos utilizados
             cmdFactura.Dispose()
             dapFactura.Dispose()
-            darFactura.Close()
+            If darFactura IsNot Nothing Then darFactura.Close()
             cnnBDRFCfactura.Close()
             cnnBDRFCfactura.Dispose()
         End Try
@@ -436,7 +438,7 @@ Partial Public Class frmRfc_FacturaStandard
             'Libera los objetos utilizados
             cmdFolioF.Dispose()
             dapFolioF.Dispose()
-            darFolioF.Close()
+            If darFolioF IsNot Nothing Then darFolioF.Close()
             cnnBDRFCfolio.Close()
             cnnBDRFCfolio.Dispose()
         End Try
@@ -514,7 +516,7 @@ Partial Public Class frmRfc_FacturaStandard
             'Libera los objetos utilizados
             cmdFactura.Dispose()
             dapFactura.Dispose()
-            darFactura.Close()
+            If darFactura IsNot Nothing Then darFactura.Close()
             cnnBDRFCfactura.Close()
             cnnBDRFCfactura.Dispose()
         End Try
