@@ -216,8 +216,9 @@ Partial Public Class frmRfc_FacturaStandard
                     Grabar_ErrLog()
                     Logger.Show(ex.Message, "Mensaje", MessageBoxButtons.OK, MessageBoxIcon.Asterisk)
             End Select
+            strLinea = ""
         End Try
-        ' This runs even after an error, so mFeCadOri gets whatever was built before the failure.
+        ' This runs even after an error, in which case mFeCadOri is left empty.
         mFeCadOri = strLinea
     End Sub
 
