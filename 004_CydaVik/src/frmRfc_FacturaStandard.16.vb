@@ -67,6 +67,7 @@ Partial Public Class frmRfc_FacturaStandard
 
         '.. Se crea instancia al objeto XML.
         Dim myXmlTextWriter As New System.Xml.XmlTextWriter(mPathCfd & strReferencia & ".xml", System.Text.Encoding.UTF8)
+        Try
 
         '.. Se esppecifca la creaciòn del archivo XML.
         myXmlTextWriter.WriteStartDocument()
@@ -606,8 +607,10 @@ Partial Public Class frmRfc_FacturaStandard
         '.. Guardar XML.
         myXmlTextWriter.Flush()
 
+        Finally
         '.. Cierra archivo.
         myXmlTextWriter.Close()
+        End Try
 
     End Sub
 
@@ -632,11 +635,18 @@ Partial Public Class frmRfc_FacturaStandard
 			' Inicio de cadena original.
 			strLinea += "||"
 
-            ' The output begins "||3.0|<fecha>|<tipo>|PAGO EN UNA SOLA
-            ' EXHIBICION|CONTADO|1500.00|", and each value is followed by its own "|".
-            strLinea += "3.0|"
+            ' The output begins "||2.2|" and continues with serie (when present), folio,
+            ' <fecha>, approval number and year, and each value is followed by its own "|".
+            strLinea += "2.2|"
+
+            If Len(mFeSer) > 0 Then
+                strLinea = strLinea + mFeSer + "|"
+            End If
+            strLinea = strLinea + intFolio.ToString + "|"
 
 			strLinea = strLinea + mFeFecDoc + "|"
+            strLinea = strLinea + mFeNumApr + "|"
+            strLinea = strLinea + mFeAnoApr + "|"
 
             'TIPO DE COMPROBANTE
             strLinea = strLinea + strTipoDeComprobante + "|"
@@ -646,9 +656,8 @@ Partial Public Class frmRfc_FacturaStandard
             strLinea = strLinea & "PAGO EN UNA SOLA EXHIBICION|"
             strLinea = strLinea & "CONTADO|"
             strLinea = strLinea + Format(decTotSub, "###.00") + "|" 'SUBTOTAL
-            strLinea = strLinea + Format(decTotSub, "0.00") + "|" 'DESCUENTO
-            strLinea = strLinea + Format(decTotSub, "1.00") + "|" 'TIPO CAMBIO
-            strLinea = strLinea & "MXP|" 'MONEDA
+            strLinea = strLinea & mTipCam & "|" 'TIPO CAMBIO
+            strLinea = strLinea & mMoneda & "|" 'MONEDA
             
             'TOTALES
             strLinea = strLinea + Format(decTotTot, "###.00") + "|" 'TOTAL
@@ -740,7 +749,7 @@ Partial Public Class frmRfc_FacturaStandard
 
                 decCan = CDec(davCardex.Item(grdCardex.CurrentRowIndex).Item("aCantidad"))
 
-                strUni = davCardex.Item(grdCardex.CurrentRowIndex).Item("aUnidad")
+                strUni = davCardex.Item(grdCardex.CurrentRowIndex).Item("aUnidad").Trim()
 
                 decUni = CDec(davCardex.Item(grdCardex.CurrentRowIndex).Item("aUnitario"))
 
@@ -752,7 +761,9 @@ Partial Public Class frmRfc_FacturaStandard
                 ' Partidas.
                 strLinea = strLinea + Format(decCan, "###.00") + "|"
 
-                strLinea = strLinea + strUni + "|"
+                If Len(strUni) > 0 Then
+                    strLinea = strLinea + strUni + "|"
+                End If
                 strLinea = strLinea + strIns + " " + strTxt + "|"
 
                 strLinea = strLinea + Format(decUni, "###.00") + "|"
@@ -792,10 +803,11 @@ Partial Public Class frmRfc_FacturaStandard
                     Grabar_ErrLog()
                     Logger.Show(myex.Message, "Mensaje", MessageBoxButtons.OK, MessageBoxIcon.Information)
             End Select
+            strLinea = ""
         End Try
 
-		' This assignment runs even after a caught exception, so mFeCadOri may hold a partial
-		' string.
+		' This assignment runs even after a caught exception, in which case mFeCadOri is left
+		' empty.
 		mFeCadOri = strLinea
 
 	End Sub
