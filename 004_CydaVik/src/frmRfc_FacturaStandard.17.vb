@@ -294,7 +294,7 @@ Partial Public Class frmRfc_FacturaStandard
         End Try
         Try
             If Len(mEdoExe) = 0 Then
-                Logger.Show("Debe indicar ciudad en Expedido En" + Chr(13), _
+                Logger.Show("Debe indicar estado en Expedido En" + Chr(13), _
                                 "No autorizado", MessageBoxButtons.OK, MessageBoxIcon.Information)
                 Return False
             End If
