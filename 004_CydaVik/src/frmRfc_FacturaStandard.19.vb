@@ -152,9 +152,9 @@ Partial Public Class frmRfc_FacturaStandard
 
         Finally
             ' The reader is closed before the connection is closed and disposed.
-            cmdParametros.Dispose()
+            If cmdParametros IsNot Nothing Then cmdParametros.Dispose()
             dapParametros.Dispose()
-            darParametros.Close()
+            If darParametros IsNot Nothing Then darParametros.Close()
             cnnBDRFC.Close()
             cnnBDRFC.Dispose()
         End Try
