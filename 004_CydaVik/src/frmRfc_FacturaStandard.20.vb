@@ -76,6 +76,7 @@ Partial Public Class frmRfc_FacturaStandard
 
         cnnBDRFCfactura.ConnectionString = modstrcnnBDRFC & ";Connect Timeout=5"
         cnnBDRFCfactura.Open()
+        Try
 
         ' Rows come from tblFactura by position while the count comes from davFactura. If a lookup
         ' fails, dr1 keeps the previous row.
@@ -84,6 +85,8 @@ Partial Public Class frmRfc_FacturaStandard
                 dr1 = dasFactura.Tables("tblFactura").Rows(intI)
             Catch ex As Exception
             End Try
+            br = Nothing
+            fs = Nothing
             Try
                 ' Every row receives the same image bytes read from this file.
                 If File.Exists(modPathBmp & "QRcfdi.jpg") Then
@@ -104,12 +107,14 @@ Partial Public Class frmRfc_FacturaStandard
                 mMet = mMetSav
             Finally
                 ' The reader and stream are closed whether or not the read succeeded.
-                br.Close()
-                fs.Close()
+                If br IsNot Nothing Then br.Close()
+                If fs IsNot Nothing Then fs.Close()
             End Try
         Next
-        cnnBDRFCfactura.Close()
-        cnnBDRFCfactura.Dispose()
+        Finally
+            cnnBDRFCfactura.Close()
+            cnnBDRFCfactura.Dispose()
+        End Try
     End Sub
 
     Private Sub BuzonFiscal()
@@ -217,14 +222,14 @@ Partial Public Class frmRfc_FacturaStandard
         ' Reformats the stamp date without fractions or offset, to match the pipe string below.
         mFecCert = Format(CDate(mFecCert), "yyyy-MM-ddTHH:mm:ss").ToString
         mCertSat = doc.GetElementsByTagName("TimbreFiscalDigital")(0).Attributes("noCertificadoSAT").Value.ToString
-        ' Builds "||1.0|UUID|FechaTimbrado|strSelloCfd|mFeCer||". This overwrites the selloCFD
+        ' Builds "||1.0|UUID|FechaTimbrado|strSelloCfd|mCertSat||". This overwrites the selloCFD
         ' value stored in mCadOriCerSat above.
         strLinea = "" : strLinea = strLinea & "||"
         strLinea = strLinea & "1.0" & "|"
         strLinea = strLinea & mUuid & "|"
         strLinea = strLinea & mFecCert & "|"
         strLinea = strLinea & strSelloCfd & "|"
-        strLinea = strLinea & mFeCer & "||"
+        strLinea = strLinea & mCertSat & "||"
         mCadOriCerSat = strLinea
     End Sub
 
