@@ -76,6 +76,7 @@ Partial Public Class frmRfc_FacturaStandard
             strDesEmi = "FACTURACION DE CONTADO " & dtpFecEmisor.Value.ToShortDateString & "  (Incluye el total de los consumos/ventas que pidieron FACTURA y pagaron con EFECTIVO)"
             Calcular_SubTotal()
             decSubTotEmi = decSubTem
+            lblSubtotal.Text = Format(decSubTotEmi, "#,##0.00").ToString
             strTipEmisor = "EFECTIVO"
             strMetPago = "aMetPag = " & PreparaStr("01")
             mMetPagDes = "01"
@@ -109,11 +110,16 @@ Partial Public Class frmRfc_FacturaStandard
                strSum = "SELECT SUM(aSubtotal) FROM vwRfcFactura WHERE (aMetPag = " & PreparaStr("04") & " OR aMetPag = " & PreparaStr("28") & ") AND aFecha = " & PreparaStr(strFechaG) & " AND aTipo = " & PreparaStr("F") & " AND " & strEmisor
                cmdSum = New SqlCommand(strSum, cnnBDRFCSum)
                Try
-                  ' SUM over no rows returns DBNull, and the cast throws. The catch turns that,
-                  ' and any query error, into 0.
-                  decSubTotEmi = CType(cmdSum.ExecuteScalar, Decimal)
+                  ' SUM over no rows returns DBNull, which counts as 0. A query error stops the
+                  ' calculation.
+                  Dim objSum As Object = cmdSum.ExecuteScalar
+                  If IsDBNull(objSum) Then decSubTotEmi = 0 Else decSubTotEmi = CType(objSum, Decimal)
                Catch exc As Exception
-                  decSubTotEmi = 0
+                  Logger.Show(exc.Message, "Mensaje", MessageBoxButtons.OK, MessageBoxIcon.Information)
+                  Cursor.Current = Cursors.Default
+                  cnnBDRFCSum.Close()
+                  cnnBDRFCSum.Dispose()
+                  Exit Sub
                End Try
 
                ' Only the part of the day's sales not already invoiced is billed. With 5,000.00
@@ -174,9 +180,14 @@ Partial Public Class frmRfc_FacturaStandard
                strSum = "SELECT SUM(aSubtotal) FROM vwRfcFactura WHERE aMetPag = " & PreparaStr("01") & " AND aFecha = " & PreparaStr(strFechaG) & " AND aTipo = " & PreparaStr("F") & " AND " & strEmisor
                cmdSum = New SqlCommand(strSum, cnnBDRFCSum)
                Try
-                  decSubTotEmi = CType(cmdSum.ExecuteScalar, Decimal)
+                  Dim objSum As Object = cmdSum.ExecuteScalar
+                  If IsDBNull(objSum) Then decSubTotEmi = 0 Else decSubTotEmi = CType(objSum, Decimal)
                Catch exc As Exception
-                  decSubTotEmi = 0
+                  Logger.Show(exc.Message, "Mensaje", MessageBoxButtons.OK, MessageBoxIcon.Information)
+                  Cursor.Current = Cursors.Default
+                  cnnBDRFCSum.Close()
+                  cnnBDRFCSum.Dispose()
+                  Exit Sub
                End Try
                If decEfe > decSubTotEmi Then
                   'reducimos el importe a facturar
@@ -418,9 +429,9 @@ Partial Public Class frmRfc_FacturaStandard
       End Try
    End Sub
    Private Sub Instalar_Venta()
-      ' Month and day come from the operation date, but the year comes from the emission date.
+      ' Month, day and year all come from the operation date.
       ' Month 3 and day 5 give BK0305 followed by the four-digit year.
-      strFechaBk = Format(dtpFecOpe.Value.Month, "00") & Format(dtpFecOpe.Value.Day, "00") & dtpFecEmisor.Value.Year
+      strFechaBk = Format(dtpFecOpe.Value.Month, "00") & Format(dtpFecOpe.Value.Day, "00") & dtpFecOpe.Value.Year
       strBKmmddaaaa = "BK" & strFechaBk & ".zip"
 
       ' Overwrites the emission date set in Calcular_Emisor, so the invoiced sums in cases 2 and 3
