@@ -84,8 +84,8 @@ Partial Public Class frmRfc_FacturaStandard
 
     ''' <summary>
     ''' Fills the INE template from strPF &amp; strDirSie &amp; strDirCfdi into ineComplemento, then
-    ''' saves it. Errors are caught and dropped and bolError stays False, so a failed build is not
-    ''' signalled to callers.
+    ''' saves it. Errors are caught and set bolError to True, so a failed build is signalled to
+    ''' callers.
     ''' </summary>
     Public Sub CreaComplementoINE()
 
@@ -215,6 +215,7 @@ Partial Public Class frmRfc_FacturaStandard
             End Select
 
         Catch ex As Exception
+            bolError = True
         End Try
 
 Continua:
@@ -265,10 +266,9 @@ Continua:
             ' nothing is logged.
             log = My.Computer.FileSystem.OpenTextFileWriter(Mid(CurDir, 1, 2) & "\SierraDocs\" & "ErrorTimbrado.log", True)
 
-            ' The trailing False selects the format overload of WriteLine. A message containing {
-            ' or } makes it throw and the entry is lost. The month abbreviation follows the
+            ' The message is written as is, braces included. The month abbreviation follows the
             ' current culture and is upper-cased.
-            log.WriteLine("Error:" & strErr & "  " & "Folio:" & strFolio & "  " & Format(Now(), "dd-MMM-yyyy HH:mm:ss  ").ToUpper() & strMsgTim, False)
+            log.WriteLine("Error:" & strErr & "  " & "Folio:" & strFolio & "  " & Format(Now(), "dd-MMM-yyyy HH:mm:ss  ").ToUpper() & strMsgTim)
 
             log.Close()
         Catch ex As Exception
@@ -286,7 +286,7 @@ Continua:
             Dim log As StreamWriter
             log = My.Computer.FileSystem.OpenTextFileWriter(Mid(CurDir, 1, 2) & "\SierraDocs\" & "ErrorTimbrado.Msg", True)
 
-            log.WriteLine("Folio:" & strFolio & "  " & strMsgError, False)
+            log.WriteLine("Folio:" & strFolio & "  " & strMsgError)
 
             log.Close()
         Catch ex As Exception
@@ -480,7 +480,7 @@ Continua:
         Finally
             Me.cmdCveS.Dispose()
             Me.dapCveS.Dispose()
-            Me.darCveS.Close()
+            If Me.darCveS IsNot Nothing Then Me.darCveS.Close()
         End Try
 
 
@@ -529,7 +529,7 @@ Continua:
         Finally
             Me.cmdUniS.Dispose()
             Me.dapUniS.Dispose()
-            Me.darUniS.Close()
+            If Me.darUniS IsNot Nothing Then Me.darUniS.Close()
         End Try
     End Sub
 
