@@ -17,8 +17,10 @@ Partial Public Class frmRfc_FacturaStandard
         '###Registra Transacciones de strOrder1
 
         FileOpen(1, strOrder1, OpenMode.Input)
+        Try
         intI = 0
         decPropX = 0
+        decProX = 0
         decDscX = 0
         Do While Not EOF(1)
             intI = intI + 1
@@ -115,7 +117,9 @@ Partial Public Class frmRfc_FacturaStandard
         Loop
 
         mdecDsc = decDscX
-        FileClose(1)
+        Finally
+            FileClose(1)
+        End Try
     End Sub
 
     ''' <summary>
@@ -292,9 +296,9 @@ Partial Public Class frmRfc_FacturaStandard
         dblB10 = dblP1 * (40 ^ 0) + dblP2 * (40 ^ 1) + dblP3 * (40 ^ 2) + dblP4 * (40 ^ 3)
         strB10 = dblB10
         Try
-            ' Pads to six digits, "42" becoming "000042"; a result longer than six makes the pad
-            ' count negative and yields "000000".
-            strB10 = StrDup(6 - Len(strB10), "0") + strB10
+            ' Pads to six digits, "42" becoming "000042"; a result longer than six is kept
+            ' unpadded.
+            strB10 = StrDup(Max(0, 6 - Len(strB10)), "0") + strB10
         Catch ex As Exception
             strB10 = "000000"
         End Try
@@ -356,9 +360,9 @@ Partial Public Class frmRfc_FacturaStandard
         Finally
             ' Runs even after an early failure, so it also executes when the command or reader was
             ' never created.
-            cmdConceptos.Dispose()
+            If cmdConceptos IsNot Nothing Then cmdConceptos.Dispose()
             dapConceptos.Dispose()
-            Me.darConceptos.Close()
+            If Me.darConceptos IsNot Nothing Then Me.darConceptos.Close()
             cnnBDRFC.Close()
             cnnBDRFC.Dispose()
 
@@ -611,9 +615,9 @@ Partial Public Class frmRfc_FacturaStandard
         Catch ex As Exception
             '###No se realiza ningun proceso si falla
         Finally
-            cmdDatos.Dispose()
+            If cmdDatos IsNot Nothing Then cmdDatos.Dispose()
             dapDatos.Dispose()
-            Me.DarDatos.Close()
+            If Me.DarDatos IsNot Nothing Then Me.DarDatos.Close()
         End Try
 
     End Sub
