@@ -208,7 +208,7 @@ Partial Public Class frmRfc_FacturaStandard
             Try
                 datFecTem = cmdSum.ExecuteScalar
                 mFecNotCreGlo = datFecTem.Date.ToShortDateString
-                strFecFacGlo = Format$(datFecTem, "yyyyMMdd HH:mm:ss").ToString
+                strFecNotCreGlo = Format$(datFecTem, "yyyyMMdd HH:mm:ss").ToString
             Catch ex As Exception
                 mFecNotCreGlo = ""
             End Try
@@ -224,7 +224,7 @@ Partial Public Class frmRfc_FacturaStandard
             Try
                 mNumNotCreGlo = cmdSum.ExecuteScalar.ToString
             Catch ex As Exception
-                mFecNotCreGlo = ""
+                mNumNotCreGlo = ""
             End Try
         Else
             strFecNotCreGlo = Format$(Now, "yyyyMMdd HH:mm:ss").ToString
