@@ -103,7 +103,7 @@ Partial Public Class frmRfc_FacturaStandard
                         decExt = 0
                         decTotBas = 0
                         decTotIeps = 0
-                        decTotIva = 0
+                        decSumIva = 0
                         decTotDsc = 0
                         decBas = 0
                         decUnit = 0
@@ -148,7 +148,8 @@ Partial Public Class frmRfc_FacturaStandard
                                 decBas = reg("pdvcdx_subcalc")
                                 ' Brings the discount back to its pre-tax amount using VAT plus
                                 ' IEPS: 116 with 16% VAT and no IEPS gives 100.
-                                decDsc += reg("pdvcdx_dsccalc") / (1 + ((decPorcIva + decTabIeps) / 100))
+                                Dim decDscReg As Decimal = reg("pdvcdx_dsccalc") / (1 + ((decPorcIva + decTabIeps) / 100))
+                                decDsc += decDscReg
                                 ' Valores permitidos
                                 Dim valor0 As Double = 0
                                 Dim valor8 As Double = 8
@@ -198,7 +199,7 @@ Partial Public Class frmRfc_FacturaStandard
                                 decSumIva += dblIva
                                 decTotIeps += dblIeps
                                 decTotBas += decBas
-                                decTotDsc += decDsc
+                                decTotDsc += decDscReg
 
                                 Select Case decPorcIva
                                     Case 0
@@ -209,7 +210,7 @@ Partial Public Class frmRfc_FacturaStandard
                                         decBas16 += decBas
                                 End Select
 
-                                decExt = decExt + decBas + decDsc
+                                decExt = decExt + decBas + decDscReg
                                 decUnit += decBas
 
                             Next
@@ -282,7 +283,7 @@ Partial Public Class frmRfc_FacturaStandard
                         Else 'con iva
                             decUnit = decExt
                         End If
-                        If mMulTkt = "0" Then
+                        If mMulTkt = "0" AndAlso modSinIva <> "1" Then
                             mdecDsc += decDsc
                         End If
 
@@ -309,9 +310,13 @@ Partial Public Class frmRfc_FacturaStandard
                 End If
             End If
         Catch ex As Exception
+            Logger.Show(ex.Message, "Mensaje", MessageBoxButtons.OK, MessageBoxIcon.Information)
+            Me.ImprimirToolStripButton.Enabled = False
+            Me.GuardarToolStripButton1.Enabled = False
+            Cursor.Current = Cursors.Default
+            Exit Sub
         End Try
-        ' This also runs when the calculation above threw; the labels then show whatever had been
-        ' accumulated.
+        ' This runs only when the calculation above completed.
         txtDsc.Text = Format(mdecDsc, "#,##0.00").ToString()
 
         decTotTot = (decTotSub - decTotDsc) + decTotIva
@@ -436,9 +441,9 @@ Partial Public Class frmRfc_FacturaStandard
                     Logger.Show(ex.Message, "Mensaje", MessageBoxButtons.OK, MessageBoxIcon.Information)
             End Select
         Finally
-            cmdEve.Dispose()
+            If cmdEve IsNot Nothing Then cmdEve.Dispose()
             dapEve.Dispose()
-            darEve.Close()
+            If darEve IsNot Nothing Then darEve.Close()
             cnnBDRFCEve.Close()
             cnnBDRFCEve.Dispose()
         End Try
@@ -456,6 +461,7 @@ Partial Public Class frmRfc_FacturaStandard
         ' The seven connections are opened only when Leer_Order found the folio, and all of them
         ' use the same database.
         If bolExisteFolio = True Then
+            Try
             cnnBDRFC.ConnectionString = modstrcnnBDRFC + ";Connect Timeout=5"
             cnnBDRFC.Open()
             cnnBDCta.ConnectionString = modstrcnnBDRFC + ";Connect Timeout=5"
@@ -490,6 +496,7 @@ Partial Public Class frmRfc_FacturaStandard
             Leer_Pro()
             Registrar_Cuenta()
             Registrar_Transacciones()
+            Finally
             cnnBDRFC.Close()
             cnnBDRFC.Dispose()
             cnnBDCta.Close()
@@ -504,6 +511,7 @@ Partial Public Class frmRfc_FacturaStandard
             cnnBDPro.Dispose()
             cnnBDMpa.Close()
             cnnBDMpa.Dispose()
+            End Try
         End If
     End Sub
 
