@@ -219,9 +219,9 @@ Partial Public Class frmRfc_FacturaStandard
 
         Finally
 
-            cmdFacPdv.Dispose()
+            If cmdFacPdv IsNot Nothing Then cmdFacPdv.Dispose()
             dapFacPdv.Dispose()
-            darFacPdv.Close()
+            If darFacPdv IsNot Nothing Then darFacPdv.Close()
             cnnBDFacPdv.Close()
             cnnBDFacPdv.Dispose()
 
@@ -283,9 +283,9 @@ Partial Public Class frmRfc_FacturaStandard
 
         Finally
 
-            cmdClientes.Dispose()
+            If cmdClientes IsNot Nothing Then cmdClientes.Dispose()
             dapClientes.Dispose()
-            darClientes.Close()
+            If darClientes IsNot Nothing Then darClientes.Close()
             cnnBDRFCcli.Close()
             cnnBDRFCcli.Dispose()
 
