@@ -115,7 +115,7 @@ Partial Public Class frmRfc_FacturaStandard
                 xmlWrt.WriteAttributeString("CondicionesDePago", "CONTADO")
             End If
             ' The header Descuento is written only when mdecDsc is positive here. The later patch
-            ' for index 0 changes its value and expects the attribute to exist.
+            ' for index 0 changes its value and adds the attribute when it is missing.
             If mdecDsc > 0 Then
                 mdecDsc = Math.Round(mdecDsc, 4)
                 xmlWrt.WriteAttributeString("Descuento", mdecDsc.ToString("##0.00"))
@@ -129,6 +129,18 @@ Partial Public Class frmRfc_FacturaStandard
             lblTotal.Text = Format(decTotTot, "#,##0.00").ToString
             If mBolNotaDeCredito = True Then
                 '''' el orden de  3 cadenas es importante que se respete
+                If mbol5000 = True Then
+                    If mBolGlobalByPayments = False OrElse (Not mGlobalMaxVariableName = "dec93" AndAlso mGlobal93PPD) Then
+                        strMesX = Format(modFecha.Value.Month, "00")
+                        strAnoX = modFecha.Value.Year.ToString
+                        xmlWrt.WriteStartElement(strPfx, "InformacionGlobal", strNspc)
+                        xmlWrt.WriteAttributeString("Periodicidad", "01")
+                        xmlWrt.WriteAttributeString("Meses", strMesX)
+                        xmlWrt.WriteAttributeString("Año", strAnoX)
+                        xmlWrt.WriteEndElement()
+                        bolGlobal = True
+                    End If
+                End If
                 xmlWrt.WriteStartElement(strPfx, "CfdiRelacionados", strNspc)
                 xmlWrt.WriteAttributeString("TipoRelacion", Mid(cmbTipRel.SelectedItem, 1, 2))
                 If mbol5000 = True Then
@@ -177,9 +189,8 @@ Partial Public Class frmRfc_FacturaStandard
                         End If
                         If mCliNom = "PUBLICO EN GENERAL" AndAlso bolGlobal = False Then
                             strMesX = Format(modFecha.Value.Month, "00")
-                            ' The month comes from modFecha but the year comes from the system
-                            ' clock.
-                            strAnoX = Now.Year.ToString
+                            ' The month and the year both come from modFecha.
+                            strAnoX = modFecha.Value.Year.ToString
                             xmlWrt.WriteStartElement(strPfx, "InformacionGlobal", strNspc)
                             xmlWrt.WriteAttributeString("Periodicidad", "01")
                             xmlWrt.WriteAttributeString("Meses", strMesX)
@@ -595,7 +606,11 @@ Partial Public Class frmRfc_FacturaStandard
                         If Mid(mVecRfc, 31, 1) = "1" Then
                             decDsc = 0
                         Else
-                            decDsc = davCardex.Item(grdCardex.CurrentRowIndex).Item("aDescuento")
+                            Try
+                                decDsc = davCardex.Item(grdCardex.CurrentRowIndex).Item("aDescuento")
+                            Catch ex As Exception
+                                decDsc = 0
+                            End Try
                         End If
                     End If
                 Else
@@ -820,14 +835,15 @@ Partial Public Class frmRfc_FacturaStandard
                         End If
 
                         ' With IVA included the whole stored extension is the 16% base. When
-                        ' positions 47 and 53 of mVecRfc are both "1", decBase16 is not assigned
-                        ' for this row and keeps whatever value it already held.
+                        ' positions 47 and 53 of mVecRfc are both "1", decBase16 takes the row's
+                        ' stored 16% base.
                         If modIvaIncluido = "1" Then
                             decBase16 = decExt
                         Else
                             If Mid(mVecRfc, 47, 1) = "1" Then
                                 If Mid(mVecRfc, 53, 1) = "1" Then
                                     ''decSubTotX esta calculado arriba
+                                    decBase16 = decBas16
                                 Else
                                     decBase16 = decExt
                                 End If
@@ -925,12 +941,12 @@ Partial Public Class frmRfc_FacturaStandard
 
                         ' Reached only with mbol5000 set, since the other case of the enclosing
                         ' condition is excluded here, so file number 1 (Tickets.csv) is open. Each
-                        ' record is the key, then the 16%, 8% and 0% base strings joined with no
-                        ' separator, then the summed IVA.
+                        ' record is the key, then the 16%, 8% and 0% base strings, then the summed
+                        ' IVA, separated by commas.
                         If (mMulTkt = "1" And mUseBdPdvVentas = True) Then
                         Else
                             Try
-                                Print(1, strClave & "," & strImp16 & strImp8 & strImp0 & "," & CDec(decIva8g + decIva16g))
+                                Print(1, strClave & "," & strImp16 & "," & strImp8 & "," & strImp0 & "," & CDec(decIva8g + decIva16g))
                                 PrintLine(1)
                             Catch ex As Exception
                                 Select Case mMet
@@ -1194,7 +1210,11 @@ Partial Public Class frmRfc_FacturaStandard
                 Catch ex As Exception
 
                 End Try
-                PrintLine(2)
+                Try
+                    PrintLine(2)
+                Catch ex As Exception
+
+                End Try
 
                 ' decIvaTotX becomes the invoice IVA for index 0 in the stored-bases path.
                 decSubTotX = decSubTotX + decBase16 + decBase8 + decBase0
@@ -1467,16 +1487,16 @@ Partial Public Class frmRfc_FacturaStandard
                         decSubTot = Math.Round(decAp, 2, MidpointRounding.AwayFromZero)
                         ' Total is rebuilt from the same rounded pieces as SubTotal, Descuento and
                         ' TotalImpuestosTrasladados, so SubTotal − Descuento +
-                        ' TotalImpuestosTrasladados equals Total to the cent. For example importes
+                        ' TotalImpuestosTrasladados − ISR retention equals Total to the cent. For example importes
                         ' 200.0049, discounts 10.005 and 16% IVA 30.3992 give 200.00 − 10.01 +
                         ' 30.40 = 220.39. This replaces the totals worked out just above.
-                        decTotal = (Math.Round(decAp, 2, MidpointRounding.AwayFromZero) - Math.Round(decAq, 2, MidpointRounding.AwayFromZero)) + Math.Round(decAn, 2, MidpointRounding.AwayFromZero) + Math.Round(decAm, 2, MidpointRounding.AwayFromZero) + Math.Round(decSumIeps, 2, MidpointRounding.AwayFromZero)
+                        decTotal = (Math.Round(decAp, 2, MidpointRounding.AwayFromZero) - Math.Round(decAq, 2, MidpointRounding.AwayFromZero)) + Math.Round(decAn, 2, MidpointRounding.AwayFromZero) + Math.Round(decAm, 2, MidpointRounding.AwayFromZero) + Math.Round(decSumIeps, 2, MidpointRounding.AwayFromZero) - Math.Round(mTotIsrRet, 2, MidpointRounding.AwayFromZero)
                     End If
                     If mdecDsc > 0 Then
-                        ' The header has a Descuento attribute only if mdecDsc was positive when
-                        ' the header was written.
+                        ' The header Descuento is set here, and added if the header was written
+                        ' without it.
                         attColl = CFDICompleto.GetElementsByTagName("Comprobante", "http://www.sat.gob.mx/cfd/4")(0).Attributes
-                        attColl("Descuento").Value = mdecDsc.ToString("##0.00")
+                        CType(CFDICompleto.GetElementsByTagName("Comprobante", "http://www.sat.gob.mx/cfd/4")(0), XmlElement).SetAttribute("Descuento", mdecDsc.ToString("##0.00"))
                     End If
                     attColl = CFDICompleto.GetElementsByTagName("Comprobante", "http://www.sat.gob.mx/cfd/4")(0).Attributes
                     attColl("SubTotal").Value = decSubTot.ToString("##0.00")
@@ -1498,6 +1518,18 @@ Partial Public Class frmRfc_FacturaStandard
 
         Catch ex As Exception
             ' Errors anywhere end in a message box only; the caller gets no exception.
+            Try
+                FileClose(2)
+                If mbol5000 = True Then
+                    FileClose(1)
+                End If
+            Catch ex2 As Exception
+            End Try
+            Try
+                cnnBDCveSat.Close()
+                cnnBDUniSat.Close()
+            Catch ex2 As Exception
+            End Try
             Logger.Show(ex.Message, "Mensaje", MessageBoxButtons.OK, MessageBoxIcon.Information)
         End Try
     End Sub
