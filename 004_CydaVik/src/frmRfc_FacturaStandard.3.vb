@@ -410,7 +410,7 @@ Partial Public Class frmRfc_FacturaStandard
             AltaDeClientesToolStripMenuItem.Enabled = True
             mcAltaConcepto.Enabled = True
         Else
-            AltaDeConceptosToolStripMenuItem.Enabled = False
+            AltaDeClientesToolStripMenuItem.Enabled = False
             mcAltaConcepto.Enabled = False
         End If
 
@@ -471,9 +471,11 @@ Partial Public Class frmRfc_FacturaStandard
         Catch ex As Exception
         End Try
 
-        ' The final mInstLoc is whatever strLinea holds here: the untrimmed line from the
-        ' StreamReader, or the earlier value if that read failed.
-        mInstLoc = strLinea
+        ' The final mInstLoc is the untrimmed line from the StreamReader when it is not empty;
+        ' otherwise the value set above stays.
+        If strLinea <> "" Then
+            mInstLoc = strLinea
+        End If
 
         strAnoOri = modAno
 
