@@ -235,7 +235,7 @@ Partial Public Class frmRfc_FacturaStandard
                 dasPdv = New DataSet
                 dapPdv.Fill(dasPdv, "tabPdv")
                 datPdv = dasPdv.Tables("tabPdv")
-                ' The view stays in davPdv. If the query fails, the exception is swallowed and
+                ' The view stays in davPdv. If the query fails, the error is shown and
                 ' davPdv is left unchanged.
                 If Not (dasPdv Is Nothing) Then
                     davPdv = New DataView
@@ -243,7 +243,7 @@ Partial Public Class frmRfc_FacturaStandard
                 End If
 
             Catch ex As Exception
-
+                Logger.Show(ex.Message.ToString, "Error", MessageBoxButtons.OK, MessageBoxIcon.Error)
             End Try
 
         Finally
@@ -365,6 +365,7 @@ Partial Public Class frmRfc_FacturaStandard
             cmdCxc.ExecuteNonQuery()
 
         Catch ex As Exception
+            Logger.Show(ex.Message.ToString, "Error", MessageBoxButtons.OK, MessageBoxIcon.Error)
         Finally
             cmdCxc.Dispose()
             dapCxc.Dispose()
