@@ -455,11 +455,11 @@ END;"
                         End Try
                     End If
                 End If
+                If intErr = 0 Then
+                    Logger.Show("Todos los registro son válidos", "Autorizado a facturar...", MessageBoxButtons.OK, MessageBoxIcon.Information)
+                End If
             End If
             Cursor.Current = Cursors.Default
-        End If
-        If intErr = 0 Then
-            Logger.Show("Todos los registro son válidos", "Autorizado a facturar...", MessageBoxButtons.OK, MessageBoxIcon.Information)
         End If
     End Sub
 
