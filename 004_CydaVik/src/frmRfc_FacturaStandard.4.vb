@@ -97,6 +97,14 @@ Partial Public Class frmRfc_FacturaStandard
                                 txtFacCxc.Focus()
                                 Exit Sub
                             End If
+                        Else
+                            If mMet = 0 Then
+                                Beep()
+                            End If
+                            Logger.Show("No existe el documento relacionado para este cliente.", "No autorizado...", MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
+                            ErrorProv.SetError(txtFacCxc, "No existe el documento relacionado para este cliente.")
+                            txtFacCxc.Focus()
+                            Exit Sub
                         End If
                     End If
                 Else
