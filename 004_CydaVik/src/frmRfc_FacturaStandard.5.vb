@@ -94,7 +94,7 @@ Partial Public Class frmRfc_FacturaStandard
         Finally
             cmdFolioF.Dispose()
             dapFolioF.Dispose()
-            darFolioF.Close()
+            If darFolioF IsNot Nothing Then darFolioF.Close()
         End Try
 
     End Sub
@@ -137,7 +137,7 @@ Partial Public Class frmRfc_FacturaStandard
         Finally
             cmdPag.Dispose()
             dapPag.Dispose()
-            DarPag.Close()
+            If DarPag IsNot Nothing Then DarPag.Close()
         End Try
     End Sub
 
@@ -237,6 +237,8 @@ Partial Public Class frmRfc_FacturaStandard
     ''' </summary>
     Private Sub Rango_Fecha()
         Try
+            dtpFecha.MinDate = DateTimePicker.MinimumDateTime
+            dtpFecha.MaxDate = DateTimePicker.MaximumDateTime
             dtpFecha.MinDate = New Date(CInt(modAno), 1, 1)
             dtpFecha.MaxDate = New Date(CInt(modAno), 12, 31)
             If modAno = Today.Year Then
