@@ -249,7 +249,7 @@ Partial Public Class frmRfc_FacturaStandard
                             cnnBDRFC.Open()
                             ' These four sums cover the selected day. The first two take tickets
                             ' of that same day; the last two take rows marked aSfg = 1.
-                            strSum = "SELECT SUM(aSubtotal) FROM vwRfcFacturas WHERE aFecha = " & PreparaStr(strFechaG) & " AND aFecTkt = " & PreparaStr(strFechaG) & " AND aTip = " & PreparaStr("F")
+                            strSum = "SELECT SUM(aSubtotal) FROM vwRfcFacturas WHERE aFecha = " & PreparaStr(strFechaG) & " AND aFecTkt = " & PreparaStr(strFechaG) & " AND aTipo = " & PreparaStr("F")
                             cmdSum = New SqlCommand(strSum, cnnBDRFC)
                             Try
                                 ' SUM over no matching rows returns NULL, which arrives as DBNull
@@ -260,7 +260,7 @@ Partial Public Class frmRfc_FacturaStandard
                                 decSubF = 0
                                 bolFallaSum = True
                             End Try
-                            strSum = "SELECT SUM(aIva) FROM vwRfcFacturas WHERE aFecha = " & PreparaStr(strFechaG) & " AND aFecTkt = " & PreparaStr(strFechaG) & " AND aTip = " & PreparaStr("F")
+                            strSum = "SELECT SUM(aIva) FROM vwRfcFacturas WHERE aFecha = " & PreparaStr(strFechaG) & " AND aFecTkt = " & PreparaStr(strFechaG) & " AND aTipo = " & PreparaStr("F")
                             cmdSum = New SqlCommand(strSum, cnnBDRFC)
                             Try
                                 objSum = cmdSum.ExecuteScalar
@@ -576,7 +576,6 @@ Partial Public Class frmRfc_FacturaStandard
                                     Else
                                         decUnit = decExt
                                     End If
-                                    decUnit = decExt
                                 End If
 
                                 ' Only tickets with a positive amount add to the discount total.
