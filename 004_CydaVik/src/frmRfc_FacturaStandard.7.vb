@@ -305,6 +305,7 @@ Partial Public Class frmRfc_FacturaStandard
                 mTotIsrRet = (Format((decUnit * moddecIsrResico) / 100, "#00.00"))
                 decTotal = ((decUnit + decIva) - mTotIsrRet)
             Else
+                decIva = ((decUnit * modDecPorIva) / 100)
                 mTotIsrRet = ((decUnit * moddecIsrResico) / 100)
                 decTotal = ((decUnit + decIva) - mTotIsrRet)
             End If
@@ -367,6 +368,7 @@ Partial Public Class frmRfc_FacturaStandard
                             Else
                                 ' When IVA is not included it is added on top of the price, e.g.
                                 ' 100 at 16% gives a total of 116.
+                                decUnit = decUnitResico
                                 decIva = decUnit * (decPorcIva / 100)
                                 decTotal = decUnit + decIva
                             End If
