@@ -243,6 +243,7 @@ Partial Public Class frmRfc_FacturaStandard
                                 ' The last row in the view is removed as the offending one. A
                                 ' failed delete is ignored.
                                 davCardex.Delete(davCardex.Count - 1)
+                                Calcula_total()
                             Catch ex As Exception
 
                             End Try
