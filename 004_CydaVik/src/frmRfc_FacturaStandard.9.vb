@@ -636,11 +636,13 @@ Partial Public Class frmRfc_FacturaStandard
                         End Try
                     End If
                 Next
+            Catch ex As Exception
+                Logger.Show(ex.Message.ToString, "Mensaje", MessageBoxButtons.OK, MessageBoxIcon.Information)
+            Finally
                 cnnBDRFCfolio.Close()
                 cnnBDRFCfolio.Dispose()
                 cnnBDRFC.Close()
                 cnnBDRFC.Dispose()
-            Catch ex As Exception
 
             End Try
 
@@ -674,8 +676,8 @@ Partial Public Class frmRfc_FacturaStandard
                             End Using
                         End Using
                     End Using
-                    ' The index is keyed on column 0 only, the ticket number. The lookup below
-                    ' therefore ignores the location.
+                    ' The index is keyed on column 0 only, the ticket number. A hit is checked
+                    ' below against the location.
                     idx = BuildIndex(tktDt, 0) ' Key = column 0
                 End If
                 cnnBDRFC.ConnectionString = modstrcnnBDRFC & ";Connect Timeout=5"
@@ -694,9 +696,14 @@ Partial Public Class frmRfc_FacturaStandard
                         intLoc = 0
                     End Try
                     ' The key is the ticket number as text. A ticket found in the index is treated
-                    ' as already linked and is not written again.
+                    ' as already linked, and not written again, only if it is linked at this location.
                     If idx IsNot Nothing AndAlso idx.TryGetValue(CStr(intTkt), rw) Then
-                        bolExisteFac = True
+                        cmd = New SqlCommand("SELECT COUNT(*) FROM RfcTkt INNER JOIN RfcFacturas ON RfcTkt.RfcTkt_Fac = RfcFacturas.RfcFacturas_Factura WHERE RfcTkt.RfcTkt_Tkt = @Tkt AND RfcTkt.RfcTkt_Loc = @Loc", cnnBDRFC)
+                        Using cmd
+                            cmd.Parameters.AddWithValue("@Tkt", intTkt)
+                            cmd.Parameters.AddWithValue("@Loc", intLoc)
+                            bolExisteFac = CInt(cmd.ExecuteScalar()) > 0
+                        End Using
                     Else
                         bolExisteFac = False
                     End If
