@@ -129,18 +129,24 @@ Partial Public Class frmRfc_FacturasDetalle
             Try
                 ' decTot slots: 1 subtotal, 2 IVA, 3 total, 4 tip, 5 IepNet, 6 RetIva. Slot 6 is
                 ' also copied to mdecIshFac and shown in lblIsh.
-                decTot(1) = datCdx.Compute("SUM(aSubtotal)", strFiltro)
-                decTot(2) = datCdx.Compute("SUM(aIva)", strFiltro)
-                decTot(5) = datCdx.Compute("SUM(aIepNet)", strFiltro)
-                decTot(3) = datCdx.Compute("SUM(aTotal)", strFiltro)
-                decTot(4) = datCdx.Compute("SUM(aPropina)", strFiltro)
-                decTot(6) = datCdx.Compute("SUM(aRetIva)", strFiltro)
+                decTot(1) = SumaFiltro("SUM(aSubtotal)")
+                decTot(2) = SumaFiltro("SUM(aIva)")
+                decTot(5) = SumaFiltro("SUM(aIepNet)")
+                decTot(3) = SumaFiltro("SUM(aTotal)")
+                decTot(4) = SumaFiltro("SUM(aPropina)")
+                decTot(6) = SumaFiltro("SUM(aRetIva)")
                 mdecIshFac = decTot(6)
             Catch datError
             End Try
         End If
 
     End Sub
+
+    Private Function SumaFiltro(ByVal strExpr As String) As Object
+        Dim objSuma As Object = datCdx.Compute(strExpr, strFiltro)
+        If IsDBNull(objSuma) Then Return 0D
+        Return objSuma
+    End Function
 
     Private Sub Exhibe_Totales()
         lblRegistros.Text = Format(intJ, "###0").ToString
@@ -427,7 +433,7 @@ Partial Public Class frmRfc_FacturasDetalle
 
             Catch dty As Exception
                 datFecha2 = Today
-            Finally : dtpFechaFin.Text = datFecha2.ToShortDateString
+            Finally : dtpFechaFin.MaxDate = DateTimePicker.MaximumDateTime : dtpFechaFin.Text = datFecha2.ToShortDateString
             End Try
 
             ' MinDate and MaxDate are set before Text so each assigned value falls inside the
@@ -491,9 +497,9 @@ Partial Public Class frmRfc_FacturasDetalle
         Catch dts As Exception
             MessageBox.Show(dts.Message.ToString)
         Finally
-            cmdConceptos.Dispose()
+            If cmdConceptos IsNot Nothing Then cmdConceptos.Dispose()
             dapConceptos.Dispose()
-            darConceptos.Close()
+            If darConceptos IsNot Nothing Then darConceptos.Close()
             cnnBDRFC.Close()
             cnnBDRFC.Dispose()
         End Try
@@ -641,6 +647,7 @@ Partial Public Class frmRfc_FacturasDetalle
         lblIeps.Text = ""
         lblTotal.Text = ""
         lblPropina.Text = ""
+        lblIsh.Text = ""
     End Sub
 
     Private Sub ConsultarEventosToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ConsultarEventosToolStripMenuItem.Click
