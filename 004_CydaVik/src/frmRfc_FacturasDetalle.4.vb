@@ -201,7 +201,7 @@ Partial Public Class frmRfc_FacturasDetalle
                 frmP.Dispose()
 
             Catch ex As Exception
-
+                MessageBox.Show(ex.Message.ToString)
             End Try
 
         Else
@@ -407,7 +407,7 @@ Partial Public Class frmRfc_FacturasDetalle
                 frmF.Dispose()
 
             Catch err As Exception
-
+                MessageBox.Show(err.Message.ToString)
             End Try
 
             Inicializar_campos()
@@ -436,8 +436,8 @@ Public Class SelectableColumn : Inherits DataGridTextBoxColumn
 
     Protected Overloads Overrides Sub Paint(ByVal g As Graphics, ByVal bounds As Rectangle, ByVal source As CurrencyManager, ByVal rowNum As Integer, ByVal backBrush As Brush, ByVal foreBrush As Brush, ByVal alignToRight As Boolean)
         If ((Not Me._selectedIndexes Is Nothing) AndAlso Me._selectedIndexes.Contains(rowNum)) Then
-            backBrush = New SolidBrush(Color.Blue)
-            foreBrush = New SolidBrush(Color.White)
+            backBrush = Brushes.Blue
+            foreBrush = Brushes.White
 
         End If
         MyBase.Paint(g, bounds, source, rowNum, backBrush, foreBrush, alignToRight)
@@ -464,8 +464,8 @@ Public Class SelectableColumn2 : Inherits DataGridTextBoxColumn
 
     Protected Overloads Overrides Sub Paint(ByVal g As Graphics, ByVal bounds As Rectangle, ByVal source As CurrencyManager, ByVal rowNum As Integer, ByVal backBrush As Brush, ByVal foreBrush As Brush, ByVal alignToRight As Boolean)
         If ((Not Me._selectedIndexes Is Nothing) AndAlso Me._selectedIndexes.Contains(rowNum)) Then
-            backBrush = New SolidBrush(Color.DarkBlue)
-            foreBrush = New SolidBrush(Color.White)
+            backBrush = Brushes.DarkBlue
+            foreBrush = Brushes.White
 
         End If
         MyBase.Paint(g, bounds, source, rowNum, backBrush, foreBrush, alignToRight)
