@@ -295,7 +295,12 @@ Public Class frmRfc_FacturasDetalleHon
 
         '------------------------------
         'Aplicar filtro al grid
-        davCdx.RowFilter = strFiltro
+        Try
+            davCdx.RowFilter = strFiltro
+        Catch ex As Exception
+            davCdx.RowFilter = modStrFiltro
+            Exit Sub
+        End Try
 
         modStrFiltro = strFiltro
 
@@ -499,6 +504,7 @@ Public Class frmRfc_FacturasDetalleHon
             Finally
                 ' This runs whether or not MAX succeeded, so the end picker shows the upper limit
                 ' before the ranges are applied.
+                dtpFechaFin.MaxDate = DateTimePicker.MaximumDateTime
                 dtpFechaFin.Text = datFecha2.ToShortDateString
             End Try
 
@@ -514,7 +520,7 @@ Public Class frmRfc_FacturasDetalleHon
 
         Catch ex As Exception
         Finally
-            cmdRfc.Dispose()
+            If cmdRfc IsNot Nothing Then cmdRfc.Dispose()
             cnnBDRFCFec.Close()
             cnnBDRFCFec.Dispose()
         End Try
