@@ -266,9 +266,9 @@ Partial Public Class frmRfc_FacturasReimprime
         Catch ex As Exception
             MessageBox.Show(ex.Message.ToString())
         Finally
-            cmdFacturas.Dispose()
+            If cmdFacturas IsNot Nothing Then cmdFacturas.Dispose()
             dapFacturas.Dispose()
-            darFacturas.Close()
+            If darFacturas IsNot Nothing Then darFacturas.Close()
             cnnBDRFC.Close()
             cnnBDRFC.Dispose()
         End Try
@@ -424,9 +424,9 @@ Partial Public Class frmRfc_FacturasReimprime
         Catch ex As Exception
             MessageBox.Show(ex.Message.ToString())
         Finally
-            cmdClientes.Dispose()
+            If cmdClientes IsNot Nothing Then cmdClientes.Dispose()
             dapClientes.Dispose()
-            darClientes.Close()
+            If darClientes IsNot Nothing Then darClientes.Close()
             cnnBDRFCrfc.Close()
             cnnBDRFCrfc.Dispose()
         End Try
@@ -462,7 +462,7 @@ Partial Public Class frmRfc_FacturasReimprime
                     Catch ex As Exception
                         mCliEdo = ""
                     End Try
-                    lblCiudad.Text = darCiudades.GetString(1).Trim() & ", " & darCiudades.GetString(2).Trim()
+                    lblCiudad.Text = mCliCiu & ", " & mCliEdo
                     Try
                         mCliPai = darCiudades.GetString(3).Trim()
                     Catch ex As Exception
@@ -476,7 +476,7 @@ Partial Public Class frmRfc_FacturasReimprime
         Finally
             cmdCiudades.Dispose()
             dapCiudades.Dispose()
-            darCiudades.Close()
+            If darCiudades IsNot Nothing Then darCiudades.Close()
             cnnBDRFCciudad.Close()
             cnnBDRFCciudad.Dispose()
         End Try
