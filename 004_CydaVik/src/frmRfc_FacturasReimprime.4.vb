@@ -63,6 +63,9 @@ Partial Public Class frmRfc_FacturasReimprime
         If modTipoSistema = "3" Then
             decTotal = decSubtotal + decIva + decTotRetIva
         End If
+        If modPropIncl = "1" Then
+            decTotal = decTotal + decProp
+        End If
         lblRetIsr.Text = Format(mTotIsrRet, "#,##0.00").ToString
         lblRetIva.Text = Format(mTotIvaRet, "#,##0.00").ToString
         lblSubtotal.Text = Format(decSubtotal, "#,##0.00").ToString
@@ -257,7 +260,7 @@ Partial Public Class frmRfc_FacturasReimprime
                 grdInf.CurrentRowIndex = intI
                 PBar1.PerformStep()
                 ' A failure anywhere in a row, including inside Alta_Registro, skips that row
-                ' without notice. The loop goes on and the file is still closed.
+                ' and shows the error. The loop goes on and the file is still closed.
                 Try
                     '''''''''''''''''''''''''''''''''''''''''
                     'PREPARA campos y los envía al archivo
@@ -373,7 +376,7 @@ Partial Public Class frmRfc_FacturasReimprime
                     'ENVÍA A ARCHIVO TXT EL REGISTRO ACTUAL
                     Call Alta_Registro()
                 Catch ex As System.Exception
-
+                    MessageBox.Show(ex.Message.ToString, "Error", MessageBoxButtons.OK, MessageBoxIcon.Error)
                 End Try
             Next intI
             FileClose(1)
