@@ -314,7 +314,7 @@ Partial Public Class frmRfc_FacturasReimprime
             Try
                 dr2 = dasFactura.Tables("tblFactura").Rows(intI)
 
-                decTca = CDec(dr1("aTca"))
+                decTca = CDec(dr2("aTca"))
                 If decTca < 1 Then decTca = 1
 
                 dr2("aUnitario") = dr2("aUnitario") / decTca
