@@ -110,7 +110,7 @@ Partial Public Class frmRfc_FacturasReimprime
             'Cerrando la conexión a la BD
             cmdCveS.Dispose()
             dapCveS.Dispose()
-            darCveS.Close()
+            If Not darCveS Is Nothing Then darCveS.Close()
         End Try
     End Sub
 
@@ -152,7 +152,7 @@ Partial Public Class frmRfc_FacturasReimprime
             'Cerrando la conexión a la BD
             cmdUniS.Dispose()
             dapUniS.Dispose()
-            darUniS.Close()
+            If Not darUniS Is Nothing Then darUniS.Close()
         End Try
     End Sub
 
