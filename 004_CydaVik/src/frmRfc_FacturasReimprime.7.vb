@@ -157,6 +157,7 @@ Partial Public Class frmRfc_FacturasReimprime
             cnnBDCveSat.Open()
             cnnBDUniSat.ConnectionString = modstrcnnBDRFC
             cnnBDUniSat.Open()
+            Try
             ' 5000 Cuando no se imprime clave interna ni cantidad de producto
             Select Case mbol5000
                 Case False
@@ -212,7 +213,7 @@ Partial Public Class frmRfc_FacturasReimprime
                         Catch ex As Exception
                             decIva = 0
                         End Try
-                        davFactura(intJ)("aTasaOCuota") = "Tasa/Cuota:  " & Format(decPiv / 100, "0.000000").ToString
+                        davFactura(intJ)("aTasaOCuota") = "Tasa/Cuota:  " & Format(decPiv, "0.000000").ToString
                         davFactura(intJ)("aImporte") = "Importe:  " & Format(decIva, "##0.00").ToString
                         davFactura(intJ)("aIsrTasaCuota") = 0
                         davFactura(intJ)("aIvaTasaCuota") = 0
@@ -409,7 +410,7 @@ Partial Public Class frmRfc_FacturasReimprime
                             End Try
                             modDecIva = modDecIva + decIva
                             If intJ < davFactura.Count Then
-                                davFactura(intJ)("aTasaOCuota") = Format(decPiv / 100, "0.000000").ToString
+                                davFactura(intJ)("aTasaOCuota") = Format(decPiv, "0.000000").ToString
                             End If
                             If intJ < davFactura.Count Then
                                 davFactura(intJ)("aImporte") = Format(decIva, "##0.00").ToString
@@ -430,7 +431,8 @@ Partial Public Class frmRfc_FacturasReimprime
                             ' The rate is scaled for the grouped rows. For example, 0.16 becomes
                             ' 16.
                             decTasa = decPiv * 100
-                            If intJ < davFactura.Count Then
+                            decIeps = 0
+                            If intJ < davFactura.Count AndAlso intO = 0 Then
                                 decIeps = davFactura(intJ)("aIepsNet")
                             End If
                             ' On a continuation row the product fields are blanked, so only the
@@ -501,6 +503,13 @@ Partial Public Class frmRfc_FacturasReimprime
                         Loop
                     Loop
             End Select
+            Catch exCnn As Exception
+                cnnBDCveSat.Close()
+                cnnBDCveSat.Dispose()
+                cnnBDUniSat.Close()
+                cnnBDUniSat.Dispose()
+                Throw
+            End Try
             'Llena datos
 Salir2:
             cnnBDCveSat.Close()
