@@ -149,9 +149,12 @@ Partial Public Class frmRfc_FacturasReimprime
                         Loop Until strDir = ""
                     End If
                 Catch ex As Exception
+                    FileClose(1)
+                    Cursor.Current = Cursors.Default
+                    MessageBox.Show(ex.Message.ToString)
+                    Exit Sub
                 End Try
-                ' This is outside the Try, so file 1 is closed even when reading the text files
-                ' throws.
+                ' When reading the text files throws, file 1 is closed in the Catch above.
                 FileClose(1)
 
                 Cursor.Current = Cursors.Default
