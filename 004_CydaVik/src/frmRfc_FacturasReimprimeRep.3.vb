@@ -224,7 +224,11 @@ Partial Public Class frmRfc_FacturasReimprimeRep
                                 Loop Until strDir = ""
                             End If
                         Catch ex As Exception
-
+                            FileClose(2)
+                            FileClose(1)
+                            Cursor.Current = Cursors.Default
+                            MessageBox.Show(ex.Message.ToString)
+                            Exit Sub
                         End Try
                         FileClose(1)
                         Cursor.Current = Cursors.Default
@@ -417,10 +421,8 @@ Partial Public Class frmRfc_FacturasReimprimeRep
             Leer_Factura()
             If strMon = "1" Then
                 Exhibe_Dolares()
-                ' A zero decIva becomes 1 before conversion. With decTca 20 it ends as 0.05, while
-                ' 160 becomes 8.
-                If decIva = 0 Then decIva = 1
-                decIva = decIva / decTca
+                ' A zero decIva stays zero. With decTca 20, 160 becomes 8.
+                If decIva <> 0 Then decIva = decIva / decTca
                 decPropina = decPropina / decTca
             Else
                 Exhibe_Pesos()
