@@ -376,6 +376,7 @@ Partial Public Class frmRfc_FacturasReimprimeRep
                         ' the form-level fields above.
                         Alta_Registro()
                     Catch ex As Exception
+                        MessageBox.Show(ex.Message.ToString, "Error", MessageBoxButtons.OK, MessageBoxIcon.Error)
                     End Try
                 Catch ex As Exception
                 End Try
