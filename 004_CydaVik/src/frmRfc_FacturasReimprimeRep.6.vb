@@ -345,7 +345,7 @@ Partial Public Class frmRfc_FacturasReimprimeRep
 
                 dr2 = dasFactura.Tables("tblFactura").Rows(intI)
 
-                decTca = CDec(dr1.Item("aTca"))
+                decTca = CDec(dr2.Item("aTca"))
                 ' The same rule applies: a rate below 1 leaves the amounts unchanged.
                 If decTca < 1 Then : decTca = 1 : End If
 
