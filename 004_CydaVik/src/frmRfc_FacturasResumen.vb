@@ -34,7 +34,9 @@ Public Class frmRfc_FacturasResumen
         '   Logotipo del cliente.
         Try
             ' Replaces the logo loaded from file above; if it fails, the earlier image stays.
+            Dim imgAnterior As System.Drawing.Image = Me.PicLogo.Image
             Me.PicLogo.Image = objLogoSierra.clase_picLogo1c
+            If imgAnterior IsNot Nothing AndAlso imgAnterior IsNot Me.PicLogo.Image Then imgAnterior.Dispose()
         Catch ex As Exception
         End Try
         '   Icono del cliente.
@@ -199,21 +201,22 @@ Public Class frmRfc_FacturasResumen
         strFilCiudad = "(aCiudad LIKE '*" & EscapaLike(Replace(txtCiudad.Text, "'", "''")) & "*')"
 
         '   Preparar los importes inicial y final.
-        If Len(txtImpIni.Text) = 0 Then
+        Dim decImp As Decimal
+        If Len(txtImpIni.Text) = 0 OrElse Not Decimal.TryParse(txtImpIni.Text, decImp) Then
             strImpIni = "0"
         Else
-            strImpIni = txtImpIni.Text
+            strImpIni = decImp.ToString(System.Globalization.CultureInfo.InvariantCulture)
         End If
 
-        If Len(txtImpFin.Text) = 0 Then
+        If Len(txtImpFin.Text) = 0 OrElse Not Decimal.TryParse(txtImpFin.Text, decImp) Then
             strImpFin = StrDup(12, "9")
         Else
-            strImpFin = txtImpFin.Text
+            strImpFin = decImp.ToString(System.Globalization.CultureInfo.InvariantCulture)
         End If
 
-        ' The lower bound is checked against the subtotal but the upper bound against the total.
+        ' Both bounds are checked against the total.
         ' An empty upper box becomes twelve nines, the most txtImpFin's MaxLength of 12 allows.
-        strFilTotal = "(aSubtotal >= " & PreparaStr(strImpIni) & " AND aTotal <= " & PreparaStr(strImpFin) & ")"
+        strFilTotal = "(aTotal >= " & strImpIni & " AND aTotal <= " & strImpFin & ")"
 
         ' Definir el filtro de datos y aplicarlo al dataview.
         If Len(txtRfc.Text) = "0" Then
