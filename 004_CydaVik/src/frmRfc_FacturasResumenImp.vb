@@ -387,7 +387,7 @@ Public Class frmRfc_FacturasResumenImp
                 strFiltro = strFiltro & " AND " & strFilStatus
             End If
         End If
-        If Not cmbForPag.SelectedIndex = 0 Then
+        If Not cmbForPag.SelectedIndex = 0 AndAlso Len(strFilMetPag) > 0 Then
             strFiltro = strFiltro & " AND " & strFilMetPag
         End If
         If Not cmbCc.SelectedIndex = 2 Then
@@ -713,7 +713,7 @@ Public Class frmRfc_FacturasResumenImp
         Catch ex As Exception
 
         Finally
-            cmdRfc.Dispose()
+            If cmdRfc IsNot Nothing Then cmdRfc.Dispose()
             cnnBDRFCFec.Close()
             cnnBDRFCFec.Dispose()
         End Try
@@ -796,6 +796,7 @@ Public Class frmRfc_FacturasResumenImp
         fbd.SelectedPath = carpeta
         fbd.ShowNewFolderButton = False
         fbd.Description = "Xml"
+        If BGWFacturas.IsBusy Then Exit Sub
         If fbd.ShowDialog() = Windows.Forms.DialogResult.OK Then
             Me.pathXml = fbd.SelectedPath
             dtFact = New DataTable
@@ -836,7 +837,7 @@ Public Class frmRfc_FacturasResumenImp
                 fileFolios.Add(item)
             Next
 
-            ToolStripProgressBar1.Minimum = 1
+            ToolStripProgressBar1.Minimum = 0
             ' One step per invoice row read from the database.
             ToolStripProgressBar1.Maximum = dtFact.Rows.Count
 
@@ -905,6 +906,9 @@ Public Class frmRfc_FacturasResumenImp
 
     Private Sub BGWFacturas_RunWorkerCompleted(ByVal sender As Object, ByVal e As System.ComponentModel.RunWorkerCompletedEventArgs) Handles BGWFacturas.RunWorkerCompleted
         Me.ToolStripProgressBar1.Value = Me.dtFact.Rows.Count
+        If e.Error IsNot Nothing Then
+            MsgBox("El proceso se interrumpió: " & e.Error.Message)
+        End If
         MsgBox("Se registraron " & countXmlReg & " documentos de facturas.")
         If lstXmlNotFound.Count > 0 Then
             Dim folios As String = String.Join(", ", lstXmlNotFound.ToArray())
@@ -969,7 +973,7 @@ Public Class frmRfc_FacturasResumenImp
             mdecSubFac = Nothing
         End Try
         Try
-            mdecIvaFac = datCdx.Compute("SUM(Iva)", strFiltro)
+            mdecIvaFac = CDec(datCdx.Compute("SUM(Iva16)", strFiltro)) + CDec(datCdx.Compute("SUM(Iva8)", strFiltro))
         Catch ex As Exception
             mdecIvaFac = Nothing
         End Try
