@@ -177,14 +177,9 @@ Public Class frmRfc_FacturasResumenUUID
         Exhibe_grid()
 
         ' Adds each row's discount back into Neto, so the grid and the subtotal show the amount
-        ' before discount. A row where the addition fails keeps its loaded value. This runs only
-        ' here, on the data loaded just above.
-        For intI = 0 To davCdx.Count - 1
-            Try
-                davCdx(intI).Item("Neto") = davCdx(intI).Item("Neto") + davCdx(intI).Item("Descuento")
-            Catch ex As Exception
-            End Try
-        Next intI
+        ' before discount. A row where the addition fails keeps its loaded value. The same
+        ' addition runs after each reload from the database.
+        Suma_Descuento()
 
         Procesa_grid()
 
@@ -414,9 +409,9 @@ Public Class frmRfc_FacturasResumenUUID
         ' blank start, zero-total rows are hidden.
         Select Case chkVoid.Checked
             Case True
-                strFilTotal = "((Total >= " & PreparaStr(strImpIni) & " AND NOT Rfc = 'NO TIMBRADA') OR Rfc = 'CANCELADA')"
+                strFilTotal = "((Total >= " & PreparaStr(strImpIni) & " AND Total <= " & PreparaStr(strImpFin) & " AND NOT Rfc = 'NO TIMBRADA') OR Rfc = 'CANCELADA')"
             Case False
-                strFilTotal = "(Total > " & PreparaStr(strImpIni) & " )"
+                strFilTotal = "(Total > " & PreparaStr(strImpIni) & " AND Total <= " & PreparaStr(strImpFin) & " )"
         End Select
 
         strFiltro = ""
@@ -429,6 +424,7 @@ Public Class frmRfc_FacturasResumenUUID
         If strFilStatus <> "" Then
             If Len(strFilStatus) > 0 Then strFiltro = strFiltro & " AND " & strFilStatus
         End If
+        If cmbForPag.SelectedIndex <> 0 Then strFilMetPag = "(FormaPago LIKE " & PreparaStr(Strings.Left(cmbForPag.Text, 2) & "*") & ")"
         If cmbForPag.SelectedIndex <> 0 Then strFiltro = strFiltro & " AND " & strFilMetPag
         If cmbCc.SelectedIndex <> 2 Then strFiltro = strFiltro & " AND " & strFilConCre
         ' These guards are needed because PreparaStr returns a bare NULL for blank text, and a
@@ -648,6 +644,15 @@ Public Class frmRfc_FacturasResumenUUID
         Next intI
     End Sub
 
+    Private Sub Suma_Descuento()
+        For intI = 0 To davCdx.Count - 1
+            Try
+                davCdx(intI).Item("Neto") = davCdx(intI).Item("Neto") + davCdx(intI).Item("Descuento")
+            Catch ex As Exception
+            End Try
+        Next intI
+    End Sub
+
     Private Sub Localizar_Factura()
 
         Try
@@ -730,7 +735,7 @@ Public Class frmRfc_FacturasResumenUUID
         Catch ex As Exception
 
         Finally
-            cmdRfc.Dispose()
+            If cmdRfc IsNot Nothing Then cmdRfc.Dispose()
             cnnBDRFCFec.Close()
             cnnBDRFCFec.Dispose()
 
@@ -785,6 +790,8 @@ Public Class frmRfc_FacturasResumenUUID
     End Sub
 
     Public Sub ReadXmlFromFolder()
+
+        If BGWFacturas.IsBusy Then Exit Sub
 
         ' Defining Common Variables
         Dim folder As String = Mid(CurDir, 1, 2) & "\SierraDocs\FE\Ventas\Cfd\" & DateTime.Now.Year.ToString
@@ -938,6 +945,10 @@ Public Class frmRfc_FacturasResumenUUID
         ' Filled to the end even when some invoices were skipped or the run ended early.
         ToolStripProgressBar1.Value = dtFact.Rows.Count
 
+        If e.Error IsNot Nothing Then
+            MsgBox("El proceso terminó antes de revisar todas las facturas: " & e.Error.Message)
+        End If
+
         MsgBox("Se registraron " & countXmlReg & " documentos de facturas.")
 
         If lstXmlNotFound.Count > 0 Then
@@ -948,7 +959,9 @@ Public Class frmRfc_FacturasResumenUUID
 
         ' Reloads from the database so the stored payment data shows, then reapplies the current
         ' filter.
+        Dim datAnt As DataTable = datCdx
         Exhibe_grid()
+        If datCdx IsNot datAnt Then Suma_Descuento()
         Procesa_grid()
 
         frmCalculando.Hide()
@@ -1061,22 +1074,24 @@ Public Class frmRfc_FacturasResumenUUID
                 mMsg = mMsg & " - " & cmbForPag.SelectedItem
             End If
 
-            For intI = 0 To davCdx.Count - 1
+            Dim drvRep(davCdx.Count - 1) As DataRowView
+            davCdx.CopyTo(drvRep, 0)
+            For Each drv As DataRowView In drvRep
                 ' Cancelled rows print with the name CANCELADA and zero amounts. The change is
                 ' made to the loaded rows in memory, not to the database.
-                If davCdx(intI).Item("Rfc") = "CANCELADA" Then
+                If drv.Item("Rfc") = "CANCELADA" Then
                     Try
-                        davCdx(intI).Item("Nombre") = "CANCELADA"
-                        davCdx(intI).Item("Neto") = 0
-                        davCdx(intI).Item("Iva8") = 0
-                        davCdx(intI).Item("Ieps8") = 0
-                        davCdx(intI).Item("Total") = 0
-                        davCdx(intI).Item("Descuento") = 0
+                        drv.Item("Nombre") = "CANCELADA"
+                        drv.Item("Neto") = 0
+                        drv.Item("Iva8") = 0
+                        drv.Item("Ieps8") = 0
+                        drv.Item("Total") = 0
+                        drv.Item("Descuento") = 0
                     Catch ex As Exception
                     End Try
                 End If
 
-            Next intI
+            Next drv
 
             modDataView = davCdx
             ' Both are set before the report form opens.
@@ -1097,7 +1112,9 @@ Public Class frmRfc_FacturasResumenUUID
         ' Resets the fields and reloads from the database, which also replaces the rows changed
         ' for printing.
         Inicializar_campos()
+        Dim datAnt As DataTable = datCdx
         Exhibe_grid()
+        If datCdx IsNot datAnt Then Suma_Descuento()
         Procesa_grid()
 
     End Sub
