@@ -1204,8 +1204,8 @@ Partial Public Class frmRfc_ImpReportes
     End Sub
     ''' <summary>
     ''' Exports the loaded invoice to PDF in the folder chosen by mRe, and copies it to the
-    ''' branch-office folder when mBolCedisRfc or mBolRemoteRfc is set. Every failure in export or
-    ''' copy is swallowed, so callers go on whether or not the file was written.
+    ''' branch-office folder when mBolCedisRfc or mBolRemoteRfc is set. A failed copy is ignored;
+    ''' a failure in the export is shown, and the callers go on.
     ''' </summary>
     Private Sub Crear_Pdf()
         Try
@@ -1323,7 +1323,7 @@ Partial Public Class frmRfc_ImpReportes
             End If
 
         Catch ex As Exception
-
+            Logger.Show(ex.Message.ToString, "Mensaje", MessageBoxButtons.OK, MessageBoxIcon.Information)
         End Try
 
 
