@@ -316,6 +316,7 @@ Public Class frmRfc_ManAltSuc
 
                 strDatos = strCdx
                 Actualiza_datos()
+                If bolError Then Exit Try
 
                 strTipo = "M"
                 strActividad = "Modificación sucursal Web  " & txtClave.Text.Trim & "  " & txtDes.Text.Trim & "  " & txtUrl.Text.Trim
@@ -344,6 +345,7 @@ Public Class frmRfc_ManAltSuc
 
                 strDatos = strCdx
                 Actualiza_datos()
+                If bolError Then Exit Try
 
                 strTipo = "A"
                 strActividad = "Alta sucursal Web  " & txtClave.Text.Trim & "  " & txtDes.Text.Trim & "  " & txtUrl.Text.Trim
@@ -415,10 +417,12 @@ Public Class frmRfc_ManAltSuc
 
     ''' <summary>
     ''' Runs strDatos with the parameters PreparaStr collected, so the statement text and parDatos
-    ''' must be built together right before this call. Errors are shown here and not passed on, so
-    ''' callers still go on to their logging and refresh steps.
+    ''' must be built together right before this call. Errors are shown here and not passed on;
+    ''' bolError tells callers whether the statement failed.
     ''' </summary>
     Private Sub Actualiza_datos()
+
+        bolError = False
 
         Try
 
@@ -432,6 +436,7 @@ Public Class frmRfc_ManAltSuc
 
         Catch er As Exception
             MessageBox.Show("Error al actualizar datos:" & Err.Number & " " & Err.Description, "Error", MessageBoxButtons.OK, MessageBoxIcon.Error)
+            bolError = True
         Finally
             ' Cleared even when the statement fails, so the next statement numbers its parameters
             ' from @p0 again.
