@@ -655,6 +655,7 @@ Public Class frmRfc_ManAltaFolios
             ' The statement runs through strDatos in Actualiza_datos.
             strDatos = strFol
             Call Actualiza_datos()
+            If bolError Then Exit Sub
             '------
             '------ Registra seguridad
             '-------------------
@@ -678,6 +679,7 @@ Public Class frmRfc_ManAltaFolios
             dapCompras.UpdateCommand = New SqlCommand(strFol, cnnBDRfc)
             strDatos = strFol
             Call Actualiza_datos()
+            If bolError Then Exit Sub
             '------
             '------ Registra seguridad
             '-------------------
@@ -703,6 +705,7 @@ Public Class frmRfc_ManAltaFolios
             dapFol.DeleteCommand = New SqlCommand(strFol, cnnBDRfc)
             strDatos = strFol
             Call Actualiza_datos()
+            If bolError Then Exit Sub
             '------
             '------ Registra seguridad
             '-------------------
@@ -732,6 +735,7 @@ Public Class frmRfc_ManAltaFolios
 
     Private Sub Actualiza_datos()
 
+        bolError = False
         Try
             ' This is set on every call because the Dispose in Finally clears the connection
             ' string, and the same object is opened again next time.
@@ -740,9 +744,10 @@ Public Class frmRfc_ManAltaFolios
             cmdDatos = New SqlCommand(strDatos, cnnBDRfc)
             cmdDatos.ExecuteNonQuery()
         Catch ex As Exception
-            ' The error is only shown, not passed on. Callers go on to log the change and beep
-            ' whether or not the statement ran.
+            ' The error is shown and flagged in bolError. Callers skip logging the change and the
+            ' beep when the statement did not run.
             MessageBox.Show("Error al actualizar datos:" & Err.Number & " " & Err.Description, "Error", MessageBoxButtons.OK, MessageBoxIcon.Error)
+            bolError = True
         Finally
             cmdDatos.Dispose()
             cnnBDRfc.Close()
@@ -835,7 +840,7 @@ Public Class frmRfc_ManAltaFolios
         Finally
             cmdFol.Dispose()
             dapFol.Dispose()
-            darFol.Close()
+            If darFol IsNot Nothing Then darFol.Close()
             cnnBDRfcFol.Close()
             cnnBDRfcFol.Dispose()
         End Try
@@ -1055,7 +1060,7 @@ Public Class frmRfc_ManAltaFolios
         Finally
             cmdFol.Dispose()
             dapFol.Dispose()
-            darFol.Close()
+            If darFol IsNot Nothing Then darFol.Close()
             cnnBDRfcFol.Close()
             cnnBDRfcFol.Dispose()
         End Try
