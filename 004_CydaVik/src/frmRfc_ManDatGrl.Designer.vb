@@ -660,7 +660,7 @@ Partial Class frmRfc_ManDatGrl
         '
         'txtCiuE
         '
-        Me.txtCiuE.ContextMenu = Me.cmnuCiu
+        Me.txtCiuE.ContextMenu = Nothing
         Me.txtCiuE.ContextMenuStrip = Me.cmnuCiuE
         Me.txtCiuE.Location = New System.Drawing.Point(64, 56)
         Me.txtCiuE.MaxLength = 3
