@@ -199,11 +199,14 @@ Public Class frmRfc_ManDatGrl
     End Sub
 
     ''' <summary>
-    ''' Labels take the shared lookup results. On an unknown key they keep the previous city.
+    ''' Labels take the shared lookup results. On an unknown key they are cleared.
     ''' </summary>
     Private Sub Exhibe_Ciudad()
 
         modCveCiu = Me.txtCiu.Text.Trim
+        modCiu = ""
+        modEdo = ""
+        modPai = ""
 
         Call Leer_Ciudad()
 
@@ -266,6 +269,7 @@ Public Class frmRfc_ManDatGrl
                     Beep()
                     MessageBox.Show("La longitud es mayor de 100 caracteres.", "No autorizado...", MessageBoxButtons.OK, MessageBoxIcon.Information)
                     lblSel.Text = ""
+                    stmRuta.Close()
                     Exit Sub
                 End If
                 ' Validar_PasswordDeSelloDig reads lblSel again and sets mFeRutSel itself.
@@ -303,13 +307,19 @@ Public Class frmRfc_ManDatGrl
     End Function
 
     ''' <summary>
-    ''' lblCad must hold yyyy-MM-dd. CInt fails on any other text. A certificate that expires today
+    ''' lblCad must hold yyyy-MM-dd. Any other text counts as not valid. A certificate that expires today
     ''' still counts as valid, because the check is a strict less-than.
     ''' </summary>
     Private Function Validar_Caducidad() As Boolean
 
         lblCad.Text = lblCad.Text.Trim
-        datFecCad = DateSerial(CInt(Mid$(lblCad.Text, 1, 4)), CInt(Mid$(lblCad.Text, 6, 2)), CInt(Mid$(lblCad.Text, 9, 3)))
+        Try
+            datFecCad = DateSerial(CInt(Mid$(lblCad.Text, 1, 4)), CInt(Mid$(lblCad.Text, 6, 2)), CInt(Mid$(lblCad.Text, 9, 3)))
+        Catch ex As Exception
+            Beep()
+            ErrorProv.SetError(Me.lblCad, "Certificado Vencido")
+            Return False
+        End Try
         If datFecCad < Today.Date Then
             Beep()
             ErrorProv.SetError(Me.lblCad, "Certificado Vencido")
@@ -336,6 +346,7 @@ Public Class frmRfc_ManDatGrl
                     Beep()
                     MessageBox.Show("La longitud es mayor de 100 caracteres.", "No autorizado...", MessageBoxButtons.OK, MessageBoxIcon.Information)
                     lblCer.Text = ""
+                    stmRuta.Close()
                     Exit Sub
                 End If
                 stmRuta.Close()
@@ -374,7 +385,13 @@ Public Class frmRfc_ManDatGrl
             ErrorProv.SetError(Me.lblCer, "")
             Dim cerX As Security.Cryptography.X509Certificates.X509Certificate
 
-            cerX = Security.Cryptography.X509Certificates.X509Certificate.CreateFromCertFile(lblCer.Text.Trim)
+            Try
+                cerX = Security.Cryptography.X509Certificates.X509Certificate.CreateFromCertFile(lblCer.Text.Trim)
+            Catch ex As Exception
+                Beep()
+                ErrorProv.SetError(Me.lblCer, ex.Message)
+                Exit Sub
+            End Try
             Dim strSerie As String
             Dim strTempSer As String
             Dim strAux1 As String
@@ -818,7 +835,7 @@ Public Class frmRfc_ManDatGrl
             ' Release object references.
             cmdPrm.Dispose()
             dapPrm.Dispose()
-            darPrm.Close()
+            If darPrm IsNot Nothing Then darPrm.Close()
             cnnBDRfc.Close()
             cnnBDRfc.Dispose()
         End Try
@@ -846,6 +863,7 @@ Public Class frmRfc_ManDatGrl
 
         Catch ex As Exception
             MessageBox.Show("Error al actualizar datos:" & Err.Number & " " & Err.Description, "Error", MessageBoxButtons.OK, MessageBoxIcon.Error)
+            bolError = True
         Finally
             cmdDatos.Dispose()
             cnnBDRfc.Close()
@@ -855,6 +873,7 @@ Public Class frmRfc_ManDatGrl
 
     Private Sub Grabar_parametros()
 
+        bolError = False
         Try
 
             modDom = Me.txtDom.Text.Trim
@@ -989,8 +1008,8 @@ Public Class frmRfc_ManDatGrl
             dapPrm.UpdateCommand = New SqlClient.SqlCommand(strPrm, _
                                                             cnnBDRfc)
             strDatos = strPrm
-            ' A failed update is reported inside Actualiza_datos, so execution still reaches the
-            ' beep and the caller still closes the form.
+            ' A failed update is reported inside Actualiza_datos and marked in bolError, so
+            ' execution still reaches the beep but the caller keeps the form open.
             Call Actualiza_datos()
 
             Beep()
@@ -998,6 +1017,7 @@ Public Class frmRfc_ManDatGrl
         Catch ex As Exception
             MessageBox.Show(ex.Message.ToString(), "Status", _
                 MessageBoxButtons.OK, MessageBoxIcon.Error)
+            bolError = True
         Finally
             dapPrm.Dispose()
         End Try
@@ -1118,7 +1138,7 @@ Public Class frmRfc_ManDatGrl
             ' Release object references.
             cmdCiudades.Dispose()
             dapCiudades.Dispose()
-            darCiudades.Close()
+            If darCiudades IsNot Nothing Then darCiudades.Close()
 
             cnnBDRfcCiu.Close()
             cnnBDRfcCiu.Dispose()
@@ -1443,19 +1463,22 @@ Public Class frmRfc_ManDatGrl
 
 
             Call Grabar_parametros()
+            If bolError = True Then
+                Exit Sub
+            End If
             strMsg = ""
             strTipo = "M"
             ' strMsg is always empty here, so the activity text is the fixed phrase, cut to 200
             ' characters.
             strActividad = "Modificación parámetros" & strMsg
             strActividad = Mid$(strActividad, 1, 200).Trim
-            ' Reached even when the database update failed, because Grabar_parametros does not
-            ' rethrow.
+            ' Reached only when Grabar_parametros reports no error through bolError.
             Call Registra_seguridad()
             Me.Close()
 
         Catch ex As Exception
-
+            MessageBox.Show(ex.Message.ToString(), "Status", _
+                MessageBoxButtons.OK, MessageBoxIcon.Error)
         End Try
 
     End Sub
