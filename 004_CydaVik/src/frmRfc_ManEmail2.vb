@@ -181,6 +181,7 @@ Public Class frmRfc_ManEmail2
     Private Sub Leer_Cli()
         Try
             strEmail = ""
+            strEmail2 = ""
             cnnBDRfcCli.ConnectionString = modstrcnnBDRFC
             cnnBDRfcCli.Open()
             strCli = "SELECT * FROM RfcClientes WHERE RfcClientes_ClaveRfc = @ClaveRfc"
@@ -213,7 +214,7 @@ Public Class frmRfc_ManEmail2
             cmdCli.Dispose()
             dapCli.Dispose()
             If darCli IsNot Nothing Then
-                darCli.Close()
+                If darCli IsNot Nothing Then darCli.Close()
             End If
             cnnBDRfcCli.Close()
             cnnBDRfcCli.Dispose()
