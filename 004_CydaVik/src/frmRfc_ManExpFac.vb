@@ -430,6 +430,7 @@ Public Class frmRfc_ManExpFac
             ' File number 1 stays open until FileClose below. Asignar_Movimiento also writes to
             ' it, so it must only run inside this span.
             FileOpen(1, strArch, OpenMode.Output) 'Abre el archivo
+            Try
 
             Try
                 ' Header line: "P", the selected day as ddMMyyyy, then PF, or NC for credit notes.
@@ -998,7 +999,10 @@ Public Class frmRfc_ManExpFac
 
             PrintLine(1)
 
-            FileClose(1)
+            Finally
+                FileClose(1)
+                cnnBDCdx.Close()
+            End Try
             Try
                 grdRfc.UnSelect(grdRfc.CurrentRowIndex)
                 grdRfc.CurrentRowIndex = 0
@@ -1396,7 +1400,7 @@ Public Class frmRfc_ManExpFac
         Finally
             cmdParametros.Dispose()
             dapParametros.Dispose()
-            darParametros.Close()
+            If darParametros IsNot Nothing Then darParametros.Close()
             cnnBDRfc.Close()
             cnnBDRfc.Dispose()
         End Try
@@ -1437,7 +1441,7 @@ Public Class frmRfc_ManExpFac
         Finally
             cmdIva.Dispose()
             dapIva.Dispose()
-            darIva.Close()
+            If darIva IsNot Nothing Then darIva.Close()
             cnnBDIva.Close()
             cnnBDIva.Dispose()
         End Try
@@ -1482,7 +1486,7 @@ Public Class frmRfc_ManExpFac
         Finally
             cmdCta.Dispose()
             dapCta.Dispose()
-            darCta.Close()
+            If darCta IsNot Nothing Then darCta.Close()
         End Try
     End Sub
 
