@@ -174,6 +174,7 @@ Public Class frmRfc_MantCierreAnual
         pbar1.PerformStep()
         Copiar_BaseDatos()
         If bolCierreAnual = False Then
+            Adjuntar_BD()
             Exit Sub
         End If
         pbar1.PerformStep()
@@ -181,6 +182,11 @@ Public Class frmRfc_MantCierreAnual
         ' files.
         Asignar_conexion()
         Adjuntar_BD()
+        If bolCierreAnual = False Then
+            strConecBD = strConecBDant
+            Adjuntar_BD()
+            Exit Sub
+        End If
         pbar1.PerformStep()
         ' Each system owns four characters of strVectorAnos, starting at 4 * (modSistema - 1) + 1;
         ' for example, modSistema = 3 overwrites characters 9 to 12 with the new year.
@@ -355,6 +361,7 @@ Public Class frmRfc_MantCierreAnual
             '
         Catch ex As Exception
             MessageBox.Show("Error al adjuntar la Base de Datos: " & Chr(13) & ex.Message.ToString, strSistema, MessageBoxButtons.OK, MessageBoxIcon.Error)
+            bolCierreAnual = False
         Finally
             cmdDatos.Dispose()
         End Try
