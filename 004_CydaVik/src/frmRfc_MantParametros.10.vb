@@ -209,10 +209,12 @@ Partial Public Class frmRfc_MantParametros
 
         iContaAvance = 0
 
-        Me.PBar1.BringToFront()
-        Me.PBar1.Value = iContaAvance
-        Me.PBar1.Visible = True
-        Me.PBar1.Maximum = Cxc.Rows.Count
+        Me.Invoke(Sub()
+                      Me.PBar1.BringToFront()
+                      Me.PBar1.Value = iContaAvance
+                      Me.PBar1.Visible = True
+                      Me.PBar1.Maximum = Cxc.Rows.Count
+                  End Sub)
 
         For Each row As DataRow In Cxc.Rows
 
@@ -370,6 +372,9 @@ Partial Public Class frmRfc_MantParametros
     Private Sub BGWCxcDox_RunWorkerCompleted(sender As Object, e As System.ComponentModel.RunWorkerCompletedEventArgs) Handles BGWCxcDox.RunWorkerCompleted
 
         frmCalculando.Hide()
+        If e.Error IsNot Nothing Then
+            MessageBox.Show(e.Error.Message, "Error", MessageBoxButtons.OK, MessageBoxIcon.Error)
+        End If
         PBar1.Visible = False
         PBar1.SendToBack()
 
@@ -594,6 +599,7 @@ Partial Public Class frmRfc_MantParametros
             End If
 
         Catch ex As Exception
+            MessageBox.Show(ex.Message, "Error", MessageBoxButtons.OK, MessageBoxIcon.Error)
         End Try
     End Sub
 
