@@ -680,7 +680,7 @@ Partial Public Class frmRfc_MantParametros
         mEmisor2 = txtEmisor2.Text.Trim()
 
         Try
-            mRfcPac = txtRfcPac.Text
+            mRfcPac = txtRfcPac.Text.Trim()
         Catch ex As Exception
             mRfcPac = ""
         End Try
