@@ -72,9 +72,9 @@ Partial Public Class frmRfc_MantParametros
         Catch exc As Exception
             MessageBox.Show(exc.Message.ToString())
         Finally
-            cmdConceptos.Dispose()
+            If cmdConceptos IsNot Nothing Then cmdConceptos.Dispose()
             dapConceptos.Dispose()
-            darConceptos.Close()
+            If darConceptos IsNot Nothing Then darConceptos.Close()
             cnnBDRFCconceptos.Close()
             cnnBDRFCconceptos.Dispose()
         End Try
