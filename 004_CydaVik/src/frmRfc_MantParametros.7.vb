@@ -39,9 +39,9 @@ Partial Public Class frmRfc_MantParametros
             bolExisteRegistro = False
         Finally
 
-            cmdFacturas.Dispose()
+            If cmdFacturas IsNot Nothing Then cmdFacturas.Dispose()
             dapFacturas.Dispose()
-            darFacturas.Close()
+            If darFacturas IsNot Nothing Then darFacturas.Close()
 
             cnnBDRFC.Close()
             cnnBDRFC.Dispose()
@@ -510,7 +510,7 @@ Partial Public Class frmRfc_MantParametros
 
         Try
 
-            ' If the query fails, bolExisteCli stays False and the key is treated as free.
+            ' If the query fails, bolExisteCli is set True and the key is not treated as free.
             bolExisteCli = False
             strCli = "SELECT * FROM RfcClientes WHERE RfcClientes_Cli = " & PreparaStr(strClave)
 
@@ -525,11 +525,12 @@ Partial Public Class frmRfc_MantParametros
             End If
 
         Catch ex As Exception
+            bolExisteCli = True
             MessageBox.Show(ex.Message.ToString)
         Finally
             cmdCli.Dispose()
             dapCli.Dispose()
-            darCli.Close()
+            If darCli IsNot Nothing Then darCli.Close()
         End Try
 
     End Sub
