@@ -38,7 +38,7 @@ Partial Public Class frmRfc_MantParametros
         Finally
             cmdClientes.Dispose()
             dapClientes.Dispose()
-            darClientes.Close()
+            If darClientes IsNot Nothing Then darClientes.Close()
             cnnBDRFCclientes.Close()
             cnnBDRFCclientes.Dispose()
         End Try
@@ -64,7 +64,7 @@ Partial Public Class frmRfc_MantParametros
             cmdCiu.Dispose()
             dapCiu.Dispose()
             ' The reader is closed here so the same connection can run the next lookup.
-            darCiu.Close()
+            If darCiu IsNot Nothing Then darCiu.Close()
         End Try
     End Sub
 
@@ -85,7 +85,7 @@ Partial Public Class frmRfc_MantParametros
         Finally
             cmdCon.Dispose()
             dapCon.Dispose()
-            darCon.Close()
+            If darCon IsNot Nothing Then darCon.Close()
         End Try
     End Sub
 
@@ -106,7 +106,7 @@ Partial Public Class frmRfc_MantParametros
         Finally
             cmdIva.Dispose()
             dapIva.Dispose()
-            darIva.Close()
+            If darIva IsNot Nothing Then darIva.Close()
         End Try
     End Sub
 
@@ -172,6 +172,7 @@ Partial Public Class frmRfc_MantParametros
                 davCiu = dasCiu.Tables("tblCiu").DefaultView
             End If
         Catch ex As Exception
+            davCiu = Nothing
             MessageBox.Show(ex.Message.ToString(), "Error", MessageBoxButtons.OK, MessageBoxIcon.Error)
         Finally
             dapCiu.Dispose()
@@ -278,13 +279,17 @@ Partial Public Class frmRfc_MantParametros
 
     Private Sub Adjuntar_BD()
 
+        bolError = False
         cnnBD.ConnectionString = strCnnBDm
         Try
             cnnBD.Open()
             cmdDatos.Connection = cnnBD
             cmdDatos.CommandText = strConecBD
             cmdDatos.ExecuteNonQuery()
+            bolError = True
         Catch ex As Exception
+            MessageBox.Show("Error al adjuntar la Base de Datos" & Chr(13) & ex.Message.ToString, strBDRfcXXX, MessageBoxButtons.OK, MessageBoxIcon.Error)
+            bolError = False
         Finally
             cmdDatos.Dispose()
         End Try
@@ -318,6 +323,7 @@ Partial Public Class frmRfc_MantParametros
     Private Sub Transferir_Ciudades()
 
         Leer_CiudadesXXX()
+        If davCiu Is Nothing Then Exit Sub
         ' intMax is set to the row count before Parametros_ProgressBar runs, and the loop then
         ' steps PBar1 once per row.
         intMax = davCiu.Count
