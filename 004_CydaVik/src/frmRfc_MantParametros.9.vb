@@ -379,7 +379,7 @@ Partial Public Class frmRfc_MantParametros
         Finally
             cmdBanSat.Dispose()
             dapBanSat.Dispose()
-            darBanSat.Close()
+            If darBanSat IsNot Nothing Then darBanSat.Close()
             cnnBDRfcSat.Close()
             cnnBDRfcSat.Dispose()
         End Try
@@ -562,10 +562,10 @@ Partial Public Class frmRfc_MantParametros
             End Try
 
 
+            strTipo = "M"
+            strActividad = "Se modifica número de cliente de " & txtCli1.Text & " a " & txtCli2.Text
+            Registra_seguridad()
         End If
-        strTipo = "M"
-        strActividad = "Se modifica número de cliente de " & txtCli1.Text & " a " & txtCli2.Text
-        Registra_seguridad()
 
         txtCli1.Text = ""
         txtCli2.Text = ""
@@ -605,7 +605,7 @@ Partial Public Class frmRfc_MantParametros
         Finally
             cmdClientes.Dispose()
             dapClientes.Dispose()
-            darClientes.Close()
+            If darClientes IsNot Nothing Then darClientes.Close()
             cnnBDRFCclientes.Close()
             cnnBDRFCclientes.Dispose()
         End Try
