@@ -182,7 +182,7 @@ Partial Class frmRfc_RecElePago : Inherits System.Windows.Forms.Form
         '
         Me.txtUuidFac.ContextMenuStrip = Me.cmnuCalcDls
         Me.txtUuidFac.Location = New System.Drawing.Point(302, 187)
-        Me.txtUuidFac.MaxLength = 12
+        Me.txtUuidFac.MaxLength = 36
         Me.txtUuidFac.Name = "txtUuidFac"
         Me.txtUuidFac.Size = New System.Drawing.Size(242, 20)
         Me.txtUuidFac.TabIndex = 188
