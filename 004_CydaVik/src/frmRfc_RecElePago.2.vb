@@ -55,7 +55,7 @@ Partial Public Class frmRfc_RecElePago
         Finally
             cmdCiu.Dispose()
             dapCiu.Dispose()
-            darCiu.Close()
+            If darCiu IsNot Nothing Then darCiu.Close()
             cnnBDRFCCiu.Close()
             cnnBDRFCCiu.Dispose()
         End Try
@@ -119,7 +119,7 @@ Partial Public Class frmRfc_RecElePago
         Finally
             cmdParametros.Dispose()
             dapParametros.Dispose()
-            darParametros.Close()
+            If darParametros IsNot Nothing Then darParametros.Close()
             cnnBDRFC.Close()
             cnnBDRFC.Dispose()
         End Try
@@ -148,7 +148,7 @@ Partial Public Class frmRfc_RecElePago
         Finally
             cmdFol.Dispose()
             dapFol.Dispose()
-            darFol.Close()
+            If darFol IsNot Nothing Then darFol.Close()
             cnnBDRFCFol.Close()
             cnnBDRFCFol.Dispose()
         End Try
@@ -348,6 +348,9 @@ Partial Public Class frmRfc_RecElePago
                 grdCdx.DataSource = davCdx
 
             Catch ex As Exception
+                If drwCdx IsNot Nothing Then
+                    drwCdx.CancelEdit()
+                End If
                 MessageBox.Show(ex.Message.ToString)
             End Try
         Else
