@@ -418,6 +418,7 @@ Partial Public Class frmRfc_RecElePago
             ' Fixed file name, so each run overwrites the previous unstamped file.
             CFDICompleto.Save(mPathCfdRe & "CFDINoTimbrado.xml")
         Catch ex As Exception
+            System.Windows.Forms.MessageBox.Show(ex.Message, Me.Text, System.Windows.Forms.MessageBoxButtons.OK, System.Windows.Forms.MessageBoxIcon.Error)
         End Try
     End Sub
     ''' <summary>
