@@ -14,12 +14,19 @@ Partial Public Class frmRfc_RecElePago
         ' This check runs before the method checks, so every method needs the typed amount to
         ' equal the total shown in lblTotPag. Both values are compared as Decimal, so "100"
         ' and "100.00" are equal. On a mismatch the focus goes to txtFac, not to txtImp.
-        If CDec(txtImp.Text) <> CDec(lblTotPag.Text) Then
+        Try
+            If CDec(txtImp.Text) <> CDec(lblTotPag.Text) Then
+                Beep()
+                ErrorProv.SetError(lblTotPag, "importes diferentes...")
+                txtFac.Focus()
+                Return False
+            End If
+        Catch ex As Exception
             Beep()
             ErrorProv.SetError(lblTotPag, "importes diferentes...")
             txtFac.Focus()
             Return False
-        End If
+        End Try
         ' Clears the marker left by an earlier failed attempt once the amounts agree.
         ErrorProv.SetError(lblTotPag, "")
 
@@ -75,10 +82,9 @@ Partial Public Class frmRfc_RecElePago
                 End Try
                 ErrorProv.SetError(txtNumOpe, "")
                 Try
-                    ' In this group the operation number is measured without Trim, so text
-                    ' made only of spaces counts as given. The other groups trim before
-                    ' measuring.
-                    If Len(txtNumOpe.Text) = 0 Then
+                    ' The operation number is measured after Trim, so text made only of
+                    ' spaces counts as missing, as in the other groups.
+                    If Len(txtNumOpe.Text.Trim) = 0 Then
                         Beep()
                         ErrorProv.SetError(txtNumOpe, "Debe indicar un número de operación...")
                         txtNumOpe.Focus()
@@ -145,9 +151,9 @@ Partial Public Class frmRfc_RecElePago
                     Else
                         Dim LongRfc As Integer
                         LongRfc = Len(txtRfcBcoEmi.Text.Trim)
-                        ' The source RFC must be exactly 12 characters after trimming. Any
-                        ' other length, including 13, returns False.
-                        If LongRfc <> 12 Then
+                        ' The source RFC must be 12 or 13 characters after trimming. Any
+                        ' other length returns False.
+                        If LongRfc <> 12 AndAlso LongRfc <> 13 Then
                             Beep()
                             ErrorProv.SetError(txtRfcBcoEmi, "Debe ser de 12 o 13 caracteres...")
                             txtRfcBcoEmi.Focus()
