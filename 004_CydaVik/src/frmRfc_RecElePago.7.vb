@@ -18,12 +18,19 @@ Partial Public Class frmRfc_RecElePago
     ''' </summary>
     Private Function Validar_Campos2() As Boolean
         'valida total a pagar vs suma de importes 
-        If CDec(txtImp.Text) <> CDec(lblTotPag.Text) Then
+        Try
+            If CDec(txtImp.Text) <> CDec(lblTotPag.Text) Then
+                Beep()
+                ErrorProv.SetError(lblTotPag, "importes diferentes...")
+                txtFac.Focus()
+                Return False
+            End If
+        Catch ex As Exception
             Beep()
             ErrorProv.SetError(lblTotPag, "importes diferentes...")
             txtFac.Focus()
             Return False
-        End If
+        End Try
 
         ' The total mismatch mark stays until the amount equals the total to pay.
         ErrorProv.SetError(lblTotPag, "")
@@ -362,7 +369,7 @@ Partial Public Class frmRfc_RecElePago
         Finally
             cmdParametros.Dispose()
             dapParametros.Dispose()
-            darParametros.Close()
+            If darParametros IsNot Nothing Then darParametros.Close()
 
             cnnBDRFC.Close()
             cnnBDRFC.Dispose()
@@ -410,7 +417,7 @@ Partial Public Class frmRfc_RecElePago
             Beep()
             ' Both failures are shown on txtCli because the bank data comes from the client.
             ErrorProv.SetError(txtCli, "El cliente no tiene asignado banco SAT")
-            txtCli.Enabled = False
+            txtCli.Enabled = True
             txtCli.Focus()
             Return False
         End If
@@ -552,7 +559,7 @@ Partial Public Class frmRfc_RecElePago
         Finally
             cmdBanSat.Dispose()
             dapBanSat.Dispose()
-            darBanSat.Close()
+            If darBanSat IsNot Nothing Then darBanSat.Close()
 
             cnnBDRfcSat.Close()
             cnnBDRfcSat.Dispose()
