@@ -388,7 +388,7 @@ Partial Public Class frmRfc_RecElePago
 
             cmdIvas.Dispose()
             dapIvas.Dispose()
-            darIvas.Close()
+            If darIvas IsNot Nothing Then darIvas.Close()
             cnnBDRfcIvas.Close()
             cnnBDRfcIvas.Dispose()
 
@@ -596,6 +596,8 @@ Partial Public Class frmRfc_RecElePago
 
             cnnBDCxc.Close()
             cnnBDCxc.Dispose()
+
+            RepToCxcEmp = True
 
         Catch ex As Exception
 
