@@ -78,9 +78,9 @@ Partial Public Class frmRfc_RecElePago
             MessageBox.Show(ex.Message.ToString(), "Status", MessageBoxButtons.OK, MessageBoxIcon.Error)
             bolParamCxC = False
         Finally
-            cmdCxc.Dispose()
+            If cmdCxc IsNot Nothing Then cmdCxc.Dispose()
             dapCxc.Dispose()
-            darCxc.Close()
+            If darCxc IsNot Nothing Then darCxc.Close()
             cnnBDCxc.Close()
             cnnBDCxc.Dispose()
         End Try
