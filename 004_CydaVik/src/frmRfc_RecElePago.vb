@@ -63,6 +63,7 @@ Partial Public Class frmRfc_RecElePago
     Private Sub Grabar_cardex()
         cnnBDRFC.ConnectionString = modstrcnnBDRFC
         cnnBDRFC.Open()
+        Try
         ' Each grid row is copied into the shared fields before the insert, so a row's values
         ' never carry over into the next row. A failed insert only shows a message, and the loop
         ' goes on with the next row.
@@ -80,9 +81,10 @@ Partial Public Class frmRfc_RecElePago
             decAplIva = davCdx(intI).Item("aAplIva")
             Grabar_Cardex2()
         Next
-
-        cnnBDRFC.Close()
-        cnnBDRFC.Dispose()
+        Finally
+            cnnBDRFC.Close()
+            cnnBDRFC.Dispose()
+        End Try
     End Sub
 
     ''' <summary>
@@ -343,9 +345,9 @@ Partial Public Class frmRfc_RecElePago
         Catch ex As Exception
             MessageBox.Show(ex.Message.ToString)
         Finally
-            cmdFac.Dispose()
+            If cmdFac IsNot Nothing Then cmdFac.Dispose()
             dapFac.Dispose()
-            darFac.Close()
+            If darFac IsNot Nothing Then darFac.Close()
             cnnBDRFCFac.Close()
             cnnBDRFCFac.Dispose()
         End Try
@@ -528,7 +530,7 @@ Partial Public Class frmRfc_RecElePago
         Finally
             cmdCli.Dispose()
             dapCli.Dispose()
-            darCli.Close()
+            If darCli IsNot Nothing Then darCli.Close()
             cnnBDRFC.Close()
             cnnBDRFC.Dispose()
         End Try
