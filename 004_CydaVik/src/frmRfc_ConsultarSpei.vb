@@ -223,7 +223,9 @@ Public Class frmRfc_ConsultarSpei
         Finally
             cmdCdx2.Dispose()
             dapCdx2.Dispose()
-            darCdx2.Close()
+            If darCdx2 IsNot Nothing Then
+                darCdx2.Close()
+            End If
         End Try
 
     End Sub
@@ -315,6 +317,7 @@ Public Class frmRfc_ConsultarSpei
 
         intKont = 0
         Dim strDoc As String
+        ListBox1.Items.Clear()
 
         ' This count becomes the progress bar maximum in Cargar_vista, which scans the same
         ' folder.
@@ -386,11 +389,12 @@ Public Class frmRfc_ConsultarSpei
         ' loading.
         xmlDoc.XmlResolver = Nothing
 
-        ' A file that fails to load is not reported. The empty document makes every lookup below
-        ' throw, so every field takes its default and Cargar_vista still adds a row for that file.
+        ' A file that fails to load raises intErr, and Cargar_vista logs it instead of adding a
+        ' row. The empty document makes every lookup below throw, so every field takes its default.
         Try
             xmlDoc.Load(strTxt)
         Catch ex As Exception
+            intErr = intErr + 1
         End Try
 
         Try
@@ -737,6 +741,9 @@ Public Class frmRfc_ConsultarSpei
         ' The error log is rebuilt on each load. Kill throws when there is no old log, hence the
         ' empty Catch. File number 1 stays open until FileClose below.
         strArchErr = strPathDocs & "\CfdErr.txt"
+        If Not System.IO.Directory.Exists(strPathDocs) Then
+            System.IO.Directory.CreateDirectory(strPathDocs)
+        End If
         Try
             Kill(strArchErr)
         Catch ex As Exception
@@ -774,8 +781,14 @@ Public Class frmRfc_ConsultarSpei
                 strTxt = strPathCfd & "\" & strNom
                 strLinea = strNom
 
+                Dim intErrAnt As Integer = intErr
                 Asignar_campos()
-                Registrar_EnGrid()
+                If intErr > intErrAnt Then
+                    Print(1, strLinea)
+                    PrintLine(1)
+                Else
+                    Registrar_EnGrid()
+                End If
 
             Catch ex As Exception
 
@@ -922,9 +935,9 @@ Public Class frmRfc_ConsultarSpei
         ' Each box adds a LIKE with '*' on both sides, and non-empty boxes are joined with AND.
         ' For example, "400" in txtSpei and "EMP" in txtNom give "(aSpei LIKE '*400*') AND
         ' (aNomEmi LIKE '*EMP*')". With all boxes empty the filter is empty and every row shows.
-        strFilFol = "(aSpei LIKE '*" & EscapaLike(txtSpei.Text) & "*')"
-        strFilRfc = "(aRfcEmi LIKE '*" & EscapaLike(txtRfc.Text) & "*')"
-        strFilNom = "(aNomEmi LIKE '*" & EscapaLike(txtNom.Text) & "*')"
+        strFilFol = "(aSpei LIKE '*" & EscapaLike(Replace(txtSpei.Text, "'", "''")) & "*')"
+        strFilRfc = "(aRfcEmi LIKE '*" & EscapaLike(Replace(txtRfc.Text, "'", "''")) & "*')"
+        strFilNom = "(aNomEmi LIKE '*" & EscapaLike(Replace(txtNom.Text, "'", "''")) & "*')"
 
 
         strFiltro = ""
@@ -1042,7 +1055,7 @@ Public Class frmRfc_ConsultarSpei
                 Asignar_campos()
 
                 Try
-                    If strFol = txtSpei.Text.Trim Then
+                    If strFolX <> "" AndAlso mstrSpei.Trim = strFolX Then
                         Exhibe_campos()
                         Exit Sub
                     End If
@@ -1079,8 +1092,9 @@ Public Class frmRfc_ConsultarSpei
         Dim strTot As String
 
 
+        Dim consultaCfdi As ValidarXml.ConsultaCFDIServiceClient = Nothing
         Try
-            Dim consultaCfdi As New ValidarXml.ConsultaCFDIServiceClient()
+            consultaCfdi = New ValidarXml.ConsultaCFDIServiceClient()
             Dim acuseCfdi As New ValidarXml.Acuse()
 
             xmlDoc.Load(xmlFileName)
@@ -1121,6 +1135,14 @@ Public Class frmRfc_ConsultarSpei
             Beep()
             MessageBox.Show(strMensaje, "Resultado de Validación...", MessageBoxButtons.OK, MessageBoxIcon.Error, MessageBoxDefaultButton.Button1)
 
+        Finally
+            If consultaCfdi IsNot Nothing Then
+                Try
+                    consultaCfdi.Close()
+                Catch ex As Exception
+                    consultaCfdi.Abort()
+                End Try
+            End If
         End Try
     End Sub
 
@@ -1264,7 +1286,7 @@ Public Class frmRfc_ConsultarSpei
                 txtSpei.Focus()
             Else
                 MessageBox.Show("No se localizó ningún documento XML asignado.", _
-                                "Fin de proceso...", MessageBoxButtons.AbortRetryIgnore, MessageBoxIcon.Exclamation)
+                                "Fin de proceso...", MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
             End If
         End If
 
