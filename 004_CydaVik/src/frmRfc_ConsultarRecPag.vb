@@ -167,9 +167,9 @@ Public Class frmRfc_ConsultarRecPag
         strFecha1 = Format(dtpFecIni.Value.Date, "yyyyMMdd").ToString
         strFecha2 = Format(dtpFecFin.Value.Date, "yyyyMMdd").ToString
         ' The filter's upper bound is the day after the chosen end date. For an end date of 15/03,
-        ' the filter is aFec <= 16/03 00:00, so rows stamped at any time on 15/03 are kept.
+        ' the filter is aFec < 16/03 00:00, so rows stamped at any time on 15/03 are kept.
         dtpFecFin2.Value = dtpFecFin.Value.AddDays(1)
-        strFilFecha = "(" + "aFec" + " >= " + PreparaStr(dtpFecIni.Value.ToShortDateString) + " AND " + "aFec" + " <= " + PreparaStr(dtpFecFin2.Value.ToShortDateString) + ")"
+        strFilFecha = "(" + "aFec" + " >= " + PreparaStr(dtpFecIni.Value.ToShortDateString) + " AND " + "aFec" + " < " + PreparaStr(dtpFecFin2.Value.ToShortDateString) + ")"
 
         ' '*' is the DataView LIKE wildcard, so client "000" matches every client code starting
         ' with it. This clause is added only when txtCli is not blank.
@@ -311,7 +311,7 @@ Public Class frmRfc_ConsultarRecPag
         Finally
             cmdCli.Dispose()
             dapCli.Dispose()
-            darCli.Close()
+            If darCli IsNot Nothing Then darCli.Close()
             cnnBDRFC.Close()
             cnnBDRFC.Dispose()
         End Try
