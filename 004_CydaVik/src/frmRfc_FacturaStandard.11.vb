@@ -426,9 +426,9 @@ Partial Public Class frmRfc_FacturaStandard
         Catch ex As Exception
             Logger.Show(ex.Message.ToString, "Mensaje", MessageBoxButtons.OK, MessageBoxIcon.Information)
         Finally
-            cmdConceptos.Dispose()
+            If cmdConceptos IsNot Nothing Then cmdConceptos.Dispose()
             dapConceptos.Dispose()
-            darConceptos.Close()
+            If darConceptos IsNot Nothing Then darConceptos.Close()
             cnnBDRFC.Close()
             cnnBDRFC.Dispose()
         End Try
@@ -507,7 +507,7 @@ Partial Public Class frmRfc_FacturaStandard
         Finally
             cmdConceptos.Dispose()
             dapConceptos.Dispose()
-            darConceptos.Close()
+            If darConceptos IsNot Nothing Then darConceptos.Close()
             cnnBDRFC.Close()
             cnnBDRFC.Dispose()
         End Try
@@ -731,9 +731,9 @@ Partial Public Class frmRfc_FacturaStandard
         Catch ex As Exception
             Logger.Show(ex.Message.ToString, "Mensaje", MessageBoxButtons.OK, MessageBoxIcon.Information)
         Finally
-            cmdCiudades.Dispose()
+            If cmdCiudades IsNot Nothing Then cmdCiudades.Dispose()
             dapCiudades.Dispose()
-            darCiudades.Close()
+            If darCiudades IsNot Nothing Then darCiudades.Close()
             cnnBDRFCciudad.Close()
             cnnBDRFCciudad.Dispose()
         End Try
