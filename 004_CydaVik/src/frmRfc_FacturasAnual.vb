@@ -87,9 +87,13 @@ Public Class frmRfc_FacturasAnual
     Private Sub Carga_Vista()
         ' With an empty view there is nothing to calculate, and the connection is never opened.
         If davCdx.Count <= 0 Then Exit Sub
+        ' The amount range compares aTotal, which this pass rewrites, so it is set aside here.
+        ' Procesa_grid applies it again after the calculation.
+        davCdx.RowFilter = Replace(davCdx.RowFilter, strFilTotal, "(1 = 1)")
         intMax = davCdx.Count
         Parametros_ProgressBar()
         cnnBDFac.ConnectionString = modstrCnnBDRFC
+        Try
         cnnBDFac.Open()
         For intI = 0 To davCdx.Count - 1
             ' Row i of the view is reached through the grid's current row. This works because the
@@ -124,8 +128,11 @@ Public Class frmRfc_FacturasAnual
                     ' Converting that to Decimal throws, and the Catch turns it into a 0 for the
                     ' month.
                     decMes = cmdSum.ExecuteScalar()
-                Catch ex As Exception
+                Catch ex As InvalidCastException
                     decMes = 0
+                Catch ex As Exception
+                    MessageBox.Show(ex.Message.ToString)
+                    Exit Sub
                 End Try
                 ' Asignar_Mes picks the target column from intMes and writes to the current grid
                 ' row. Both must be set before this call.
@@ -146,6 +153,10 @@ Public Class frmRfc_FacturasAnual
                 decMes = 0
             End Try
             davCdx.Item(grdCdx.CurrentRowIndex).Item("aFacs") = decMes
+            For intMes = cmbMes.SelectedIndex + 2 To 12
+                decMes = 0
+                Asignar_Mes()
+            Next
             grdCdx.UnSelect(intI)
         Next
         Me.PBar1.Visible = False
@@ -154,8 +165,10 @@ Public Class frmRfc_FacturasAnual
             grdCdx.CurrentRowIndex = 0
             grdCdx.Select(grdCdx.CurrentRowIndex)
         End If
+        Finally
         cnnBDFac.Close()
         cnnBDFac.Dispose()
+        End Try
     End Sub
     Private Sub Asignar_Mes()
         Select Case intMes
@@ -324,7 +337,13 @@ Public Class frmRfc_FacturasAnual
                 strFiltro = strFilRfc & " AND " & strFilCiudad & "AND " & strFilTotal
             End If
         End If
-        davCdx.RowFilter = strFiltro
+        Dim strFilAnt As String = davCdx.RowFilter
+        Try
+            davCdx.RowFilter = strFiltro
+        Catch ex As Exception
+            davCdx.RowFilter = strFilAnt
+            Exit Sub
+        End Try
         ' The filter is also kept in modStrFiltro for use outside this form.
         modStrFiltro = strFiltro
         Inicializa_Totales()
