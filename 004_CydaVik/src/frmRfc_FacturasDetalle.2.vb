@@ -1,3 +1,5 @@
+Imports System.Globalization
+
 Partial Public Class frmRfc_FacturasDetalle
     Inherits System.Windows.Forms.Form
 
@@ -276,7 +278,7 @@ Partial Public Class frmRfc_FacturasDetalle
             dapEve.Dispose()
             ' The reader is closed here so the next lookup can run on the same shared connection,
             ' which allows only one open reader at a time.
-            darEve.Close()
+            If darEve IsNot Nothing Then darEve.Close()
         End Try
     End Sub
     Private Sub Carga_Subtotal4()
@@ -419,12 +421,13 @@ Partial Public Class frmRfc_FacturasDetalle
 
     Private Sub Ejecuta_Proceso()
         Dim cNot As String = String.Empty
+        Dim decImp As Decimal
         If ChkNot.Checked Then
             cNot = "NOT"
         End If
         ' LIKE with * on both sides matches the text anywhere in the field.
-        strFilRfc = "(aRfc LIKE '*" & EscapaLike(txtRfc.Text) & "*')"
-        strFilCiudad = "(aCiudad LIKE '*" & EscapaLike(txtCiudad.Text) & "*')"
+        strFilRfc = "(aRfc LIKE '*" & EscapaLike(Replace(txtRfc.Text, "'", "''")) & "*')"
+        strFilCiudad = "(aCiudad LIKE '*" & EscapaLike(Replace(txtCiudad.Text, "'", "''")) & "*')"
         ' The payment method code is the first two characters of the selected item's text. Index 0
         ' means all methods and adds no filter.
         strFilMetPag = "(aMetPag = " & PreparaStr(Mid(CStr(cmbForPag.SelectedItem), 1, 2)) & ")"
@@ -475,16 +478,20 @@ Partial Public Class frmRfc_FacturasDetalle
         strFilFactura = "(aFactura >= " & PreparaStr(strFacIni) & " AND aFactura <= " & PreparaStr(strFacFin) & ")"
         If Len(txtImpIni.Text) = 0 Then
             strImpIni = "0"
+        ElseIf Decimal.TryParse(txtImpIni.Text, NumberStyles.Currency, CultureInfo.CurrentCulture, decImp) Then
+            strImpIni = decImp.ToString(CultureInfo.InvariantCulture)
         Else
-            strImpIni = txtImpIni.Text
+            strImpIni = "0"
         End If
         ' An empty upper amount becomes twelve nines, so only the lower bound applies.
         If Len(txtImpFin.Text) = 0 Then
             strImpFin = StrDup(12, "9")
+        ElseIf Decimal.TryParse(txtImpFin.Text, NumberStyles.Currency, CultureInfo.CurrentCulture, decImp) Then
+            strImpFin = decImp.ToString(CultureInfo.InvariantCulture)
         Else
-            strImpFin = txtImpFin.Text
+            strImpFin = StrDup(12, "9")
         End If
-        strFilTotal = "(aTotal >= " & PreparaStr(strImpIni) & " AND aTotal <= " & PreparaStr(strImpFin) & ")"
+        strFilTotal = "(aTotal >= " & strImpIni & " AND aTotal <= " & strImpFin & ")"
         strFiltro = ""
         strFiltro = strFilFecha & " AND " & strFilFactura & " AND " & strFilTotal
         ' The RFC box counts as empty when it holds only spaces. The city box is not trimmed.
