@@ -186,13 +186,14 @@ Public Class frmRfc_FacturasResumenHM
         ' so the typed text stays inside the filter's string literal.
         strFilRfc = "(aRfc LIKE '*" & EscapaLike(Replace(txtRfc.Text, "'", "''")) & "*')"
         strFilCiudad = "(aCveCiudad LIKE '*" & EscapaLike(Replace(txtCiudad.Text, "'", "''")) & "*')"
+        Dim decImp As Decimal
         ' An empty lower bound becomes 0, so no minimum applies.
-        If Len(txtImpIni.Text) = 0 Then
+        If Len(txtImpIni.Text) = 0 OrElse Not Decimal.TryParse(txtImpIni.Text, decImp) Then
             strImpIni = "0"
         Else
             strImpIni = txtImpIni.Text
         End If
-        If Len(txtImpFin.Text) = 0 Then
+        If Len(txtImpFin.Text) = 0 OrElse Not Decimal.TryParse(txtImpFin.Text, decImp) Then
             ' An empty upper bound becomes twelve 9s (999999999999), which matches the text boxes'
             ' MaxLength of 12, so no typed amount can be higher.
             strImpFin = StrDup(12, "9")
