@@ -97,11 +97,11 @@ Partial Public Class frmRfc_ConsultarFolFis2
         ''Regimen Fiscal
         For intI = 0 To 19
             cmbRegFis.SelectedIndex = intI
-            ' Regime items are matched on their first three characters. As above, if nothing
-            ' matches, the item at index 19 is used.
+            ' Regime items are matched on their first three characters. If nothing matches, the
+            ' issuer's regime is left empty.
             If Mid(cmbRegFis.SelectedItem, 1, 3) = strRegFis Then mRegFisEmpNom = cmbRegFis.SelectedItem : Exit For
         Next
-        mRegFisEmpNom = cmbRegFis.SelectedItem
+        If Mid(cmbRegFis.SelectedItem, 1, 3) <> strRegFis Then mRegFisEmpNom = ""
         mRegFis = cmbRegFis.SelectedItem
 
         mMetPag = "PPD pago en parcialidades o diferido" : mMetPagDes = mMetPag
