@@ -67,6 +67,7 @@ Public Class ReportesDelDiaTests
     ''' <summary>
     ''' Reportes › Resumen over its dates and Reportes › Anual calculated up to this month: their
     ''' totals are the subtotal and count of the clients' invoices (type F) in that period.
+    ''' Calculated again up to the month before, this month's column is empty.
     ''' </summary>
     <Fact>
     Public Sub ResumenYAnual_SumanLasFacturasDelPeriodo()
@@ -81,6 +82,11 @@ Public Class ReportesDelDiaTests
             Abrir(f)
             Privado(f, "CalcularToolStripButton1_Click", f, EventArgs.Empty)
             Assert.Equal(suma("MONTH(RfcFacturas_Fecha) <= " & Today.Month), f.lblTotal.Text & " " & f.lblFacs.Text)
+            If Today.Month > 1 Then
+                f.cmbMes.SelectedIndex = Today.Month - 2
+                Privado(f, "CalcularToolStripButton1_Click", f, EventArgs.Empty)
+                Assert.Equal("0.00", f.Controls.Find("lbl" & Today.Month.ToString("00"), True).Single().Text)
+            End If
         End Using
     End Sub
 
