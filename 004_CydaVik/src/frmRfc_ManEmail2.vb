@@ -214,7 +214,7 @@ Public Class frmRfc_ManEmail2
             cmdCli.Dispose()
             dapCli.Dispose()
             If darCli IsNot Nothing Then
-                If darCli IsNot Nothing Then darCli.Close()
+                darCli.Close()
             End If
             cnnBDRfcCli.Close()
             cnnBDRfcCli.Dispose()
