@@ -256,6 +256,7 @@ Partial Public Class frmKio_Kiosco
                     ' that Rango_fecha set.
                     strFechaG = Format(CDate(modFecha.Value), "yyyyMMdd").ToString
                     strSfg = "1"
+                    Dim strFallaSum As String = ""
                     'CONSULTAR EL FACTURADO DEL DIA Y EL FACTURADO DEL DIA SIN CLIENTE PARA COMPARAR Y 
                     'PARA OBTENER EL FACTURADO DEL DIA SIN CLIENTE.
                     cnnBDRFC.ConnectionString = modStrcnnBDRFC
@@ -270,11 +271,7 @@ Partial Public Class frmKio_Kiosco
                         ' invoiced.
                         decSubF = cmdSum.ExecuteScalar
                     Catch ex As SqlException
-                        MessageBox.Show(ex.Message.ToString)
-                        cnnBDRFC.Close()
-                        cnnBDRFC.Dispose()
-                        Cursor.Current = Cursors.Default
-                        Exit Sub
+                        If strFallaSum = "" Then strFallaSum = ex.Message.ToString
                     Catch ex As Exception
                         decSubF = Nothing
                     End Try
@@ -284,11 +281,7 @@ Partial Public Class frmKio_Kiosco
                     Try
                         decIvaF = cmdSum.ExecuteScalar
                     Catch ex As SqlException
-                        MessageBox.Show(ex.Message.ToString)
-                        cnnBDRFC.Close()
-                        cnnBDRFC.Dispose()
-                        Cursor.Current = Cursors.Default
-                        Exit Sub
+                        If strFallaSum = "" Then strFallaSum = ex.Message.ToString
                     Catch ex As Exception
                         decIvaF = Nothing
                     End Try
@@ -298,11 +291,7 @@ Partial Public Class frmKio_Kiosco
                     Try
                         decFacGloF = cmdSum.ExecuteScalar
                     Catch ex As SqlException
-                        MessageBox.Show(ex.Message.ToString)
-                        cnnBDRFC.Close()
-                        cnnBDRFC.Dispose()
-                        Cursor.Current = Cursors.Default
-                        Exit Sub
+                        If strFallaSum = "" Then strFallaSum = ex.Message.ToString
                     Catch ex As Exception
                         decFacGloF = Nothing
                     End Try
@@ -312,11 +301,7 @@ Partial Public Class frmKio_Kiosco
                     Try
                         decFacGloIvaF = cmdSum.ExecuteScalar
                     Catch ex As SqlException
-                        MessageBox.Show(ex.Message.ToString)
-                        cnnBDRFC.Close()
-                        cnnBDRFC.Dispose()
-                        Cursor.Current = Cursors.Default
-                        Exit Sub
+                        If strFallaSum = "" Then strFallaSum = ex.Message.ToString
                     Catch ex As Exception
                         decFacGloIvaF = Nothing
                     End Try
@@ -326,6 +311,12 @@ Partial Public Class frmKio_Kiosco
                     '
                     cnnBDRFC.Close()
                     cnnBDRFC.Dispose()
+                    ' A failed query shows the first error and stops.
+                    If strFallaSum <> "" Then
+                        MessageBox.Show(strFallaSum)
+                        Cursor.Current = Cursors.Default
+                        Exit Sub
+                    End If
                     '
                     '
                     If Mid(mVecRfc, 9, 1) = "1" Then

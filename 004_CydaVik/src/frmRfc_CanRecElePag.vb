@@ -761,11 +761,12 @@ Public Class frmRfc_CanRecElePag
             ' A receipt number longer than the configured width is padded to 8 digits, as the
             ' receipt's PDF was named, without changing the setting. txtFactura's MaxLength of 8
             ' keeps the StrDup count non-negative. Example: modintDigFac 6 and "42" give "000042".
+            Dim intDigFac As Integer = modintDigFac
             If Len(txtFactura.Text.Trim) > modintDigFac Then
-                mFac = StrDup(8 - Len(txtFactura.Text.Trim), "0") & txtFactura.Text.Trim
-            Else
-                mFac = StrDup(modintDigFac - Len(txtFactura.Text.Trim), "0") & txtFactura.Text.Trim
+                intDigFac = 8
             End If
+
+            mFac = StrDup(intDigFac - Len(txtFactura.Text.Trim), "0") & txtFactura.Text.Trim
             strFechaG = Format(datFecha.Date, "yyyyMMdd").ToString
 
             strfechaG4 = Format(Today.Date, "yyyyMMdd").ToString

@@ -80,42 +80,22 @@ Partial Public Class frmRfc_FacturaStandard
 
             intFacBD = 0
             Leer_FacRel()
-            If bolExisteFac = False Then
-                If bolCnxBDRfcAnt = True Then
-                    intFacBD = 1
+            If bolExisteFac = False AndAlso bolCnxBDRfcAnt = True Then
+                intFacBD = 1
+                Leer_FacRel()
+                If bolExisteFac = False AndAlso bolCnxBDRfcAnt2 = True Then
+                    intFacBD = 2
                     Leer_FacRel()
-                    If bolExisteFac = False Then
-                        If bolCnxBDRfcAnt2 = True Then
-                            intFacBD = 2
-                            Leer_FacRel()
-                            If bolExisteFac = False Then
-                                If mMet = 0 Then
-                                    Beep()
-                                End If
-                                Logger.Show("No existe el documento relacionado para este cliente.", "No autorizado...", MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
-                                ErrorProv.SetError(txtFacCxc, "No existe el documento relacionado para este cliente.")
-                                txtFacCxc.Focus()
-                                Exit Sub
-                            End If
-                        Else
-                            If mMet = 0 Then
-                                Beep()
-                            End If
-                            Logger.Show("No existe el documento relacionado para este cliente.", "No autorizado...", MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
-                            ErrorProv.SetError(txtFacCxc, "No existe el documento relacionado para este cliente.")
-                            txtFacCxc.Focus()
-                            Exit Sub
-                        End If
-                    End If
-                Else
-                    If mMet = 0 Then
-                        Beep()
-                    End If
-                    Logger.Show("No existe el documento relacionado para este cliente.", "No autorizado...", MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
-                    ErrorProv.SetError(txtFacCxc, "No existe el documento relacionado para este cliente.")
-                    txtFacCxc.Focus()
-                    Exit Sub
                 End If
+            End If
+            If bolExisteFac = False Then
+                If mMet = 0 Then
+                    Beep()
+                End If
+                Logger.Show("No existe el documento relacionado para este cliente.", "No autorizado...", MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
+                ErrorProv.SetError(txtFacCxc, "No existe el documento relacionado para este cliente.")
+                txtFacCxc.Focus()
+                Exit Sub
             End If
         Else
             ' With no related document, bolExisteFac is cleared so the credit-note steps below

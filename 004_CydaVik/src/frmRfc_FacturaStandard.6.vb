@@ -291,18 +291,6 @@ Partial Public Class frmRfc_FacturaStandard
                             decFacGloTotF = mFacGloDiaAnt + decFacGloIvaF
                             cnnBDRFC.Close()
                             cnnBDRFC.Dispose()
-                            If bolFallaSum Then
-                                Logger.Show("No se pudo consultar lo facturado del dia " + modFecha.Value.ToShortDateString + ". Intente de nuevo.", "Status", _
-                                                            MessageBoxButtons.OK, MessageBoxIcon.Error)
-                                Me.txtClaveConcepto.Enabled = True
-                                txtClaveConcepto.Text = ""
-                                txtDescripcionConcepto.Text = ""
-                                lblUnidad.Text = ""
-                                txtCantidad.Text = ""
-                                txtUnitario.Text = ""
-                                Me.txtClaveConcepto.Focus()
-                                Exit Sub
-                            End If
 
                             ' Character 9 of mVecRfc adds back what was already covered by a
                             ' global invoice. Example with IVA included: mTotal 1000, decTotF 300,
@@ -323,7 +311,12 @@ Partial Public Class frmRfc_FacturaStandard
                             End If
 
 
-                            If mbolErrTransf = True Then
+                            ' A failed sum clears the entry as a failed transfer does.
+                            If mbolErrTransf = True OrElse bolFallaSum Then
+                                If bolFallaSum Then
+                                    Logger.Show("No se pudo consultar lo facturado del dia " + modFecha.Value.ToShortDateString + ". Intente de nuevo.", "Status", _
+                                                                MessageBoxButtons.OK, MessageBoxIcon.Error)
+                                End If
                                 Me.txtClaveConcepto.Enabled = True
                                 txtClaveConcepto.Text = ""
                                 txtDescripcionConcepto.Text = ""

@@ -14,19 +14,18 @@ Partial Public Class frmRfc_RecElePago
         ' This check runs before the method checks, so every method needs the typed amount to
         ' equal the total shown in lblTotPag. Both values are compared as Decimal, so "100"
         ' and "100.00" are equal. On a mismatch the focus goes to txtFac, not to txtImp.
+        ' Text that is not a number counts as different.
+        Dim bolImpIgual As Boolean = False
         Try
-            If CDec(txtImp.Text) <> CDec(lblTotPag.Text) Then
-                Beep()
-                ErrorProv.SetError(lblTotPag, "importes diferentes...")
-                txtFac.Focus()
-                Return False
-            End If
+            bolImpIgual = (CDec(txtImp.Text) = CDec(lblTotPag.Text))
         Catch ex As Exception
+        End Try
+        If Not bolImpIgual Then
             Beep()
             ErrorProv.SetError(lblTotPag, "importes diferentes...")
             txtFac.Focus()
             Return False
-        End Try
+        End If
         ' Clears the marker left by an earlier failed attempt once the amounts agree.
         ErrorProv.SetError(lblTotPag, "")
 

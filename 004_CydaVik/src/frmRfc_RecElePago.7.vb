@@ -18,19 +18,18 @@ Partial Public Class frmRfc_RecElePago
     ''' </summary>
     Private Function Validar_Campos2() As Boolean
         'valida total a pagar vs suma de importes 
+        ' Text that is not a number counts as different.
+        Dim bolImpIgual As Boolean = False
         Try
-            If CDec(txtImp.Text) <> CDec(lblTotPag.Text) Then
-                Beep()
-                ErrorProv.SetError(lblTotPag, "importes diferentes...")
-                txtFac.Focus()
-                Return False
-            End If
+            bolImpIgual = (CDec(txtImp.Text) = CDec(lblTotPag.Text))
         Catch ex As Exception
+        End Try
+        If Not bolImpIgual Then
             Beep()
             ErrorProv.SetError(lblTotPag, "importes diferentes...")
             txtFac.Focus()
             Return False
-        End Try
+        End If
 
         ' The total mismatch mark stays until the amount equals the total to pay.
         ErrorProv.SetError(lblTotPag, "")
