@@ -95,7 +95,7 @@ Public Class FacturaTests
         Using f As New frmRfc_FacturaStandard
             Abrir(f)
             Assert.False(f.IsDisposed, String.Join(" | ", avisos))
-            ' Mono's DataGrid refuses CurrentRowIndex before its handle exists (issue 13's ground).
+            ' Mono's DataGrid refuses CurrentRowIndex before its handle exists.
             f.grdCardex.CreateControl()
             Dim asa = f.grdCardex.Handle
             Facturar(f)
