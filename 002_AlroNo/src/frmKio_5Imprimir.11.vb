@@ -12,9 +12,9 @@ Partial Public Class frmKio_5Imprimir
     ''' customs arrays must be set before it runs.
     ''' </summary>
     Private Sub Crear_XmlCfdi()
-        Dim bAs As Byte()
-        Dim xCe As X509Certificates.X509Certificate2
-        Dim cBa As String
+        Dim cHash As Byte()
+        Dim cert2 As X509Certificates.X509Certificate2
+        Dim sCadenaCertificado As String
 
         'Ajusta Cliente
         Try
@@ -141,11 +141,11 @@ Partial Public Class frmKio_5Imprimir
         xmlDoc.WriteValue(Format(decTotTot, "###.00"))
         xmlDoc.WriteEndAttribute()
         'Certificado
-        xCe = New X509Certificates.X509Certificate2(mFeRutCer)
-        bAs = xCe.GetRawCertData
-        cBa = System.Convert.ToBase64String(bAs)
+        cert2 = New X509Certificates.X509Certificate2(mFeRutCer)
+        cHash = cert2.GetRawCertData
+        sCadenaCertificado = System.Convert.ToBase64String(cHash)
         xmlDoc.WriteStartAttribute("certificado")
-        xmlDoc.WriteValue(cBa)
+        xmlDoc.WriteValue(sCadenaCertificado)
         xmlDoc.WriteEndAttribute()
         'sello
         xmlDoc.WriteStartAttribute("sello")

@@ -76,18 +76,16 @@ Partial Public Class frmKio_5Imprimir
         ' not replaced by the response.
         Dim doc As Xml.XmlDocument
         Dim tim As SF_ConectorWS_TypeLib.Timbrar = New SF_ConectorWS_TypeLib.Timbrar
-        Dim strrr, strrr0, strrr0rr As String
+        Dim strRespuesta As String
 
         doc = New Xml.XmlDocument()
 
-        strrr = tim.timbrarCFDI(CertificadoPac, ClaveCertPac, strDocXml, mStaFac)
+        strRespuesta = tim.timbrarCFDI(CertificadoPac, ClaveCertPac, strDocXml, mStaFac)
 
-        strrr0rr = strrr
-
-        strrr0 = strrr0rr.Replace("<CFDIResultadoCertificacion>", "")
-        strrr = strrr0.Replace("</CFDIResultadoCertificacion>", "")
+        strRespuesta = strRespuesta.Replace("<CFDIResultadoCertificacion>", "")
+        strRespuesta = strRespuesta.Replace("</CFDIResultadoCertificacion>", "")
         Try
-            doc.LoadXml(strrr)
+            doc.LoadXml(strRespuesta)
             Try
 
                 ' Both the first and the second status element must read "200". And evaluates both
@@ -110,13 +108,13 @@ Partial Public Class frmKio_5Imprimir
                     graba_xlmSolFactTim()
                     ' A failed write returns here, before Leer_FechaSf runs, so bolTimbrar stays
                     ' False.
-                    If bolErrorTimbrar Then Return strrr
+                    If bolErrorTimbrar Then Return strRespuesta
                 Else
                     ' Joins the first two mensaje elements. Fewer than two throws, and the Catch
                     ' below handles it.
                     strMsgTim = doc.GetElementsByTagName("mensaje")(0).InnerText + "  " + doc.GetElementsByTagName("mensaje")(1).InnerText
 
-                    Return strrr
+                    Return strRespuesta
                 End If
                 ' Rereads the saved file and overwrites mCertSat and mFecCert. FechaTimbrado is
                 ' then kept as written in the file, without the reformatting applied above.
@@ -133,7 +131,7 @@ Partial Public Class frmKio_5Imprimir
         Catch ex As Exception
             strMsgTim = ex.Message.ToString
         End Try
-        Return strrr
+        Return strRespuesta
     End Function
 
     Public Sub graba_xlmSolFactTim()
