@@ -92,7 +92,7 @@ Partial Public Class frmRfc_CalcVtaPdv
 
 
                 Dim porc As Double
-                Dim falso As Double
+                Dim tasaCercana As Double
                 Dim ivx As Double
                 Dim iepsx As Double
 
@@ -123,16 +123,16 @@ Partial Public Class frmRfc_CalcVtaPdv
                 margen3 = System.Math.Abs(porc - tasa3)
 
                 If margen1 <= margen2 AndAlso margen1 <= margen3 Then
-                    falso = tasa1
+                    tasaCercana = tasa1
                 ElseIf margen2 <= margen3 Then
-                    falso = tasa2
+                    tasaCercana = tasa2
                 Else
-                    falso = tasa3
+                    tasaCercana = tasa3
                 End If
 
                 ' The snapped rate replaces the table rate, so the bucket chosen below always
                 ' follows the IVA actually charged on the line.
-                decPorcIva = falso
+                decPorcIva = tasaCercana
 
                 decTotIva = decTotIva + ivx
                 decTotIeps = decTotIeps + iepsx
