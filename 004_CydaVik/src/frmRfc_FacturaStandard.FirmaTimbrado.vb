@@ -400,7 +400,7 @@ Partial Public Class frmRfc_FacturaStandard
     Private Sub Asignar_NomEmpXml()
         Dim strLineas() As String
         Dim strLin As String
-        Dim lstJersey1 As List(Of String)
+        Dim lstSocMerc As List(Of String)
         ' This uppercases strNombreEmpresa itself.
         strNombreEmpresa = strNombreEmpresa.ToUpper
         ' Periods and commas go first so "S.A. de C.V." can match list entries like "SA DE CV".
@@ -416,7 +416,7 @@ Partial Public Class frmRfc_FacturaStandard
             strNomEmpA = ""
         End Try
 
-        lstJersey1 = New List(Of String)
+        lstSocMerc = New List(Of String)
 
         ' Without the list file the name is returned uppercased and trimmed, with periods and
         ' commas kept.
@@ -426,12 +426,12 @@ Partial Public Class frmRfc_FacturaStandard
         End If
 
         strLineas = File.ReadAllLines(Mid(CurDir, 1, 2) & "\SierraDocs\SocMerc.txt")
-        lstJersey1.AddRange(strLineas)
+        lstSocMerc.AddRange(strLineas)
 
         ' Descending order puts longer entries ahead of shorter ones that share their start, so
         ' "SA DE CV" comes before "SA".
-        lstJersey1.Sort(Function(x, y1) y1.CompareTo(x))
-        For Each strLin In lstJersey1
+        lstSocMerc.Sort(Function(x, y1) y1.CompareTo(x))
+        For Each strLin In lstSocMerc
 
             ' Entries are padded with a space on both sides so only whole words match. " SA " does
             ' not match inside "MASA".
