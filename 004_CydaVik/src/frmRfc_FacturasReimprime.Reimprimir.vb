@@ -239,26 +239,26 @@ Partial Public Class frmRfc_FacturasReimprime
                         Dim intContP As Integer = 0
                         ' Only the concept at position intJ is used. The Conceptos children are
                         ' counted from zero to find it.
-                        For Each people As Xml.Linq.XElement In xelem.Descendants([nameSpace] + "Comprobante").Elements([nameSpace] + "Conceptos").Elements()
+                        For Each eleConcepto As Xml.Linq.XElement In xelem.Descendants([nameSpace] + "Comprobante").Elements([nameSpace] + "Conceptos").Elements()
                             If intContP = intJ Then
                                 Dim ContT As Integer = 0
-                                For Each people2 As Xml.Linq.XElement In people.Elements([nameSpace] + "Impuestos").Elements([nameSpace] + "Traslados").Elements()
-                                    If people2.Attributes("Base").Any Then
-                                        strTraBase = people2.Attribute("Base").Value
+                                For Each eleTraslado As Xml.Linq.XElement In eleConcepto.Elements([nameSpace] + "Impuestos").Elements([nameSpace] + "Traslados").Elements()
+                                    If eleTraslado.Attributes("Base").Any Then
+                                        strTraBase = eleTraslado.Attribute("Base").Value
                                     End If
-                                    If people2.Attributes("Impuesto").Any Then
-                                        strTraImpuesto = people2.Attribute("Impuesto").Value
+                                    If eleTraslado.Attributes("Impuesto").Any Then
+                                        strTraImpuesto = eleTraslado.Attribute("Impuesto").Value
                                     Else
                                         strTraImpuesto = "002"
                                     End If
-                                    If people2.Attributes("TipoFactor").Any Then
-                                        strTraFactor = people2.Attribute("TipoFactor").Value
+                                    If eleTraslado.Attributes("TipoFactor").Any Then
+                                        strTraFactor = eleTraslado.Attribute("TipoFactor").Value
                                     End If
-                                    If people2.Attributes("TasaOCuota").Any Then
-                                        strTraPivote = people2.Attribute("TasaOCuota").Value
+                                    If eleTraslado.Attributes("TasaOCuota").Any Then
+                                        strTraPivote = eleTraslado.Attribute("TasaOCuota").Value
                                     End If
-                                    If people2.Attributes("Importe").Any Then
-                                        strTraImporte = people2.Attribute("Importe").Value
+                                    If eleTraslado.Attributes("Importe").Any Then
+                                        strTraImporte = eleTraslado.Attribute("Importe").Value
                                     Else
                                         strTraImporte = 0
                                     End If
