@@ -99,7 +99,7 @@ Partial Public Class FrmRfc_MenuPrincipal
     ''' Las formas más largas de sociedad mercantil primero (" SA DE CV" antes que " SA"), como
     ''' ordena frmKio_Web la misma lista.
     ''' </summary>
-    Private Function z(ByVal a As String, ByVal b As String) As Integer
+    Private Function CompararLongitud(ByVal a As String, ByVal b As String) As Integer
         Return b.Length.CompareTo(a.Length)
     End Function
 

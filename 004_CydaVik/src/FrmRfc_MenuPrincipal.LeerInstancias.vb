@@ -434,7 +434,7 @@ Partial Public Class FrmRfc_MenuPrincipal
 
         Dim fromFileX As String() = File.ReadAllLines(Mid(CurDir, 1, 2) + "\SierraDocs\SocMerc.txt")
         contenidoX.AddRange(fromFileX)
-        contenidoX.Sort(AddressOf z)
+        contenidoX.Sort(AddressOf CompararLongitud)
 
         ' A blank line in SocMerc.txt becomes a single space. That space matches the name's
         ' trailing space, which is removed, and the loop then ends.
