@@ -295,8 +295,7 @@ Continua:
     End Sub
 
     Public Function IsConnectionAvailable() As Boolean
-        Dim isAvailable As Boolean = True
-        Return isAvailable
+        Return True
     End Function
 
     ''' <summary>
