@@ -218,13 +218,14 @@ Partial Public Class frmRfc_RecElePago
             Dim signedBytes As Byte() = rsaCryptoServiceProvider.SignData(bytes__1, "SHA256")
             'Se regresa a Base64
             Dim RSA_Key_Bytes As String = Convert.ToBase64String(signedBytes)
-            'validando que la llave publica se apege a lo generado con la llave privada
-            Dim verificado As Boolean = rsaCryptoServiceProvider.VerifyData(bytes__1, "SHA256", signedBytes)
+            'validando el Sello del documento con la llave publica de su Certificado
+            Dim verificado As Boolean = CType(Certificado.PublicKey.Key, RSACryptoServiceProvider).VerifyData(bytes__1, "SHA256", Convert.FromBase64String(min("Sello").Value))
             'Verificar contra la clave publica que se apegue a la firma
             If Not verificado Then
                 flEstado = False
             End If
         Catch ex As Exception
+            flEstado = False
         End Try
 
         Return (flEstado)

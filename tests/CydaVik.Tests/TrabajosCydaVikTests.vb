@@ -293,6 +293,28 @@ Public Class TrabajosCydaVikTests
     End Sub
 
     ''' <summary>
+    ''' The stamped receipt's own Sello passes the receipt's validation; a Sello that is not the
+    ''' document's signature fails it.
+    ''' </summary>
+    <Fact>
+    Public Sub ReciboDePago_ValidarRevisaElSelloDelDocumento()
+        Preparar()
+        ReciboDosFacturas()
+        Dim xml = Directory.GetFiles(Module1.mPathCfdRe.Replace("\", "/"), "A*.xml").Single()
+        Using f As New frmRfc_RecElePago
+            Campo(f, "certificadoSello", Csd & "/csd.pfx")
+            Campo(f, "claveCertSello", PswCsd)
+            Campo(f, "xsltCadenaoriginal", Environment.GetEnvironmentVariable("programfiles") & "\Sistemas SIERRA\Facturación Rfc\Cfdi40\cadenaoriginal_4_0.xslt")
+            Dim cfdi As New Xml.XmlDocument
+            cfdi.Load(xml)
+            Campo(f, "CFDICompleto", cfdi)
+            Assert.True(f.ValidaCFDIComplementoPagos40())
+            cfdi.DocumentElement.SetAttribute("Sello", Convert.ToBase64String(New Byte(255) {}))
+            Assert.False(f.ValidaCFDIComplementoPagos40())
+        End Using
+    End Sub
+
+    ''' <summary>
     ''' Reprinting the receipt (Reportes › Reimprimir REP) saves the PDF the PAC's generarPDF
     ''' gives, named with the receipt's date as dd-MM-yyyy.
     ''' </summary>
