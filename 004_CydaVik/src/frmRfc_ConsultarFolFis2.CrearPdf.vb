@@ -62,7 +62,8 @@ Partial Public Class frmRfc_ConsultarFolFis2
             Catch ex As Exception
                 decIva = 0D
             End Try
-            If decIva = 0D Then
+            ' Only a row without stored VAT gets it; a stored 0 is a zero-rated payment and stays.
+            If IsDBNull(davFac.Item(intJ).Item("aAplIva")) Then
                 ' Takes VAT out of the gross amount. For example, aCdxPag 116 at decPorcIva 16
                 ' gives 116 / 1.16 = 100.00, so VAT = 16.00.
                 decIva = Math.Round(davFac.Item(intJ).Item("aCdxPag") / (1 + (decPorcIva / 100)), 2)

@@ -550,6 +550,30 @@ Public Class TrabajosCydaVikTests
     End Sub
 
     ''' <summary>
+    ''' The receipts' query "Crear Pdf" of a receipt whose payment of invoice 900 is zero-rated
+    ''' (its stored VAT 0): the payment's base goes to the 0% total.
+    ''' </summary>
+    <Fact>
+    Public Sub ConsultaRecibos_PdfDejaEnTasaCeroElPagoSinIva()
+        Preparar()
+        Dim folio = ReciboDosFacturas()
+        BasesCydaVik.Ejecutar(BasesCydaVik.Rfc, "UPDATE RfcCdxPag SET RfcCdxPag_AplIva = 0 WHERE RfcCdxPag_Fol = @p0 AND RfcCdxPag_Fac = '900'", folio)
+        Dim uuid = CStr(Valor("SELECT RfcDocPag_Uuid FROM RfcDocPag WHERE RfcDocPag_Fol = @p0", folio)).Trim
+        Module1.mFacRec = 1 : Module1.mBFolFis = True
+        Try
+            Using f As New frmRfc_ConsultarFolFis2
+                Abrir(f)
+                f.grdCdx.CurrentRowIndex = CType(f.grdCdx.DataSource, DataView).Cast(Of DataRowView)().ToList().FindIndex(Function(r) r("aUuid").ToString = uuid)
+                MenuPrincipalTests.Privado(f, "grdCdx_Click", f.grdCdx, EventArgs.Empty)
+                MenuPrincipalTests.Privado(f, "PdfToolStripButton1_Click", f, EventArgs.Empty)
+            End Using
+        Finally
+            Module1.mFacRec = 0 : Module1.mBFolFis = False
+        End Try
+        Assert.Contains("TOTAL traslados    Base: 66.00", Module1.modDataView.Cast(Of DataRowView)().Select(Function(r) r("aBas").ToString))
+    End Sub
+
+    ''' <summary>
     ''' CydaVik.exe 4 (mMet 4): the same branch opens frmRfc_CalcVtaPdv with "same day" and "by
     ''' cashier" ticked and locked; the user picks cashier 2 in its list of today's cashiers and
     ''' clicks Iniciar: one stamped invoice of only that cashier's ticket.
