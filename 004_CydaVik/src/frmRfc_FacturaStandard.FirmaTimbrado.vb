@@ -458,6 +458,8 @@ Partial Public Class frmRfc_FacturaStandard
     Private Sub txtDsc_KeyDown(sender As Object, e As KeyEventArgs) Handles txtDsc.KeyDown
         If e.KeyCode = Keys.Enter Or e.KeyCode = Keys.Down Then
             Proceso_Descuento()
+            ' A discount set to zero or cleared gives back the totals without discount.
+            If mdecDsc = 0 Then Calcula_total()
         End If
     End Sub
     ''' <summary>

@@ -189,6 +189,29 @@ Public Class TrabajosCydaVikTests
     End Sub
 
     ''' <summary>
+    ''' A discount typed on the invoice and then cleared: IVA and total are again those without
+    ''' discount.
+    ''' </summary>
+    <Fact>
+    Public Sub Factura_DescuentoBorrado_VuelveAlTotalSinDescuento()
+        Preparar()
+        BasesCydaVik.Ejecutar(BasesCydaVik.Rfc, "DELETE FROM RfcConceptos WHERE RfcConceptos_ClaveConcepto = '0001'")
+        BasesCydaVik.Ejecutar(BasesCydaVik.Rfc, "INSERT INTO RfcConceptos (RfcConceptos_ClaveConcepto, RfcConceptos_Descripcion, RfcConceptos_Unitario, RfcConceptos_Unidad, RfcConceptos_CveSat, RfcConceptos_UniSat) VALUES ('0001', 'SERVICIO', 100, 'PZA', '01010101', 'H87')")
+        Using f As New frmRfc_FacturaStandard
+            Abrir(f)
+            Tecla(f, "txtCli", "00001")
+            Tecla(f, "txtClaveConcepto", "1")
+            Tecla(f, "txtCantidad", "2")
+            Tecla(f, "txtUnitario", "100")
+            Dim sinDescuento = f.lblIva.Text & " " & f.lblTotal.Text
+            Tecla(f, "txtDsc", "50")
+            Assert.NotEqual(sinDescuento, f.lblIva.Text & " " & f.lblTotal.Text)
+            Tecla(f, "txtDsc", "")
+            Assert.Equal(sinDescuento, f.lblIva.Text & " " & f.lblTotal.Text)
+        End Using
+    End Sub
+
+    ''' <summary>
     ''' Reprinting the invoice finds its XML (named with the folio padded to the digits of the
     ''' parameters) and writes its PDF again.
     ''' </summary>
