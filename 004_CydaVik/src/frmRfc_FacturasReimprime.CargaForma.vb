@@ -277,14 +277,12 @@ Partial Public Class frmRfc_FacturasReimprime
             Leer_Factura()
 
             ' For dollar invoices, Iva and tip are divided by the exchange rate. A zero Iva
-            ' becomes 1 first, so with decTca = 20 it shows 0.05. decTca must not be zero, since
-            ' Decimal division by zero throws.
+            ' stays zero. decTca must not be zero, since Decimal division by zero throws.
             If strMon = "1" Then
                 Exhibe_Dolares()
-                If decIva = 0 Then
-                    decIva = 1
+                If decIva <> 0 Then
+                    decIva = decIva / decTca
                 End If
-                decIva = decIva / decTca
                 decPropina = decPropina / decTca
             Else
                 Exhibe_Pesos()

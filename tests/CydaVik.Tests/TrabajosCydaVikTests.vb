@@ -212,6 +212,23 @@ Public Class TrabajosCydaVikTests
     End Sub
 
     ''' <summary>
+    ''' Reprinting a dollar invoice without IVA shows its IVA as 0.00.
+    ''' </summary>
+    <Fact>
+    Public Sub Reimpresion_FacturaEnDolaresSinIva_MuestraIvaCero()
+        Preparar()
+        BasesCydaVik.Ejecutar(BasesCydaVik.Rfc, "DELETE FROM RfcFacturas WHERE RfcFacturas_Factura = 902")
+        BasesCydaVik.Factura(902, Today, 200, 0, "PUE", moneda:="1", tipoCambio:=20)
+        Module1.mSta = "0"
+        Module1.modTip = 0
+        Using f As New frmRfc_FacturasReimprime
+            Abrir(f)
+            Tecla(f, "txtFactura", "902")
+            Assert.Equal("0.00", f.lblIva.Text)
+        End Using
+    End Sub
+
+    ''' <summary>
     ''' Reprinting the invoice finds its XML (named with the folio padded to the digits of the
     ''' parameters) and writes its PDF again.
     ''' </summary>
