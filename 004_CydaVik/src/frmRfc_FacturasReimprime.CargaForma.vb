@@ -378,11 +378,11 @@ Partial Public Class frmRfc_FacturasReimprime
         cnnBDRFCfactura.Open()
         'CREA EL QR PARA GUARDARLO EN LA BASE DE DATOS
         Try
-            ' Errors are ignored here. If the PNG was not written, the loop below falls back to a
-            ' fixed image file.
+            ' If the PNG was not written (an empty QR text among the causes), the one of an earlier
+            ' invoice is removed and the loop below falls back to a fixed image file.
             Crear_QrImage(mQrcode)
         Catch ex As Exception
-
+            Try : File.Delete(modPathBmp & modQrCodeBmp) : Catch : End Try
         End Try
 
         ' Every row of tblFactura gets the same image bytes in aJpg. Only the in-memory DataSet is

@@ -13,10 +13,11 @@ Partial Public Class frmRfc_FacturasReimprimeRep
 
         'Crear QrImage
         Try
-            ' A failure here is ignored. If the PNG file then exists, even from an earlier run,
-            ' that file is attached. If it doesn't exist, the fixed fallback image is used.
+            ' On a failure (an empty QR text among them) the PNG of an earlier invoice is removed,
+            ' so the fixed fallback image is attached instead.
             Crear_QrImage(mQrcode)
         Catch ex As Exception
+            Try : File.Delete(modPathBmp & modQrCodeBmp) : Catch : End Try
         End Try
 
         ' davFactura is tblFactura's DefaultView, so this index also addresses the table rows.

@@ -378,6 +378,29 @@ Public Class TrabajosCydaVikTests
     End Sub
 
     ''' <summary>
+    ''' Reprinting a receipt whose QR text is empty, after one with QR: its rows take the fixed
+    ''' image of SierraDocs\Imag, not the QR of the receipt before.
+    ''' </summary>
+    <Fact>
+    Public Sub Reimpresion_ReciboSinQr_NoLlevaElQrDelAnterior()
+        Preparar()
+        Dim folio = ReciboDosFacturas()
+        Directory.CreateDirectory(Trabajo & "/SierraDocs/Imag")
+        File.WriteAllBytes(Trabajo & "/SierraDocs/Imag/sierra1x.png", {137, 80, 78, 71})
+        Dim imagen = Function() As Object
+                         Using f As New frmRfc_FacturasReimprimeRep
+                             Abrir(f)
+                             Tecla(f, "txtFactura", folio.ToString)
+                             Dim filas = CType(GetType(frmRfc_FacturasReimprimeRep).GetField("dasFactura", BindingFlags.Instance Or BindingFlags.NonPublic).GetValue(f), DataSet).Tables("tblFactura")
+                             Return filas.Rows(0)("aJpg")
+                         End Using
+                     End Function
+        Assert.IsType(Of Byte())(imagen())
+        BasesCydaVik.Ejecutar(BasesCydaVik.Rfc, "UPDATE RfcDocPag SET RfcDocPag_Qrc = '' WHERE RfcDocPag_Fol = @p0", folio)
+        Assert.Equal(New Byte() {137, 80, 78, 71}, imagen())
+    End Sub
+
+    ''' <summary>
     ''' An invoice stamped at the PAC but missing from RfcFacturas (an orphan): the invoice of
     ''' two concepts with its row deleted; gives its UUID.
     ''' </summary>
