@@ -168,11 +168,11 @@ Public Class frmKio_4MetPago
             Case 1, 5
                 fraNum.Visible = False
                 fraDig.Visible = False
-                btnSiguiente.Enabled = True
                 ' Clearing on every method change stops digits typed for one method from carrying
-                ' over to the next.
+                ' over to the next. Its TextChanged disables Continue, so it is enabled after.
                 txtNum.Text = ""
                 strNum = ""
+                btnSiguiente.Enabled = True
             Case 2, 3, 4, 6
                 ' The 28th character of mVecRfc set to "1" hides the on-screen keypad, but the
                 ' four-digit box stays visible and is then filled by typing.

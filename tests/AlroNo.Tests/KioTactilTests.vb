@@ -161,6 +161,20 @@ Public Class KioTactilTests
         End Using
     End Sub
 
+    ''' <summary>Digits keyed for a card, then cash chosen: cash needs no digits, so Continue is enabled.</summary>
+    <Fact>
+    Public Sub MetodoPago_TarjetaConDigitosLuegoEfectivo_PuedeContinuar()
+        Sh("cp -rn install/SierraDocs/. " & Trabajo & "/SierraDocs/")
+        Using p As New frmKio_4MetPago
+            p.Show()
+            Application.DoEvents()
+            p.btnTar.PerformClick()
+            p.txtNum.Text = "12"
+            p.btnEfe.PerformClick()
+            Assert.True(p.btnSiguiente.Enabled)
+        End Using
+    End Sub
+
     ''' <summary>A fixed-column line of the POS ticket file: pairs of column (1-based) and text.</summary>
     Private Shared Function Linea(ParamArray campos() As Object) As String
         Dim l As New String(" "c, 121)
