@@ -1002,6 +1002,9 @@ Partial Public Class frmKio_Web
                 cnnBDRFCiva.Close()
                 cnnBDCveSat.Close()
                 cnnBDUniSat.Close()
+                ' A document that could not be built is neither saved nor signed: FirmaCFDI40 then
+                ' finds no Comprobante and the invoice is reported as not stamped.
+                Exit Sub
             End Try
             ' mPathCfd is joined directly to the file name, so it must end with a path separator.
             CFDICompleto.Save(mPathCfd & "CFDINoTimbrado.xml")

@@ -246,6 +246,23 @@ Public Class KioWebTrabajosTests
     End Sub
 
     ''' <summary>
+    ''' With no fiscal regime selected the CFDI cannot be built: "Facturar" reports the stamp as
+    ''' not authorised and stores no stamped invoice.
+    ''' </summary>
+    <Fact>
+    Public Sub SinRegimenFiscal_NoSeTimbraYSeAvisa()
+        DetrasDeLaLicencia()
+        Using f = TicketEscaneado()
+            f.cmbRegFis.SelectedIndex = -1
+            f.btnFac.PerformClick()
+            Application.DoEvents()
+        End Using
+
+        Assert.Contains(avisos, Function(a) a.StartsWith("Timbre NO autorizado..."))
+        Assert.Equal(0, Tabla(Bd, "SELECT * FROM RfcFacturas WHERE RfcFacturas_Uuid <> ''").Rows.Count)
+    End Sub
+
+    ''' <summary>
     ''' "Validar Información" on the customer box's menu checks every customer and writes the
     ''' report naming the RFC whose check digit is wrong; opening it from the install folder
     ''' (ChDir there) leaves the drive of the working folder.
