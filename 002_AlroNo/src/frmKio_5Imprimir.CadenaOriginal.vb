@@ -87,7 +87,7 @@ Partial Public Class frmKio_5Imprimir
             strLinea = strLinea + mFeNumApr + "|"
             strLinea = strLinea + mFeAnoApr + "|"
             strLinea = strLinea + "ingreso|"
-            strLinea = strLinea + "PAGO EN UNA SOLA EXHIBICION|"
+            strLinea = strLinea + mForPag + "|"
             ' "###.00" gives two decimals with no thousands separator and no leading zero, e.g.
             ' 1234.5 gives "1234.50" and 0.5 gives ".50".
             strLinea = strLinea + Format(decTotSub, "###.00") + "|"

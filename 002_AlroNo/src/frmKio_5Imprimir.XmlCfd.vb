@@ -570,7 +570,7 @@ Partial Public Class frmKio_5Imprimir
             strLinea = strLinea & intFolio.ToString & "|"
             strLinea = strLinea & mFeFecDoc & "|"                             '    Fecha
             strLinea = strLinea & "ingreso|"                                  '    Tipo
-            strLinea = strLinea & "PAGO EN UNA SOLA EXHIBICION|"
+            strLinea = strLinea & mForPag & "|"                               '    FormaDePago
             strLinea = strLinea & "CONTADO|"
             strLinea = strLinea & Format(decTotSub, "###.00") & "|"           '    SubTotal
             strLinea = strLinea & "1.00|"

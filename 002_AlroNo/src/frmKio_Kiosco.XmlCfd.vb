@@ -32,7 +32,7 @@ Partial Public Class frmKio_Kiosco
             strLinea = strLinea & mFeNumApr & "|"
             strLinea = strLinea & mFeAnoApr & "|"
             strLinea = strLinea & "ingreso|"
-            strLinea = strLinea & "PAGO EN UNA SOLA EXHIBICION|"
+            strLinea = strLinea & mForPag & "|"
             ' Format "###.00" always gives two decimals and no thousands separator: 1234.5 gives
             ' "1234.50". A value below one has no leading zero, so 0.5 gives ".50". The XML uses
             ' the same pattern, so both carry identical text.

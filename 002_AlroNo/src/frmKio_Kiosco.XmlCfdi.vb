@@ -35,7 +35,7 @@ Partial Public Class frmKio_Kiosco
             '
             strLinea = strLinea + "ingreso|"
             '
-            strLinea = strLinea + "PAGO EN UNA SOLA EXHIBICION|"
+            strLinea = strLinea + mForPag + "|"
             '
             strLinea = strLinea + "CONTADO|"
             '
