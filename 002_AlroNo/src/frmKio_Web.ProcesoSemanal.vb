@@ -96,6 +96,8 @@ Partial Public Class frmKio_Web
         PB1.Visible = True
         ' The range is inclusive, so the default range gives 7 steps.
         PB1.Maximum = (dateSemFin - dateSemIni).Days + 1
+        ' The connection before the run, put back after the days are read.
+        strCnnAnt = modstrcnnBDPdv
         Do While dateX <= dateSemFin
             Dim strCli As String = String.Empty
             Dim strCla As String = String.Empty
@@ -131,7 +133,6 @@ Partial Public Class frmKio_Web
 
             Instalar_VentaPdv()
 
-            strCnnAnt = modstrcnnBDPdv
             ' Leer_TicketsCredito and Leer_CdxFacSemanal read through modstrcnnBDPdv, so it has to
             ' point at this day's catalog before they run.
             modstrcnnBDPdv = modstrcnnBDPdv2

@@ -128,6 +128,7 @@ Public Class KioWebTrabajosTests
         KioWebTests.DetrasDeLaLicencia(Lic, Bd)
         Module1.modAutorizaciones = New String("1"c, 100)
         Module1.modCnx = 0
+        Module1.mRangoFechaSem = False   ' as at the start: a run from the CFD logo leaves it set
         Module1.mPathRfc = Trabajo & "\TrfRfc"
         Module1.mstrPathRfc = Trabajo & "\TrfRfc"
         Dim k As New frmKio_Kiosco
@@ -335,6 +336,38 @@ Public Class KioWebTrabajosTests
         Dim marcas = Tabla(Bd, "SELECT RfcTkt_Tkt, RfcTkt_Fac FROM RfcTkt ORDER BY RfcTkt_Tkt").Rows.Cast(Of DataRow).Select(Function(r) r(0) & "/" & r(1)).ToArray()
         Assert.Equal({"302/1", "303/1", "402/2", "403/2"}, marcas)
         Assert.Contains(Correos(), Function(c) c.Contains("To: avisos@empresa.mx"))
+    End Sub
+
+    ''' <summary>
+    ''' A run from the CFD logo over two days reads each day's POS catalog and then puts the
+    ''' kiosk's POS connection back as it was, for the tickets scanned after it.
+    ''' </summary>
+    <Fact>
+    Public Sub DobleClicEnElLogo_DejaLaConexionDelPuntoDeVentaComoEstaba()
+        DetrasDeLaLicencia()
+        respuestas("frmKio_Calculando") = Sub(c) Return
+        respuestas("Form") = Sub(clave)
+                                 Dim controles = clave.Controls.Cast(Of Control)().ToList()
+                                 For Each c In controles.ToList() : controles.AddRange(c.Controls.Cast(Of Control)()) : Next
+                                 controles.OfType(Of TextBox)().First().Text = "ss2024"
+                                 controles.OfType(Of Button)().First(Function(b) b.DialogResult = DialogResult.OK OrElse b.Text = "OK").PerformClick()
+                             End Sub
+        respuestas("frmKio_RangoFechas") = Sub(r)
+                                               Dim rango = CType(r, frmKio_RangoFechas)
+                                               rango.dtpFechaIni.Value = Today.AddDays(-3)
+                                               rango.dtpFechaFin.Value = Today.AddDays(-2)
+                                               rango.CboClientes.SelectedIndex = 0
+                                               rango.IniciarToolStripButton.PerformClick()
+                                           End Sub
+        Using f = Abrir()
+            Dim antes = Module1.modstrcnnBDPdv
+            Dim protegido = BindingFlags.Instance Or BindingFlags.NonPublic
+            GetType(Control).GetMethod("OnClick", protegido).Invoke(f.PicCfd, {EventArgs.Empty})
+            GetType(Control).GetMethod("OnDoubleClick", protegido).Invoke(f.PicCfd, {EventArgs.Empty})
+            Application.DoEvents()
+            Assert.Contains("Facturacion de CxC por cliente/rango de fechas", avisos)
+            Assert.Equal(antes, Module1.modstrcnnBDPdv)
+        End Using
     End Sub
 
     ''' <summary>The ticket's check digit, weights 1 and 3 over folio and date.</summary>
