@@ -1004,6 +1004,7 @@ Partial Public Class frmKio_Web
                 cnnBDUniSat.Close()
                 ' A document that could not be built is neither saved nor signed: FirmaCFDI40 then
                 ' finds no Comprobante and the invoice is reported as not stamped.
+                CFDICompleto = New System.Xml.XmlDocument
                 Exit Sub
             End Try
             ' mPathCfd is joined directly to the file name, so it must end with a path separator.
