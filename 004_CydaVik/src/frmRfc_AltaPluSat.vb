@@ -431,7 +431,7 @@ Public Class frmRfc_AltaPluSat
         Finally
             cmdCdx.Dispose()
             dapCdx.Dispose()
-            darCdx.Close()
+            If darCdx IsNot Nothing Then darCdx.Close()
             cnnBDWeb.Close()
             cnnBDWeb.Dispose()
         End Try
@@ -497,7 +497,7 @@ Public Class frmRfc_AltaPluSat
         Finally
             cmdIvas.Dispose()
             dapIvas.Dispose()
-            darIvas.Close()
+            If darIvas IsNot Nothing Then darIvas.Close()
             cnnBDRfc.Close()
             cnnBDRfc.Dispose()
         End Try

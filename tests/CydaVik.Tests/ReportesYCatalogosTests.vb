@@ -200,4 +200,24 @@ Public Class CatalogosTests
             Ejecutar("master", "IF DB_ID('BDPdv_Ventas') IS NOT NULL DROP DATABASE BDPdv_Ventas")
         End Try
     End Sub
+
+    ''' <summary>
+    ''' Parámetros › Alta de Plus with the server out of reach once the screen is open: the first
+    ''' PLU typed and its VAT table each say why the lookup failed, and the screen stays usable.
+    ''' </summary>
+    <Fact>
+    Public Sub AltaPlus_SinServidorLaBusquedaLoDice()
+        Dim cadena = Module1.modstrcnnBDRFC
+        Using f As New frmRfc_AltaPluSat
+            Abrir(f)
+            Module1.modstrcnnBDRFC = "Data Source=127.0.0.1,1;User ID=sa;Password=x;Connect Timeout=2"
+            Try
+                f.txtPlu.Text = "10001"
+                f.txtTabIva.Text = "1"
+            Finally
+                Module1.modstrcnnBDRFC = cadena
+            End Try
+        End Using
+        Assert.True(avisos.Count = 2, String.Join(vbLf, avisos))
+    End Sub
 End Class
