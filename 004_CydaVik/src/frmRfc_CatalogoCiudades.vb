@@ -153,9 +153,9 @@ Public Class frmRfc_CatalogoCiudades
     Private Sub Ejecuta_Proceso()
 
         ' Both ends use * so a name matches if it contains the text anywhere; single quotes are
-        ' doubled so an apostrophe doesn't break the filter expression. Empty text gives '**',
-        ' which lists every row again.
-        strFilNombre = "(RfcCiudades_NombreCiudad LIKE " & "'" & "*" & txtNombre.Text.Replace("'", "''") & "*" & "'" & ")"
+        ' doubled and typed wildcards and brackets enclosed in brackets, so the text is matched as
+        ' typed. Empty text gives '**', which lists every row again.
+        strFilNombre = "(RfcCiudades_NombreCiudad LIKE " & "'" & "*" & EscapaLike(txtNombre.Text.Replace("'", "''")) & "*" & "'" & ")"
 
         strFiltro = strFilNombre
         davCiudades.RowFilter = strFiltro

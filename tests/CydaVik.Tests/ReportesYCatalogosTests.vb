@@ -220,4 +220,18 @@ Public Class CatalogosTests
         End Using
         Assert.True(avisos.Count = 2, String.Join(vbLf, avisos))
     End Sub
+
+    ''' <summary>The city catalogue's name search takes a bracket or an asterisk as typed: no city
+    ''' has one, and "MONTERREY" still finds the fixture's city.</summary>
+    <Fact>
+    Public Sub CatalogoCiudades_BuscaElTextoTalCual()
+        Using f As New frmRfc_CatalogoCiudades
+            Abrir(f)
+            Dim cuenta = Function(texto As String)
+                             f.txtNombre.Text = texto
+                             Return f.lblReg.Text
+                         End Function
+            Assert.Equal({"0", "0", "1"}, {cuenta("MONTE[RREY"), cuenta("MONTE*RREY"), cuenta("MONTERREY")})
+        End Using
+    End Sub
 End Class
