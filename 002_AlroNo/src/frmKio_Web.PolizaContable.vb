@@ -517,7 +517,7 @@ Partial Public Class frmKio_Web
                     cmd.Parameters.Add("@Des", SqlDbType.Char, 150).Value = DbValueStr(des)
                     ' This is the only value here sent untrimmed and not passed through
                     ' DbValueStr.
-                    cmd.Parameters.Add("@Ref", SqlDbType.Char, 8).Value = ref
+                    cmd.Parameters.Add("@Ref", SqlDbType.Char, 8).Value = If(ref Is Nothing, DBNull.Value, CType(ref, Object))
                     cmd.Parameters.Add("@Deb", SqlDbType.Decimal).Precision = 18
                     cmd.Parameters("@Deb").Scale = 2
                     cmd.Parameters("@Deb").Value = DbValueDec(deb)

@@ -233,7 +233,7 @@ Module ModuleCntPol
                     cmd.Parameters.Add("@Cta", SqlDbType.Char, 19).Value = DbValueStr(cta)
                     cmd.Parameters.Add("@Nom", SqlDbType.Char, 100).Value = DbValueStr(nom)
                     cmd.Parameters.Add("@Des", SqlDbType.Char, 150).Value = DbValueStr(des)
-                    cmd.Parameters.Add("@Ref", SqlDbType.Char, 8).Value = ref
+                    cmd.Parameters.Add("@Ref", SqlDbType.Char, 8).Value = If(ref Is Nothing, DBNull.Value, CType(ref, Object))
 
                     ' The checks use the zero-filled copies, but the stored values are the raw
                     ' arguments. A Nothing side is stored as NULL, while a 0 side is stored as 0.
