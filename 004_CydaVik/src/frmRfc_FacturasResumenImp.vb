@@ -373,6 +373,18 @@ Public Class frmRfc_FacturasResumenImp
         End If
         strFilTotal = "(Total >= " & PreparaStr(strImpIni) & " AND Total <= " & PreparaStr(strImpFin) & ")"
 
+        ' The status combo maps as frmRfc_FacturasDetalle's: Canceladas are type Z, Facturas F,
+        ' Notas Crédito N and Factura global Sfg '1'; Estado Activo is status '1' and Todas adds no
+        ' condition.
+        Select Case cmbStaFac.SelectedIndex
+            Case 0 : strFilStatus = "(Tipo = " & PreparaStr("Z") & ")"
+            Case 1 : strFilStatus = "(Tipo = " & PreparaStr("F") & ")"
+            Case 2 : strFilStatus = "(Tipo = " & PreparaStr("N") & ")"
+            Case 3 : strFilStatus = "(Sfg = " & PreparaStr("1") & ")"
+            Case 4 : strFilStatus = "(Estatus = " & PreparaStr("1") & ")"
+            Case Else : strFilStatus = ""
+        End Select
+
         'Arma strFiltro
 
         strFiltro = ""
@@ -537,6 +549,7 @@ Public Class frmRfc_FacturasResumenImp
                 "          RfcFacturas_FeSer," & _
                 "          RfcFacturas_Loc," & _
                 "          RfcFacturas_Cc," & _
+                "          RfcFacturas_Tip, RfcFacturas_Sfg, RfcFacturas_StatusFac," & _
                 "          ROW_NUMBER() OVER (" & _
                 "              PARTITION BY RfcFacturas_Factura, RfcFacturas_FeSer" & _
                 "              ORDER BY RfcFacturas_Fecha ASC" & _
@@ -571,7 +584,8 @@ Public Class frmRfc_FacturasResumenImp
                 "      anaImp.RfcAnaImp_IsrTras AS IsrTras," & _
                 "      anaImp.RfcAnaImp_Descuento AS Descuento," & _
                 "      anaImp.RfcAnaImp_Total AS Total," & _
-                "      fact.RfcFacturas_Cc AS CredCont" & _
+                "      fact.RfcFacturas_Cc AS CredCont," & _
+                "      fact.RfcFacturas_Tip AS Tipo, fact.RfcFacturas_Sfg AS Sfg, fact.RfcFacturas_StatusFac AS Estatus" & _
                 "   FROM" & _
                 "      dbo.RfcAnaImp AS anaImp" & _
                 "      LEFT JOIN FacturasUnicas AS fact" & _

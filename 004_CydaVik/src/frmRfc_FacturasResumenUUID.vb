@@ -414,6 +414,18 @@ Public Class frmRfc_FacturasResumenUUID
                 strFilTotal = "(Total > " & PreparaStr(strImpIni) & " AND Total <= " & PreparaStr(strImpFin) & " )"
         End Select
 
+        ' The status combo maps as frmRfc_FacturasDetalle's: Canceladas are type Z, Facturas F,
+        ' Notas Crédito N and Factura global Sfg '1'; Estado Activo is status '1' and Todas adds no
+        ' condition.
+        Select Case cmbStaFac.SelectedIndex
+            Case 0 : strFilStatus = "(Tipo = " & PreparaStr("Z") & ")"
+            Case 1 : strFilStatus = "(Tipo = " & PreparaStr("F") & ")"
+            Case 2 : strFilStatus = "(Tipo = " & PreparaStr("N") & ")"
+            Case 3 : strFilStatus = "(Sfg = " & PreparaStr("1") & ")"
+            Case 4 : strFilStatus = "(Estatus = " & PreparaStr("1") & ")"
+            Case Else : strFilStatus = ""
+        End Select
+
         strFiltro = ""
 
         strFiltro = strFilFecha & " AND " & _
@@ -550,7 +562,7 @@ Public Class frmRfc_FacturasResumenUUID
             cnnBDRFC.ConnectionString = modstrcnnBDRFC
             cnnBDRFC.Open()
 
-            ' Each alias is a grid column's MappingName and a name used in the filters and Compute
+            ' Each alias is a grid column's MappingName or a name used in the filters and Compute
             ' calls. MetPago shows MetodoPago, not FormaPago. UsoCFDI keeps the first 4 characters
             ' and MetodoPago the first 3.
             strCdx = "SELECT " & _
@@ -567,6 +579,7 @@ Public Class frmRfc_FacturasResumenUUID
                         "  LTRIM( RTRIM( IsNull( aUuid, '' ) ) ) AS Uuid, " & _
                         "  SUBSTRING( LTRIM( IsNull( aCtaPag, '' ) ), 1, 4 ) AS UsoCFDI, " & _
                         "  aStatusFac AS Estatus, " & _
+                        "  aTipo AS Tipo, aSfg AS Sfg, " & _
                         "  aCreCon AS Credito, " & _
                         "  LTRIM( RTRIM( IsNull( aMetPag, '' ) ) ) AS FormaPago, " & _
                         "  SUBSTRING( IsNull ( aFeAdu, '' ), 1, 3 ) AS MetodoPago, " & _

@@ -175,6 +175,38 @@ Partial Public Class TrabajosCydaVikTests
     End Sub
 
     ''' <summary>
+    ''' Reportes › Resumen por UUID and › Detalle impuestos, with today's stamped credit note 961 and
+    ''' invoice 962: Todas lists both, Notas Crédito the note and Facturas the invoice; the tax
+    ''' detail holds stamped invoices only, so its Notas Crédito lists none.
+    ''' </summary>
+    <Fact>
+    Public Sub Resumenes_TipoDeDocumento_FiltraLasFilas()
+        MenuPrincipalTests.DetrasDeLaLicencia()
+        ModuleAnalisisImp.RevisaBdRfcAnaImp()
+        BasesCydaVik.Factura(961, Today, 50, 8, "PUE")
+        BasesCydaVik.Factura(962, Today, 100, 16, "PUE")
+        BasesCydaVik.Ejecutar(BasesCydaVik.Rfc, "UPDATE RfcFacturas SET RfcFacturas_FeSta = '1', RfcFacturas_Tip = CASE RfcFacturas_Factura WHEN 961 THEN 'N' ELSE 'F' END WHERE RfcFacturas_Factura IN (961, 962); " &
+            "INSERT INTO RfcAnaImp (RfcAnaImp_Factura, RfcAnaImp_Serie, RfcAnaImp_Cli, RfcAnaImp_Rfc, RfcAnaImp_Fecha, RfcAnaImp_Uuid, RfcAnaImp_SubTotal, RfcAnaImp_Total) VALUES (962, 'A', '00001', 'XAXX010101000', @p0, 'UUID-962', 100, 116)", Today)
+        Dim listadas = Function(f As Form, tipo As Integer) As String
+                           CType(f.Controls.Find("cmbStaFac", True)(0), ComboBox).SelectedIndex = tipo
+                           Dim vista = CType(f.GetType().GetField("davCdx", BindingFlags.Instance Or BindingFlags.NonPublic).GetValue(f), DataView)
+                           Return String.Join(",", vista.Cast(Of DataRowView)().Select(Function(r) CInt(r("Factura"))).Where(Function(n) n = 961 OrElse n = 962))
+                       End Function
+        Try
+            Using f As New frmRfc_FacturasResumenUUID
+                Abrir(f)
+                Assert.Equal({"961,962", "961", "962"}, {listadas(f, 5), listadas(f, 2), listadas(f, 1)})
+            End Using
+            Using f As New frmRfc_FacturasResumenImp
+                Abrir(f)
+                Assert.Equal({"962", "", "962"}, {listadas(f, 5), listadas(f, 2), listadas(f, 1)})
+            End Using
+        Finally
+            BasesCydaVik.Ejecutar(BasesCydaVik.Rfc, "DELETE FROM RfcFacturas WHERE RfcFacturas_Factura IN (961, 962); DELETE FROM RfcAnaImp WHERE RfcAnaImp_Factura = 962")
+        End Try
+    End Sub
+
+    ''' <summary>
     ''' Facturar › Recibo, a transfer with its SPEI receipt: the SPEI of another RFC is refused with
     ''' the code's message, and the client's own fills the receipt's operation and bank data.
     ''' </summary>
