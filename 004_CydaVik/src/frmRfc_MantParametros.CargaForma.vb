@@ -259,7 +259,9 @@ Partial Public Class frmRfc_MantParametros
             Call Cargar_Facturas()
             'paso 3 Crear los folios
             Call Crear_Folios()
-            If davFac.Count > 0 Then
+            If bolError Then
+                MessageBox.Show("Archivo C:\Pos\Folios.txt no creado" & vbCr & "No se pudo escribir el archivo", "Folios.txt no creado", MessageBoxButtons.OK, MessageBoxIcon.Error)
+            ElseIf davFac.Count > 0 Then
                 MessageBox.Show("Archivo C:\Pos\Folios.txt creado" & vbCr & davFac.Count.ToString & " Folios" & vbCr & "Del " & dtpFecha1.Value.ToShortDateString & " al " & dtpFecha2.Value.ToShortDateString, "Folios.txt creado", MessageBoxButtons.OK, MessageBoxIcon.Information)
             Else
                 MessageBox.Show("No hay folios para el rango de fechas" & vbCr & "Del " & dtpFecha1.Value.ToShortDateString & " al " & dtpFecha2.Value.ToShortDateString, "Folios.txt no creado", MessageBoxButtons.OK, MessageBoxIcon.Warning)
@@ -330,6 +332,8 @@ Partial Public Class frmRfc_MantParametros
     'vamos a crear los folios
     Private Sub Crear_Folios()
         strFolio = Mid(CurDir, 1, 2) & "\Pos\Folios.txt"
+        ' bolError tells btnCrear_Click that the file could not be opened or written.
+        bolError = False
         '*************************** Pasar los clientes al fichero Folios.txt ***************************
         If davFac.Count > 0 Then
             Try
@@ -338,6 +342,7 @@ Partial Public Class frmRfc_MantParametros
                 FileOpen(1, strFolio, OpenMode.Binary, OpenAccess.Default, OpenShare.Default)
 
             Catch ex As Exception
+                bolError = True
             End Try
             '**************************** Configurar la barra de progreso **************************
             intMax = davFac.Count
@@ -361,6 +366,7 @@ Partial Public Class frmRfc_MantParametros
                         Try
                             FilePut(1, strRegFolio)
                         Catch ex As Exception
+                            bolError = True
                         End Try
                     End If
                 Catch ex As Exception

@@ -344,6 +344,31 @@ Partial Public Class TrabajosCydaVikTests
     End Sub
 
     ''' <summary>
+    ''' Parámetros, "Crear" Folios.txt for today's invoice of ticket 5: where the drive's
+    ''' Pos\Folios.txt cannot be written (a folder stands in its place) the screen says it was not
+    ''' created.
+    ''' </summary>
+    <Fact>
+    Public Sub FoliosTxt_SiNoSeEscribeDiceQueNoSeCreo()
+        Preparar()
+        BasesCydaVik.Factura(963, Today, 100, 16, "PUE")
+        BasesCydaVik.Ejecutar(BasesCydaVik.Rfc, "UPDATE RfcFacturas SET RfcFacturas_FolioNota = 5, RfcFacturas_FecTkt = @p0 WHERE RfcFacturas_Factura = 963", Today)
+        Directory.CreateDirectory(Trabajo & "/Pos/Folios.txt")
+        Try
+            Using f As New frmRfc_MantParametros
+                Abrir(f)
+                f.dtpFecha1.Value = Today
+                f.dtpFecha2.Value = Today
+                MenuPrincipalTests.Privado(f, "btnCrear_Click", f, EventArgs.Empty)
+            End Using
+        Finally
+            Directory.Delete(Trabajo & "/Pos/Folios.txt")
+            BasesCydaVik.Ejecutar(BasesCydaVik.Rfc, "DELETE FROM RfcFacturas WHERE RfcFacturas_Factura = 963")
+        End Try
+        Assert.True(avisos.Any(Function(a) a.StartsWith("Archivo C:\Pos\Folios.txt no creado")), String.Join(vbLf, avisos))
+    End Sub
+
+    ''' <summary>
     ''' Parámetros › Tabla para aplicación contable: location 0 is refused with the form's own
     ''' message; location 3, first added in its Localizaciones window, then takes the income account
     ''' of its VAT type 1.
