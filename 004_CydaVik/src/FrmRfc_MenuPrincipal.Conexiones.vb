@@ -507,7 +507,7 @@ Partial Public Class FrmRfc_MenuPrincipal
 
         Try
 
-            cnnBDRFC.ConnectionString = strcnnBDRFC & ";Connect Timeout=5"
+            cnnBDRFC.ConnectionString = modstrcnnBDRFC & ";Connect Timeout=5"
             cnnBDRFC.Open()
 
             ' sp_password takes the old password, the new password and the login, in that order.
@@ -522,6 +522,8 @@ Partial Public Class FrmRfc_MenuPrincipal
             cmdParametros.ExecuteNonQuery()
 
         Catch ex As Exception
+            ' The caller is told, so it does not go on to store a password the server refused.
+            Throw
         Finally
             cmdParametros.Dispose()
             dapParametros.Dispose()

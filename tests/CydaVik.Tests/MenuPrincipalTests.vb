@@ -448,6 +448,20 @@ Public Class MenuPrincipalTests
     End Sub
 
     ''' <summary>
+    ''' The SQL password change (ModificaPasswordSql) runs on the program's server; when the server
+    ''' is out of reach its caller gets the error.
+    ''' </summary>
+    <Fact>
+    Public Sub CambioDeClaveSql_SinServidorElLlamadorLoSabe()
+        DetrasDeLaLicencia()
+        Using menu As New FrmRfc_MenuPrincipal
+            Privado(menu, "ModificaPasswordSql")
+            Module1.modstrcnnBDRFC = "Data Source=127.0.0.1,1;User ID=sa;Password=x"
+            Assert.ThrowsAny(Of Exception)(Sub() Privado(menu, "ModificaPasswordSql"))
+        End Using
+    End Sub
+
+    ''' <summary>
     ''' "Agregar cancelado": the cancelled copy of an invoice PDF carries the watermark image on
     ''' its page (iTextSharp, with SkiaSharp's native library for the image).
     ''' </summary>
