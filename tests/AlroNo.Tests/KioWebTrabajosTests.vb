@@ -291,7 +291,8 @@ Public Class KioWebTrabajosTests
     ''' <summary>
     ''' A double-click on the CFD logo asks the password and opens frmKio_RangoFechas; with all
     ''' customers over the last week, each group-1 customer's credit tickets of the day backups
-    ''' are invoiced once, each invoice marks its own tickets in RfcTkt and the summary is mailed.
+    ''' are invoiced once, each invoice marks its own tickets in RfcTkt and the summary is mailed;
+    ''' the kiosk's POS connection is then as it was before the run.
     ''' </summary>
     <Fact>
     Public Sub DobleClicEnElLogo_FacturaLasNotasDeCadaClienteDelGrupo1()
@@ -323,10 +324,12 @@ Public Class KioWebTrabajosTests
                                                rango.IniciarToolStripButton.PerformClick()
                                            End Sub
         Using f = Abrir()
+            Dim antes = Module1.modstrcnnBDPdv
             Dim protegido = BindingFlags.Instance Or BindingFlags.NonPublic
             GetType(Control).GetMethod("OnClick", protegido).Invoke(f.PicCfd, {EventArgs.Empty})
             GetType(Control).GetMethod("OnDoubleClick", protegido).Invoke(f.PicCfd, {EventArgs.Empty})
             Application.DoEvents()
+            Assert.Equal(antes, Module1.modstrcnnBDPdv)
         End Using
 
         Assert.Contains("Facturacion de CxC por cliente/rango de fechas", avisos)
@@ -336,38 +339,6 @@ Public Class KioWebTrabajosTests
         Dim marcas = Tabla(Bd, "SELECT RfcTkt_Tkt, RfcTkt_Fac FROM RfcTkt ORDER BY RfcTkt_Tkt").Rows.Cast(Of DataRow).Select(Function(r) r(0) & "/" & r(1)).ToArray()
         Assert.Equal({"302/1", "303/1", "402/2", "403/2"}, marcas)
         Assert.Contains(Correos(), Function(c) c.Contains("To: avisos@empresa.mx"))
-    End Sub
-
-    ''' <summary>
-    ''' A run from the CFD logo over two days reads each day's POS catalog and then puts the
-    ''' kiosk's POS connection back as it was, for the tickets scanned after it.
-    ''' </summary>
-    <Fact>
-    Public Sub DobleClicEnElLogo_DejaLaConexionDelPuntoDeVentaComoEstaba()
-        DetrasDeLaLicencia()
-        respuestas("frmKio_Calculando") = Sub(c) Return
-        respuestas("Form") = Sub(clave)
-                                 Dim controles = clave.Controls.Cast(Of Control)().ToList()
-                                 For Each c In controles.ToList() : controles.AddRange(c.Controls.Cast(Of Control)()) : Next
-                                 controles.OfType(Of TextBox)().First().Text = "ss2024"
-                                 controles.OfType(Of Button)().First(Function(b) b.DialogResult = DialogResult.OK OrElse b.Text = "OK").PerformClick()
-                             End Sub
-        respuestas("frmKio_RangoFechas") = Sub(r)
-                                               Dim rango = CType(r, frmKio_RangoFechas)
-                                               rango.dtpFechaIni.Value = Today.AddDays(-3)
-                                               rango.dtpFechaFin.Value = Today.AddDays(-2)
-                                               rango.CboClientes.SelectedIndex = 0
-                                               rango.IniciarToolStripButton.PerformClick()
-                                           End Sub
-        Using f = Abrir()
-            Dim antes = Module1.modstrcnnBDPdv
-            Dim protegido = BindingFlags.Instance Or BindingFlags.NonPublic
-            GetType(Control).GetMethod("OnClick", protegido).Invoke(f.PicCfd, {EventArgs.Empty})
-            GetType(Control).GetMethod("OnDoubleClick", protegido).Invoke(f.PicCfd, {EventArgs.Empty})
-            Application.DoEvents()
-            Assert.Contains("Facturacion de CxC por cliente/rango de fechas", avisos)
-            Assert.Equal(antes, Module1.modstrcnnBDPdv)
-        End Using
     End Sub
 
     ''' <summary>The ticket's check digit, weights 1 and 3 over folio and date.</summary>
