@@ -809,12 +809,12 @@ Partial Public Class FrmRfc_MenuPrincipal
         End If
 
 
-        mCnxPdv = modstrBDPdv & "  " & "-" & "  " & mInstPdv
-        mCnxOpe = modstrBDOpe & "  " & "-" & "  " & mSvrOpe
+        mCnxPdvX = modstrBDPdv & "  " & "-" & "  " & mInstPdv
+        mCnxOpeX = modstrBDOpe & "  " & "-" & "  " & mSvrOpe
         mCnxCxcX = modstrBDCxc & "  " & "-" & "  " & mSvrCxc
         mCnxCntX = modstrBDCnt & "  " & "-" & "  " & mSvrCnt
-        mCnxRfc = modstrBDRFC & "  " & "-" & "  " & modSvrSql
-        mCnxSku = modstrBDSKU & "  " & "-" & "  " & mInsSku
+        mCnxRfcX = modstrBDRFC & "  " & "-" & "  " & modSvrSql
+        mCnxSkuX = modstrBDSKU & "  " & "-" & "  " & mInsSku
 
         Me.Text = "Sistema de Facturación - Menú Principal" & StrDup(20, " ") & _
             modClaveUsuarioAcceso & "  " & modNombreUsuarioAcceso

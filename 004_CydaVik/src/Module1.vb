@@ -632,14 +632,18 @@ Module Module1
     Public mSuc As String
     Public mCreCon As String
     Public mCnxPdv As String
+    Public mCnxPdvX As String
     Public mCnxOpe As String
+    Public mCnxOpeX As String
     Public mCnxCxc As String
     Public mCnxCxcX As String
     Public mCnxCnt As String
     Public mCnxCntX As String
     Public mCnxDot As String
     Public mCnxRfc As String
+    Public mCnxRfcX As String
     Public mCnxSku As String
+    Public mCnxSkuX As String
     Public mTipCnx As String
     Public mVecCnx As String
     Public mdecTotIeps As Decimal
