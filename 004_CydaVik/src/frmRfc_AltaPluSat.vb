@@ -992,6 +992,7 @@ Public Class frmRfc_AltaPluSat
                             "El servidor está apagado, o " & Chr(13) & _
                             "No hay internet.", "Venta no instalada...", MessageBoxButtons.OK, MessageBoxIcon.Error)
                             bolExisteArch = False
+                            bolErrTransf = True
                             Exit Sub
                         End If
 
@@ -1042,6 +1043,7 @@ Public Class frmRfc_AltaPluSat
                         "El servidor está apagado, o " & Chr(13) & _
                         "No hay internet.", "Venta no instalada...", MessageBoxButtons.OK, MessageBoxIcon.Error)
                         bolExisteArch = False
+                        bolErrTransf = True
                         Exit Sub
                     End If
                 Else

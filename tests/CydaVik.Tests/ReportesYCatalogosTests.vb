@@ -202,6 +202,34 @@ Public Class CatalogosTests
     End Sub
 
     ''' <summary>
+    ''' Parámetros › Alta de Plus reading yesterday's backup from the server's share (modCnx 1)
+    ''' where it is missing: the screen says the sale was not installed and logs no update.
+    ''' </summary>
+    <Fact>
+    Public Sub AltaPlus_SinRespaldoEnElServidorNoRegistraLaActualizacion()
+        Dim vecRfc = Module1.mVecRfc
+        Dim vector = StrDup(100, "0").ToCharArray()
+        vector(52) = "1"c
+        Module1.mVecRfc = New String(vector)
+        Module1.modNumLoc = ""
+        Module1.modCnx = 1
+        Module1.mstrPathRfc = "/V\TrfRfc"
+        Directory.CreateDirectory("/V/TrfRfc")
+        Ejecutar(BasesCydaVik.Rfc, "DELETE FROM RfcSeguridad")
+        Try
+            Using f As New frmRfc_AltaPluSat
+                Abrir(f)
+                Privado(f, "ActualizarPlusToolStripButton1_Click", f, EventArgs.Empty)
+            End Using
+        Finally
+            Module1.mVecRfc = vecRfc
+            Module1.modCnx = 0
+        End Try
+        Assert.Contains(avisos, Function(a) a.StartsWith("Error al instalar día"))
+        Assert.Equal(0, Tabla(BasesCydaVik.Rfc, "SELECT RfcSeguridad_Actividad FROM RfcSeguridad WHERE RfcSeguridad_Tipo = 'P'").Rows.Count)
+    End Sub
+
+    ''' <summary>
     ''' Parámetros › Alta de Plus with the server out of reach once the screen is open: the first
     ''' PLU typed and its VAT table each say why the lookup failed, and the screen stays usable.
     ''' </summary>
