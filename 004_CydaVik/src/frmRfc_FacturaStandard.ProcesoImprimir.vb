@@ -811,6 +811,8 @@ Partial Public Class frmRfc_FacturaStandard
                     Enviar_Email()
                 ElseIf chkPdf.Checked Then
                     Enviar_EmailPdf()
+                Else
+                    Enviar_Email()
                 End If
 
                 If bolInter = False Then

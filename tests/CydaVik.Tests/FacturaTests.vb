@@ -54,8 +54,9 @@ Public Class FacturaTests
         Sh("sh stubs/smtp/stop; sh stubs/smtp/start", New Dictionary(Of String, String) From {{"SMTP_SINK_PORT", "2539"}, {"SMTP_SINK_DIR", Buzon}})
     End Sub
 
-    ''' <summary>One invoice typed as a user does: client, one concept, quantity, then Guardar.</summary>
-    Private Sub Facturar(f As frmRfc_FacturaStandard)
+    ''' <summary>One invoice typed as a user does: client, one concept, quantity, then Guardar
+    ''' (with only the XML ticked for the mail when soloXml).</summary>
+    Private Sub Facturar(f As frmRfc_FacturaStandard, Optional soloXml As Boolean = False)
         Dim cli = f.txtCli
         cli.Text = "00001"
         Privado(f, "txtCli_KeyDown", cli, New KeyEventArgs(Keys.Enter))
@@ -67,13 +68,15 @@ Public Class FacturaTests
         Dim unitario = f.txtUnitario
         If unitario.Visible Then Privado(f, "txtUnitario_KeyDown", unitario, New KeyEventArgs(Keys.Enter))
         f.txtEma.Text = "cliente@example.com"
+        If soloXml Then f.chkPdf.Checked = False
         Privado(f, "GuardarToolStripButton1_Click", f, EventArgs.Empty)
         Application.DoEvents()
     End Sub
 
     ''' <summary>
     ''' An invoice from Altas › Facturar is stamped, and its XML, QR image, PDF and mail are written
-    ''' in one go; a second invoice in the same window goes the same way.
+    ''' in one go; a second invoice in the same window, with only the XML ticked for the mail, is
+    ''' mailed too.
     ''' </summary>
     <Fact>
     Public Sub Factura_EscribeXmlQrPdfYCorreo()
@@ -99,7 +102,7 @@ Public Class FacturaTests
             f.grdCardex.CreateControl()
             Dim asa = f.grdCardex.Handle
             Facturar(f)
-            Facturar(f)
+            Facturar(f, soloXml:=True)
         End Using
         RemoveHandler Application.ThreadException, alError
         Dim cfd = Trabajo & "/SierraDocs/FE/Ventas/Cfd/" & BasesCydaVik.Ano
