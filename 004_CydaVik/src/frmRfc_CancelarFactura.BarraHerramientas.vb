@@ -436,7 +436,10 @@ Partial Public Class frmRfc_CancelarFactura
         End If
         ' The numeric folio is what Leer_Factura2 reads. A status of "1" means the invoice is
         ' still active, and no watermark is added.
-        modFactura = CInt(modStrFactura) 'valor numerico de la factura
+        If Not Integer.TryParse(modStrFactura.Trim, modFactura) Then 'valor numerico de la factura
+            txtFactura.Focus()
+            Exit Sub
+        End If
         Leer_Factura2()
         If strStatusFac = "1" Then
             MessageBox.Show("La factura no está cancelada" + Chr(13), "No autorizado...", MessageBoxButtons.OK, MessageBoxIcon.Information)

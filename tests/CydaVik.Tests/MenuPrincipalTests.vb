@@ -463,7 +463,8 @@ Public Class MenuPrincipalTests
 
     ''' <summary>
     ''' "Agregar cancelado": the cancelled copy of an invoice PDF carries the watermark image on
-    ''' its page (iTextSharp, with SkiaSharp's native library for the image).
+    ''' its page (iTextSharp, with SkiaSharp's native library for the image); a folio that is not
+    ''' a number is passed over.
     ''' </summary>
     <Fact>
     Public Sub MarcaDeAguaCancelado_SeEstampaEnElPdf()
@@ -489,6 +490,13 @@ Public Class MenuPrincipalTests
         Assert.Contains(objetos.Keys.Cast(Of iTextSharp.text.pdf.PdfName)(),
                         Function(k) iTextSharp.text.pdf.PdfName.Image.Equals(objetos.GetAsStream(k).GetAsName(iTextSharp.text.pdf.PdfName.Subtype)))
         lector.Close()
+        ' The button with a folio that is not a number passes it over without an error.
+        DetrasDeLaLicencia()
+        Using f As New frmRfc_CancelarFactura
+            Abrir(f)
+            f.txtFactura.Text = "A900"
+            Privado(f, "AgregarCanceladoToolStripButton1_Click", f, EventArgs.Empty)
+        End Using
     End Sub
 
     ''' <summary>
