@@ -726,9 +726,13 @@ Public Class frmRfc_CalcVta
                                     decSubtotal = Val(Mid(strLinea, 70, 8))
                                     decTotal = decTotal + decSubtotal
                                     ' modVecSup is all "1"s, so every supercategory 1-8 lands in
-                                    ' decTip(2). A supercategory digit of 0 makes Mid throw, which
-                                    ' skips the whole line.
-                                    intSup = Val(Mid(modVecSup, Val(Mid(strLinea, 31, 1)), 1)) + 1
+                                    ' decTip(2). A supercategory digit of 0 has no position in
+                                    ' modVecSup and lands in decTip(1).
+                                    Try
+                                        intSup = Val(Mid(modVecSup, Val(Mid(strLinea, 31, 1)), 1)) + 1
+                                    Catch ex As Exception
+                                        intSup = 1
+                                    End Try
                                     decTip(intSup) = decTip(intSup) + decSubtotal
                                     ''----
                                     intLoc = Val(Mid(strLinea, 111, 1))

@@ -752,8 +752,13 @@ Partial Public Class frmRfc_CalcVtaPdv
 
                     ' The category slot is the character of modVecSup at the position given by the
                     ' first digit of aPlu, plus 1. For example, aPlu "3..." with modVecSup
-                    ' "012..." picks "2", which gives slot 3.
-                    intSup = Val(Mid(modVecSup, Val(Mid(davCtaP.Item(intI).Item("aPlu"), 1, 1)), 1)) + 1
+                    ' "012..." picks "2", which gives slot 3. A first digit of 0 has no position in
+                    ' modVecSup and gives slot 1.
+                    Try
+                        intSup = Val(Mid(modVecSup, Val(Mid(davCtaP.Item(intI).Item("aPlu"), 1, 1)), 1)) + 1
+                    Catch ex As Exception
+                        intSup = 1
+                    End Try
                     decTip(intSup) += decSubtotal
 
                     Try
