@@ -206,8 +206,13 @@ Partial Public Class frmRfc_MantParametros
 
     Private Sub ctxtIsrRet_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles ctxtIsrRet.KeyDown
         If e.KeyCode = Keys.Down Or e.KeyCode = Keys.Enter Then
-            ' Down or Enter rounds the rate to six decimals, e.g. 10.6667 shows as 10.666700.
-            ctxtIsrRet.Text = Format(CDec(ctxtIsrRet.Text), "##0.000000")
+            ' Down or Enter rounds the rate to six decimals, e.g. 10.6667 shows as 10.666700. Text
+            ' that is not a number becomes 0.000000.
+            Try
+                ctxtIsrRet.Text = Format(CDec(ctxtIsrRet.Text), "##0.000000")
+            Catch ex As Exception
+                ctxtIsrRet.Text = Format(0, "##0.000000")
+            End Try
 
         End If
     End Sub
@@ -215,14 +220,22 @@ Partial Public Class frmRfc_MantParametros
     Private Sub ctxtIsrResico_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles ctxtIsrResico.KeyDown
         If e.KeyCode = Keys.Down Or e.KeyCode = Keys.Enter Then
             ' The RESICO rate keeps four decimals, e.g. 1.25 shows as 1.2500.
-            ctxtIsrResico.Text = Format(CDec(ctxtIsrResico.Text), "##0.0000")
+            Try
+                ctxtIsrResico.Text = Format(CDec(ctxtIsrResico.Text), "##0.0000")
+            Catch ex As Exception
+                ctxtIsrResico.Text = Format(0, "##0.0000")
+            End Try
 
         End If
     End Sub
 
     Private Sub ctxtIvaRet_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles ctxtIvaRet.KeyDown
         If e.KeyCode = Keys.Down Or e.KeyCode = Keys.Enter Then
-            ctxtIvaRet.Text = Format(CDec(ctxtIvaRet.Text), "##0.000000")
+            Try
+                ctxtIvaRet.Text = Format(CDec(ctxtIvaRet.Text), "##0.000000")
+            Catch ex As Exception
+                ctxtIvaRet.Text = Format(0, "##0.000000")
+            End Try
 
         End If
     End Sub

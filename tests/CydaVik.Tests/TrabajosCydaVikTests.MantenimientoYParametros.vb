@@ -369,6 +369,22 @@ Partial Public Class TrabajosCydaVikTests
     End Sub
 
     ''' <summary>
+    ''' Parámetros: an ISR, RESICO or IVA withholding rate cleared and confirmed with Enter shows
+    ''' as zero in that rate's format.
+    ''' </summary>
+    <Fact>
+    Public Sub Retenciones_TasaBorradaQuedaEnCero()
+        Preparar()
+        Using f As New frmRfc_MantParametros
+            Abrir(f)
+            For Each caja In {"ctxtIsrRet", "ctxtIsrResico", "ctxtIvaRet"}
+                Tecla(f, caja, "")
+            Next
+            Assert.True({"0.000000", "0.0000", "0.000000"}.SequenceEqual({f.ctxtIsrRet.Text, f.ctxtIsrResico.Text, f.ctxtIvaRet.Text}), String.Join(vbLf, avisos))
+        End Using
+    End Sub
+
+    ''' <summary>
     ''' Parámetros › Tabla para aplicación contable: location 0 is refused with the form's own
     ''' message; location 3, first added in its Localizaciones window, then takes the income account
     ''' of its VAT type 1.
