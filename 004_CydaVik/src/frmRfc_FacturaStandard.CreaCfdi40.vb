@@ -734,7 +734,7 @@ Partial Public Class frmRfc_FacturaStandard
                     End If
                 End If
                 Select Case cmbSistema.SelectedIndex
-                    Case 1, 2, 3
+                    Case 1, 2, 3, 4
                         ' Once bolIvaCero is set by any earlier line, every later line in these
                         ' indexes goes to the 0% base instead of having IVA recomputed. Otherwise
                         ' IVA is taken on the full extension without subtracting the discount,
@@ -1014,9 +1014,8 @@ Partial Public Class frmRfc_FacturaStandard
                             End If
                         Case 1, 2
 
-                            ' In these indexes every concept repeats the invoice-level base
-                            ' (decSubtotal) and the invoice-level retained amounts, not a per-line
-                            ' share.
+                            ' Each concept withholds on its own extension at the invoice's rates,
+                            ' so the concepts add up to the invoice-level retained amounts.
                             If mTotIsrRet = 0 And mTotIvaRet = 0 Then
                             Else
                                 xmlWrt.WriteStartElement(strPfx, "Retenciones", strNspc)
@@ -1028,20 +1027,20 @@ Partial Public Class frmRfc_FacturaStandard
                                 decPiva = Math.Round(decPiva, 6, MidpointRounding.AwayFromZero)
                                 If mTotIsrRet > 0 Then
                                     xmlWrt.WriteStartElement(strPfx, "Retencion", strNspc)
-                                    xmlWrt.WriteAttributeString("Base", Format(decSubtotal, "##0.0000").ToString)
+                                    xmlWrt.WriteAttributeString("Base", Format(decExt, "##0.0000").ToString)
                                     xmlWrt.WriteAttributeString("Impuesto", "001")
                                     xmlWrt.WriteAttributeString("TipoFactor", "Tasa")
                                     xmlWrt.WriteAttributeString("TasaOCuota", decPisr.ToString("#0.000000"))
-                                    xmlWrt.WriteAttributeString("Importe", mTotIsrRet.ToString("##0.0000"))
+                                    xmlWrt.WriteAttributeString("Importe", (decExt * decPisr).ToString("##0.0000"))
                                     xmlWrt.WriteEndElement() '' Retencion
                                 End If
                                 If mTotIvaRet > 0 Then
                                     xmlWrt.WriteStartElement(strPfx, "Retencion", strNspc)
-                                    xmlWrt.WriteAttributeString("Base", Format(decSubtotal, "##0.0000").ToString)
+                                    xmlWrt.WriteAttributeString("Base", Format(decExt, "##0.0000").ToString)
                                     xmlWrt.WriteAttributeString("Impuesto", "002")
                                     xmlWrt.WriteAttributeString("TipoFactor", "Tasa")
                                     xmlWrt.WriteAttributeString("TasaOCuota", decPiva.ToString("#0.000000"))
-                                    xmlWrt.WriteAttributeString("Importe", mTotIvaRet.ToString("##0.0000"))
+                                    xmlWrt.WriteAttributeString("Importe", (decExt * decPiva).ToString("##0.0000"))
                                     xmlWrt.WriteEndElement() '' Retencion
                                 End If
 
@@ -1055,11 +1054,11 @@ Partial Public Class frmRfc_FacturaStandard
                             decPiva = Math.Round(decPiva, 6, MidpointRounding.AwayFromZero)
                             If mTotIvaRet > 0 Then
                                 xmlWrt.WriteStartElement(strPfx, "Retencion", strNspc)
-                                xmlWrt.WriteAttributeString("Base", Format(decSubtotal, "##0.0000").ToString)
+                                xmlWrt.WriteAttributeString("Base", (decExt - decDsc).ToString("##0.0000"))
                                 xmlWrt.WriteAttributeString("Impuesto", "002")
                                 xmlWrt.WriteAttributeString("TipoFactor", "Tasa")
                                 xmlWrt.WriteAttributeString("TasaOCuota", (decPiv / 100).ToString("#0.000000"))
-                                xmlWrt.WriteAttributeString("Importe", mTotIvaRet.ToString("##0.0000"))
+                                xmlWrt.WriteAttributeString("Importe", Format(decIva, "##0.0000").ToString)
                                 xmlWrt.WriteEndElement() '' Retencion
                             End If
                             xmlWrt.WriteEndElement() '' Retenciones

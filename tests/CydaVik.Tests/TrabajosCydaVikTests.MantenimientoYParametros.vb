@@ -23,11 +23,48 @@ Partial Public Class TrabajosCydaVikTests
             BasesCydaVik.Ejecutar(BasesCydaVik.Rfc, "UPDATE RfcParametros SET RfcParametros_Sistema = @p0; UPDATE RfcClientes SET RfcClientes_ClaveIva = @p1 WHERE RfcClientes_Cli = '00001'", sistema, iva)
         End Try
         Assert.Equal(62.07D, CDec(Valor("SELECT RfcFacturas_RetIva FROM RfcFacturas WHERE RfcFacturas_Factura = @p0", factura)))
+        RetencionesPorConcepto("002")
         Dim impreso = Reimprimir(factura, Sub(f)
                                               Assert.Equal("62.07", f.lblRetIva.Text)
                                               Assert.Equal("387.93", f.lblTotal.Text)
                                           End Sub)
         Assert.Contains("TRESCIENTOS OCHENTA Y SIETE PESOS 93/100", impreso)
+    End Sub
+
+    ''' <summary>
+    ''' System type 1 (fees) withholds ISR and IVA: each concept of the stamped invoice withholds
+    ''' on its own amount, and the concepts add up to the invoice's withholdings.
+    ''' </summary>
+    <Fact>
+    Public Sub Factura_Honorarios_CadaConceptoRetieneSuParte()
+        Preparar()
+        Dim sistema = Valor("SELECT RfcParametros_Sistema FROM RfcParametros")
+        Dim isr = Valor("SELECT RfcParametros_IsrRet FROM RfcParametros")
+        Dim ivaRet = Valor("SELECT RfcParametros_IvaRet FROM RfcParametros")
+        Dim iva = Valor("SELECT RfcClientes_ClaveIva FROM RfcClientes WHERE RfcClientes_Cli = '00001'")
+        ' ISR withheld at 10% and two thirds of the client's 16% VAT.
+        BasesCydaVik.Ejecutar(BasesCydaVik.Rfc, "UPDATE RfcParametros SET RfcParametros_Sistema = '1', RfcParametros_IsrRet = 10, RfcParametros_IvaRet = 0.666667; UPDATE RfcClientes SET RfcClientes_ClaveIva = '1' WHERE RfcClientes_Cli = '00001'")
+        Try
+            FacturarDosConceptos()
+        Finally
+            BasesCydaVik.Ejecutar(BasesCydaVik.Rfc, "UPDATE RfcParametros SET RfcParametros_Sistema = @p0, RfcParametros_IsrRet = @p1, RfcParametros_IvaRet = @p2; UPDATE RfcClientes SET RfcClientes_ClaveIva = @p3 WHERE RfcClientes_Cli = '00001'", sistema, isr, ivaRet, iva)
+        End Try
+        RetencionesPorConcepto("001", "002")
+    End Sub
+
+    ''' <summary>In the invoice's CFDI, each concept withholds each tax on its own amount, and the
+    ''' concepts' withholdings add up to the invoice's.</summary>
+    Private Sub RetencionesPorConcepto(ParamArray impuestos() As String)
+        Dim cfdi As Xml.Linq.XNamespace = "http://www.sat.gob.mx/cfd/4"
+        Dim documento = Xml.Linq.XDocument.Load(Directory.GetFiles(Module1.mPathCfd.Replace("\", "/"), "A*.xml").Single())
+        Dim conceptos = documento.Root.Element(cfdi + "Conceptos").Elements(cfdi + "Concepto").ToList()
+        Assert.True(conceptos.Count = 2, documento.ToString())
+        For Each impuesto In impuestos
+            Dim retenciones = conceptos.Select(Function(c) c.Descendants(cfdi + "Retencion").Single(Function(r) r.@Impuesto = impuesto)).ToList()
+            Assert.Equal(conceptos.Select(Function(c) CDec(c.@Importe) - If(c.@Descuento Is Nothing, 0D, CDec(c.@Descuento))), retenciones.Select(Function(r) CDec(r.@Base)))
+            Dim total = documento.Root.Element(cfdi + "Impuestos").Element(cfdi + "Retenciones").Elements(cfdi + "Retencion").Single(Function(r) r.@Impuesto = impuesto)
+            Assert.Equal(CDec(total.@Importe), Math.Round(retenciones.Sum(Function(r) CDec(r.@Importe)), 2))
+        Next
     End Sub
 
     ''' <summary>
